@@ -1,0 +1,55 @@
+Partial Class FrmMDI
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents LblMsg As System.Windows.Forms.Label
+    Friend WithEvents TooMDI As System.Windows.Forms.ToolStrip
+    Friend WithEvents TooDBse As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents TooTaxo As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TooHabi As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TooSrce As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TooSite As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TooRelv As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TooObse As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TooCobs As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TooMaps As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents TooChoi As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TooConf As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TooDocu As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TooQuid As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DiaOpen As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents MnuMapsClassic As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuMapsGoom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TimBlink As System.Windows.Forms.Timer
+    Friend WithEvents RtfBuffer As System.Windows.Forms.RichTextBox
+    Friend WithEvents FraHide As System.Windows.Forms.Panel
+    Friend WithEvents TooTools As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents MnuSupport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TooField As System.Windows.Forms.ToolStripButton
+    Friend WithEvents MnuIntermediate As ToolStripMenuItem
+    Friend WithEvents MnuDBFull As ToolStripMenuItem
+    Friend WithEvents MnuDBLight As ToolStripMenuItem
+    Friend WithEvents MnuBadTaxo As ToolStripMenuItem
+    Friend WithEvents MnuDBRef As ToolStripMenuItem
+    Friend WithEvents MnuMissingCOBS As ToolStripMenuItem
+    Friend WithEvents MnuImportData As ToolStripMenuItem
+    Friend WithEvents MnuCCC As ToolStripMenuItem
+    Friend WithEvents MnuCCCTwoCols As ToolStripMenuItem
+    Friend WithEvents MnuCCCDistinct As ToolStripMenuItem
+    Friend WithEvents MnuCCCPivotFrame As ToolStripMenuItem
+    Friend WithEvents MnuCCCPivotData As ToolStripMenuItem
+    Friend WithEvents MnuCCCTransData As ToolStripMenuItem
+    Friend WithEvents MnuCCCTransDirect As ToolStripMenuItem
+    Friend WithEvents MnuCCCTransInvert As ToolStripMenuItem
+    Friend WithEvents MnuCCCTaxaFinder As ToolStripMenuItem
+    Friend WithEvents MnuCCCImportCreate As ToolStripMenuItem
+    Friend WithEvents MnuRefresh As ToolStripMenuItem
+    Friend WithEvents MnuRefUpdate As ToolStripMenuItem
+    Friend WithEvents MnuParam As ToolStripMenuItem
+    Friend WithEvents MnuRefreshSite As ToolStripMenuItem
+    Friend WithEvents MnuRefreshRelv As ToolStripMenuItem
+    Friend WithEvents MnuRefreshNormalizedLatin As ToolStripMenuItem
+    Friend WithEvents MnuUser As ToolStripMenuItem
+    Friend WithEvents MnuBaseID As ToolStripMenuItem
+    Friend WithEvents MnuSysBase As ToolStripMenuItem
+    Friend WithEvents MnuBaseIDAvailability As ToolStripMenuItem
+End Class

@@ -1,0 +1,55 @@
+Partial Class FrmMDI
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MnuBaseIDRegister As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRecupPostMsg As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuDistrib As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuPublishSys As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRecupPost As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuReplicStruct As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuReplicUpdates As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuReplicExtractObse As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuReplicExtractRelv As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuReplicExtractSite As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuReplicExtractSrce As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuDistribPurge As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuSubReplPurge As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuVertexToMap As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuVertexToSIG As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DiaSave As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents TimGPS As System.Windows.Forms.Timer
+    Friend WithEvents ComGPS As System.IO.Ports.SerialPort
+    Friend WithEvents MnuGPS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuConvertSIG As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuToVertex As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuSiteToVertex As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuObseToVertex As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuPrefer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BgwUpdate As System.ComponentModel.BackgroundWorker
+    Friend WithEvents MnuVertexToShp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuVertexToPoly As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FraImport As System.Windows.Forms.Panel
+    Friend WithEvents LblLog As System.Windows.Forms.Label
+    Friend WithEvents CmdStop As System.Windows.Forms.Button
+    Friend WithEvents CmdOpenLog As System.Windows.Forms.Button
+    Friend WithEvents PicBook As System.Windows.Forms.PictureBox
+    Friend WithEvents MnuEmptySlave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TimClick As System.Windows.Forms.Timer
+    Friend WithEvents MnuVertexDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FraGPS As System.Windows.Forms.Panel
+    Friend WithEvents CboCOM As System.Windows.Forms.ComboBox
+    Friend WithEvents PicGPS2 As System.Windows.Forms.PictureBox
+    Friend WithEvents PicGPS0 As System.Windows.Forms.PictureBox
+    Friend WithEvents PicGPS1 As System.Windows.Forms.PictureBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents TxtGPS As System.Windows.Forms.TextBox
+    Friend WithEvents CmdStopGPS As System.Windows.Forms.Button
+    Friend WithEvents CmdCur As System.Windows.Forms.Button
+    Friend WithEvents TxtHDOP As System.Windows.Forms.TextBox
+    Friend WithEvents Tim2Click As System.Windows.Forms.Timer
+    Friend WithEvents LblGPS As System.Windows.Forms.Label
+    Friend WithEvents MnuPGAction As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuRefreshLocalTaxa As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Xlb As C1.C1Excel.C1XLBook
+    Friend WithEvents LblMem As System.Windows.Forms.Label
+End Class

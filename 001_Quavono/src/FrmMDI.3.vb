@@ -1,0 +1,154 @@
+Imports System.IO
+Imports System.Threading
+
+Partial Public Class FrmMDI
+    Inherits System.Windows.Forms.Form
+
+#Region "gestion_images_sig"
+    Public Sub GDALSIGLibInit()
+        Select Case Trim(gGDALSIGLib)
+            Case "", "fwtnodebo"
+                gGDALSIGLib = "fwtnodebo"
+                If ConnectionIsActive And Not Directory.Exists("C:\Zentadex2Core\fwtnodebo") Then
+                    MsgBox("Vous avez choisi une bibliothèques SIG compatible QGIS 'Nodebo'. Zentadex va maintenant effectuer la mise à jour nécessaire." & vbCrLf & " (patienter quelques minutes ...)", MsgBoxStyle.Information, "AJOUT DE BIBLIOTHEQUES SIG QGIS 2")
+                    MouseWait()
+                    Dim Msg As String = ActionDownloadFile(serverHttp & "/util2/fwtnodebo.zip", "C:\Zentadex2Core\fwtnodebo.zip")
+                    Thread.Sleep(2000)
+                    DeleteDirectory("C:\Zentadex2Core\fwtnodebo", "C:\Zentadex2Core\fwtnodebo")
+                    UnZip("C:\Zentadex2Core\fwtnodebo.zip", "C:\Zentadex2Core")
+                    System.IO.File.Delete("C:\Zentadex2Core\fwtnodebo.zip")
+                    System.IO.Directory.CreateDirectory("C:\Zentadex2Core\fwtnodebo\_new9418E56D")
+                    MouseBack()
+                    MsgBox("Mise à jour des bibliothèques SIG réussie", MsgBoxStyle.Information, "AJOUT DE BIBLIOTHEQUES SIG QGIS NODEBO")
+                    MsgBox("Maintenant Zentadex va se fermer...", MsgBoxStyle.Information, "FERMETURE DE ZENTADEX")
+                    toBeClosed = True
+                    quitIsAllowed = True
+                    quitIsForced = True
+                    fMDI.Close()
+                    fMDI = Nothing
+                    Application.Exit()
+                    End
+                End If
+                If Not Directory.Exists("C:\Zentadex2Core\fwtnodebo") Then
+                    MsgBox("Le téléchargement des bibliothèques SIG 'Nodebo' a échoué. Signaler ce problème au support ...", MsgBoxStyle.Exclamation, "ERREUR")
+                    MouseBack()
+                End If
+            Case "fwtqgis3"
+                If ConnectionIsActive And Not Directory.Exists("C:\Zentadex2Core\fwtqgis3") Then
+                    MsgBox("Vous avez choisi une bibliothèques SIG compatible QGIS 3.x. Zentadex va maintenant effectuer la mise à jour nécessaire." & vbCrLf & " (patienter quelques minutes ...)", MsgBoxStyle.Information, "AJOUT DE BIBLIOTHEQUES SIG QGIS 3.x")
+                    MouseWait()
+                    MDIMsg("... attendre ... peut prendre quelques minutes", "")
+                    Dim Msg As String = ActionDownloadFile(serverHttp & "/util2/fwtqgis3.zip", "C:\Zentadex2Core\fwtqgis3.zip")
+                    Thread.Sleep(2000)
+                    DeleteDirectory("C:\Zentadex2Core\fwtqgis3", "C:\Zentadex2Core\fwtqgis3")
+                    UnZip("C:\Zentadex2Core\fwtqgis3.zip", "C:\Zentadex2Core")
+                    System.IO.File.Delete("C:\Zentadex2Core\fwtqgis3.zip")
+                    MDIMsg("", "")
+                    MouseBack()
+                    MsgBox("Mise à jour des bibliothèques SIG réussie", MsgBoxStyle.Information, "AJOUT DE BIBLIOTHEQUES SIG QGIS 3.x")
+                    MsgBox("Maintenant Zentadex va se fermer...", MsgBoxStyle.Information, "FERMETURE DE ZENTADEX")
+                    toBeClosed = True
+                    quitIsAllowed = True
+                    quitIsForced = True
+                    fMDI.Close()
+                    fMDI = Nothing
+                    Application.Exit()
+                    End
+                End If
+                If Not Directory.Exists("C:\Zentadex2Core\fwtqgis3") Then
+                    MsgBox("Le téléchargement des bibliothèques SIG QGIS 3.x a échoué. Signaler ce problème au support ...", MsgBoxStyle.Exclamation, "ERREUR")
+                    MouseBack()
+                End If
+        End Select
+        Select Case gGDALSIGLib
+            Case "fwt"
+                gGDALExe = "C:\Zentadex2Core\fwt"
+                gGDAL_DATA = "C:\Zentadex2Core\fwt\gdal-data"
+                gGDAL_DRIVER_PATH = "C:\Zentadex2Core\fwt\gdalplugins"
+            Case "fwtnodebo"
+                gGDALExe = "C:\Zentadex2Core\fwtnodebo\bin"
+                gGDAL_DATA = "C:\Zentadex2Core\fwtnodebo\share\epsg_csv"
+                gGDAL_DRIVER_PATH = "C:\Zentadex2Core\fwtnodebo\bin\gdalplugins"
+            Case "fwtqgis3"
+                gGDALExe = "C:\Zentadex2Core\fwtqgis3\bin"
+                gGDAL_DATA = "C:\Zentadex2Core\fwtqgis3\apps\gdal\share\gdal"
+                gGDAL_DRIVER_PATH = "C:\Zentadex2Core\fwtqgis3\apps\gdal\lib\gdalplugins"
+            Case Else
+        End Select
+    End Sub
+#End Region
+
+    Private Sub WorkOutScreenDiag()
+        Try
+            Dim diag = New DisplayInformation()
+            Dim i As Integer = 0
+            Dim w As Double = 100
+            Dim h As Double = 100
+            For Each m As DisplayInformation.MONITOR_INFORMATION In diag.AllMonitors
+                i = i + 1
+                If Val(m.DWidth_cm) < w Then w = Val(m.DWidth_cm)
+                If Val(m.DHeight_cm) < h Then h = Val(m.DHeight_cm)
+            Next
+            gScreenDiag = Math.Sqrt(w * w + h * h) / 2.54
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub CmdMinimize_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdMinimize.Click
+        Me.WindowState = FormWindowState.Minimized
+    End Sub
+
+    Private Sub CmdMaximize_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdMaximize.Click
+        Me.WindowState = FormWindowState.Maximized
+        iLeft = Me.Left
+        iTop = Me.Top
+        iWidth = Me.Width
+        iHeight = Me.Height
+        Me.WindowState = FormWindowState.Normal
+
+        Me.Top = iTop
+        Me.Left = iLeft
+        Me.Width = Screen.FromControl(Me).WorkingArea.Width + 16
+        Me.Height = Screen.FromControl(Me).WorkingArea.Height + 16
+
+        CmdMaximize.Visible = False
+        CmdNormal.Visible = True
+        Me.Refresh()
+    End Sub
+
+    Private Sub CmdNormal_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdNormal.Click
+        Me.Width = 987
+        Me.Height = 596
+        Me.Left = Screen.FromControl(Me).WorkingArea.Left + 100
+        Me.Top = Screen.FromControl(Me).WorkingArea.Top + 50
+        Me.WindowState = FormWindowState.Normal
+        CmdMaximize.Visible = True
+        CmdNormal.Visible = False
+    End Sub
+
+    Private Sub CmdClose_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdClose.Click
+        Me.Close()
+    End Sub
+
+
+    Private Sub FrmMDI_Resize(sender As Object, e As EventArgs) Handles Me.Resize
+        PicBook.Left = Me.Width - PicBook.Width - 40
+        PicBook.Top = (Me.Height - PicBook.Height) / 2
+
+        LblMem.Left = Me.Width - LblMem.Width - 20
+        LblMem.Top = Me.Height - LblMem.Height - 48
+
+        Dim x As Integer = Me.Width - 16
+        CmdMinimize.Left = x - 61
+        CmdMaximize.Left = x - 42
+        CmdNormal.Left = x - 42
+        CmdClose.Left = x - 21
+        CmdMinimize.BringToFront()
+        CmdMaximize.BringToFront()
+        CmdNormal.BringToFront()
+        CmdClose.BringToFront()
+
+
+    End Sub
+
+End Class

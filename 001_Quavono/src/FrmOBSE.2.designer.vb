@@ -1,0 +1,64 @@
+Partial Class FrmOBSE
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DbuSite As C1.Win.C1List.C1Combo
+    Friend WithEvents DbuDetm As C1.Win.C1List.C1Combo
+    Friend WithEvents DbuObsv As C1.Win.C1List.C1Combo
+    Friend WithEvents DbuRelv As C1.Win.C1List.C1Combo
+    Friend WithEvents DbuTaxo As C1.Win.C1List.C1Combo
+    Friend WithEvents CmdFromSite As Quavono.HoverButton
+    Friend WithEvents CmdCoor As Quavono.HoverButton
+    Friend WithEvents CmdFromHabi As Quavono.HoverButton
+    Friend WithEvents CmdFromDetm As Quavono.HoverButton
+    Friend WithEvents CmdFromObsv As Quavono.HoverButton
+    Friend WithEvents CmdFromRelv As Quavono.HoverButton
+    Friend WithEvents CmdFromTaxo As Quavono.HoverButton
+    Public WithEvents TxtHabiCateg As System.Windows.Forms.TextBox
+    Public WithEvents TxtSiteCateg As System.Windows.Forms.TextBox
+    Public WithEvents TxtTaxoCateg As System.Windows.Forms.TextBox
+    Friend WithEvents CmdCalendar As Quavono.HoverButton
+    Public WithEvents TxiTaxoRef As System.Windows.Forms.TextBox
+    Public WithEvents LblWaypoint As System.Windows.Forms.Label
+    Public WithEvents LblMethloc As System.Windows.Forms.Label
+    Public WithEvents CbcMethloc As System.Windows.Forms.ComboBox
+    Public WithEvents LblAbond As System.Windows.Forms.Label
+    Public WithEvents CbcAbond As System.Windows.Forms.ComboBox
+    Public WithEvents LblCommune As System.Windows.Forms.Label
+    Public WithEvents TxtNomHabi As System.Windows.Forms.TextBox
+    Public WithEvents TxtRelv As System.Windows.Forms.TextBox
+    Public WithEvents TxtSite As System.Windows.Forms.TextBox
+    Public WithEvents TxtObsv As System.Windows.Forms.TextBox
+    Public WithEvents LblHeure As System.Windows.Forms.Label
+    Public WithEvents CboTList As System.Windows.Forms.ComboBox
+    Public WithEvents LblDate As System.Windows.Forms.Label
+    Public WithEvents CbcDBiometr As System.Windows.Forms.TextBox
+    Public WithEvents CbcDIndiv As System.Windows.Forms.TextBox
+    Public WithEvents LblContact As System.Windows.Forms.Label
+    Public WithEvents CbcTptAir As System.Windows.Forms.ComboBox
+    Public WithEvents CbmMulticr As System.Windows.Forms.ComboBox
+    Public WithEvents CbcDerangO As System.Windows.Forms.ComboBox
+    Public WithEvents CbcSoci As System.Windows.Forms.ComboBox
+    Public WithEvents CbcAgeUnit As System.Windows.Forms.ComboBox
+    Public WithEvents TxiAge As System.Windows.Forms.TextBox
+    Public WithEvents CbcStade As System.Windows.Forms.ComboBox
+    Public WithEvents CbcVisib As System.Windows.Forms.ComboBox
+    Public WithEvents CbcDerangI As System.Windows.Forms.ComboBox
+    Public WithEvents CbcContact2 As System.Windows.Forms.ComboBox
+    Public WithEvents CbcContact As System.Windows.Forms.ComboBox
+    Public WithEvents CbcEtat As System.Windows.Forms.ComboBox
+    Public WithEvents CbcEauDir As System.Windows.Forms.ComboBox
+    Public WithEvents CbcVentDir As System.Windows.Forms.ComboBox
+    Public WithEvents CbcCompDir As System.Windows.Forms.ComboBox
+    Public WithEvents CbcEau As System.Windows.Forms.ComboBox
+    Public WithEvents CbcSol As System.Windows.Forms.ComboBox
+    Public WithEvents CbcNebul As System.Windows.Forms.ComboBox
+    Public WithEvents CbcActiv As System.Windows.Forms.ComboBox
+    Public WithEvents CbcComp As System.Windows.Forms.ComboBox
+    Public WithEvents CbcCaract As System.Windows.Forms.ComboBox
+    Public WithEvents CbcVent As System.Windows.Forms.ComboBox
+    Public WithEvents CbcPrecip As System.Windows.Forms.ComboBox
+    Public WithEvents LblMulticr As System.Windows.Forms.Label
+    Public WithEvents LblSoci As System.Windows.Forms.Label
+    Public WithEvents LblAge As System.Windows.Forms.Label
+
+End Class
