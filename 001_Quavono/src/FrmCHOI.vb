@@ -135,6 +135,22 @@ Partial Public Class FrmCHOI
 #Region "Propriete(s) Form"
     Private _colSeq As String
     Private _currentRec As DataRow
+    Public Property colSeq() As String
+        Get
+            Return _colSeq
+        End Get
+        Set(ByVal value As String)
+            _colSeq = value
+        End Set
+    End Property
+    Public Property currentRec() As DataRow
+        Get
+            Return _currentRec
+        End Get
+        Set(ByVal value As DataRow)
+            _currentRec = value
+        End Set
+    End Property
 #End Region
 
 End Class

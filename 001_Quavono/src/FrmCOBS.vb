@@ -78,6 +78,7 @@ Partial Public Class FrmCOBS
     Private flag As String
     Private nameField As String
     Private selectClause As String
+    Private fromClause As String
     Private extractClause As String
     Private orderClause As String
     Private colSeqTaxo2 As String
@@ -154,6 +155,14 @@ Partial Public Class FrmCOBS
     ''' NullReferenceException.
     ''' </summary>
     Private lIDs As List(Of Int32)
+
+    '******************** PROPERTIES ***********************************************
+    Public Property tName As DataTable
+    Public Property selectSQL As String
+    Public Property fromSQL As String
+    Public Property whereSQL As String
+    Public Property orderSQL As String
+    Public Property wCriteria As String
 
 
 

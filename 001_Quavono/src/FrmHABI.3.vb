@@ -22,19 +22,6 @@ Partial Public Class FrmHABI
     Public WithEvents Label2 As System.Windows.Forms.Label
     Public WithEvents TxtCode As System.Windows.Forms.TextBox
 
-    Public Property colSeq As String
-    Public Property currentID As Integer
-    Public Property currentCategID As Integer
-    Public Property currentName As String
-    Public Property tName As DataTable
-    Public Property selectSQL As String
-    Public Property fromSQL As String
-    Public Property whereSQL As String
-    Public Property orderSQL As String
-    Public Property wCriteria As String
-
-    Public Property currentRec As DataRow
-
     Private Sub FrmHABI_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Call MouseWait()

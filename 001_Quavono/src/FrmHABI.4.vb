@@ -4,17 +4,6 @@ Partial Public Class FrmHABI
     Inherits System.Windows.Forms.Form
 #Region "Code Window Region"
 
-    Public Property currentID As Integer
-    Public Property currentCategID As Integer
-    Public Property currentName As String
-    Public Property tName As DataTable
-    Public Property selectSQL As String
-    Public Property fromSQL As String
-    Public Property whereSQL As String
-    Public Property orderSQL As String
-    Public Property wCriteria As String
-    Public Property currentRec As DataRow
-
     Private Sub CmdNextClick()
         Dim wHABIorSYNTX As String
         Dim osHABI_NOM(49) As String

@@ -4,12 +4,6 @@ Imports LidorSystems.IntegralUI.Lists
 Partial Public Class FrmHABI
     Inherits System.Windows.Forms.Form
 
-#Region "Declarations"
-
-    Public Property currentID As Integer
-
-#End Region
-
 #Region "Treeview (DOWN -> TOP)"
 
     Private Sub TreeDown()

@@ -3,11 +3,6 @@ Imports System.IO
 Partial Public Class FrmOBSE
     Inherits System.Windows.Forms.Form
 
-    Public Property tName As DataTable
-    Public Property selectedSiteID As Integer
-    Public Property flag As String
-    Public Property currentSiteID As Integer
-
     Private Sub CmdCoor_Click(sender As Object, e As EventArgs) Handles CmdCoor.Click
         Dim tLis As New DataTable
         Dim sFlds As String

@@ -59,4 +59,7 @@ Partial Public Class FrmPARA
 
     End Sub
 
+    Private Sub DisplayAtlasPara()
+    End Sub
+
 End Class

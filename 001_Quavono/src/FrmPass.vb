@@ -1095,4 +1095,12 @@ Public Class FrmPass
             MsgBox("Aide indisponible: le fichier d'aide est probablement resté ouvert ou est non accessible..." & exMsg, MsgBoxStyle.Exclamation, "AVERTISSEMENT")
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Année des vœux : l'année qui commence (celle de janvier, ou la suivante dès décembre).
+    ''' </summary>
+    Private Function CountYear() As Integer
+        If Now.Month = 12 Then Return Now.Year + 1
+        Return Now.Year
+    End Function
 End Class

@@ -1,9 +1,6 @@
 Partial Public Class FrmRELV
     Inherits System.Windows.Forms.Form
 
-    Public Property currentID As Integer
-    Public Property currentName As String
-
     Private Sub CmdBack_Click(sender As System.Object, e As System.EventArgs) Handles CmdBack.Click
         Dim response As DialogResult
         Dim msg As String

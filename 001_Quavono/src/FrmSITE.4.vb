@@ -9,24 +9,6 @@ Partial Public Class FrmSITE
 
     'TTMP
 
-#Region "PUBLIC"
-    ' PUBLIC PROPERTIES, always common to all modules.
-    Public Property currentID As Integer
-    Public Property currentCategID As Integer
-    Public Property currentName As String
-    Public Property currentRec As DataRow
-    Public Property tName As DataTable   ' Releves recordset
-    Public Property selectSQL As String
-    Public Property fromSQL As String
-    Public Property whereSQL As String
-    Public Property orderSQL As String
-
-    Public Property tTrigger As DataTable
-    Public Property flag As String
-    Public Property optionPrefilter As Boolean
-
-#End Region
-
     Public Sub Initialize()
         Dim tempDat As New DataTable
         Dim dvDat As DataView

@@ -132,34 +132,6 @@ Partial Public Class FrmSRCE
     Private ycol As String()
     Private teamIDList As String
 
-    ''' <summary>
-    ''' With no access modifier this auto-implemented property is Public, unlike the Private
-    ''' properties below, so code outside the form can read and set it.
-    ''' </summary>
-    Property colSeq As String
-
-    ''' <summary>
-    ''' Auto-implemented properties follow the same defaults as fields, so this reads 0 until it is
-    ''' set.
-    ''' </summary>
-    Private Property currentID As Integer
-
-    Private Property currentName As String
-    Private Property tName As DataTable
-    Private Property selectSQL As String
-    Private Property fromSQL As String
-    Private Property whereSQL As String
-    Private Property orderSQL As String
-    Private Property wCriteria As String
-
-    ''' <summary>
-    ''' These DataTable and DataRow properties start as Nothing; test them before reading rows or
-    ''' columns.
-    ''' </summary>
-    Private Property tTrigger As DataTable
-    Private Property currentRec As DataRow
-    Private Property optionPrefilter As Boolean
-
 #End Region
 
 End Class

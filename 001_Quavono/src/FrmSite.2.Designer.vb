@@ -52,9 +52,9 @@ Partial Class FrmSITE
     Public WithEvents LblWaypoint As System.Windows.Forms.Label
     Public WithEvents TxtDep As System.Windows.Forms.TextBox
     Public WithEvents CbcCommune As System.Windows.Forms.ComboBox
-    Public WithEvents CbcRNFCode As System.Windows.Forms.ComboBox
+    Public WithEvents CbcOBVEVIOCode As System.Windows.Forms.ComboBox
     Public WithEvents TxtParent As System.Windows.Forms.TextBox
-    Public WithEvents LblRNFCode As System.Windows.Forms.Label
+    Public WithEvents LblOBVEVIOCode As System.Windows.Forms.Label
     Public WithEvents TxtReg As System.Windows.Forms.TextBox
     Public WithEvents LblLong As System.Windows.Forms.Label
     Public WithEvents LblAire As System.Windows.Forms.Label

@@ -11,14 +11,6 @@ Imports ImageMagick
 
 Partial Module ModLib
 
-    ''' <summary>
-    ''' The ANSI entry point is used, so string buffers are marshalled as ANSI text.
-    ''' </summary>
-    Public Declare Function GetVolumeInformation Lib "kernel32" Alias "GetVolumeInformationA" (ByVal lpRootPathName As String, ByVal lpVolumeNameBuffer As System.Text.StringBuilder,
-                                                                                               ByVal nVolumeNameSize As Integer, ByRef lpVolumeSerialNumber As Integer,
-                                                                                               ByRef lpMaximumComponentLength As Integer, ByRef lpFileSystemFlags As Integer,
-                                                                                               ByVal lpFileSystemNameBuffer As System.Text.StringBuilder, ByVal nFileSystemNameSize As Integer) As Integer
-
     Public Function AutoIncrement(ByRef dbSys As String, ByRef sTab As String) As Boolean
 
         AutoIncrement = False

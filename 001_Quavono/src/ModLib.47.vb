@@ -585,12 +585,4 @@ FilledUUIDError:
         Return sOU
     End Function
 
-    ''' <summary>
-    ''' Wraps the value in single quotes and turns each embedded quote into '\'' (close, escaped
-    ''' quote, reopen), so a POSIX shell receives it literally. For example, it's becomes 'it'\''s'.
-    ''' </summary>
-    Private Function QuoteShellArg(ByVal sArg As String) As String
-        Return "'" & Replace(sArg, "'", "'\''") & "'"
-    End Function
-
 End Module

@@ -8,16 +8,16 @@ Public Class Form1
             Me.Left = My.Computer.Screen.Bounds.Width - Me.Width - 50
             OKCopyFiles = True
             serfolderid = "_new9418E56D"
-            Dim Folder2_from = "C:\Zentadex2Core\app"
-            Dim Folder3_from = "C:\Zentadex2Data"
-            Dim Folder4_from = "C:\Zentadex2Core\fwt"
+            Dim Folder2_from = Application.StartupPath
+            Dim Folder3_from = Path.GetFullPath(Path.Combine(Folder2_from, "..", "..", "Zentadex2Data"))
+            Dim Folder4_from = Path.GetFullPath(Path.Combine(Folder2_from, "..", "fwt"))
             nfitot = 0
             ' All three staging folders must exist. If any one is missing, nothing is copied and
             ' the updater quits.
             If Not Directory.Exists(Folder2_from & "\" & serfolderid) _
             Or Not Directory.Exists(Folder3_from & "\" & serfolderid) _
             Or Not Directory.Exists(Folder4_from & "\" & serfolderid) Then
-                Application.Exit()
+                BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
                 Exit Sub
             End If
             Threading.Thread.Sleep(1000)
@@ -69,7 +69,7 @@ Public Class Form1
             Else
                 MsgBox("Problème ZentadexMàJ2 - copie reportée ...")
             End If
-            Application.Exit()
+            BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
         Catch ex As Exception
             ' fileName holds the last file handled, so the message names the file in progress when
             ' the error occurred.

@@ -1,0 +1,3 @@
+Public Class FrmCART
+
+End Class

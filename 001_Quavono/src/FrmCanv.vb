@@ -1,0 +1,3 @@
+Public Class FrmCanv
+
+End Class

@@ -1,0 +1,3 @@
+Public Class FrmExpo
+
+End Class

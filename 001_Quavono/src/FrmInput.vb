@@ -1,0 +1,3 @@
+Public Class FrmInput
+
+End Class

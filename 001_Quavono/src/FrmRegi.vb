@@ -1,0 +1,3 @@
+Public Class FrmRegi
+
+End Class

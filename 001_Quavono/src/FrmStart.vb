@@ -1,0 +1,3 @@
+Public Class FrmStart
+
+End Class
