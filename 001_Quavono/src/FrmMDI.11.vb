@@ -169,12 +169,12 @@ Partial Public Class FrmMDI
                 ' Rows whose origin tag is Null, empty or shorter than 3 characters get stamped
                 ' "baseID¶id", e.g. base "ABC" and RELV_ID 42 give "ABC¶42". Rows already tagged
                 ' keep their origin. The & '' keeps Len from returning Null.
-                sql = "UPDATE OBVEVIO_RELV SET RELV_REPL_DATH = RELV_LMOD_DATH, RELV_REPL_ORIG = '" & Replace(baseID, "'", "''") & "¶' & format(RELV_ID) WHERE Len(trim(RELV_REPL_ORIG) & '') < 3"
+                sql = "UPDATE OBVEVIO_RELV SET RELV_REPL_DATH = RELV_LMOD_DATH, RELV_REPL_ORIG = '" & Strings.Replace(baseID, "'", "''") & "¶' & format(RELV_ID) WHERE Len(trim(RELV_REPL_ORIG) & '') < 3"
                 command = New OleDbCommand(sql, Myconnection)
                 command.ExecuteNonQuery()
                 command.Dispose()
                 command.Dispose()
-                sql = "UPDATE OBVEVIO_SITE SET SITE_REPL_DATH = SITE_LMOD_DATH, SITE_REPL_ORIG = '" & Replace(baseID, "'", "''") & "¶' & format(SITE_ID) WHERE Len(trim(SITE_REPL_ORIG) & '') < 3"
+                sql = "UPDATE OBVEVIO_SITE SET SITE_REPL_DATH = SITE_LMOD_DATH, SITE_REPL_ORIG = '" & Strings.Replace(baseID, "'", "''") & "¶' & format(SITE_ID) WHERE Len(trim(SITE_REPL_ORIG) & '') < 3"
                 command = New OleDbCommand(sql, Myconnection)
                 command.ExecuteNonQuery()
                 command.Dispose()
@@ -325,7 +325,7 @@ Partial Public Class FrmMDI
                 ' registered as a subordinate of this master.
                 If newBID = "?" Then
                     retourA = True
-                    sql = "SELECT MAX(BIDS_ID) FROM BASEIDS WHERE BIDS_ID LIKE '" & Replace(baseID, "'", "''") & "#___'"
+                    sql = "SELECT MAX(BIDS_ID) FROM BASEIDS WHERE BIDS_ID LIKE '" & Strings.Replace(baseID, "'", "''") & "#___'"
                     tUpload = ""
                     retourWS = WSvc.AnySelectQuery(orbitalDBConn, sql, newfinalBID, tUpload)
                     If retourWS And tUpload = "" Then
@@ -417,17 +417,17 @@ Partial Public Class FrmMDI
                 command = New OleDbCommand(sql, Myconnection)
                 command.ExecuteNonQuery()
                 command.Dispose()
-                sql = "UPDATE OBVEVIO_RELV SET RELV_REPL_DATH = RELV_LMOD_DATH, RELV_REPL_ORIG = '" & Replace(baseID, "'", "''") & "¶' & format(RELV_ID) WHERE Len(trim(RELV_REPL_ORIG) & '') < 3"
+                sql = "UPDATE OBVEVIO_RELV SET RELV_REPL_DATH = RELV_LMOD_DATH, RELV_REPL_ORIG = '" & Strings.Replace(baseID, "'", "''") & "¶' & format(RELV_ID) WHERE Len(trim(RELV_REPL_ORIG) & '') < 3"
                 command = New OleDbCommand(sql, Myconnection)
                 command.ExecuteNonQuery()
                 command.Dispose()
                 ' Unlike the contributor seed, sources are kept here and get an origin tag like
                 ' sites and records.
-                sql = "UPDATE OBVEVIO_SRCE SET SRCE_REPL_DATH = SRCE_LMOD_DATH, SRCE_REPL_ORIG = '" & Replace(baseID, "'", "''") & "¶' & format(SRCE_ID) WHERE Len(trim(SRCE_REPL_ORIG) & '') < 3"
+                sql = "UPDATE OBVEVIO_SRCE SET SRCE_REPL_DATH = SRCE_LMOD_DATH, SRCE_REPL_ORIG = '" & Strings.Replace(baseID, "'", "''") & "¶' & format(SRCE_ID) WHERE Len(trim(SRCE_REPL_ORIG) & '') < 3"
                 command = New OleDbCommand(sql, Myconnection)
                 command.ExecuteNonQuery()
                 command.Dispose()
-                sql = "UPDATE OBVEVIO_SITE SET SITE_REPL_DATH = SITE_LMOD_DATH, SITE_REPL_ORIG = '" & Replace(baseID, "'", "''") & "¶' & format(SITE_ID) WHERE Len(trim(SITE_REPL_ORIG) & '') < 3"
+                sql = "UPDATE OBVEVIO_SITE SET SITE_REPL_DATH = SITE_LMOD_DATH, SITE_REPL_ORIG = '" & Strings.Replace(baseID, "'", "''") & "¶' & format(SITE_ID) WHERE Len(trim(SITE_REPL_ORIG) & '') < 3"
                 command = New OleDbCommand(sql, Myconnection)
                 command.ExecuteNonQuery()
                 command.Dispose()

@@ -293,7 +293,7 @@ Partial Public Class FrmOBSE
                         ' An empty return means success and sCarte has one town per row. Any other
                         ' text is shown as the error, and then the COMMUNE column stays empty for
                         ' every row.
-                        sCarXY = GetPolyFast("COMMUNE", dvWaypoint.Count, carLong, carLat, sCarte)         'retourne aussi les villes
+                        sCarXY = GetPolyFast("COMMUNE", dvWaypoint.Count, carLong, carLat, sCarte, "")         'retourne aussi les villes
                         If Not sCarXY = "" Then
                             MsgBox(sCarXY, vbExclamation + vbOKOnly, "ERREUR")
                         Else

@@ -188,7 +188,7 @@ Partial Public Class FrmOBSE
                                 lIDs = New List(Of Integer)
                                 Dim rstTaxo As New DataTable
                                 Dim lIDsTemp As New List(Of Integer)
-                                Errno = ActionMakeDataTable("JETMDBTAXO", rstTaxo, "TAXO_ID,TAXO_SYNONYM_ID,TAXO_RAN_CHOI_ID", "RNF_TAXO", Msg2, "")
+                                Errno = ActionMakeDataTable("JETMDBTAXO", rstTaxo, "TAXO_ID,TAXO_SYNONYM_ID,TAXO_RAN_CHOI_ID", "RNF_TAXO", Msg2, "", 0)
                                 If Errno = "" Then
                                     ' lIDsTemp keeps the strict matches so that a "No" answer
                                     ' below can restore them.
@@ -264,7 +264,7 @@ Partial Public Class FrmOBSE
                                                 ' here as one INSERT per ID.
                                                 SQLSyndesc = SON(myUserID) & ACF(SON("SYNDESC")) & ACF(SON("><")) & ACF(lIDs(i).ToString) & ACF(i.ToString) & ACF(SON("-"))
                                                 If Trim(lIDs(i).ToString) <> "" Then
-                                                    Errno = ActionNonQuery(dbMain, "INSERT INTO SYS_MARQ VALUES (" & SQLSyndesc & ")")
+                                                    Errno = ActionNonQuery(dbMain, "INSERT INTO SYS_MARQ VALUES (" & SQLSyndesc & ")", "")
                                                 End If
                                             Next
 
@@ -364,7 +364,7 @@ Partial Public Class FrmOBSE
                     gObseCreateWatch.Start()
 
                     PerformanceRecordStart(2)
-                    MDIMsg()
+                    MDIMsg("")
 
                     'Requires a non empty name at least
                     If sGroup = "PST" Then ' when transforming an occurence the number might be not given
@@ -511,7 +511,7 @@ Partial Public Class FrmOBSE
                             ' no row is found the fields stay as typed.
                             currentZPID = Val(TxtZP.Text)
                             rstZP = New DataTable
-                            Errno = ActionMakeDataTable(dbMain, rstZP, "SITE_LAT,SITE_LON,SITE_CAR", "RNF_SITE", "SITE_ID = " & currentZPID.ToString, "")
+                            Errno = ActionMakeDataTable(dbMain, rstZP, "SITE_LAT,SITE_LON,SITE_CAR", "RNF_SITE", "SITE_ID = " & currentZPID.ToString, "", 0)
                             If rstZP.Rows.Count > 0 Then
                                 LatC = SnN(rstZP.Rows(0)("SITE_LAT"))
                                 LonC = SnN(rstZP.Rows(0)("SITE_LON"))
@@ -576,7 +576,7 @@ Partial Public Class FrmOBSE
                         ' test is needed because "<> x" is not true for a NULL
                         ' OBSE_VALIDAT_CHOI_ID, and those rows must still count as duplicates.
                         Msg2 = "(OBSE_VALIDAT_CHOI_ID <> " + recycleBinValidatID.ToString + " OR OBSE_VALIDAT_CHOI_ID IS NULL) AND (" + chainDEDO + " = " + SON(Msg2) + ") "
-                        Errno = ActionMakeDataTable(dbMain, rstMark, "OBSE_ID", "RNF_OBSE", Msg2, "OBSE_ID")
+                        Errno = ActionMakeDataTable(dbMain, rstMark, "OBSE_ID", "RNF_OBSE", Msg2, "OBSE_ID", 0)
                         If rstMark.Rows.Count > 0 Then
                             lockID = LnN((rstMark.Rows(0)("OBSE_ID")))
                             If rstMark.Rows.Count = 1 Then
@@ -643,7 +643,7 @@ Partial Public Class FrmOBSE
                                                 "OBSE_ID = " & addedID.ToString)
                     End If
 
-                    MDIMsg()
+                    MDIMsg("")
 
                     Msg1 = " LEFT JOIN " + gTaxoe + "RNF_TAXO ON RNF_OBSE.OBSE_TAXO_ID = RNF_TAXO.TAXO_ID "
 
@@ -724,7 +724,7 @@ Partial Public Class FrmOBSE
                 Case "EDIT"
 
                     'Requires a non empty name at least
-                    MDIMsg()
+                    MDIMsg("")
                     If sGroup = "PST" Then ' when transforming an occurence the number might be not given
                         TxiNombre.Text = "x"
                     End If
@@ -840,7 +840,7 @@ Partial Public Class FrmOBSE
                             If TxtZP.Text <> "" Then
                                 currentZPID = Val(TxtZP.Text)
                                 rstZP = New DataTable
-                                Errno = ActionMakeDataTable(dbMain, rstZP, "SITE_LAT,SITE_LON,SITE_CAR", "RNF_SITE", "SITE_ID = " & currentZPID.ToString, "")
+                                Errno = ActionMakeDataTable(dbMain, rstZP, "SITE_LAT,SITE_LON,SITE_CAR", "RNF_SITE", "SITE_ID = " & currentZPID.ToString, "", 0)
                                 If rstZP.Rows.Count > 0 Then
                                     LatC = SnN(rstZP.Rows(0)("SITE_LAT"))
                                     LonC = SnN(rstZP.Rows(0)("SITE_LON"))
@@ -892,7 +892,7 @@ Partial Public Class FrmOBSE
                     currentName = ActionScalar(dbMain, "SELECT " & nameField & " FROM RNF_" & tabRad & Msg1, tabRad & "_ID = " & currentID.ToString)
                     currentLmodDath = ActionScalar(dbMain, "SELECT " & tabRad & "_LMOD_DATH FROM RNF_" & tabRad & Msg1, tabRad & "_ID = " & currentID.ToString)
 
-                    MDIMsg()
+                    MDIMsg("")
 
                     'drop memory table for actual observations spatialized if location data modified
                     If currentLocation <> TxiLat.Text & TxiLon.Text & TxiCar.Text Or selectedSiteID <> currentSiteID Then

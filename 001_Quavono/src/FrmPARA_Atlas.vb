@@ -59,7 +59,14 @@ Partial Public Class FrmPARA
 
     End Sub
 
+    ''' <summary>
+    ''' SerenAtlas activé : la fenêtre principale affiche les entrées de l'atlas (adresse, clé, mise
+    ''' à jour), masquées à son chargement tant que l'atlas n'est pas actif.
+    ''' </summary>
     Private Sub DisplayAtlasPara()
+        fMDI.MnuAtlasURL.Visible = True
+        fMDI.MnuAtlasKey.Visible = True
+        fMDI.MnuAtlasUpdate.Visible = True
     End Sub
 
 End Class

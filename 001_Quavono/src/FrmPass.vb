@@ -253,7 +253,7 @@ Public Class FrmPass
 
         firstTimeToday = False
         Dim SysDay As String = FetchParameter(myUserId, "SYSDayOfMonth", "00")
-        Dim CurDay As String = Format(Day(Now), "00")
+        Dim CurDay As String = Format(DateAndTime.Day(Now), "00")
         If SysDay <> CurDay Then firstTimeToday = True
         inError = False
         DatabaseCheck(inError)

@@ -151,7 +151,7 @@ Partial Public Class FrmSITE
     End Sub
 
     Private Sub DbuHabi_Changed(sender As Object, e As EventArgs) Handles DbuHabi.SelectedValueChanged
-        Dim mySplit As C1.Win.C1List.Split
+        Dim mySplit As C1.Win.C1List.C1Split
         Dim i As Integer
         If blockedEvent Then Exit Sub
         MouseWait()
@@ -172,7 +172,7 @@ Partial Public Class FrmSITE
 
     Private Sub DbuHabi_ColFootClick(sender As Object, e As C1.Win.C1List.ColEventArgs) Handles DbuHabi.ColFootClick
 
-        Dim mySplit As C1.Win.C1List.Split
+        Dim mySplit As C1.Win.C1List.C1Split
         Dim i As Integer
 
         i = e.ColIndex
@@ -391,7 +391,7 @@ Partial Public Class FrmSITE
         Dim ajust As Func(Of Integer, Integer) = Function(isc As Integer) (CInt(isc * scaleF))
         Dim sRead, wExt, wName, wTime, eTime, wTag, wValue, wLon, wLat, wAlt, wDummy As String
         Dim iRead, iEnd, iDummy, ir1 As Integer
-        Dim mySplit As C1.Win.C1List.Split
+        Dim mySplit As C1.Win.C1List.C1Split
         Dim myDisplayColumns As C1.Win.C1List.C1DisplayColumnCollection
         Dim myDisplayColumn As C1.Win.C1List.C1DisplayColumn
 

@@ -1,3 +1,73 @@
+Imports System.IO
+Imports System.Text
+Imports System.Globalization
+
+''' <summary>
+''' Fenêtre de lancement (MainForm de My.Application) : initialise les variables globales de
+''' l'application, passe les contrôles de licence, puis ouvre la fenêtre d'accueil FrmPass, qui
+''' ferme celle-ci (FrmStart.Close) une fois la base chargée.
+''' </summary>
 Public Class FrmStart
+
+    Private Sub FrmStart_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+
+        ' Version du logiciel : 1er caractère = version majeure (comparée à SYS_VERS), date aaaammjj
+        gCurrentVersion = "2000"
+        gCurrentVersionDate = File.GetLastWriteTime(Application.ExecutablePath).ToString("yyyyMMdd")
+        gCurrentVersionSuffix = ""
+
+        ' Dossiers : application, données, bases (toujours terminés par le séparateur)
+        appUserFolder = Application.StartupPath & Path.DirectorySeparatorChar
+        dataUserFolder = appUserFolder & "data" & Path.DirectorySeparatorChar
+        dataFolder = dataUserFolder
+        BDDFolder = dataUserFolder
+        gExampleDB = "Mon_Exemple.mdb"
+
+        ' Journaux de performance, de test et de session
+        gPerformSw = New StringWriter
+        gTestSw = New StringWriter
+        gSessionInfo = New StringBuilder
+        PerformanceRecordStart(0)
+
+        ' Affichage : police de l'application et taux d'agrandissement des polices (100 = standard)
+        Using g As Graphics = Me.CreateGraphics()
+            gFontDpiF = g.DpiX * 100.0F / 96.0F
+        End Using
+        gAppFont9 = New Font("Microsoft Sans Serif", 9.0!)
+
+        ' Séparateurs de la culture courante
+        decimalSeparator = CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
+        dateSeparator = CultureInfo.CurrentCulture.DateTimeFormat.DateSeparator
+        timeSeparator = CultureInfo.CurrentCulture.DateTimeFormat.TimeSeparator
+
+        ' Identité et accès aux serveurs
+        winIdentity = Environment.UserName
+        itemdb = ""
+        serverHttp = "http://127.0.0.1:8088"
+        myVPSConn = ""
+
+        LblVersion.Text = "Version " & TrimmedVersion(gCurrentVersion) & " " & gCurrentVersionSuffix
+        CenterToScreen()
+
+    End Sub
+
+    Private Sub FrmStart_Shown(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Shown
+        Dim DefaultFNGPTS As String = ""
+        Dim InError As Boolean
+
+        Me.Refresh()
+        Try
+            LicenseChecks(DefaultFNGPTS, licenseFile, InError)
+        Catch ex As Exception
+            exMsg = ErrExplain("FrmStart LicenseChecks", ex.Message, ex.StackTrace, "")
+        End Try
+
+        LblMsg.Text = "Test de la connexion ..." : LblMsg.Refresh()
+        ConnectionIsActive = CheckForInternetRequest()
+
+        LblMsg.Text = "Ouverture ..." : LblMsg.Refresh()
+        fPASS = New FrmPass
+        fPASS.Show()
+    End Sub
 
 End Class

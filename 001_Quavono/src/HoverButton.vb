@@ -5,27 +5,69 @@
 Public Class HoverButton
     Inherits System.Windows.Forms.Button
 
+    Private _image As Image
+    Private _hoverImage As Image
+    Private _disabledImage As Image
     Private _border As Boolean = True
     Private _borderColor As Color = Color.Gray
     Private _selected As Boolean
     Private _selectedColor As Color = Color.LightGray
     Private _hovering As Boolean
-    Private normalImage As Image
     Private normalBackColor As Color
     Private normalForeColor As Color
-    Private enabledImage As Image
 
     Public Property GroupKey As String
     Public Property HoverColor As Color = Color.Empty
     Public Property HoverForeColor As Color = Color.Empty
-    Public Property HoverImage As Image
-    Public Property DisabledImage As Image
 
     Public Sub New()
         MyBase.New()
         Me.FlatStyle = FlatStyle.Flat
         Me.FlatAppearance.BorderSize = 1
         Me.FlatAppearance.BorderColor = _borderColor
+    End Sub
+
+    ''' <summary>
+    ''' Image normale ; l'image affichée est celle de l'état du bouton (désactivé, survolé, normal).
+    ''' </summary>
+    Public Shadows Property Image As Image
+        Get
+            Return _image
+        End Get
+        Set(value As Image)
+            _image = value
+            ShowImage()
+        End Set
+    End Property
+
+    Public Property HoverImage As Image
+        Get
+            Return _hoverImage
+        End Get
+        Set(value As Image)
+            _hoverImage = value
+            ShowImage()
+        End Set
+    End Property
+
+    Public Property DisabledImage As Image
+        Get
+            Return _disabledImage
+        End Get
+        Set(value As Image)
+            _disabledImage = value
+            ShowImage()
+        End Set
+    End Property
+
+    Private Sub ShowImage()
+        If Not Me.Enabled And _disabledImage IsNot Nothing Then
+            MyBase.Image = _disabledImage
+        ElseIf _hovering And _hoverImage IsNot Nothing Then
+            MyBase.Image = _hoverImage
+        Else
+            MyBase.Image = _image
+        End If
     End Sub
 
     Public Property Border As Boolean
@@ -54,7 +96,7 @@ Public Class HoverButton
         End Get
         Set(value As Color)
             _selectedColor = value
-            If _selected Then Me.BackColor = value
+            If _selected And Not value.IsEmpty Then Me.BackColor = value
         End Set
     End Property
 
@@ -79,10 +121,7 @@ Public Class HoverButton
     Protected Overrides Sub OnMouseEnter(e As EventArgs)
         If Me.Enabled And Not _hovering Then
             _hovering = True
-            If HoverImage IsNot Nothing Then
-                normalImage = Me.Image
-                Me.Image = HoverImage
-            End If
+            ShowImage()
             If Not HoverColor.IsEmpty Then
                 If Not _selected Then normalBackColor = Me.BackColor
                 Me.BackColor = HoverColor
@@ -104,22 +143,15 @@ Public Class HoverButton
     Private Sub EndHover()
         If Not _hovering Then Return
         _hovering = False
-        If HoverImage IsNot Nothing AndAlso Me.Image Is HoverImage Then Me.Image = normalImage
+        ShowImage()
         If Not HoverColor.IsEmpty Then Me.BackColor = If(_selected And Not _selectedColor.IsEmpty, _selectedColor, normalBackColor)
         If Not HoverForeColor.IsEmpty Then Me.ForeColor = normalForeColor
     End Sub
 
     ' Désactivé : l'image grisée remplace l'image ; réactivé : l'image revient
     Protected Overrides Sub OnEnabledChanged(e As EventArgs)
-        If Not Me.Enabled Then
-            EndHover()
-            If DisabledImage IsNot Nothing AndAlso Me.Image IsNot DisabledImage Then
-                enabledImage = Me.Image
-                Me.Image = DisabledImage
-            End If
-        ElseIf DisabledImage IsNot Nothing AndAlso Me.Image Is DisabledImage Then
-            Me.Image = enabledImage
-        End If
+        If Not Me.Enabled Then EndHover()
+        ShowImage()
         MyBase.OnEnabledChanged(e)
     End Sub
 

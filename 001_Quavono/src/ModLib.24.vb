@@ -269,7 +269,7 @@ Partial Module ModLib
                     If sKeyFld <> "" Then
                         If sKeyVal = "-1" Then
                             If Not autoIncrKey Then
-                                e0 = ActionScalar(dbSys, "SELECT MAX(" & sKeyFld & ") FROM " & sTab)
+                                e0 = ActionScalar(dbSys, "SELECT MAX(" & sKeyFld & ") FROM " & sTab, "")
                                 multiple = 1000
                                 If sTab = "RNF_CHOI" Then
                                     multiple = 101000

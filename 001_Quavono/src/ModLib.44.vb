@@ -570,11 +570,11 @@ EndRoutine:
     ''' </summary>
     Public Function Base64encode(ByVal binaryFilePath As String) As String
         Dim binaryArray As Byte() = File.ReadAllBytes(binaryFilePath)
-        Dim base64Text As String = Convert.ToBase64String(binaryArray, 0, binaryArray.Length)
+        Dim base64Text As String = System.Convert.ToBase64String(binaryArray, 0, binaryArray.Length)
         Return base64Text
     End Function
     Public Sub Base64decode(ByVal base64string As String, ByVal binaryFilePath As String)
-        Dim binaryArray As Byte() = Convert.FromBase64String(base64string)
+        Dim binaryArray As Byte() = System.Convert.FromBase64String(base64string)
         File.WriteAllBytes(binaryFilePath, binaryArray)
     End Sub
     Public Sub Uploadfile()

@@ -19,7 +19,7 @@ Partial Module ModLib
             Dim i As Integer, x As String, bRoot As String, bParent As String, lUser As String, lEmail As String
             Dim dnoeud As Date = Now()
             Dim sDNoeud As String = Format(Year(dnoeud), "0000") & "-" & Format(Month(dnoeud), "00") _
-            & "-" & Format(Day(dnoeud), "00") & " " & Format(Hour(dnoeud), "00") _
+            & "-" & Format(DateAndTime.Day(dnoeud), "00") & " " & Format(Hour(dnoeud), "00") _
             & ":" & Format(Minute(dnoeud), "00") & ":" & Format(Second(dnoeud), "00")
 
             x = sBaseInfo
@@ -243,7 +243,7 @@ Partial Module ModLib
             Dim dnoeud As Date = DateAdd(DateInterval.Hour, 2, Date.UtcNow)
 
             Dim sDNoeud As String = Format(Year(dnoeud), "0000") & "-" & Format(Month(dnoeud), "00") _
-                & "-" & Format(Day(dnoeud), "00") & " " & Format(Hour(dnoeud), "00") _
+                & "-" & Format(DateAndTime.Day(dnoeud), "00") & " " & Format(Hour(dnoeud), "00") _
                 & ":" & Format(Minute(dnoeud), "00") & ":" & Format(Second(dnoeud), "00")
 
             'Check whether the taxon already exists

@@ -293,7 +293,7 @@ Partial Module ModLib
 		Dim dNow As DateTime = Now
 		' Built as yyyyMMdd so that text comparison with i1 follows date order; i1 must use the
 		' same 8-digit form.
-		Dim today As String = Format(Year(dNow), "0000") & Format(Month(dNow), "00") & Format(Day(dNow), "00")
+		Dim today As String = Format(Year(dNow), "0000") & Format(Month(dNow), "00") & Format(DateAndTime.Day(dNow), "00")
 		Dim setDate As Boolean
 
 		Dim sCustomChars As String = "1234567890" & dateSeparator & vbBack
@@ -356,7 +356,7 @@ Partial Module ModLib
 		Dim sval As String
 
 		Dim dNow As DateTime = Now
-		Dim today As String = Format(Year(dNow), "0000") & Format(Month(dNow), "00") & Format(Day(dNow), "00")
+		Dim today As String = Format(Year(dNow), "0000") & Format(Month(dNow), "00") & Format(DateAndTime.Day(dNow), "00")
 		msg = "" : sChain = Trim(sChain)
 		Select Case sFlag
 

@@ -525,7 +525,7 @@ Partial Module ModLib
     ''' Timer counts seconds since midnight.
     ''' </summary>
     Public Function MVT() As Double
-        MVT = Timer
+        MVT = DateAndTime.Timer
     End Function
 
 #End Region
@@ -536,7 +536,7 @@ Partial Module ModLib
     ''' resets the start time. gCurrentVersionDate must be yyyyMMdd or ParseExact throws.
     ''' </summary>
     Public Sub PerformanceRecordStart(ByVal iStart As Integer)
-        gPerformStart = Timer
+        gPerformStart = DateAndTime.Timer
         Select Case iStart
             Case 0
                 gPerformSw.WriteLine("===============================================================================")
@@ -551,7 +551,7 @@ Partial Module ModLib
 
     Public Sub PerformanceRecord(ByVal sOperation)
         ' The "0" format rounds the elapsed seconds to a whole number.
-        gPerformSw.WriteLine(Format(Timer - gPerformStart, "0") & " sec. - " & sOperation & " (mem. " & MemUsage() & ")")
+        gPerformSw.WriteLine(Format(DateAndTime.Timer - gPerformStart, "0") & " sec. - " & sOperation & " (mem. " & MemUsage() & ")")
     End Sub
 
     ''' <summary>
@@ -590,13 +590,13 @@ Partial Module ModLib
 
 #Region "TestRecorder"
     Public Sub TestRecordStart()
-        gTestStart = Timer
+        gTestStart = DateAndTime.Timer
         gTestSw.WriteLine("===============================================================================")
         gTestSw.WriteLine(Format(Now, "dd/MM/yyyy HH:mm"))
     End Sub
 
     Public Sub TestRecord(ByVal sOperation)
-        gTestSw.WriteLine(Format(Timer - gTestStart, "0") & " sec. - " & sOperation & " (mem. " & MemUsage() & ")")
+        gTestSw.WriteLine(Format(DateAndTime.Timer - gTestStart, "0") & " sec. - " & sOperation & " (mem. " & MemUsage() & ")")
     End Sub
 
 #End Region
@@ -635,7 +635,7 @@ Partial Module ModLib
     ''' text.
     ''' </summary>
     Public Function FullTimeStamp(ByVal dDate As Date) As String
-        FullTimeStamp = Format(Year(dDate), "0000") & Format(Month(dDate), "00") & Format(Day(dDate), "00") & Format(Hour(dDate), "00") & Format(Minute(dDate), "00") & Format(Second(dDate), "00")
+        FullTimeStamp = Format(Year(dDate), "0000") & Format(Month(dDate), "00") & Format(DateAndTime.Day(dDate), "00") & Format(Hour(dDate), "00") & Format(Minute(dDate), "00") & Format(Second(dDate), "00")
     End Function
 
     ''' <summary>

@@ -68,7 +68,7 @@ Partial Module ModLib
                                 FieldValues = FieldValues & scomm & sc
                                 scomm = ","
                             Next
-                            ans = ActionNonQuery(dbMain, "INSERT INTO " & sTab & " (" & sd & ") VALUES (" & FieldValues & ")")
+                            ans = ActionNonQuery(dbMain, "INSERT INTO " & sTab & " (" & sd & ") VALUES (" & FieldValues & ")", "")
 
                             ' A non-empty result from ActionNonQuery stops the copy at that row.
                             ' Rows inserted before it stay in sTab.
@@ -182,9 +182,9 @@ Partial Module ModLib
                     Dim nID As Long
                     ' Jet lines that do not parse as a 64-bit integer in the invariant culture are
                     ' skipped without a message. The line number i is stored with each ID.
-                    If Trim(tFields(i)) <> "" AndAlso Long.TryParse(Trim(tFields(i)), Globalization.NumberStyles.Integer, Globalization.CultureInfo.InvariantCulture, nID) Then
-                        s = SON(myUserID) & ACF(SON(">" & tempTableID)) & ACF(SON("><")) & ACF(nID.ToString(Globalization.CultureInfo.InvariantCulture)) & ACF(i.ToString) & ACF(SON("-"))
-                        texteRetour = ActionNonQuery(dbMain, "INSERT INTO SYS_MARQ VALUES (" & s & ")")
+                    If Trim(tFields(i)) <> "" AndAlso Long.TryParse(Trim(tFields(i)), System.Globalization.NumberStyles.Integer, System.Globalization.CultureInfo.InvariantCulture, nID) Then
+                        s = SON(myUserID) & ACF(SON(">" & tempTableID)) & ACF(SON("><")) & ACF(nID.ToString(System.Globalization.CultureInfo.InvariantCulture)) & ACF(i.ToString) & ACF(SON("-"))
+                        texteRetour = ActionNonQuery(dbMain, "INSERT INTO SYS_MARQ VALUES (" & s & ")", "")
                     End If
                 Next
                 GoTo sucessFillSYSMARQ

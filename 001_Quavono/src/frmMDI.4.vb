@@ -138,7 +138,7 @@ Partial Public Class FrmMDI
             Do While eieio.Peek() > -1
 
                 sLine = eieio.ReadLine()
-                sLine = Replace(sLine, vbCrLf, "")
+                sLine = Strings.Replace(sLine, vbCrLf, "")
                 nLine = nLine + 1
 
                 Select Case nLine
@@ -159,7 +159,7 @@ Partial Public Class FrmMDI
                         ' Trailing commas and spaces come from empty cells at the end of the
                         ' header row; trimming them stops those cells from becoming blank column
                         ' names. A header name that itself contains a comma is split into two.
-                        cbcBiolovision = Replace(sLine, vbTab, ",")
+                        cbcBiolovision = Strings.Replace(sLine, vbTab, ",")
                         For j = 1 To 999
                             If Mid(cbcBiolovision, Len(cbcBiolovision), 1) = "," Or Mid(cbcBiolovision, Len(cbcBiolovision), 1) = " " Then
                                 cbcBiolovision = Mid(cbcBiolovision, 1, Len(cbcBiolovision) - 1)
@@ -195,7 +195,7 @@ Partial Public Class FrmMDI
 
                     Case Is > 5
 
-                        s = Replace(sLine, vbTab, "")
+                        s = Strings.Replace(sLine, vbTab, "")
                         ppoint = ""
 
                         ' A line that is empty once its tabs are removed is skipped and gets no
@@ -207,7 +207,7 @@ Partial Public Class FrmMDI
                                 ' Trailing "ª" are cut, so trailing empty cells stay DBNull rather
                                 ' than empty strings. A row with more cells than columns makes
                                 ' ItemArray throw and stops the import.
-                                ppoint = Replace(sLine, vbTab, "ª")
+                                ppoint = Strings.Replace(sLine, vbTab, "ª")
                                 For j = 1 To 999
                                     If Mid(ppoint, Len(ppoint), 1) = "ª" Then
                                         ppoint = Mid(ppoint, 1, Len(ppoint) - 1)
@@ -242,7 +242,7 @@ Partial Public Class FrmMDI
                 ' be wrapped freely.
                 sKnown = "ID_SIGHTING,LATIN_SPECIES,DATE,TIMING,SURNAME,NAME,INSEE,TOTAL_COUNT,COORD_LAT,COORD_LON,PLACE,COMMENT,DETAIL,ALTITUDE,MUNICIPALITY,ATLAS_CODE,HIDDEN,OBSE_SITE_ID,OBSE_RELV_ID,OBSE_PCOLE_CHOI"
                 sKnown &= ",PROTOCOL,HP1,HP2,HP3A,HP3B,HP4A,HP4B,HS1,HS2,HS3A,HS3B,HS4A,HS4B,CUSTOM_NAME,PASSAGE,POINT_NUMBER,STOC_RAIN,STOC_WIND,STOC_VISIBILITY,STOC_CLOUD,STOC_SNOW,SITE_HABI_!STOC,DBIO_!STOC_Passage,SITE_NO_EPS,OBSE_PRECIP_CHOI,OBSE_VENT_CHOI,OBSE_VISIB_CHOI,OBSE_NEBUL_CHOI,EFFC_!STOC_Nb_25,EFFC_!STOC_Nb_25_100,EFFC_!STOC_Nb_100_200,EFFC_!STOC_Nb_200,EFFC_!STOC_Nb_Vol"
-                sKnown = Replace(sKnown, " ", "")
+                sKnown = Strings.Replace(sKnown, " ", "")
                 sKnownList = sKnown
 
                 scol1list = ""
@@ -273,7 +273,7 @@ Partial Public Class FrmMDI
 
                 ' détaille à l'utilisateur les colonnes non utilisées
                 If Trim(scol1listright) <> "" Then
-                    s = Replace(scol1listright, ",", vbCrLf)
+                    s = Strings.Replace(scol1listright, ",", vbCrLf)
                     se = dataUserFolder & "Import_champs_inutilisés.txt"
                     ' One ignored column name per line, each preceded by a tab, written as
                     ' ISO-8859-1 and overwritten on every import.
@@ -869,7 +869,7 @@ Partial Public Class FrmMDI
                                 If sProto = "ZZZ!STOC" Then
                                     For i = 0 To dvImpRaw.Count - 1
                                         se = SnN(dvImpRaw(i)("POINT_NUMBER"))
-                                        s = ActionScalar(dbMain, "SELECT SITE_NOM FROM OBVEVIO_SITE", "SITE_CATEG_CHOI_ID = 100011 AND SITE_NOM = '" & Replace(se, "'", "''") & "'", True)
+                                        s = ActionScalar(dbMain, "SELECT SITE_NOM FROM OBVEVIO_SITE", "SITE_CATEG_CHOI_ID = 100011 AND SITE_NOM = '" & Strings.Replace(se, "'", "''") & "'", True)
                                         dvImpRaw(i)("OBSE_SITE") = s
                                     Next i
                                 Else
