@@ -3,6 +3,7 @@
 set -e
 cd "$(dirname "$0")"
 dotnet build -v q -clp:NoSummary 002_QuavonoMJ2/src/QuavonoMJ2.vbproj
+dotnet build -v q -clp:NoSummary 001_Quavono/src/Quavono.vbproj
 dotnet build -v q -clp:NoSummary 001_Quavono/tests/QuavonoTests.vbproj
 cd run/Zentadex2Core/app
 export MONO_IOMAP=all

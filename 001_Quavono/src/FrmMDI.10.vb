@@ -423,12 +423,12 @@ Partial Public Class FrmMDI
         TimReady.Enabled = True
         PerformanceRecord("fin mise à jour silencieuse")
 
-        If System.IO.File.Exists("C:\Zentadex2Core\app\_new9418E56D\Quavono.exe") Then
-            ier = BigMemExeEdit("C:\Zentadex2Core\app\_new9418E56D\Quavono.exe")
+        If System.IO.File.Exists(appUserFolder & "_new9418E56D\Quavono.exe") Then
+            ier = BigMemExeEdit(appUserFolder & "_new9418E56D\Quavono.exe")
         Else
-            If System.IO.File.Exists("C:\Zentadex2Core\app\SignalQuavonoExeUpdated.txt") Then
-                ier = BigMemExeEdit("C:\Zentadex2Core\app\Quavono.exe")
-                System.IO.File.Delete("C:\Zentadex2Core\app\SignalQuavonoExeUpdated.txt")
+            If System.IO.File.Exists(appUserFolder & "SignalQuavonoExeUpdated.txt") Then
+                ier = BigMemExeEdit(appUserFolder & "Quavono.exe")
+                System.IO.File.Delete(appUserFolder & "SignalQuavonoExeUpdated.txt")
             End If
         End If
     End Sub
@@ -476,9 +476,9 @@ Partial Public Class FrmMDI
         nDownload = 0
         serfolderid = "_new9418E56D"
 
-        locGlobalAppFolder = "C:\Zentadex2Core\app"
-        locGlobalDatFolder = "C:\Zentadex2Data"
-        locFWTFolder = "C:\Zentadex2Core\fwt"
+        locGlobalAppFolder = appUserFolder
+        locGlobalDatFolder = dataUserFolder
+        locFWTFolder = appUserFolder & "..\fwt"
 
         'Réception fichier datetimes en RAM vidéo
         ier = GetWebData(serverHttp & "/quavonocore/app/filedatetimes.txt", "")

@@ -204,7 +204,7 @@ Partial Public Class FrmMDI
 
             'Choix du fichier "backup PostgreSQL" (format texte file.txt ou compressé file.txt.gz)
             With DiaOpen
-                .InitialDirectory = "C:\Zentadex2Data\"
+                .InitialDirectory = dataUserFolder
                 .FileName = ""
                 .Filter = "Fichiers .gz, .txt|*.gz; *.txt"
                 .FilterIndex = 1
@@ -702,7 +702,7 @@ Partial Public Class FrmMDI
         ' The .zip is extracted only when the .txt is absent.
         If Not File.Exists(sReadLine & ".txt") Then
             If File.Exists(sReadLine & ".zip") Then
-                UnZip(sReadLine & ".zip", "C:\Zentadex2Data")
+                UnZip(sReadLine & ".zip", dataUserFolder)
             Else
                 MsgBox("Le fichier '" & sReadLine & ".zip' est manquant, pour le télécharger voir l'aide au chapitre 'GERER LA NOTION D'ESPACE PROTEGE'.", vbInformation, "FICHIER MANQUANT")
                 Exit Sub

@@ -34,7 +34,7 @@ Partial Public Class FrmMDI
 
         ' Seeds the file with one tab-separated pair so the import below always has a file to
         ' read.
-        sFile = "C:\Zentadex2Data\Zentadex_MesNomsTaxons.txt"
+        sFile = dataUserFolder & "Zentadex_MesNomsTaxons.txt"
         If File.Exists(sFile) = False Then
             Using sw = New StreamWriter(sFile, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
                 sw.WriteLine("Pipa pipa" & vbTab & "Pipa pipa (Linnaeus, 1758)")

@@ -38,7 +38,7 @@ Partial Public Class FrmMDI
                 MnuIntermediate.Visible = False
             Else
                 If Trim(gDocuFolder) = "" Then
-                    gDocuFolder = "C:\Zentadex2Docu"
+                    gDocuFolder = appUserFolder & "..\..\Zentadex2Docu"
                     StoreParameter("admin", "ALLDocuFolder", gDocuFolder, "")
                 End If
                 If Not Directory.Exists(gDocuFolder) Then
@@ -80,15 +80,15 @@ Partial Public Class FrmMDI
 
 #Disable Warning BC42105 ' La fonction ne retourne pas une valeur sur tous les chemins de code
             If myUserID = "admin" Then
-                Dim myDir As String = "C:\Zentadex2Data\SerenomadAll"
+                Dim myDir As String = dataUserFolder & "SerenomadAll"
                 If Not Directory.Exists(myDir) Then
                     Directory.CreateDirectory(myDir)
                 End If
-                myDir = "C:\Zentadex2Data\SerenomadAll\DataImport"
+                myDir = dataUserFolder & "SerenomadAll\DataImport"
                 If Not Directory.Exists(myDir) Then
                     Directory.CreateDirectory(myDir)
                 End If
-                myDir = "C:\Zentadex2Data\SerenomadAll\DataImportPurged"
+                myDir = dataUserFolder & "SerenomadAll\DataImportPurged"
                 If Not Directory.Exists(myDir) Then
                     Directory.CreateDirectory(myDir)
                 End If
@@ -401,7 +401,7 @@ Partial Public Class FrmMDI
             ' else makes ParseExact throw, and the outer handler then ends the load.
             strGoodDate = DateTime.ParseExact(gCurrentVersionDate, "yyyyMMdd", Nothing).ToString("dd/MM/yyyy")
             tempstr1 = " du " & strGoodDate
-            tempstr2 = BigMemExeCheck("C:\Zentadex2Core\app\Quavono.exe")
+            tempstr2 = BigMemExeCheck(appUserFolder & "Quavono.exe")
             ' Any result other than "BIGMEM" is appended to the title as returned.
             If tempstr2 = "BIGMEM" Then
                 tempstr2 = " [Big memory]"
@@ -738,7 +738,7 @@ Partial Public Class FrmMDI
                                     ' The archive is unpacked into C:\Zentadex2Data, but the
                                     ' existence check below looks in dataUserFolder. Both must be
                                     ' the same folder for the new reference to be found.
-                                    UnZip(dataUserFolder & "PPZentadex.zip", "C:\Zentadex2Data")
+                                    UnZip(dataUserFolder & "PPZentadex.zip", dataUserFolder)
                                     File.Delete(dataUserFolder & "PPZentadex.zip")
                                     MDIMsg("", "")
                                     MouseBack()
@@ -994,8 +994,8 @@ Partial Public Class FrmMDI
             gOKForDups = FetchParameter2(myUserID, "OBSEOKForDups", "False")
             gOKSttObsMenu = FetchParameter2("admin", "ALLSttObsMenu", "True")
             gOKTaxoExtend = FetchParameter2("admin", "ALLOKTaxoExtend", "True")
-            gLocalTaxoPath = FetchParameter2("admin", "ALLLocalTaxoPath", "C:\Zentadex2Data\Zentadex_Taxons_Locaux.txt")
-            gExportFolder = FetchParameter2(myUserID, "ALLExportFolder", "C:\Zentadex2Data")
+            gLocalTaxoPath = FetchParameter2("admin", "ALLLocalTaxoPath", dataUserFolder & "Zentadex_Taxons_Locaux.txt")
+            gExportFolder = FetchParameter2(myUserID, "ALLExportFolder", dataUserFolder)
             gDocuFolder = FetchParameter2("admin", "ALLDocuFolder", "")
             gNNTaxo = FetchParameter2(myUserID, "ALLNNTaxo", "2")
             gOKObseNN = FetchParameter2(myUserID, "OBSENetN", "False")
@@ -1010,7 +1010,7 @@ Partial Public Class FrmMDI
             ' is read. The fwtqgis3 folder, when present, overrides even that value.
             tempstr = ActionNonQuery(dbMain, "DELETE FROM SYS_PARA", "P_USER_ID = 'system' AND P_PARAM_ID = 'GDALSIGLib'", True)
             gGDALSIGLib = FetchParameter2("admin", "GDALSIGLib", "fwtnodebo")
-            If Directory.Exists("C:\Zentadex2Core\fwtqgis3") Then gGDALSIGLib = "fwtqgis3"
+            If Directory.Exists(appUserFolder & "..\fwtqgis3") Then gGDALSIGLib = "fwtqgis3"
             GDALSIGLibInit()
 
             gOKGoomOpen = FetchParameter2(myUserID, "ALLOKGoomOpen", "True")
@@ -1023,7 +1023,7 @@ Partial Public Class FrmMDI
             gSquare = FetchParameter2("system", "SQUAREType", "")
             PerformanceRecord("temp. fin divers 2")
 
-            gSigFolder = FetchParameter2("admin", "ALLSIGfolder", "C:\Zentadex2Data\ZentadexSIG")
+            gSigFolder = FetchParameter2("admin", "ALLSIGfolder", dataUserFolder & "ZentadexSIG")
             gOKLatLonCar = FetchParameter2("admin", "ALLOKLatLonCar", "False")
             gLatLonFormat = FetchParameter2("admin", "ALLLatLonFormat", "XD")
             gOKGoomAddress = FetchParameter2("admin", "ALLOKGoomAddress", "True")
@@ -1126,7 +1126,7 @@ Partial Public Class FrmMDI
             End If
 
             gDEESeq = ""
-            tempstr0 = "C:\Zentadex2Core\app\DEE_Quavono400.txt"
+            tempstr0 = appUserFolder & "DEE_Quavono400.txt"
             If baseMasterID <> "" Then
                 MDIMsg("Pas de champs DEE disponibles - données à transmettre à partir de la base maîtresse " & baseMasterID, "")
             End If
@@ -1190,10 +1190,10 @@ Partial Public Class FrmMDI
             End If
 
 
-            If Not Directory.Exists("C:\Zentadex2Data\ZentadexTemp") Then
-                Directory.CreateDirectory("C:\Zentadex2Data\ZentadexTemp")
+            If Not Directory.Exists(dataUserFolder & "ZentadexTemp") Then
+                Directory.CreateDirectory(dataUserFolder & "ZentadexTemp")
             End If
-            tempFolder = "C:\Zentadex2Data\ZentadexTemp\"
+            tempFolder = dataUserFolder & "ZentadexTemp\"
 
             '----create table temporary ogll géographic
 
@@ -1223,7 +1223,7 @@ Partial Public Class FrmMDI
             '-----verif GDAL---------------------------------------------------------------------
 
             MouseWait()
-            If ThisOSVersion() Like "WXP*" And (Directory.Exists("C:\Zentadex2Core\fwtxp") Or Directory.Exists("C:\Zentadex2Core\fwtnodebo")) Then
+            If ThisOSVersion() Like "WXP*" And (Directory.Exists(appUserFolder & "..\fwtxp") Or Directory.Exists(appUserFolder & "..\fwtnodebo")) Then
                 gErrorGDAL = GDALTest()
             End If
             PerformanceRecord("temp. fin test GDAL")
@@ -1847,7 +1847,7 @@ Partial Public Class FrmMDI
                 PerformanceRecord("fin recherche observations Serenomad à importer")
             End If
             If databasePath Like "*" & gExampleDB Then
-                gDocuFolder = "C:\Zentadex2Data\ExempleDocu"
+                gDocuFolder = dataUserFolder & "ExempleDocu"
                 StoreParameter("admin", "ALLDocuFolder", gDocuFolder, "")
             End If
 

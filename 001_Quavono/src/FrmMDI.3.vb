@@ -9,15 +9,15 @@ Partial Public Class FrmMDI
         Select Case Trim(gGDALSIGLib)
             Case "", "fwtnodebo"
                 gGDALSIGLib = "fwtnodebo"
-                If ConnectionIsActive And Not Directory.Exists("C:\Zentadex2Core\fwtnodebo") Then
+                If ConnectionIsActive And Not Directory.Exists(appUserFolder & "..\fwtnodebo") Then
                     MsgBox("Vous avez choisi une bibliothèques SIG compatible QGIS 'Nodebo'. Zentadex va maintenant effectuer la mise à jour nécessaire." & vbCrLf & " (patienter quelques minutes ...)", MsgBoxStyle.Information, "AJOUT DE BIBLIOTHEQUES SIG QGIS 2")
                     MouseWait()
-                    Dim Msg As String = ActionDownloadFile(serverHttp & "/util2/fwtnodebo.zip", "C:\Zentadex2Core\fwtnodebo.zip")
+                    Dim Msg As String = ActionDownloadFile(serverHttp & "/util2/fwtnodebo.zip", appUserFolder & "..\fwtnodebo.zip")
                     Thread.Sleep(2000)
-                    DeleteDirectory("C:\Zentadex2Core\fwtnodebo", "C:\Zentadex2Core\fwtnodebo")
-                    UnZip("C:\Zentadex2Core\fwtnodebo.zip", "C:\Zentadex2Core")
-                    System.IO.File.Delete("C:\Zentadex2Core\fwtnodebo.zip")
-                    System.IO.Directory.CreateDirectory("C:\Zentadex2Core\fwtnodebo\_new9418E56D")
+                    DeleteDirectory(appUserFolder & "..\fwtnodebo", appUserFolder & "..\fwtnodebo")
+                    UnZip(appUserFolder & "..\fwtnodebo.zip", appUserFolder & "..\")
+                    System.IO.File.Delete(appUserFolder & "..\fwtnodebo.zip")
+                    System.IO.Directory.CreateDirectory(appUserFolder & "..\fwtnodebo\_new9418E56D")
                     MouseBack()
                     MsgBox("Mise à jour des bibliothèques SIG réussie", MsgBoxStyle.Information, "AJOUT DE BIBLIOTHEQUES SIG QGIS NODEBO")
                     MsgBox("Maintenant Zentadex va se fermer...", MsgBoxStyle.Information, "FERMETURE DE ZENTADEX")
@@ -29,20 +29,20 @@ Partial Public Class FrmMDI
                     Application.Exit()
                     End
                 End If
-                If Not Directory.Exists("C:\Zentadex2Core\fwtnodebo") Then
+                If Not Directory.Exists(appUserFolder & "..\fwtnodebo") Then
                     MsgBox("Le téléchargement des bibliothèques SIG 'Nodebo' a échoué. Signaler ce problème au support ...", MsgBoxStyle.Exclamation, "ERREUR")
                     MouseBack()
                 End If
             Case "fwtqgis3"
-                If ConnectionIsActive And Not Directory.Exists("C:\Zentadex2Core\fwtqgis3") Then
+                If ConnectionIsActive And Not Directory.Exists(appUserFolder & "..\fwtqgis3") Then
                     MsgBox("Vous avez choisi une bibliothèques SIG compatible QGIS 3.x. Zentadex va maintenant effectuer la mise à jour nécessaire." & vbCrLf & " (patienter quelques minutes ...)", MsgBoxStyle.Information, "AJOUT DE BIBLIOTHEQUES SIG QGIS 3.x")
                     MouseWait()
                     MDIMsg("... attendre ... peut prendre quelques minutes", "")
-                    Dim Msg As String = ActionDownloadFile(serverHttp & "/util2/fwtqgis3.zip", "C:\Zentadex2Core\fwtqgis3.zip")
+                    Dim Msg As String = ActionDownloadFile(serverHttp & "/util2/fwtqgis3.zip", appUserFolder & "..\fwtqgis3.zip")
                     Thread.Sleep(2000)
-                    DeleteDirectory("C:\Zentadex2Core\fwtqgis3", "C:\Zentadex2Core\fwtqgis3")
-                    UnZip("C:\Zentadex2Core\fwtqgis3.zip", "C:\Zentadex2Core")
-                    System.IO.File.Delete("C:\Zentadex2Core\fwtqgis3.zip")
+                    DeleteDirectory(appUserFolder & "..\fwtqgis3", appUserFolder & "..\fwtqgis3")
+                    UnZip(appUserFolder & "..\fwtqgis3.zip", appUserFolder & "..\")
+                    System.IO.File.Delete(appUserFolder & "..\fwtqgis3.zip")
                     MDIMsg("", "")
                     MouseBack()
                     MsgBox("Mise à jour des bibliothèques SIG réussie", MsgBoxStyle.Information, "AJOUT DE BIBLIOTHEQUES SIG QGIS 3.x")
@@ -55,24 +55,24 @@ Partial Public Class FrmMDI
                     Application.Exit()
                     End
                 End If
-                If Not Directory.Exists("C:\Zentadex2Core\fwtqgis3") Then
+                If Not Directory.Exists(appUserFolder & "..\fwtqgis3") Then
                     MsgBox("Le téléchargement des bibliothèques SIG QGIS 3.x a échoué. Signaler ce problème au support ...", MsgBoxStyle.Exclamation, "ERREUR")
                     MouseBack()
                 End If
         End Select
         Select Case gGDALSIGLib
             Case "fwt"
-                gGDALExe = "C:\Zentadex2Core\fwt"
-                gGDAL_DATA = "C:\Zentadex2Core\fwt\gdal-data"
-                gGDAL_DRIVER_PATH = "C:\Zentadex2Core\fwt\gdalplugins"
+                gGDALExe = appUserFolder & "..\fwt"
+                gGDAL_DATA = appUserFolder & "..\fwt\gdal-data"
+                gGDAL_DRIVER_PATH = appUserFolder & "..\fwt\gdalplugins"
             Case "fwtnodebo"
-                gGDALExe = "C:\Zentadex2Core\fwtnodebo\bin"
-                gGDAL_DATA = "C:\Zentadex2Core\fwtnodebo\share\epsg_csv"
-                gGDAL_DRIVER_PATH = "C:\Zentadex2Core\fwtnodebo\bin\gdalplugins"
+                gGDALExe = appUserFolder & "..\fwtnodebo\bin"
+                gGDAL_DATA = appUserFolder & "..\fwtnodebo\share\epsg_csv"
+                gGDAL_DRIVER_PATH = appUserFolder & "..\fwtnodebo\bin\gdalplugins"
             Case "fwtqgis3"
-                gGDALExe = "C:\Zentadex2Core\fwtqgis3\bin"
-                gGDAL_DATA = "C:\Zentadex2Core\fwtqgis3\apps\gdal\share\gdal"
-                gGDAL_DRIVER_PATH = "C:\Zentadex2Core\fwtqgis3\apps\gdal\lib\gdalplugins"
+                gGDALExe = appUserFolder & "..\fwtqgis3\bin"
+                gGDAL_DATA = appUserFolder & "..\fwtqgis3\apps\gdal\share\gdal"
+                gGDAL_DRIVER_PATH = appUserFolder & "..\fwtqgis3\apps\gdal\lib\gdalplugins"
             Case Else
         End Select
     End Sub

@@ -36,7 +36,7 @@ Partial Public Class FrmMDI 'MDI = Multiple Document Interface, donc fenêtre pa
             Return sOut
         End If
 
-        sFileName = "C:\Zentadex2Data\Superprotocole_!STOC_Habitats.txt"
+        sFileName = dataUserFolder & "Superprotocole_!STOC_Habitats.txt"
         Using sr As New StreamReader(sFileName, System.Text.Encoding.UTF8)
 
             Do While sr.Peek() > -1
@@ -254,10 +254,10 @@ Partial Public Class FrmMDI 'MDI = Multiple Document Interface, donc fenêtre pa
 
         'purge des 2 folders C:\Zentadex2Data\SerenomadAll\DataImport et C:\Zentadex2Data\SerenomadAll\DataImportPurged
         '-----------------------------
-        For Each fscFile In IO.Directory.GetFiles("C:\Zentadex2Data\SerenomadAll\DataImport", "*.*")
+        For Each fscFile In IO.Directory.GetFiles(dataUserFolder & "SerenomadAll\DataImport", "*.*")
             IO.File.Delete(fscFile)
         Next
-        For Each fscFile In IO.Directory.GetFiles("C:\Zentadex2Data\SerenomadAll\DataImportPurged", "*.*")
+        For Each fscFile In IO.Directory.GetFiles(dataUserFolder & "SerenomadAll\DataImportPurged", "*.*")
             IO.File.Delete(fscFile)
         Next
 
@@ -268,12 +268,12 @@ Partial Public Class FrmMDI 'MDI = Multiple Document Interface, donc fenêtre pa
         ' Only files for the current base are fetched, one per contributor, named
         ' "<baseID>-<user>-Serenomad_DataImport.txt".
         fscFile4 = baseID & "-*-Serenomad_DataImport.txt"  'fichier à rechercher
-        fscResult = VPSDownloadFilesLike("C:\Zentadex2Data\SerenomadAll\DataImport", myVPSvarwww & "/serenomad/dataimport", fscFile4)
+        fscResult = VPSDownloadFilesLike(dataUserFolder & "SerenomadAll\DataImport", myVPSvarwww & "/serenomad/dataimport", fscFile4)
 
         iNoImpTot = 0
         sNomimp = ""
 
-        For Each fscFile In IO.Directory.GetFiles("C:\Zentadex2Data\SerenomadAll\DataImport", "*.txt")
+        For Each fscFile In IO.Directory.GetFiles(dataUserFolder & "SerenomadAll\DataImport", "*.txt")
 
             fscFile2 = Path.GetFileName(fscFile)
             ' The link ID is everything before the first "-Serenomad". With the download pattern
@@ -288,7 +288,7 @@ Partial Public Class FrmMDI 'MDI = Multiple Document Interface, donc fenêtre pa
 
                 importFilePath = fscFile
                 'renommage et purge du fichier récupéré dans le FolderID thème associé à linkID
-                fscFile2 = "C:\Zentadex2Data\SerenomadAll\DataImportPurged\" & strLinkID & "-temp$_import.txt"
+                fscFile2 = dataUserFolder & "SerenomadAll\DataImportPurged\" & strLinkID & "-temp$_import.txt"
 
 
                 Using srLect As New StreamReader(fscFile, System.Text.Encoding.UTF8)
@@ -372,7 +372,7 @@ Partial Public Class FrmMDI 'MDI = Multiple Document Interface, donc fenêtre pa
             '-----------------------------------------------------------------------------------------
             If ansimp = vbYes Then
 
-                For Each fscFile In IO.Directory.GetFiles("C:\Zentadex2Data\SerenomadAll\DataImportPurged", "*.txt")
+                For Each fscFile In IO.Directory.GetFiles(dataUserFolder & "SerenomadAll\DataImportPurged", "*.txt")
 
                     MouseWait()
                     MDIMsg("", "")
@@ -434,18 +434,18 @@ Partial Public Class FrmMDI 'MDI = Multiple Document Interface, donc fenêtre pa
                 sNow = Now.ToString("yyyy-MM-dd HH:mm:ss")
                 'déclarations
                 '------------
-                fscSerenDBOrig = "C:\Zentadex2Data\SerenomadAll\$$$linkID$$$-Serenomad_DBParams"
+                fscSerenDBOrig = dataUserFolder & "SerenomadAll\$$$linkID$$$-Serenomad_DBParams"
                 fscLsqltZip = "$$$linkID$$$-Serenomad_DBParams.zip"
 
                 'créer en local la base Serenomad
                 '--------------------------------
-                SerenomadDBCreate("$$$linkID$$$", "C:\Zentadex2Data\SerenomadAll", smode)
+                SerenomadDBCreate("$$$linkID$$$", dataUserFolder & "SerenomadAll", smode)
 
                 ' If the shared database was not created, no user receives anything.
                 If IO.File.Exists(fscSerenDBOrig & ".sqlt3") Then
                     'on ne peut envoyer quelque chose qui n'existe pas ...
 
-                    For Each fscFile In IO.Directory.GetFiles("C:\Zentadex2Data\SerenomadAll\DataImportPurged", "*-temp$_import.txt")
+                    For Each fscFile In IO.Directory.GetFiles(dataUserFolder & "SerenomadAll\DataImportPurged", "*-temp$_import.txt")
                         'on traite si les données prises en compte ont été chargées, c'est à dire si on a récupéré un fichier qui existe pdt que l'utilisateur était en ligne
                         'GetDirValue du DataImportPurged dans lesquels les obs ont été importées
                         fscFile2 = Path.GetFileName(fscFile)
@@ -479,7 +479,7 @@ Partial Public Class FrmMDI 'MDI = Multiple Document Interface, donc fenêtre pa
                             MDIMsg("L'envoi vers le serveur de " & fscUpDate & " a échoué !", "")
                         Else
                             'le fichier a été créé et envoyé sur le VPS, il reste à créer le fichier de dates de création et MAJ de la base Serenomad, sauf si la MAJ n'a pas changé. Néanmoins si la DB a été mise à jour avecun largage de la Zentadex Desktop via FileZ... il peut avoir changé sans pour autant que la date de DB soit modifiée, d'où la nécessité de remettre Filesdt à jour ici
-                            smsg = "C:\Zentadex2Data\SerenomadAll\" & strLinkID & "-Serenomad_Filesdt.txt"
+                            smsg = dataUserFolder & "SerenomadAll\" & strLinkID & "-Serenomad_Filesdt.txt"
 
                             ' The Filesdt file holds three lines. A new file gets the current time
                             ' on all three, while an existing one keeps its first two lines and

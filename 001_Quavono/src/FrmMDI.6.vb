@@ -55,7 +55,7 @@ Partial Public Class FrmMDI
         obseStruc = "ODAT_OBSE_ID,ODAT_C_LIST_ID,ODAT_CHOI_ID,ODAT_NOM"
 
         Try
-            Dim oStreamReader As New StreamReader("C:\Zentadex2Core\app\VertAllTaxo.txt", Encoding.UTF8)
+            Dim oStreamReader As New StreamReader(appUserFolder & "VertAllTaxo.txt", Encoding.UTF8)
             Dim oRawListTaxoCategID As New List(Of Integer)
             champs = ""
             While oStreamReader.Peek() > -1

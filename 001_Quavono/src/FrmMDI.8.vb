@@ -21,7 +21,7 @@ Partial Public Class FrmMDI
 
         ' The file is read in records of 12 lines, and the number on the 8th line of each record
         ' is kept. A record cut short at the end still adds one entry.
-        Dim sr As New StreamReader("C:\Zentadex2Core\app\VertAllTaxo.txt", System.Text.Encoding.UTF8)
+        Dim sr As New StreamReader(appUserFolder & "VertAllTaxo.txt", System.Text.Encoding.UTF8)
         Dim lVertIdArch = New List(Of Integer)
         Dim vBuf As String = ""
         Dim TaxoNorm As String

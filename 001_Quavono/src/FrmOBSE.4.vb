@@ -552,7 +552,7 @@ Partial Public Class FrmOBSE
                     vsel0 = s
                 Case "DTAX", "PTAX"
                     Dim tableon As New DataTable
-                    Dim f As StreamReader = New StreamReader("C:\Zentadex2Core\app\VertAllTaxo.txt", System.Text.Encoding.UTF8)
+                    Dim f As StreamReader = New StreamReader(appUserFolder & "VertAllTaxo.txt", System.Text.Encoding.UTF8)
                     Dim listID1 As New List(Of Integer)
                     Dim listID2 As New List(Of Integer)
                     Dim s1 As String = ""
@@ -692,7 +692,7 @@ Partial Public Class FrmOBSE
                     vsel0 = s
                 Case "DTAXSIT", "PTAXSIT"
                     Dim tableon As New DataTable
-                    Dim f As StreamReader = New StreamReader("C:\Zentadex2Core\app\VertAllTaxo.txt", System.Text.Encoding.UTF8)
+                    Dim f As StreamReader = New StreamReader(appUserFolder & "VertAllTaxo.txt", System.Text.Encoding.UTF8)
                     Dim listID1 As New List(Of Integer)
                     Dim listID2 As New List(Of Integer)
                     Dim s1 As String = ""

@@ -392,7 +392,7 @@ Partial Public Class FrmOBSE
         ' 26/2/2018 Too long !!!!
         ' Read file to find request from ID:
         Dim s As System.IO.StreamReader
-        s = New System.IO.StreamReader("C:\Zentadex2Core\app\VertAllTaxo.txt", System.Text.Encoding.UTF8)
+        s = New System.IO.StreamReader(appUserFolder & "VertAllTaxo.txt", System.Text.Encoding.UTF8)
 
         Do While s.Peek() > -1
 
@@ -427,7 +427,7 @@ Partial Public Class FrmOBSE
 
         ' To be sure !
         If sCdrefWeb <> sRec Then
-            s = New System.IO.StreamReader("C:\Zentadex2Core\app\VertAllTaxo.txt", System.Text.Encoding.UTF8)
+            s = New System.IO.StreamReader(appUserFolder & "VertAllTaxo.txt", System.Text.Encoding.UTF8)
 
             Do While s.Peek() > -1
 

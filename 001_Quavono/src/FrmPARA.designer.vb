@@ -1844,7 +1844,7 @@ Partial Class FrmPARA
         Me.TxtLocalTaxoPath.Name = "TxtLocalTaxoPath"
         Me.TxtLocalTaxoPath.Size = New System.Drawing.Size(262, 20)
         Me.TxtLocalTaxoPath.TabIndex = 10
-        Me.TxtLocalTaxoPath.Text = "C:\Zentadex2Data\Zentadex_Taxons_Locaux.txt"
+        Me.TxtLocalTaxoPath.Text = dataUserFolder & "Zentadex_Taxons_Locaux.txt"
         '
         'LblSIGfolder
         '

@@ -139,7 +139,7 @@ Public Class FrmPass
             LabEnter.Text = "Maintenant cliquez ici ou pressez Entrée ..."
             If databasePath = "" Then
                 VAR = appUserFolder & "CoreZentadexDatabasePath.txt"  ' fichier et base exemple par défaut'
-                If Not My.Computer.FileSystem.FileExists(VAR) Then My.Computer.FileSystem.WriteAllText(VAR, "C:\Zentadex2Data\" & gExampleDB, False, System.Text.Encoding.UTF8)
+                If Not My.Computer.FileSystem.FileExists(VAR) Then My.Computer.FileSystem.WriteAllText(VAR, dataUserFolder & gExampleDB, False, System.Text.Encoding.UTF8)
                 Dim SR As New StreamReader(VAR, System.Text.Encoding.UTF8)
                 databasePath = SR.ReadLine()
                 SR.Close()
@@ -172,35 +172,35 @@ Public Class FrmPass
                 LabEnter.Visible = False
                 MnuQuit.Enabled = False
                 Dim fileName As String
-                If Not System.IO.File.Exists("C:\Zentadex2Core\app\EO.WebEngine.dll") Or Not System.IO.File.Exists("C:\Zentadex2Core\app\EO.WebBrowser.dll") Or Not System.IO.File.Exists("C:\Zentadex2Core\app\EO.WebBrowser.Winform.dll") Or Not System.IO.File.Exists("C:\Zentadex2Core\app\EO.Base.dll") Then
+                If Not System.IO.File.Exists(appUserFolder & "EO.WebEngine.dll") Or Not System.IO.File.Exists(appUserFolder & "EO.WebBrowser.dll") Or Not System.IO.File.Exists(appUserFolder & "EO.WebBrowser.Winform.dll") Or Not System.IO.File.Exists(appUserFolder & "EO.Base.dll") Then
                     MsgBox("Ajout du nouveau navigateur Google : cliquer sur OK (durée 1 à 2 minutes) ...", MsgBoxStyle.Information, "AJOUT DU NAVIGATEUR GOOGLE")
                     MouseWait()
-                    For Each fileName In System.IO.Directory.GetFiles("C:\Zentadex2Core\app", "EO.*.dll")
+                    For Each fileName In System.IO.Directory.GetFiles(appUserFolder, "EO.*.dll")
                         System.IO.File.Delete(fileName)
                     Next fileName
-                    VAR = ActionDownloadFile(serverHttp & "/util2/EO.Base.dll", "C:\Zentadex2Core\app\EO.Base.dll")
-                    VAR = ActionDownloadFile(serverHttp & "/util2/EO.Web.dll", "C:\Zentadex2Core\app\EO.Web.dll")
-                    VAR = ActionDownloadFile(serverHttp & "/util2/EO.WebBrowser.dll", "C:\Zentadex2Core\app\EO.WebBrowser.dll")
-                    VAR = ActionDownloadFile(serverHttp & "/util2/EO.WebBrowser.Winform.dll", "C:\Zentadex2Core\app\EO.WebBrowser.Winform.dll")
-                    VAR = ActionDownloadFile(serverHttp & "/util2/EO.WebEngine.dll", "C:\Zentadex2Core\app\EO.WebEngine.dll")
+                    VAR = ActionDownloadFile(serverHttp & "/util2/EO.Base.dll", appUserFolder & "EO.Base.dll")
+                    VAR = ActionDownloadFile(serverHttp & "/util2/EO.Web.dll", appUserFolder & "EO.Web.dll")
+                    VAR = ActionDownloadFile(serverHttp & "/util2/EO.WebBrowser.dll", appUserFolder & "EO.WebBrowser.dll")
+                    VAR = ActionDownloadFile(serverHttp & "/util2/EO.WebBrowser.Winform.dll", appUserFolder & "EO.WebBrowser.Winform.dll")
+                    VAR = ActionDownloadFile(serverHttp & "/util2/EO.WebEngine.dll", appUserFolder & "EO.WebEngine.dll")
                     MouseBack()
                     MsgBox("Ajout du navigateur réussi", MsgBoxStyle.Information, "AJOUT DU NAVIGATEUR GOOGLE")
                 End If
-                If Not System.IO.File.Exists("C:\Zentadex2Core\app\gsdll32.dll") Or Not System.IO.File.Exists("C:\Zentadex2Core\app\gswin32.exe") Or Not System.IO.File.Exists("C:\Zentadex2Core\app\gswin32c.exe") Then
+                If Not System.IO.File.Exists(appUserFolder & "gsdll32.dll") Or Not System.IO.File.Exists(appUserFolder & "gswin32.exe") Or Not System.IO.File.Exists(appUserFolder & "gswin32c.exe") Then
                     MouseWait()
-                    VAR = ActionDownloadFile(serverHttp & "/util2/gsMagickfiles.zip", "C:\Zentadex2Core\app\gsMagickfiles.zip")
-                    UnZip("C:\Zentadex2Core\app\gsMagickfiles.zip", "C:\Zentadex2Core\app")
-                    TryToKill("C:\Zentadex2Core\app\gsMagickfiles.zip")
+                    VAR = ActionDownloadFile(serverHttp & "/util2/gsMagickfiles.zip", appUserFolder & "gsMagickfiles.zip")
+                    UnZip(appUserFolder & "gsMagickfiles.zip", appUserFolder)
+                    TryToKill(appUserFolder & "gsMagickfiles.zip")
                     MouseBack()
                 End If
                 LabEnter.Visible = True
                 MnuQuit.Enabled = True
             End If
-            If Not System.IO.File.Exists("C:\Zentadex2Core\app\EO.WebEngine.dll") Then
+            If Not System.IO.File.Exists(appUserFolder & "EO.WebEngine.dll") Then
                 MsgBox("Le téléchargement du navigateur n'a pas été réalisé. Il est recommandé de réinstaller Zentadex.", MsgBoxStyle.Exclamation, "ERREUR")
                 MouseBack()
             End If
-            If Not System.IO.File.Exists("C:\Zentadex2Core\app\gsdll32.dll") Then
+            If Not System.IO.File.Exists(appUserFolder & "gsdll32.dll") Then
                 MsgBox("Le téléchargement du complément impression n'a pas été réalisé. Contacter le support.", MsgBoxStyle.Exclamation, "ERREUR")
                 MouseBack()
             End If
@@ -1022,34 +1022,34 @@ Public Class FrmPass
                 Dim vFile1 As String
                 Dim vFile2 As String
             ' Suppression des fichiers d'aide hors application / ancienne version
-            vFile1 = "C:\Zentadex2Core\app\help.jpg"
-            vFile2 = "C:\Zentadex2Core\app\CoreQuavonoQuidFR.rtf"
+            vFile1 = appUserFolder & "help.jpg"
+            vFile2 = appUserFolder & "CoreQuavonoQuidFR.rtf"
             If System.IO.File.Exists(vFile1) Then
                 If FileDateTime(vFile1) > FileDateTime(vFile2) Then
-                    TryToKill("C:\Zentadex2Core\app\help.zip")
+                    TryToKill(appUserFolder & "help.zip")
                     My.Computer.FileSystem.RenameFile(vFile1, "help.zip")
                     TryToKill(vFile2)
-                    UnZip("C:\Zentadex2Core\app\help.zip", "C:\Zentadex2Core\app")
+                    UnZip(appUserFolder & "help.zip", appUserFolder)
                 End If
             End If
-            vFile1 = "C:\Zentadex2Core\app\miscappzip.jpg"
-            vFile2 = "C:\Zentadex2Core\app\miscappdate.txt"
+            vFile1 = appUserFolder & "miscappzip.jpg"
+            vFile2 = appUserFolder & "miscappdate.txt"
             If System.IO.File.Exists(vFile1) Then
                 If FileDateTime(vFile1) > FileDateTime(vFile2) Then
-                    TryToKill("C:\Zentadex2Core\app\miscappzip.zip")
+                    TryToKill(appUserFolder & "miscappzip.zip")
                     My.Computer.FileSystem.RenameFile(vFile1, "miscappzip.zip")
                     TryToKill(vFile2)
-                    UnZip("C:\Zentadex2Core\app\miscappzip.zip", "C:\Zentadex2Core\app")
+                    UnZip(appUserFolder & "miscappzip.zip", appUserFolder)
                 End If
             End If
-            vFile1 = "C:\Zentadex2Data\miscdatzip.jpg"
-            vFile2 = "C:\Zentadex2Data\miscdatdate.txt"
+            vFile1 = dataUserFolder & "miscdatzip.jpg"
+            vFile2 = dataUserFolder & "miscdatdate.txt"
             If System.IO.File.Exists(vFile1) Then
                 If FileDateTime(vFile1) > FileDateTime(vFile2) Then
-                    TryToKill("C:\Zentadex2Data\miscdatzip.zip")
+                    TryToKill(dataUserFolder & "miscdatzip.zip")
                     My.Computer.FileSystem.RenameFile(vFile1, "miscdatzip.zip")
                     TryToKill(vFile2)
-                    UnZip("C:\Zentadex2Data\miscdatzip.zip", "C:\Zentadex2Data")
+                    UnZip(dataUserFolder & "miscdatzip.zip", dataUserFolder)
                 End If
             End If
 

@@ -16,9 +16,10 @@ Public Class FrmStart
         gCurrentVersionDate = File.GetLastWriteTime(Application.ExecutablePath).ToString("yyyyMMdd")
         gCurrentVersionSuffix = ""
 
-        ' Dossiers : application, données, bases (toujours terminés par le séparateur)
+        ' Dossiers : application (...\Zentadex2Core\app), données et bases (...\Zentadex2Data), toujours
+        ' terminés par le séparateur
         appUserFolder = Application.StartupPath & Path.DirectorySeparatorChar
-        dataUserFolder = appUserFolder & "data" & Path.DirectorySeparatorChar
+        dataUserFolder = Path.GetFullPath(appUserFolder & ".." & Path.DirectorySeparatorChar & ".." & Path.DirectorySeparatorChar & "Zentadex2Data") & Path.DirectorySeparatorChar
         dataFolder = dataUserFolder
         BDDFolder = dataUserFolder
         gExampleDB = "Mon_Exemple.mdb"

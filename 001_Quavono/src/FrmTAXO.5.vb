@@ -515,7 +515,7 @@ Partial Public Class FrmTAXO
 
 
         'ça va peut-être marcher
-        Dim bs As New StreamReader("C:\Zentadex2Core\app\VertAllTaxo.txt", Encoding.UTF8)
+        Dim bs As New StreamReader(appUserFolder & "VertAllTaxo.txt", Encoding.UTF8)
         ' The reads below consume one fixed block of 13 lines per taxon: id, two discarded lines,
         ' the reference species code, three web lines, the referential ID, two more discarded
         ' lines, the valid code and the page. Every block must be read in full, or the next id is
@@ -551,7 +551,7 @@ Partial Public Class FrmTAXO
         ' first.
         If Not validCdnom = id Then
 
-            bs = New StreamReader("C:\Zentadex2Core\app\VertAllTaxo.txt", Encoding.UTF8)
+            bs = New StreamReader(appUserFolder & "VertAllTaxo.txt", Encoding.UTF8)
 
             While bs.Peek > -1
 

@@ -564,7 +564,7 @@ Partial Public Class FrmTAXO
         LziCommand.Visible = False
         '------------------------------------
         Dim LsR1 As IO.StreamReader
-        LsR1 = New IO.StreamReader("C:\Zentadex2Core\app\VertAllTaxo.txt", System.Text.Encoding.UTF8)
+        LsR1 = New IO.StreamReader(appUserFolder & "VertAllTaxo.txt", System.Text.Encoding.UTF8)
         Dim LStr As String
         LStr = ""
         ' Both lists are indexed like lAllTaxoId, so the record order in the file must match that

@@ -37,7 +37,7 @@ Partial Public Class FrmTTMP
         ' 6 feeds VertsList, field 7 VertsLBTN, field 9 VertsTaxoId, field 11 VertsRefID and field
         ' 12 VertRang. These lists are later used as values looked up by position in lAllTaxoId,
         ' so the file must hold one record per entry of lAllTaxoId, in the same order.
-        Dim myrdr3 As New StreamReader("C:\Zentadex2Core\app\VertAllTaxo.txt", System.Text.Encoding.UTF8)
+        Dim myrdr3 As New StreamReader(appUserFolder & "VertAllTaxo.txt", System.Text.Encoding.UTF8)
         Dim VertsTaxoId, VertsRefID, VerTaxoRefID As New List(Of Integer)
         Dim VertsLBTN, VertsList, VertRang As New List(Of String)
         v = ""
@@ -1323,13 +1323,13 @@ Partial Public Class FrmTTMP
                             Case "OBSV_LISTORG", "DETM_LISTORG"
                                 qk = New List(Of Integer)
                                 ql = New List(Of String)
-                                Using rdrIds As New StreamReader("C:\Zentadex2Core\app\CoreAllSrceId.txt", System.Text.Encoding.UTF8)
+                                Using rdrIds As New StreamReader(appUserFolder & "CoreAllSrceId.txt", System.Text.Encoding.UTF8)
                                     Do While rdrIds.Peek() > -1
                                         v = rdrIds.ReadLine()
                                         qk.Add(CInt(Val(v)))
                                     Loop
                                 End Using
-                                Using rdrNames As New StreamReader("C:\Zentadex2Core\app\CoreAllSrceNameOrga.txt", System.Text.Encoding.UTF8)
+                                Using rdrNames As New StreamReader(appUserFolder & "CoreAllSrceNameOrga.txt", System.Text.Encoding.UTF8)
                                     Do While rdrNames.Peek() > -1
                                         v = rdrNames.ReadLine()
                                         ql.Add(v)
@@ -1354,13 +1354,13 @@ Partial Public Class FrmTTMP
                             Case "OBSV_PPORG"
                                 qk = New List(Of Integer)
                                 ql = New List(Of String)
-                                Using rdrIds As New StreamReader("C:\Zentadex2Core\app\CoreAllSrceId.txt", System.Text.Encoding.UTF8)
+                                Using rdrIds As New StreamReader(appUserFolder & "CoreAllSrceId.txt", System.Text.Encoding.UTF8)
                                     Do While rdrIds.Peek() > -1
                                         v = rdrIds.ReadLine()
                                         qk.Add(CInt(Val(v)))
                                     Loop
                                 End Using
-                                Using rdrNames As New StreamReader("C:\Zentadex2Core\app\CoreAllSrceNameOrga.txt", System.Text.Encoding.UTF8)
+                                Using rdrNames As New StreamReader(appUserFolder & "CoreAllSrceNameOrga.txt", System.Text.Encoding.UTF8)
                                     Do While rdrNames.Peek() > -1
                                         v = rdrNames.ReadLine()
                                         ql.Add(v)

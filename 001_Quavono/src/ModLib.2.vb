@@ -163,8 +163,8 @@ Partial Module ModLib
         Try
             ' If the file exists, it replaces the system clipboard for both reading and writing.
             ' Errors give "".
-            If System.IO.File.Exists("C:\Zentadex2Data\presse-papier.txt") Then
-                sCB = Trim(System.IO.File.ReadAllText("C:\Zentadex2Data\presse-papier.txt", System.Text.Encoding.GetEncoding("iso-8859-1")))
+            If System.IO.File.Exists(dataUserFolder & "presse-papier.txt") Then
+                sCB = Trim(System.IO.File.ReadAllText(dataUserFolder & "presse-papier.txt", System.Text.Encoding.GetEncoding("iso-8859-1")))
             Else
                 sCB = Trim(Clipboard.GetText())
             End If
@@ -178,9 +178,9 @@ Partial Module ModLib
         sVar = Trim(sVar)
         Try
             ' The file is only rewritten when it already exists. Errors are silently ignored.
-            If System.IO.File.Exists("C:\Zentadex2Data\presse-papier.txt") Then
-                System.IO.File.Delete("C:\Zentadex2Data\presse-papier.txt")
-                System.IO.File.WriteAllText("C:\Zentadex2Data\presse-papier.txt", sVar, System.Text.Encoding.GetEncoding("iso-8859-1"))
+            If System.IO.File.Exists(dataUserFolder & "presse-papier.txt") Then
+                System.IO.File.Delete(dataUserFolder & "presse-papier.txt")
+                System.IO.File.WriteAllText(dataUserFolder & "presse-papier.txt", sVar, System.Text.Encoding.GetEncoding("iso-8859-1"))
             Else
                 Clipboard.Clear()
                 Clipboard.SetText(sVar)

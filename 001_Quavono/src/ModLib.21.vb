@@ -38,13 +38,13 @@ Partial Module ModLib
             ' Only "TOUT" and "REF" select a script. Any other value, or a missing file, leaves
             ' sSQL empty and the block below is skipped.
             If sScript = "TOUT" Then
-                Dim sFile As String = "C:\Zentadex2Core\app\CoreInit_WOL_POSTGRESQL_TOUT.txt"
+                Dim sFile As String = appUserFolder & "CoreInit_WOL_POSTGRESQL_TOUT.txt"
                 If File.Exists(sFile) Then
                     sSQL = My.Computer.FileSystem.ReadAllText(sFile, System.Text.Encoding.UTF8)
                 End If
             End If
             If sScript = "REF" Then
-                Dim sFile As String = "C:\Zentadex2Core\app\CoreInit_WOL_POSTGRESQL_REF.txt"
+                Dim sFile As String = appUserFolder & "CoreInit_WOL_POSTGRESQL_REF.txt"
                 If File.Exists(sFile) Then
                     sSQL = My.Computer.FileSystem.ReadAllText(sFile, System.Text.Encoding.UTF8)
                 End If

@@ -33,7 +33,7 @@ Partial Module ModLib
 
             ' An empty return means success. Any other text is an error message for the caller.
             MapConvert = ""
-            appMapInfo.ReadXml("C:\Zentadex2Core\app\Convers.xml", False)
+            appMapInfo.ReadXml(appUserFolder & "Convers.xml", False)
 
             sCode = ""
 

@@ -163,7 +163,7 @@ Partial Module ModLib
 
       ' The file is overwritten on each run and holds one line per row: TAXO_ID, a tab, then the
       ' normalized name, in ISO-8859-1.
-      Dim writer As New System.IO.StreamWriter("C:\Zentadex2Data\taxnorm.txt", False, Encoding.GetEncoding("iso-8859-1"))
+      Dim writer As New System.IO.StreamWriter(dataUserFolder & "taxnorm.txt", False, Encoding.GetEncoding("iso-8859-1"))
       Using CmDx = New OleDbCommand("SELECT " & sqlSel & " FROM OBVEVIO_TAXO", OleConX)
          Using RdX = CmDx.ExecuteReader
             While RdX.Read

@@ -337,7 +337,7 @@ Partial Module ModLib
             ' A missing cache or the first run of the week forces a full rebuild. Otherwise the
             ' files are refreshed from the database, reusing the cached CATCODE and synonym
             ' values.
-            If Not File.Exists("C:\Zentadex2Core\app\VertAllTaxo0.txt") Or firstTimeThisWeek Then
+            If Not File.Exists(appUserFolder & "VertAllTaxo0.txt") Or firstTimeThisWeek Then
                 Application.DoEvents()
                 MDIMsg("Recalcul complet du référentiel tampon (1 à 2 minutes ... attendre ...)", "")
 
@@ -347,8 +347,8 @@ Partial Module ModLib
 
                 MouseWait()
 
-                Dim f1 As New StreamReader("C:\Zentadex2Core\app\VertAllTaxo0.txt", Encoding.UTF8)
-                Dim f2 As New StreamWriter("C:\Zentadex2Core\app\VertAllTaxoNew.txt", False, Encoding.UTF8)
+                Dim f1 As New StreamReader(appUserFolder & "VertAllTaxo0.txt", Encoding.UTF8)
+                Dim f2 As New StreamWriter(appUserFolder & "VertAllTaxoNew.txt", False, Encoding.UTF8)
 
                 Ms = " SELECT TAXO_ID,TAXO_PARENT_ID,TAXO_SYNONYM_ID,TAXO_CATEG_CHOI_ID,TAXO_LATIN_C,TAXO_VERNACUL,TAXO_ORD_C,TAXO_FAM_C,TAXO_MNHN_ID,TAXO_RAN_CHOI_ID,TAXO_VALI_CHOI_ID FROM OBVEVIO_TAXO ORDER BY TAXO_ID"
                 Using Datal As New OleDb.OleDbCommand(Ms, odbjTaxo)
@@ -416,12 +416,12 @@ Partial Module ModLib
                 End Using
                 f2.Close()
 
-                FileCopy("C:\Zentadex2Core\app\VertAllTaxoNew.txt", "C:\Zentadex2Core\app\VertAllTaxo.txt")
-                TryToKill("C:\Zentadex2Core\app\VertAllTaxoNew.txt")
+                FileCopy(appUserFolder & "VertAllTaxoNew.txt", appUserFolder & "VertAllTaxo.txt")
+                TryToKill(appUserFolder & "VertAllTaxoNew.txt")
                 MouseWait()
 
                 Dim Lmt As New List(Of String)
-                Dim f0 As New StreamReader("C:\Zentadex2Core\app\VertAllTaxo.txt", Encoding.UTF8)
+                Dim f0 As New StreamReader(appUserFolder & "VertAllTaxo.txt", Encoding.UTF8)
                 Dim id As String, Sp As String
                 Do While f0.Peek > -1
                     id = f0.ReadLine
@@ -439,7 +439,7 @@ Partial Module ModLib
                 ' synonym target, with P before S. Within a group, ids compare as text, so "10"
                 ' comes before "9".
                 Lmt.Sort()
-                f2 = New StreamWriter("C:\Zentadex2Core\app\VertAllTaxo2.txt", False, Encoding.UTF8)
+                f2 = New StreamWriter(appUserFolder & "VertAllTaxo2.txt", False, Encoding.UTF8)
                 For i = 0 To Lmt.Count - 1
                     Sp = Lmt.Item(i)
                     ' Writes each entry back as an id line followed by its nine-character key.

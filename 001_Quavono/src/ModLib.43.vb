@@ -181,7 +181,7 @@ Partial Module ModLib
             MouseWait()
             dvTaxo = New DataView(dt, "", "TAXO_ID", DataViewRowState.CurrentRows)
             ' Each line has the form id ª UPIDS ª PROTLST.
-            Using sw As New StreamWriter("C:\Zentadex2Core\app\VertAllTaxo0.txt", False, System.Text.Encoding.UTF8)
+            Using sw As New StreamWriter(appUserFolder & "VertAllTaxo0.txt", False, System.Text.Encoding.UTF8)
                 For lIt = 0 To dvTaxo.Count - 1
                     sw.WriteLine(SnN(dvTaxo(lIt).Item("TAXO_ID")) _
                          & "ª" & SnN(dvTaxo(lIt).Item("UPIDS")) _
@@ -193,7 +193,7 @@ Partial Module ModLib
             ' Each taxon takes exactly 12 lines in this file. Part B and LoadAllTaxoLists both
             ' step through it in blocks of 12, so adding or removing a line here means changing
             ' both readers.
-            ssw = New StreamWriter("C:\Zentadex2Core\app\VertAllTaxo.txt", False, System.Text.Encoding.UTF8)
+            ssw = New StreamWriter(appUserFolder & "VertAllTaxo.txt", False, System.Text.Encoding.UTF8)
             sSql = " SELECT TAXO_ID,TAXO_PARENT_ID,TAXO_SYNONYM_ID,TAXO_CATEG_CHOI_ID," _
                 & "TAXO_LATIN_C,TAXO_VERNACUL,TAXO_ORD_C,TAXO_FAM_C,TAXO_MNHN_ID,TAXO_RAN_CHOI_ID," _
                 & "TAXO_VALI_CHOI_ID FROM OBVEVIO_TAXO ORDER BY TAXO_ID"
@@ -249,7 +249,7 @@ Partial Module ModLib
             ' ------------------------------
             MouseWait()
             Dim lAllTaxoKey As New List(Of String)
-            Dim sr = New StreamReader("C:\Zentadex2Core\app\VertAllTaxo.txt", System.Text.Encoding.UTF8)
+            Dim sr = New StreamReader(appUserFolder & "VertAllTaxo.txt", System.Text.Encoding.UTF8)
             Do While sr.Peek() > -1
                 sTmp = sr.ReadLine()
                 sTmp2 = sr.ReadLine()
@@ -263,7 +263,7 @@ Partial Module ModLib
             sr.Close()
             lAllTaxoKey.Sort()
             ' Resauvegarde
-            ssw = New StreamWriter("C:\Zentadex2Core\app\VertAllTaxo2.txt", False, System.Text.Encoding.UTF8)
+            ssw = New StreamWriter(appUserFolder & "VertAllTaxo2.txt", False, System.Text.Encoding.UTF8)
 
             For lIt = 0 To lAllTaxoKey.Count - 1
                 sTmpId = lAllTaxoKey(lIt)
@@ -300,7 +300,7 @@ Partial Module ModLib
 
     Public Sub LoadAllTaxoLists()
         Dim sTmp As String
-        Dim sr = New StreamReader("C:\Zentadex2Core\app\VertAllTaxo.txt", System.Text.Encoding.UTF8)
+        Dim sr = New StreamReader(appUserFolder & "VertAllTaxo.txt", System.Text.Encoding.UTF8)
 
         lAllTaxoId = New List(Of Integer)
         lAllTaxoAsc = New List(Of String)
@@ -330,7 +330,7 @@ Partial Module ModLib
 
     Public Sub LoadAllTaxoLists2()
         Dim sTmp As String
-        Dim sr = New StreamReader("C:\Zentadex2Core\app\VertAllTaxo2.txt", System.Text.Encoding.UTF8)
+        Dim sr = New StreamReader(appUserFolder & "VertAllTaxo2.txt", System.Text.Encoding.UTF8)
 
         lAllTaxoId2 = New List(Of Integer)
         lAllTaxoAsc2 = New List(Of String)
@@ -370,8 +370,8 @@ Partial Module ModLib
         Dim sNomLst As String
         Dim sMailLst As String
         Dim sInstitLst As String
-        Dim swId = New StreamWriter("C:\Zentadex2Core\app\CoreAllSrceId.txt", False, System.Text.Encoding.UTF8)
-        Dim swCompNom = New StreamWriter("C:\Zentadex2Core\app\CoreAllSrceNameOrga.txt", False, System.Text.Encoding.UTF8)
+        Dim swId = New StreamWriter(appUserFolder & "CoreAllSrceId.txt", False, System.Text.Encoding.UTF8)
+        Dim swCompNom = New StreamWriter(appUserFolder & "CoreAllSrceNameOrga.txt", False, System.Text.Encoding.UTF8)
         Dim lSrceId As New List(Of Integer)
         Dim lOrgaId As New List(Of Integer)
         Dim sCompId As New List(Of String)

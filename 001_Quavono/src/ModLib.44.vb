@@ -92,7 +92,7 @@ Partial Module ModLib
         refFileName = dataUserFolder & refCommunes
         If Not (System.IO.File.Exists(refFileName & ".sht")) Then
             If System.IO.File.Exists(refFileName & ".zip") Then
-                UnZip(refFileName & ".zip", "C:\Zentadex2Data")
+                UnZip(refFileName & ".zip", dataUserFolder)
             Else
                 Dim message As String, answer As DialogResult
                 message = "Le fichier '" & refFileName & ".zip' est manquant, et " _
@@ -109,7 +109,7 @@ Partial Module ModLib
                     ' ActionDownloadFile returns an empty string on success, and any other value
                     ' is treated as failure.
                     If temp3 = "" Then
-                        UnZip(refFileName & ".zip", "C:\Zentadex2Data")
+                        UnZip(refFileName & ".zip", dataUserFolder)
                     Else
                         MsgBox("Le fichier des communes n'a pas pu être téléchargé. À voir avec le support.", MsgBoxStyle.Exclamation, "ERREUR")
                     End If
@@ -130,7 +130,7 @@ Partial Module ModLib
         Dim conn As OleDbConnection
         retVal = ""
         strConnlocal = "Provider = " & "Microsoft.Jet.OLEDB.4.0" & "; " _
-            & "Data Source = " & "C:\Zentadex2Data\TestProt.mdb" & ";" & "Persist Security Info=False"
+            & "Data Source = " & dataUserFolder & "TestProt.mdb" & ";" & "Persist Security Info=False"
         conn = New OleDbConnection(strConnlocal)
         conn.Open()
         readerlocal = New StreamReader("C:\DATA_MAPS\_FRégions\RegDep0.txt", UTF8)
@@ -580,7 +580,7 @@ EndRoutine:
     Public Sub Uploadfile()
 
         Try
-            Dim fs As FileStream = New FileStream("C:\Zentadex2Docu\aglaisio1.jpg", FileMode.Open)
+            Dim fs As FileStream = New FileStream(appUserFolder & "..\..\Zentadex2Docu\aglaisio1.jpg", FileMode.Open)
             Dim url As String = "http://www.files.example/carto/aglaisio.jpg"
 
             Dim request As System.Net.HttpWebRequest = DirectCast(System.Net.HttpWebRequest.Create(url), System.Net.HttpWebRequest)

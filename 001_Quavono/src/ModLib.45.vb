@@ -192,7 +192,7 @@ Partial Module ModLib
                 eocod = Nothing
         End Select
         Dim SR As StreamReader = New StreamReader(sPath, eocod)                      ' Ouverture du fichier CSV source '
-        Dim SW As StreamWriter = New StreamWriter("C:\Zentadex2Data\csv_converted.txt", False, eocod)         ' Ouverture du fichier TAB à retourner '
+        Dim SW As StreamWriter = New StreamWriter(dataUserFolder & "csv_converted.txt", False, eocod)         ' Ouverture du fichier TAB à retourner '
         Try
             Dim maxline As Integer = 0
             Do While SR.Peek > -1

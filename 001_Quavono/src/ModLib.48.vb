@@ -479,7 +479,7 @@ Partial Module ModLib
 #Region "Maps"
 
 	Public Function LatlonToL93F(ByRef lon As Double, ByRef lat As Double, ByRef X As Double, ByRef Y As Double) As String
-		Dim cnv As String = "C:\Zentadex2Core\app\Convers.xml"
+		Dim cnv As String = appUserFolder & "Convers.xml"
 		Dim conv As New ConversApi.Conversion()
 		Dim argument1 As ConversApi.Location
 		Dim argument2 As ConversApi.Location
@@ -499,7 +499,7 @@ Partial Module ModLib
 	End Function
 
 	Public Function L93FToLatlon(ByRef X As Double, ByRef Y As Double, ByRef lon As Double, ByRef lat As Double) As String
-		Dim cnv As String = "C:\Zentadex2Core\app\Convers.xml"
+		Dim cnv As String = appUserFolder & "Convers.xml"
 		Dim conv As New ConversApi.Conversion()
 		Dim argument1 As ConversApi.Location
 		Dim argument2 As ConversApi.Location

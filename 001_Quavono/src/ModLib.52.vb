@@ -239,7 +239,7 @@ Partial Module ModLib
         Try
             Dim sPathIn As String = appUserFolder & "temp$649227.txt"
             Dim sPathOut As String = appUserFolder & "temp$649228.txt"
-            Dim sPrg As String = "C:\Zentadex2Core\app\Geoconvert.exe"
+            Dim sPrg As String = appUserFolder & "Geoconvert.exe"
             Dim sMode As String = "-g"
             If sGridTo = "MGRS" Then sMode = "-m"
             If Not File.Exists(sPrg) Then sPrg = "GeoConvert"

@@ -515,7 +515,7 @@ Partial Module ModLib
                     ' The file holds three lines per habitat: id, code, then name. BinarySearch at
                     ' 485 only finds ids if the file is sorted by ascending id; a missed id leaves
                     ' the code and name blank.
-                    Dim reader As New StreamReader("C:\Zentadex2Core\app\VertAllHabi.txt", System.Text.Encoding.UTF8)
+                    Dim reader As New StreamReader(appUserFolder & "VertAllHabi.txt", System.Text.Encoding.UTF8)
 
                     strList = ""
                     While reader.Peek() > -1
@@ -573,14 +573,14 @@ Partial Module ModLib
 
                     ' Ids and name lines are read as two parallel lists, so both files must keep
                     ' the same line count and order.
-                    Using reader = New StreamReader("C:\Zentadex2Core\app\CoreAllSrceId.txt", System.Text.Encoding.UTF8)
+                    Using reader = New StreamReader(appUserFolder & "CoreAllSrceId.txt", System.Text.Encoding.UTF8)
                         While reader.Peek() > -1
                             strList = reader.ReadLine()
                             lPeopleID.Add(Val(strList))
                         End While
                     End Using
 
-                    Using reader = New StreamReader("C:\Zentadex2Core\app\CoreAllSrceNameOrga.txt", System.Text.Encoding.UTF8)
+                    Using reader = New StreamReader(appUserFolder & "CoreAllSrceNameOrga.txt", System.Text.Encoding.UTF8)
                         While reader.Peek() > -1
                             strList = reader.ReadLine()
                             lVal.Add(strList)
@@ -620,14 +620,14 @@ Partial Module ModLib
                     Dim lPeopleID As New List(Of Integer)
                     Dim lVal As New List(Of String)
 
-                    Using reader = New StreamReader("C:\Zentadex2Core\app\CoreAllSrceId.txt", System.Text.Encoding.UTF8)
+                    Using reader = New StreamReader(appUserFolder & "CoreAllSrceId.txt", System.Text.Encoding.UTF8)
                         While reader.Peek() > -1
                             strList = reader.ReadLine()
                             lPeopleID.Add(Val(strList))
                         End While
                     End Using
 
-                    Using reader = New StreamReader("C:\Zentadex2Core\app\CoreAllSrceNameOrga.txt", System.Text.Encoding.UTF8)
+                    Using reader = New StreamReader(appUserFolder & "CoreAllSrceNameOrga.txt", System.Text.Encoding.UTF8)
                         While reader.Peek() > -1
                             strList = reader.ReadLine()
                             lVal.Add(strList)
@@ -840,7 +840,7 @@ Partial Module ModLib
                 Case "cdRef"
                     'toutes les lignes sont rafraichies car on n'a pas de source spécifique.
 
-                    Dim reader As New StreamReader("C:\Zentadex2Core\app\VertAllTaxo.txt", System.Text.Encoding.UTF8)
+                    Dim reader As New StreamReader(appUserFolder & "VertAllTaxo.txt", System.Text.Encoding.UTF8)
                     Dim strIntDictKey As New List(Of Integer)
                     vID = ""
                     ' Each taxon record is twelve lines, and only the eighth is kept as the key.

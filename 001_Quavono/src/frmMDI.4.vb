@@ -41,7 +41,7 @@ Partial Public Class FrmMDI
 
             ' chargement de la liste de toutes les espèces connues dans le fichier VertAllTaxo.txt
 
-            Dim stallTaxo As New StreamReader("C:\Zentadex2Core\app\VertAllTaxo.txt", System.Text.Encoding.UTF8)
+            Dim stallTaxo As New StreamReader(appUserFolder & "VertAllTaxo.txt", System.Text.Encoding.UTF8)
             Dim lallTaxo As New List(Of Integer)
 
             s = ""
@@ -603,7 +603,7 @@ Partial Public Class FrmMDI
                 dtBivi.Columns.Add("BIVI_SIMIL", GetType(System.String))
                 dtBivi.Columns.Add("TSER_LATIN", GetType(System.String))
                 dtBivi.Columns.Add("TSER_ID", GetType(System.Int32))
-                s = "C:\Zentadex2Data\Zentadex_BiolovisionRef.txt"
+                s = dataUserFolder & "Zentadex_BiolovisionRef.txt"
                 ' Seeds the local reference with one line, so the loader always finds a file with
                 ' the four columns of dtBivi: the name as exported, the similarity score, the
                 ' accepted Latin name and the taxon id.

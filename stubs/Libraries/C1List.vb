@@ -207,7 +207,6 @@ Namespace Global.C1.Win.C1List
         Friend Sub New()
             List.DrawMode = DrawMode.OwnerDrawFixed
             List.IntegralHeight = False
-            List.ItemHeight = 16
             List.BorderStyle = BorderStyle.None
             List.Dock = DockStyle.Fill
             header.Dock = DockStyle.Top
@@ -217,6 +216,7 @@ Namespace Global.C1.Win.C1List
             Controls.Add(List)
             Controls.Add(header)
             Controls.Add(footer)
+            ItemHeight = 16
             AddHandler List.DrawItem, AddressOf DrawRow
             AddHandler header.Paint, AddressOf PaintHeader
             AddHandler footer.Paint, AddressOf PaintFooter
@@ -778,7 +778,7 @@ Namespace Global.C1.Win.C1List
                     popup.Size = grid.Size
                     If index >= 0 AndAlso index < grid.List.Items.Count Then grid.List.SelectedIndex = index
                     popup.Show(Me, New Point(0, Height))
-                    grid.List.Focus()
+                    editor.Focus()
                 Else
                     popup.Close()
                     editor.Focus()

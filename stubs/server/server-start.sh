@@ -1,0 +1,122 @@
+#!/bin/bash
+# Remplaçant local des serveurs de l'éditeur : services SOAP GeneralServices, ZentadexServices et
+# PgsqlServices, site serverHttp, bases MySQL centrales (COBS, registre orbital) et SerenAtlas,
+# bases PostgreSQL derrière PgsqlServices, et le VPS joint en SFTP. Démarre, sur 127.0.0.1 seulement :
+#   - ServerStandIn (ASP.NET de Mono) : http://127.0.0.1:8088/, site run/server/www (copie de www/) ;
+#   - MariaDB : port 3307, bases cobs, orbital, atlas (schema-mariadb.sql), compte quavono/quavono ;
+#   - PostgreSQL : port 5434, bases z_orbital, z_tmaster, pgserena (schema-postgresql.sql) ;
+#   - sshd : port 2222, compte SFTP quavono/quavono enfermé dans run/server/vps.
+# N'installe rien (paquets Debian : mono-complete, mariadb-server, postgresql, openssh-server, et
+# zip pour le référentiel proposé au téléchargement ; le SDK dotnet construit ServerStandIn).
+# À lancer en root. Rejouable, rapide quand tout tourne. Arrêt : server-start.sh stop.
+# L'état est dans run/server (l'effacer, serveurs arrêtés, pour repartir de zéro).
+set -e
+cd "$(dirname "$0")/../.."
+repo=$PWD
+srv=$repo/stubs/server
+st=$repo/run/server
+www=$st/www
+my=$st/mariadb
+pg=$st/pgdata
+ssh=$st/ssh
+vps=$st/vps
+exe=$www/bin/ServerStandIn.exe
+pgbin=$(ls -d /usr/lib/postgresql/*/bin | sort -V | tail -1)
+
+asdb() { runuser -u postgres -- "$@"; }
+alive() { [ -f "$1" ] && kill -0 "$(cat "$1")" 2>/dev/null; }
+port_up() { (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null; }
+wait_port() {
+  for _ in $(seq 1 120); do port_up "$1" && return 0; sleep 0.5; done
+  echo "server-start : le port $1 ne répond pas" >&2; return 1
+}
+my_sql() { mariadb --no-defaults --socket="$my/mysqld.sock" -u root "$@"; }
+
+if [ "$1" = stop ]; then
+  alive "$st/standin.pid" && kill "$(cat "$st/standin.pid")"
+  alive "$ssh/sshd.pid" && kill "$(cat "$ssh/sshd.pid")"
+  port_up 3307 && mariadb-admin --no-defaults --socket="$my/mysqld.sock" -u root shutdown
+  [ -f "$pg/PG_VERSION" ] && asdb "$pgbin/pg_ctl" -D "$pg" status >/dev/null 2>&1 && asdb "$pgbin/pg_ctl" -D "$pg" -m fast stop >/dev/null
+  exit 0
+fi
+
+mkdir -p "$st"
+
+# MariaDB : bases centrales et SerenAtlas
+if [ ! -d "$my/mysql" ]; then
+  mkdir -p "$my" && chown mysql: "$my"
+  mariadb-install-db --no-defaults --datadir="$my" --user=mysql --skip-test-db >/dev/null
+fi
+if ! port_up 3307; then
+  setsid mariadbd --no-defaults --datadir="$my" --socket="$my/mysqld.sock" --pid-file="$my/mysqld.pid" \
+    --port=3307 --bind-address=127.0.0.1 --skip-name-resolve --user=mysql --log-error="$my/error.log" \
+    </dev/null >/dev/null 2>&1 &
+  wait_port 3307
+fi
+my_sql < "$srv/schema-mariadb.sql"
+
+# PostgreSQL : bases derrière PgsqlServices (socket dans le dossier des données)
+if [ ! -f "$pg/PG_VERSION" ]; then
+  mkdir -p "$pg" && chown postgres: "$pg" && chmod 700 "$pg"
+  asdb "$pgbin/initdb" -D "$pg" -U postgres -E UTF8 --locale=C.UTF-8 --auth-local=trust --auth-host=scram-sha-256 >/dev/null
+  printf "listen_addresses = '127.0.0.1'\nport = 5434\nunix_socket_directories = '.'\n" >> "$pg/postgresql.conf"
+fi
+asdb "$pgbin/pg_ctl" -D "$pg" status >/dev/null 2>&1 || asdb "$pgbin/pg_ctl" -D "$pg" -l "$pg/server.log" -w -t 60 start >/dev/null
+asdb "$pgbin/psql" -h "$pg" -p 5434 -U postgres -d postgres -qAtX -v ON_ERROR_STOP=1 -f "$srv/schema-postgresql.sql" >/dev/null
+
+# Site : fichiers de www/, dossiers de dépôt, liste datée des fichiers de mise à jour publiés
+# ("nom<tab> aaaa-MM-jj HH:mm:ss"), référentiel local proposé au téléchargement
+mkdir -p "$www"
+cp -r "$srv/www/." "$www/"
+mkdir -p "$www/quavonocore/app" "$www/quavonocore/dat" "$www/quavonocore/fwt" "$www/carto" "$www/quavonodocu"
+(cd "$www/quavonocore" && find app dat fwt -maxdepth 1 -type f ! -name filedatetimes.txt \
+  -printf '%f\t %TY-%Tm-%Td %TH:%TM:%TS\n' | sed 's/\.[0-9]*$//') > "$www/quavonocore/app/filedatetimes.txt.new"
+mv "$www/quavonocore/app/filedatetimes.txt.new" "$www/quavonocore/app/filedatetimes.txt"
+ref=$repo/run/Zentadex2Data/PPZentadex.mdb
+if [ -f "$ref" ] && command -v zip >/dev/null && [ ! "$www/util2/T18_PPZentadex.zip" -nt "$ref" ]; then
+  rm -f "$www/util2/T18_PPZentadex.zip"
+  zip -q -j "$www/util2/T18_PPZentadex.zip" "$ref"
+fi
+
+# ServerStandIn : construit quand ses sources ont changé, puis lancé
+if [ ! -f "$exe" ] || [ -n "$(find "$srv" -maxdepth 1 \( -name '*.vb' -o -name '*.vbproj' \) -newer "$exe")" ]; then
+  if alive "$st/standin.pid"; then kill "$(cat "$st/standin.pid")"; sleep 1; fi
+  dotnet build -v q -clp:NoSummary "$srv/ServerStandIn.vbproj" >/dev/null
+fi
+if ! alive "$st/standin.pid"; then
+  setsid mono "$exe" http://127.0.0.1:8088/ </dev/null >"$st/standin.log" 2>&1 &
+  echo $! > "$st/standin.pid"
+  wait_port 8088
+fi
+
+# sshd : compte SFTP quavono enfermé dans run/server/vps, où les chemins absolus du programme
+# (/contribzip, /var/www/html/...) sont des dossiers à lui
+if ! id quavono >/dev/null 2>&1; then
+  useradd -M -d / -s /usr/sbin/nologin quavono
+  echo 'quavono:quavono' | chpasswd
+fi
+mkdir -p "$ssh" /run/sshd "$vps/contribzip" "$vps/var/www/html/zentadex-app" \
+  "$vps/var/www/html/serenomad/dataimport" "$vps/var/www/html/serenomad/dataphoto"
+chown root: "$vps" "$vps/var" "$vps/var/www"
+chown -R quavono: "$vps/contribzip" "$vps/var/www/html"
+[ -f "$ssh/ssh_host_ed25519_key" ] || ssh-keygen -q -t ed25519 -N '' -f "$ssh/ssh_host_ed25519_key"
+cat > "$ssh/sshd_config" <<EOF
+ListenAddress 127.0.0.1
+Port 2222
+HostKey $ssh/ssh_host_ed25519_key
+PidFile $ssh/sshd.pid
+UsePAM no
+PasswordAuthentication yes
+KbdInteractiveAuthentication no
+PermitRootLogin no
+AllowUsers quavono
+Subsystem sftp internal-sftp
+ChrootDirectory $vps
+ForceCommand internal-sftp
+AllowTcpForwarding no
+X11Forwarding no
+EOF
+alive "$ssh/sshd.pid" || /usr/sbin/sshd -f "$ssh/sshd_config"
+wait_port 2222
+
+echo "server-start : site et services http://127.0.0.1:8088, MariaDB 3307, PostgreSQL 5434, SFTP 2222"
