@@ -7,6 +7,8 @@ prog="${1:-Quavono}"
 if [ "$prog" = "Quavono" ]; then proj=001_Quavono/src/Quavono.vbproj; else proj=002_QuavonoMJ2/src/QuavonoMJ2.vbproj; fi
 [ -f "run/Zentadex2Core/app/$prog.exe" ] || dotnet build -v q -clp:NoSummary "$proj"
 mkdir -p run/Zentadex2Core/fwt run/Zentadex2Data
+# The local PostgreSQL that holds the .pgloc base.
+bash stubs/postgres/pg-start.sh
 cd run/Zentadex2Core/app
 # The runtime under the program's name, so that the system sees the process as the program itself
 # (the updater waits for a process named Quavono).

@@ -4,6 +4,7 @@ Imports System.Reflection
 
 Module Runner
 
+    <STAThread>
     Function Main(args As String()) As Integer
         ' Stand-in main program for the updater's test: "--sleep N" keeps a process alive N seconds.
         If args.Length = 2 AndAlso args(0) = "--sleep" Then

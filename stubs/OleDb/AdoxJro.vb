@@ -35,24 +35,19 @@ Namespace Global.ADOX
             End Get
         End Property
 
-        ' Exécute un ordre sur la base et rend la première colonne de chaque ligne.
-        Private Shared Function Column0(jet As OleDbConnection, sql As String) As List(Of String)
-            Dim l As New List(Of String)
-            Using cmd As New OleDbCommand(sql, jet), r As OleDbDataReader = cmd.ExecuteReader()
-                Do While r.Read()
-                    l.Add(CStr(r.GetValue(0)))
-                Loop
-            End Using
-            Return l
-        End Function
-
         Public Class TableList
             Private ReadOnly _jet As OleDbConnection
             Private ReadOnly _names As List(Of String)
 
             Friend Sub New(jet As OleDbConnection)
                 _jet = jet
-                _names = Column0(jet, "SELECT name FROM sqlite_master WHERE type = 'table' AND name NOT LIKE 'sqlite%' ORDER BY rowid")
+                _names = New List(Of String)
+                Using cmd As New OleDbCommand("SELECT name FROM sqlite_master WHERE type = 'table' AND name NOT LIKE 'sqlite%' ORDER BY rowid", jet),
+                      r As OleDbDataReader = cmd.ExecuteReader()
+                    Do While r.Read()
+                        _names.Add(r.GetString(0))
+                    Loop
+                End Using
             End Sub
 
             Public ReadOnly Property Count As Integer
@@ -175,7 +170,11 @@ Namespace Global.ADOX
                         End If
                     Loop
                 End Using
-                Return pk AndAlso Column0(_jet, "SELECT sql FROM sqlite_master WHERE type = 'table' AND name = '" & _table & "'")(0).ToUpperInvariant().Contains("AUTOINCREMENT")
+                If Not pk Then Return False
+                Using cmd As New OleDbCommand("SELECT sql FROM sqlite_master WHERE type = 'table' AND name = ?", _jet)
+                    cmd.Parameters.AddWithValue("@table", _table)
+                    Return CStr(cmd.ExecuteScalar()).ToUpperInvariant().Contains("AUTOINCREMENT")
+                End Using
             End Function
         End Class
 

@@ -21,7 +21,7 @@ Namespace Global.System.Data.OleDb
 
         ' Fonctions Jet à un argument rendues par un CAST : Val lit un nombre, CStr et Format(x) un texte.
         Private Shared ReadOnly Casted As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
-            {"VAL", " AS REAL)"}, {"CSTR", " AS TEXT)"}, {"FORMAT", " AS TEXT)"}}
+            {"VAL", " AS NUMERIC)"}, {"CSTR", " AS TEXT)"}, {"FORMAT", " AS TEXT)"}}
 
         ''' <summary>
         ''' Chemin du fichier nommé par "Data Source" d'une chaîne de connexion Jet.
@@ -307,10 +307,9 @@ Namespace Global.System.Data.OleDb
                 If Date.TryParse(s, CultureInfo.GetCultureInfo("fr-FR"), DateTimeStyles.None, d) Then Return d
                 Return s
             End Try
-            If TypeOf v Is Long AndAlso CLng(v) >= Integer.MinValue AndAlso CLng(v) <= Integer.MaxValue AndAlso
-               (JetType(r.GetDataTypeName(i)) Is Nothing OrElse JetType(r.GetDataTypeName(i)) Is GetType(Integer)) Then
-                Return CInt(v)
-            End If
+            Dim ty As Type = JetType(r.GetDataTypeName(i))
+            If TypeOf v Is Long AndAlso (ty Is Nothing OrElse ty Is GetType(Integer)) AndAlso
+               CLng(v) >= Integer.MinValue AndAlso CLng(v) <= Integer.MaxValue Then Return CInt(v)
             Return v
         End Function
 

@@ -265,9 +265,12 @@ Namespace Global.System.Data.OleDb
                     If Not dataTable.Columns.Contains(sName) Then
                         Dim ty As Type = r.FieldType(i)
                         If ty Is Nothing Then
+                            ' expression : le type de ses valeurs (entiers et réels mêlés : Double)
                             Dim col As Integer = i
-                            Dim first As Object = rows.Select(Function(x) x(col)).FirstOrDefault(Function(x) Not IsDBNull(x))
-                            ty = If(first Is Nothing, GetType(Object), first.GetType())
+                            Dim kinds As List(Of Type) = rows.Where(Function(x) Not IsDBNull(x(col))).Select(Function(x) x(col).GetType()).Distinct().ToList()
+                            ty = GetType(Object)
+                            If kinds.Count = 1 Then ty = kinds(0)
+                            If kinds.Count > 1 AndAlso kinds.All(Function(x) x Is GetType(Integer) OrElse x Is GetType(Long) OrElse x Is GetType(Double)) Then ty = GetType(Double)
                         End If
                         dataTable.Columns.Add(sName, ty)
                     End If

@@ -12,9 +12,16 @@ Module Program
 
     Sub Main(ByVal args() As String)
         Dim siteFolder As String = Path.GetDirectoryName(AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar))
-        Dim host As SiteHost = CType(ApplicationHost.CreateApplicationHost(GetType(SiteHost), "/", siteFolder), SiteHost)
-        host.Start(args(0))
-        Threading.Thread.Sleep(Threading.Timeout.Infinite)
+        ' ASP.NET refait son domaine quand web.config ou bin changent : le serveur repart alors
+        ' dans le nouveau.
+        Do
+            Dim host As SiteHost = CType(ApplicationHost.CreateApplicationHost(GetType(SiteHost), "/", siteFolder), SiteHost)
+            host.Start(args(0))
+            Try
+                host.WaitUntilStopped()
+            Catch ex As AppDomainUnloadedException
+            End Try
+        Loop
     End Sub
 
 End Module
@@ -26,18 +33,33 @@ Public Class SiteHost
     Inherits MarshalByRefObject
 
     Private listener As HttpListener
+    Private ReadOnly stopped As New Threading.ManualResetEvent(False)
 
     Public Sub Start(ByVal prefix As String)
         listener = New HttpListener
         listener.Prefixes.Add(prefix)
         listener.Start()
+        AddHandler AppDomain.CurrentDomain.DomainUnload, AddressOf OnUnload
         listener.BeginGetContext(AddressOf OnRequest, Nothing)
     End Sub
 
+    Public Sub WaitUntilStopped()
+        stopped.WaitOne()
+    End Sub
+
+    Private Sub OnUnload(ByVal sender As Object, ByVal e As EventArgs)
+        listener.Close()
+        stopped.Set()
+    End Sub
+
     Private Sub OnRequest(ByVal ar As IAsyncResult)
-        Dim context As HttpListenerContext = listener.EndGetContext(ar)
-        listener.BeginGetContext(AddressOf OnRequest, Nothing)
-        HttpRuntime.ProcessRequest(New ListenerWorkerRequest(context))
+        Try
+            Dim context As HttpListenerContext = listener.EndGetContext(ar)
+            listener.BeginGetContext(AddressOf OnRequest, Nothing)
+            HttpRuntime.ProcessRequest(New ListenerWorkerRequest(context))
+        Catch ex As ObjectDisposedException
+            ' Écoute fermée : le domaine s'en va.
+        End Try
     End Sub
 
     ' Le serveur vit autant que le processus.

@@ -62,12 +62,12 @@ if [ ! -f "$pg/PG_VERSION" ]; then
   printf "listen_addresses = '127.0.0.1'\nport = 5434\nunix_socket_directories = '.'\n" >> "$pg/postgresql.conf"
 fi
 asdb "$pgbin/pg_ctl" -D "$pg" status >/dev/null 2>&1 || asdb "$pgbin/pg_ctl" -D "$pg" -l "$pg/server.log" -w -t 60 start >/dev/null
-asdb "$pgbin/psql" -h "$pg" -p 5434 -U postgres -d postgres -qAtX -v ON_ERROR_STOP=1 -f "$srv/schema-postgresql.sql" >/dev/null
+asdb env PGOPTIONS="-c client_min_messages=warning" "$pgbin/psql" -h "$pg" -p 5434 -U postgres -d postgres -qAtX -v ON_ERROR_STOP=1 -f "$srv/schema-postgresql.sql" >/dev/null
 
 # Site : fichiers de www/, dossiers de dépôt, liste datée des fichiers de mise à jour publiés
 # ("nom<tab> aaaa-MM-jj HH:mm:ss"), référentiel local proposé au téléchargement
 mkdir -p "$www"
-cp -r "$srv/www/." "$www/"
+cp -r -u "$srv/www/." "$www/"
 mkdir -p "$www/quavonocore/app" "$www/quavonocore/dat" "$www/quavonocore/fwt" "$www/carto" "$www/quavonodocu"
 (cd "$www/quavonocore" && find app dat fwt -maxdepth 1 -type f ! -name filedatetimes.txt \
   -printf '%f\t %TY-%Tm-%Td %TH:%TM:%TS\n' | sed 's/\.[0-9]*$//') > "$www/quavonocore/app/filedatetimes.txt.new"
