@@ -5,7 +5,7 @@ set -e
 cd "$(dirname "$0")"
 prog="${1:-Quavono}"
 if [ "$prog" = "Quavono" ]; then proj=001_Quavono/src/Quavono.vbproj; else proj=002_QuavonoMJ2/src/QuavonoMJ2.vbproj; fi
-[ -f "run/Zentadex2Core/app/$prog.exe" ] || dotnet build -v q -clp:NoSummary "$proj"
+[ -f "run/Zentadex2Core/app/$prog.exe" ] || dotnet build -v q -clp:ErrorsOnly "$proj"
 mkdir -p run/Zentadex2Core/fwt run/Zentadex2Data
 # The local PostgreSQL that holds the .pgloc base.
 bash stubs/postgres/pg-start.sh

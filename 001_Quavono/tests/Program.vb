@@ -76,6 +76,23 @@ Module Program
         Check(PumpUntil(Function() ModStart.fMDI IsNot Nothing AndAlso ModStart.fPASS Is Nothing, 120), "FrmMDI loaded and FrmPass closed")
     End Sub
 
+    ' The main window on the tests' own copy of the example base, started once and kept for the
+    ' following tests (a test that needs a fresh start calls StartToMain itself).
+    Sub EnsureMain()
+        If ModStart.fMDI IsNot Nothing AndAlso Not ModStart.fMDI.IsDisposed AndAlso ModStart.databasePath.EndsWith("Test_Jobs.mdb") Then Exit Sub
+        StartToMain(CopyOfExampleBase("Test_Jobs.mdb"))
+    End Sub
+
+    ' Clicks a button, menu item, label or other control as a user does, and lets the program run.
+    Sub UserClick(target As Object)
+        If TypeOf target Is ToolStripItem Then
+            CType(target, ToolStripItem).PerformClick()
+        Else
+            target.GetType().GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {EventArgs.Empty})
+        End If
+        Application.DoEvents()
+    End Sub
+
     Sub CloseProgram()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Close()

@@ -12,10 +12,25 @@ Module Runner
             Return 0
         End If
         Dim passed, failed As Integer
+        Dim current As String = "", started As Date = Date.Now
+        ' A test that hangs (a window waiting for a user, a loop) fails the run after five minutes.
+        Dim watchdog As New Threading.Thread(Sub()
+                                                 While True
+                                                     Threading.Thread.Sleep(5000)
+                                                     If current <> "" AndAlso Date.Now - started > TimeSpan.FromMinutes(5) Then
+                                                         Console.WriteLine("FAIL " & current & ": still running after five minutes")
+                                                         Console.WriteLine(passed & " passed, " & (failed + 1) & " failed")
+                                                         Environment.Exit(1)
+                                                     End If
+                                                 End While
+                                             End Sub) With {.IsBackground = True}
+        watchdog.Start()
         For Each t As Type In GetType(Runner).Assembly.GetTypes()
             For Each m As MethodInfo In t.GetMethods(BindingFlags.Public Or BindingFlags.Static)
                 If Not m.Name.StartsWith("Test") OrElse m.GetParameters().Length > 0 Then Continue For
                 If args.Length > 0 AndAlso Not m.Name.Contains(args(0)) Then Continue For
+                Console.WriteLine("RUN  " & t.Name & "." & m.Name)
+                current = t.Name & "." & m.Name : started = Date.Now
                 Try
                     m.Invoke(Nothing, Nothing)
                     passed += 1
@@ -26,6 +41,7 @@ Module Runner
                 End Try
             Next
         Next
+        current = ""
         Console.WriteLine(passed & " passed, " & failed & " failed")
         Return If(failed = 0, 0, 1)
     End Function
