@@ -5,6 +5,8 @@ cd "$(dirname "$0")"
 dotnet build -v q -clp:ErrorsOnly 002_QuavonoMJ2/src/QuavonoMJ2.vbproj
 dotnet build -v q -clp:ErrorsOnly 001_Quavono/src/Quavono.vbproj
 dotnet build -v q -clp:ErrorsOnly 001_Quavono/tests/QuavonoTests.vbproj
+# The local PostgreSQL of the .pgloc base.
+bash stubs/postgres/pg-start.sh
 cd run/Zentadex2Core/app
 export MONO_IOMAP=all
 if [ -z "$DISPLAY" ]; then exec xvfb-run -a -s "-screen 0 1280x1024x24" mono QuavonoTests.exe "$@"; fi

@@ -4,7 +4,7 @@ Imports System.Threading
 Partial Public Class FrmGOOM
     Inherits System.Windows.Forms.Form
 
-    Private Sub CmdObse_Click(sender As Object, e As EventArgs)
+    Private Sub CmdObse_Click(sender As Object, e As EventArgs) Handles CmdObse.Click
         ' Trim makes a legend made only of spaces count as empty.
         If CboMarker.Text = "" Or Trim(TxtLegend.Text) = "" Then
             MsgBox("Sélectionner un marqueur et inscrire une légende", MsgBoxStyle.Exclamation, "ERREUR")

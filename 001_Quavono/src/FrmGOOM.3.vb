@@ -1,7 +1,7 @@
 Partial Public Class FrmGOOM
     Inherits System.Windows.Forms.Form
 
-    Private Sub CmdDelLast_Click(sender As Object, e As EventArgs)
+    Private Sub CmdDelLast_Click(sender As Object, e As EventArgs) Handles CmdDelLast.Click
         lastobseToWeb = ""
         lastobseLegend = ""
         ' Only the last set is removed. Earlier sets in obseToWeb and obseLegend are kept.
@@ -11,7 +11,7 @@ Partial Public Class FrmGOOM
         chainToWeb = ChainToWebCur0("<table>" & obseLegend & lastobseLegend & "</table>") & obseToWeb & lastobseToWeb
         WebMap.WebView.Url = serverHttp & gWebGoomIgnHtm
     End Sub
-    Private Sub CmdDelAll_Click(sender As Object, e As EventArgs)
+    Private Sub CmdDelAll_Click(sender As Object, e As EventArgs) Handles CmdDelAll.Click, HoverButton1.Click
         lastobseToWeb = ""
         lastobseLegend = ""
         obseToWeb = ""
@@ -23,7 +23,7 @@ Partial Public Class FrmGOOM
         WebMap.WebView.Url = serverHttp & gWebGoomIgnHtm
     End Sub
 
-    Private Sub CboAddress_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub CboAddress_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CboAddress.SelectedIndexChanged
         Dim xSQL As String
         Dim xSITE As String
         Dim s1 As String
@@ -286,12 +286,12 @@ Partial Public Class FrmGOOM
         End With
     End Sub
 
-    Private Sub CboMarker_MeasureItem(sender As Object, e As MeasureItemEventArgs)
+    Private Sub CboMarker_MeasureItem(sender As Object, e As MeasureItemEventArgs) Handles CboMarker.MeasureItem
         ' The 2 extra pixels leave a gap between item images.
         e.ItemHeight = ImaMarker.ImageSize.Height + 2
         e.ItemWidth = ImaMarker.ImageSize.Width
     End Sub
-    Private Sub CboMarker_DrawItem(sender As Object, e As DrawItemEventArgs)
+    Private Sub CboMarker_DrawItem(sender As Object, e As DrawItemEventArgs) Handles CboMarker.DrawItem
         ' Nothing is drawn while the image list is empty.
         If ImaMarker.Images.Count = 0 Then Exit Sub
         If e.Index <> -1 Then
@@ -302,7 +302,7 @@ Partial Public Class FrmGOOM
             e.DrawFocusRectangle()
         End If
     End Sub
-    Private Sub CboMarker_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub CboMarker_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CboMarker.SelectedIndexChanged
         ' The combo items must be in the same order as the ImageList images, because the selected
         ' index picks the image key.
         markerKey = ImaMarker.Images.Keys(CboMarker.SelectedIndex)
@@ -359,12 +359,12 @@ Partial Public Class FrmGOOM
                 WebMap.Refresh()
                 MouseBack()
             End If
-            ' The file goes to c:\Zentadex2Data\ with the extension chosen in CboFormat.
+            ' The file goes to the data folder with the extension chosen in CboFormat.
             Select Case CboFormat.Text
-                Case "bmp" : bm.Save("c:\Zentadex2Data\" + vimage + ".bmp", System.Drawing.Imaging.ImageFormat.Bmp)
-                Case "jpg" : bm.Save("c:\Zentadex2Data\" + vimage + ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
-                Case "png" : bm.Save("c:\Zentadex2Data\" + vimage + ".png", System.Drawing.Imaging.ImageFormat.Png)
-                Case "tif" : bm.Save("c:\Zentadex2Data\" + vimage + ".tif", System.Drawing.Imaging.ImageFormat.Tiff)
+                Case "bmp" : bm.Save(dataUserFolder + vimage + ".bmp", System.Drawing.Imaging.ImageFormat.Bmp)
+                Case "jpg" : bm.Save(dataUserFolder + vimage + ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+                Case "png" : bm.Save(dataUserFolder + vimage + ".png", System.Drawing.Imaging.ImageFormat.Png)
+                Case "tif" : bm.Save(dataUserFolder + vimage + ".tif", System.Drawing.Imaging.ImageFormat.Tiff)
             End Select
             MsgBox("L'image de la carte a été enregistrée ", vbInformation, "IMAGE SAUVEGARDEE")
         Catch ex As Exception
@@ -374,11 +374,11 @@ Partial Public Class FrmGOOM
         End Try
     End Sub
 
-    Private Sub Webmap_MouseEnter(sender As Object, e As EventArgs)
+    Private Sub Webmap_MouseEnter(sender As Object, e As EventArgs) Handles WebMap.MouseEnter
         WebMap.Focus()
     End Sub
 
-    Private Sub CmdGoomStop_Click(sender As Object, e As EventArgs)
+    Private Sub CmdGoomStop_Click(sender As Object, e As EventArgs) Handles CmdGoomStop.Click
         Me.Close()
     End Sub
 

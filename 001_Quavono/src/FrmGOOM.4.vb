@@ -2,28 +2,29 @@ Partial Public Class FrmGOOM
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Début de la chaîne transmise à la carte : le point en cours (enregistrement #CU, longitude
-    ''' puis latitude comme pour #OB) et, s'il y en a une, la légende des jeux d'observations
-    ''' (enregistrement #LG).
+    ''' Début de la chaîne transmise à la carte, comme SetTileForCapt l'écrit :
+    ''' "TOWEB#zoom#type de carte#couleur#épaisseur des lignes#légende#longitude latitude" du point
+    ''' en cours (centre de la carte) ; les enregistrements (#OB§..., #ML§...) suivent.
     ''' </summary>
     Private Function ChainToWebCur0(ByVal sLegend As String) As String
-        Dim s As String = ""
-        Dim sLabel As String
+        Dim dLat As Double
+        Dim dLon As Double
+        Dim sCoor As String = ""
 
-        If Trim(gCurLat & gCurLon) <> "" Then
-            ' '#' commence un enregistrement et '§' sépare ses champs : ils sont retirés du libellé.
-            sLabel = Replace(Replace(EnsureOKForHtml(gCurOrigin), "#", ""), "§", "")
-            s = "#CU§" & sLabel & "§" & "§" & "§§" & "LATLON§" & EnsureDot(Format(Val(Mid(gCurLon, 3, 255)), "0.0000000000")) & " " & EnsureDot(Format(Val(Mid(gCurLat, 3, 255)), "0.0000000000"))
-        End If
-        If sLegend <> "" Then s = s & "#LG§" & sLegend
-        Return s
+        ConvertLatLonCar("LATLON", gCurLat, gCurLon, gCurCar, dLat, dLon, sCoor)
+        Return "TOWEB#" & gCurZoomf & "#" & gCurGoomMapTyp & "#" & gLineColor.ToString & "#" & gLineThickness.ToString & "#" &
+            sLegend & "#" & EnsureDot(Format(dLon, "0.0000000000")) & " " & EnsureDot(Format(dLat, "0.0000000000"))
     End Function
 
     ''' <summary>
-    ''' Recentre la carte sur le point en cours (gCurLat, gCurLon) en gardant les jeux
-    ''' d'observations déjà affichés.
+    ''' Recentre la carte sur le point en cours (gCurLat, gCurLon ou gCurCar) en gardant les jeux
+    ''' d'observations déjà affichés ; sans coordonnées, la carte reste où elle est.
     ''' </summary>
     Public Sub CmdGeomeClick()
+        If Trim(gCurLat & gCurLon & gCurCar) = "" Then
+            MsgBox("Pas de coordonnées pour le point en cours : la carte ne peut pas être centrée", MsgBoxStyle.Information, "SANS OBJET")
+            Exit Sub
+        End If
         chainToWeb = ChainToWebCur0("<table>" & obseLegend & lastobseLegend & "</table>") & obseToWeb & lastobseToWeb
         WebMap.WebView.Url = serverHttp & gWebGoomIgnHtm
     End Sub

@@ -1726,11 +1726,14 @@ Partial Public Class FrmMDI
 
             Dim tactiletest As Integer = 0
             ' GetSystemMetrics returns 0 for SM_DIGITIZER when no touch input is present.
-            tactiletest = GetSystemMetrics(SystemMetric.SM_DIGITIZER)
+            Try
+                tactiletest = GetSystemMetrics(SystemMetric.SM_DIGITIZER)
+            Catch ' user32 absent (Mono) : pas d'écran tactile
+            End Try
 
             gBookMsg = ""
             tempstr = ThisOSVersion()
-            If tempstr Like "WOLD*" Then
+            If tempstr Like "WOLD*" And Environment.OSVersion.Platform <> PlatformID.Unix Then
                 gBookMsg = "Votre système d'exploitation est antérieur à XP, les modes Saisie terrain ne sont donc pas utilisables ! "
                 ' Returning here also skips the Serenomad lookup, the setting of OKLoadCompleted,
                 ' TimReady and the window restore below. On such systems OKLoadCompleted stays

@@ -93,7 +93,7 @@ Partial Public Class FrmMDI
     Dim sr60 As StreamReader
     Dim sr61 As StreamReader
     Dim sbLog As Text.StringBuilder
-    Dim scaleF As Single
+    Dim scaleF As Single = gscaleFactor
     ''' <summary>
     ''' An OleDbConnection is not safe for use from two threads at once. It should not be used from
     ''' BgwUpdate's DoWork while the UI thread may also be using it.

@@ -391,7 +391,7 @@ Public Class FrmPass
             vStr = dt.DefaultView.Item(0)("V_NOM") : hStr = ""
             If Mid(vStr, 1, 1) <> Mid(gCurrentVersion, 1, 1) Then
 
-                TheDataBasePath = Path.GetFileNameWithoutExtension(databasePath) : DodStr = TheDataBasePath & "_v2.mdb" : DodpStr = dataUserFolder & DodStr
+                TheDataBasePath = Path.GetFileNameWithoutExtension(databasePath) : DodStr = TheDataBasePath & "_V2.mdb" : DodpStr = dataUserFolder & DodStr
 
                 If Dir(DodpStr) <> "" Then
                     MsgBox("La base de données a déjà fait l'objet d'une migration, c'est la base après migration (" & DodStr & ") que vous devez utiliser avec Zentadex 2.", MsgBoxStyle.Exclamation, "ERREUR DANS LA SELECTION DE LA BASE")
@@ -690,7 +690,7 @@ Public Class FrmPass
         End If
     End Sub
 
-    Private Sub ImaBase_dblClick()
+    Private Sub ImaBase_dblClick() Handles ImaBase.DoubleClick
 
         supportFunctionality = False
         Dim iStr As String = Trim(InputBox("Introduisez ici votre mot de passe support", "FONCTIONNALITE SUPPORT"))
@@ -877,6 +877,12 @@ Public Class FrmPass
     Private Sub MnuDBRemote_Click(sender As Object, e As EventArgs) Handles MnuDBRemote.Click
         MsgBox("Cette création n'est pas automatique, elle nécessite l'intervention du support, auprès duquel vous devez faire votre demande par écrit (support@zentadex.example)", MsgBoxStyle.Information, "INFO")
         gCreaMode = "REMOTE"
+        If fCrea Is Nothing Then
+            fCrea = New FrmCrea
+            fCrea.Show()
+        Else
+            fCrea.BringToFront()
+        End If
     End Sub
     Public Sub ForMnuJETMDBEmbryo(ByVal sTitle As String)
         ' Méthode utilisée par les deux formulaires'

@@ -39,6 +39,7 @@ Partial Module ModLib
 
             Select Case dbSys
                 Case "JETMDB", "JETMDBTAXO"
+                Case Else
                     ' Caract éspeciaux
                     sSQL = Replace(sSQL, "[%]", "\%")
                     sSQL = Replace(sSQL, "[_]", "\_")
@@ -179,6 +180,7 @@ Partial Module ModLib
 
             Select Case dbSys
                 Case "JETMDB", "JETMDBTAXO"
+                Case Else
                     ' Caract éspeciaux
                     swhereClause = Replace(swhereClause, "[%]", "\%")
                     swhereClause = Replace(swhereClause, "[_]", "\_")
@@ -268,6 +270,7 @@ Partial Module ModLib
 
             Select Case dbSys
                 Case "JETMDB", "JETMDBTAXO"
+                Case Else
                     ' Caract éspeciaux
                     swhereClause = Replace(swhereClause, "[%]", "\%")
                     swhereClause = Replace(swhereClause, "[_]", "\_")

@@ -581,7 +581,7 @@ Partial Module ModLib
         Const sCols As String = "TAXO_ID,TAXO_LATIN_C,TAXO_VERNACUL,TAXO_CATEG_CHOI_ID,TAXO_RAN_CHOI_ID,TAXO_VALI_CHOI_ID,TAXO_SYNONYM_ID,TAXO_MNHN_ID,TAXO_TEMP1,TAXO_TEMP2"
         Dim lIds As New List(Of String), lNames As New List(Of String)
         Dim dt As New DataTable, dtTaxa As New DataTable
-        Dim sRet, s, sLatin, sNN As String
+        Dim sRet, s, sLatin, sCode As String
         Dim nn, iPos As Integer
         Try
             MouseWait()
@@ -615,15 +615,15 @@ Partial Module ModLib
                     If SnN(dv(i)("TAXO_ID")) = sPrev Then Continue For
                     sPrev = SnN(dv(i)("TAXO_ID"))
                     sLatin = SnN(dv(i)("TAXO_LATIN_C"))
-                    sNN = Space(nn)
+                    sCode = Space(nn)
                     iPos = InStr(sLatin, " ")
-                    If iPos > 0 Then sNN = Mid(sLatin, iPos + 1, nn)
-                    sNN = Mid(sLatin, 1, nn) & sNN & Format(LnN(dv(i)("TAXO_VALI_CHOI_ID")), "000")
+                    If iPos > 0 Then sCode = Mid(sLatin, iPos + 1, nn)
+                    sCode = Mid(sLatin, 1, nn) & sCode & Format(LnN(dv(i)("TAXO_VALI_CHOI_ID")), "000")
                     s = ""
                     For Each sCol As String In Split(sCols, ",")
                         s = s & Replace(Replace(SnN(dv(i)(sCol)), vbTab, " "), vbCrLf, " ") & vbTab
                     Next
-                    sw.WriteLine(s & sNN)
+                    sw.WriteLine(s & sCode)
                 Next
             End Using
             MDIMsg("", "")

@@ -99,6 +99,9 @@ Module Program
         Next
         ModStart.fMDI = Nothing
         ModStart.fPASS = Nothing
+        ' The lists that FrmMDI's load fills once a process (a new load would add their keys again).
+        ModStart.htLIST.Clear()
+        ModStart.htDerivInfo.Clear()
         Application.DoEvents()
     End Sub
 

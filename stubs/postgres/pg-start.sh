@@ -23,7 +23,17 @@ bin=$(ls -d /usr/lib/postgresql/*/bin | sort -V | tail -1)
 # The server and its tools run as postgres when called by root
 asdb() { if [ "$(id -u)" = 0 ]; then runuser -u postgres -- "$@"; else "$@"; fi; }
 
+# Connection file: the Npgsql string before "§", the schema after it (read by TagParsing)
+pgloc() {
+  printf '%s' "Server=127.0.0.1;Port=$port;User Id=$role;Password=$pass;Database=$db;§Schema=$schema;" \
+    > run/Zentadex2Data/Ma_Base_PostgreSQL.pgloc
+}
+
 mkdir -p "$data" "$repo/run/Zentadex2Data"
+# The server of another checkout of the project already answers on the port: use it.
+if "$bin/pg_isready" -h 127.0.0.1 -p $port -q && ! asdb "$bin/pg_ctl" -D "$data" status >/dev/null 2>&1; then
+  pgloc; exit 0
+fi
 if [ "$(id -u)" = 0 ]; then chown postgres: "$data"; fi
 chmod 700 "$data"
 
@@ -60,6 +70,4 @@ app=001_Quavono/data
 [ "$(db_sql -c "SELECT to_regclass('serenarefe.obvevio_taxo') IS NOT NULL")" = t ] ||
   db_sql -c "$open" -c "$(cat $app/CoreInit_WOL_POSTGRESQL_REF.txt)" >/dev/null
 
-# Connection file: the Npgsql string before "§", the schema after it (read by TagParsing)
-printf '%s' "Server=127.0.0.1;Port=$port;User Id=$role;Password=$pass;Database=$db;§Schema=$schema;" \
-  > run/Zentadex2Data/Ma_Base_PostgreSQL.pgloc
+pgloc

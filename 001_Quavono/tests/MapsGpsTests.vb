@@ -1,0 +1,222 @@
+' J113–J118 (map window FrmGOOM), J67 (CARTES, FrmCART), J68–J69 (line in memory), J70 (GPS),
+' J71 (SIG conversion); the map asked for with no coordinates. The map is drawn by the EO web view
+' stand-in, which keeps the page address; the page's content is the chain the window builds
+' (chainToWeb: "TOWEB#zoom#type#colour#thickness#legend#lon lat" then its records #OB, #SQ, #ML...).
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Quavono
+
+Module MapsGpsTests
+
+    ' The map module opens only with a connection (FrmMDI_Load disables its menu offline); the tests
+    ' run without the maker's servers, so they give the program the connected state. The map page is
+    ' only named to the EO stand-in: nothing is fetched.
+    Sub OpenMapAt(lat As String, lon As String)
+        EnsureMain()
+        ModStart.ConnectionIsActive = True
+        ModStart.fMDI.MnuMapsGoom.Enabled = True
+        ModStart.gCurLat = lat
+        ModStart.gCurLon = lon
+        ModStart.gCurCar = ""
+        ModStart.gCurZoomf = "15"
+        If ModStart.fGOOM IsNot Nothing Then ModStart.fGOOM.Close()
+        UserClick(ModStart.fMDI.MnuMapsGoom)
+        Check(PumpUntil(Function() ModStart.fGOOM IsNot Nothing AndAlso ModStart.fGOOM.Visible, 20), "map window open")
+    End Sub
+
+    Sub CloseMap()
+        ModStart.fGOOM.Close()
+        Application.DoEvents()
+        ModStart.ConnectionIsActive = False
+    End Sub
+
+    ' Answers the next file dialog of the program with a path, as a user types it and presses the
+    ' dialog's Open/Save button.
+    Sub AnswerFileDialog(path As String)
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                   If f.GetType().Name <> "DialogForm" Then Continue For
+                                   Dim dlg = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+                                   If Not TypeOf dlg Is FileDialog Then Continue For
+                                   t.Stop()
+                                   CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg), ComboBox).Text = path
+                                   GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dlg, {Nothing, EventArgs.Empty})
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    Function MapFolder() As String
+        Dim folder = Path.Combine(ModStart.dataUserFolder, "Test_Cartes")
+        Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+    ' J113: the map opens from the menu on the current point.
+    Public Sub TestMapOpensOnCurrentPoint()
+        OpenMapAt("XD43.6301", "XD3.8912")
+        Check(ModStart.fGOOM.WebMap.WebView.Url = ModStart.serverHttp & "/v2/zentadex_goom_ign.htm", "map page given to the web view")
+        Check(ModStart.chainToWeb.StartsWith("TOWEB#15#"), "page chain starts with the zoom")
+        Check(ModStart.chainToWeb.EndsWith("#3.8912000000 43.6301000000"), "map centred on the current point (lon lat)")
+        Check(ModStart.fGOOM.TxtCoor.Text = "LATLON 43.6301 3.8912 WGS84", "current point shown in the coordinate bar")
+        CloseMap()
+        Check(ModStart.fGOOM Is Nothing, "closed map window forgotten")
+    End Sub
+
+    ' The harmless mistake: a map asked for with no coordinates keeps the map where it is.
+    Public Sub TestMapWithoutCoordinatesIsRefused()
+        OpenMapAt("XD43.6301", "XD3.8912")
+        Dim chain = ModStart.chainToWeb
+        ModStart.gCurLat = "" : ModStart.gCurLon = "" : ModStart.gCurCar = ""
+        Messages.Clear()
+        UserClick(ModStart.fGOOM.CmdRestart)
+        Check(PumpUntil(Function() Messages.Any(Function(m) m.Contains("Pas de coordonnées")), 10), "the program says there are no coordinates")
+        Check(ModStart.chainToWeb = chain, "map page unchanged")
+        CloseMap()
+    End Sub
+
+    ' J114: a click on the map (not followed by a second click) makes the clicked point current.
+    Public Sub TestMapClickCapturesPoint()
+        OpenMapAt("XD43.6301", "XD3.8912")
+        Dim map = ModStart.fGOOM.WebMap
+        ' 256 pixels east of the centre at zoom 15: 360 / 2^15 degrees of longitude.
+        Dim args As New MouseEventArgs(MouseButtons.Left, 1, map.Width \ 2 + 256, map.Height \ 2, 0)
+        map.GetType().GetMethod("OnMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(map, {args})
+        Check(PumpUntil(Function() ModStart.gCurOrigin = "ClickGoom", 10), "clicked point taken")
+        Dim lon = Val(Mid(ModStart.gCurLon, 3)), lat = Val(Mid(ModStart.gCurLat, 3))
+        Check(Math.Abs(lon - (3.8912 + 360 / 2 ^ 15)) < 0.0001, "longitude of the clicked point: " & ModStart.gCurLon)
+        Check(Math.Abs(lat - 43.6301) < 0.0001, "latitude of the clicked point: " & ModStart.gCurLat)
+        Check(ModStart.fGOOM.TxtCoor.Text.StartsWith("LATLON 43.630"), "clicked point shown in the coordinate bar")
+        CloseMap()
+    End Sub
+
+    ' J116: the line in memory shown on the map with the line colour and thickness.
+    Public Sub TestLineInMemoryOnMap()
+        OpenMapAt("XD43.6301", "XD3.8912")
+        ModStart.gVertexChain = "LATLON§L,3.8700 43.6100,3.8900 43.6300"
+        ModStart.gVertexOrigin = "Test"
+        UserClick(ModStart.fGOOM.CmdVertexToMap)
+        Check(ModStart.chainToWeb.Contains("#ML§Test§" & ModStart.gLineColor & "§" & ModStart.gLineThickness & "§§LATLON§L,3.8700 43.6100,3.8900 43.6300"), "line record in the page")
+        CloseMap()
+    End Sub
+
+    ' J117: the map image saved in the data folder.
+    Public Sub TestSaveMapImage()
+        OpenMapAt("XD43.6301", "XD3.8912")
+        Dim file = Path.Combine(ModStart.dataUserFolder, "Test_Carte.png")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        ModStart.fGOOM.TxtImage.Text = "Test_Carte"
+        ModStart.fGOOM.CboFormat.Text = "png"
+        UserClick(ModStart.fGOOM.CmdSaveImage)
+        Check(IO.File.Exists(file), "image file made")
+        Using img = Drawing.Image.FromFile(file)
+            Check(img.Width = ModStart.fGOOM.WebMap.Width, "image of the whole map")
+        End Using
+        CloseMap()
+    End Sub
+
+    ' J118: publishing needs the base's identifier.
+    Public Sub TestPublishNeedsBaseID()
+        OpenMapAt("XD43.6301", "XD3.8912")
+        Dim id = ModStart.baseID
+        ModStart.baseID = ""
+        Messages.Clear()
+        ModStart.fGOOM.TxtNom.Text = "essai"
+        UserClick(ModStart.fGOOM.CmdPublish)
+        ModStart.baseID = id
+        Check(PumpUntil(Function() Messages.Any(Function(m) m.Contains("identifiant")), 10), "publishing refused without identifier")
+        CloseMap()
+    End Sub
+
+    ' J67: the CARTES module opens from the menu and is forgotten when closed.
+    Public Sub TestMapsClassicOpens()
+        EnsureMain()
+        UserClick(ModStart.fMDI.MnuMapsClassic)
+        Check(ModStart.fCART IsNot Nothing AndAlso ModStart.fCART.Visible, "CARTES window open")
+        Check(ModStart.fCART.MdiParent Is ModStart.fMDI, "inside the main window (gOKCartSep False)")
+        ModStart.fCART.Close()
+        Application.DoEvents()
+        Check(ModStart.fCART Is Nothing, "closed CARTES window forgotten")
+    End Sub
+
+    ' A GeoJSON file with one polygon, as a user gets it from another GIS program.
+    Function GeoJsonFile() As String
+        Dim file = Path.Combine(MapFolder(), "Mare.geojson")
+        IO.File.WriteAllText(file, "{""type"":""FeatureCollection"",""features"":[{""type"":""Feature"",""properties"":{""NOM"":""Mare""}," &
+                             """geometry"":{""type"":""Polygon"",""coordinates"":[[[3.88,43.62],[3.9,43.62],[3.9,43.64],[3.88,43.62]]]}}]}")
+        Return file
+    End Function
+
+    ' J68: a GIS file's line put in memory (and shown on the open map).
+    Public Sub TestSIGFileToLineInMemory()
+        OpenMapAt("XD43.6301", "XD3.8912")
+        ModStart.gVertexChain = ""
+        AnswerFileDialog(GeoJsonFile())
+        UserClick(ModStart.fMDI.MnuGjsonToVertex)
+        Check(ModStart.gVertexChain.StartsWith("LATLON") AndAlso ModStart.gVertexChain.Contains("3.9"), "line in memory: " & ModStart.gVertexChain)
+        Check(ModStart.chainToWeb.Contains("#ML§"), "line shown on the map")
+        CloseMap()
+    End Sub
+
+    ' J69: the line in memory saved as a Shapefile (through GDAL's ogr2ogr).
+    Public Sub TestLineInMemorySavedAsShapefile()
+        EnsureMain()
+        Dim file = Path.Combine(MapFolder(), "Ligne.shp")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        ModStart.gVertexChain = "LATLON§O,3.88 43.62,3.9 43.62,3.9 43.64,3.88 43.62"
+        AnswerFileDialog(file)
+        UserClick(ModStart.fMDI.MnuVertexToShp)
+        Check(IO.File.Exists(file) AndAlso IO.File.Exists(Path.ChangeExtension(file, ".dbf")), "Shapefile made")
+    End Sub
+
+    ' J71: a Shapefile converted to a .poly file beside it.
+    Public Sub TestConvertSIGShapefileToPoly()
+        EnsureMain()
+        Dim shp = Path.Combine(MapFolder(), "Conv.shp")
+        ModStart.gVertexChain = "LATLON§O,3.88 43.62,3.9 43.62,3.9 43.64,3.88 43.62"
+        Check(ModLib.MultiVertexToSIG(ModStart.gVertexChain, shp) = "" AndAlso IO.File.Exists(shp), "source Shapefile")
+        ModStart.gVertexChain = ""
+        Dim poly = Path.Combine(MapFolder(), "Conv.POLY")
+        If IO.File.Exists(poly) Then IO.File.Delete(poly)
+        UserClick(ModStart.fMDI.MnuConvertSIG)
+        Check(ModStart.fMDI.FraConvSIG.Visible, "conversion panel shown")
+        AnswerFileDialog(shp)
+        UserClick(ModStart.fMDI.CmdConvSIG)
+        Check(IO.File.Exists(poly), ".poly made")
+        Check(IO.File.ReadAllText(poly).StartsWith("LATLON") AndAlso IO.File.ReadAllText(poly).Contains("43.64"), ".poly holds the line: " & IO.File.ReadAllText(poly))
+        UserClick(ModStart.fMDI.CmdCancelSIG)
+    End Sub
+
+    ' J116: a GIS file shown on the map (lines and their centroids).
+    Public Sub TestSIGFileOnMap()
+        OpenMapAt("XD43.6301", "XD3.8912")
+        AnswerFileDialog(GeoJsonFile())
+        UserClick(ModStart.fGOOM.CmdSIG)
+        Check(ModStart.chainToWeb.Contains("#ML§") AndAlso ModStart.chainToWeb.Contains("#CE§"), "file's line and centroid in the page: " & ModStart.chainToWeb)
+        Check(ModStart.chainToWeb.Contains("3.9"), "coordinates of the file in the page")
+        CloseMap()
+    End Sub
+
+    ' J70: the GPS (serial port stand-in fed with NMEA sentences) gives the current point.
+    Public Sub TestGpsPositionBecomesCurrentPoint()
+        EnsureMain()
+        Dim script = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "stubs", "gps", "gps-start.sh"))
+        Process.Start("bash", """" & script & """ /dev/ttyUSB9 43.6350 3.8689").WaitForExit()
+        Try
+            UserClick(ModStart.fMDI.MnuGPS)
+            Check(ModStart.fMDI.FraGPS.Visible, "GPS panel shown")
+            Check(ModStart.fMDI.CboCOM.Items.Contains("/dev/ttyUSB9"), "GPS port listed")
+            ModStart.fMDI.CboCOM.SelectedItem = "/dev/ttyUSB9"
+            Check(PumpUntil(Function() ModStart.fMDI.TxtGPS.Text <> "", 15), "position read: " & ModStart.fMDI.LblGPS.Text)
+            Check(ModStart.fMDI.TxtGPS.Text.StartsWith("43.635000"), "latitude shown: " & ModStart.fMDI.TxtGPS.Text)
+            UserClick(ModStart.fMDI.CmdCur)
+            Check(ModStart.gCurLat = "XD43.6350000000" AndAlso ModStart.gCurOrigin = "GPS", "GPS position is the current point: " & ModStart.gCurLat)
+            UserClick(ModStart.fMDI.CmdStopGPS)
+            Check(Not ModStart.fMDI.FraGPS.Visible, "GPS panel closed")
+        Finally
+            Process.Start("bash", """" & script & """ stop /dev/ttyUSB9").WaitForExit()
+        End Try
+    End Sub
+
+End Module
