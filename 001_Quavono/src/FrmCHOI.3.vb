@@ -301,7 +301,7 @@ Partial Public Class FrmCHOI
         MouseBack()
     End Sub
     '====================================================================================
-    Private Sub CmdMovFirst_Click(sender As Object, e As EventArgs)
+    Private Sub CmdMovFirst_Click(sender As Object, e As EventArgs) Handles CmdMovFirst.Click
         CmdMovFirstClick()
     End Sub
     '====================================================================================
@@ -309,11 +309,11 @@ Partial Public Class FrmCHOI
         CmdMovPrevClick()
     End Sub
     '====================================================================================
-    Private Sub CmdMovNext_Click(sender As Object, e As EventArgs)
+    Private Sub CmdMovNext_Click(sender As Object, e As EventArgs) Handles CmdMovNext.Click
         CmdMovNextClick()
     End Sub
     '====================================================================================
-    Private Sub CmdMovLast_Click(sender As Object, e As EventArgs)
+    Private Sub CmdMovLast_Click(sender As Object, e As EventArgs) Handles CmdMovLast.Click
         CmdMovLastClick()
     End Sub
     '====================================================================================
@@ -509,7 +509,7 @@ Partial Public Class FrmCHOI
         iMarked = iMarking - iUnMarking
     End Sub
     '====================================================================================
-    Private Sub CmdDeleteMarq_Click(sender As Object, e As EventArgs)
+    Private Sub CmdDeleteMarq_Click(sender As Object, e As EventArgs) Handles CmdDeleteMarq.Click
         ' Removes all of this user's marks for tabRad and resets the counters, so the next mark is
         ' numbered 1.
         MarqDelete(myUserID, tabRad)

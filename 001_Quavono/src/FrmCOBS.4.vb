@@ -477,17 +477,17 @@ Partial Public Class FrmCOBS
 
     End Sub
 
-    Private Sub CmdMovFirst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmdMovFirst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdMovFirst.Click
         CmdMovFirstClick()
     End Sub
 
-    Private Sub CmdMovPrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmdMovPrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdMovPrev.Click
         CmdMovPrevClick()
     End Sub
-    Private Sub CmdMovNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmdMovNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdMovNext.Click
         CmdMovNextClick()
     End Sub
-    Private Sub CmdMovLast_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmdMovLast_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdMovLast.Click
         CmdMovLastClick()
     End Sub
 

@@ -81,6 +81,8 @@ Partial Public Class FrmCONF
             End If
 
             flag = "READY"
+            EditMode(False)
+            CmdCanvas.Enabled = (vTabRad = "OBSE" And vBoxName = "_Canevas")
 
         Catch ex As Exception
             exMsg = ErrExplain("FrmCONF Initialize", ex.Message, ex.StackTrace, "")

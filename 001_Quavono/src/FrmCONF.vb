@@ -111,8 +111,8 @@ Partial Public Class FrmCONF
     Dim dvname As DataView
     Dim tConfTrig As DataTable
     ''' <summary>
-    ''' Starts at 0 until assigned.
+    ''' Copied from gscaleFactor when the form is created.
     ''' </summary>
-    Private scaleF As Single
+    Private scaleF As Single = gscaleFactor
 
 End Class

@@ -308,7 +308,7 @@ Partial Public Class FrmCOBS
   ''' <summary>
   ''' Loads every observation of the current taxon and of all taxa below it.
   ''' </summary>
-  Private Sub CmdOneTaxon_Click(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub CmdOneTaxon_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdOneTaxon.Click
     Dim i, ir, indexAll As Integer
     Dim sWhere, exTaxo As String
     Dim strA As Text.StringBuilder = New Text.StringBuilder
@@ -438,7 +438,7 @@ Partial Public Class FrmCOBS
     ControlPaint.DrawBorder(e.Graphics, Me.ClientRectangle, SystemColors.ControlDark, ButtonBorderStyle.Solid)
   End Sub
 
-  Private Sub CmdDeleteMarq_Click(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub CmdDeleteMarq_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdDeleteMarq.Click
     MarqDelete(myUserID, tabRad)
     ' Counters reset to match the cleared marks.
     iMarking = 0
@@ -447,7 +447,7 @@ Partial Public Class FrmCOBS
     MDIMsg("Les marques ont été effacées", "")
   End Sub
 
-  Private Sub CmdGoom_Click(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub CmdGoom_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdGoom.Click
 
     ' Marks observations as the map's source, rather than sites or other observations.
     gOKGoomCobs = "True"

@@ -34,9 +34,11 @@ Public Class FrmExpo
         Dim sErr As String
         Dim sSep As Char
         Dim theEncoding As Encoding
+        Dim nRows As Integer
 
         Try
-            If fTTMP IsNot Nothing Then dv = TryCast(fTTMP.DgvTTMP.DataSource, DataView)
+            ' La vue de tTTMP (la grille n'est pas remplie en mode AutoExport)
+            If fTTMP IsNot Nothing AndAlso tTTMP IsNot Nothing Then dv = tTTMP.DefaultView
             If dv Is Nothing Then
                 LblMsg.Text = "Aucune vue en tableau à exporter ..."
                 Exit Sub
@@ -77,22 +79,38 @@ Public Class FrmExpo
                 If UCase(gExportEncod) Like "UTF*8*" Then theEncoding = utf8WithoutBom Else theEncoding = Encoding.GetEncoding("iso-8859-1")
             End If
 
-            Using dlg As New SaveFileDialog
-                dlg.Title = "Exporter la vue en tableau"
-                dlg.Filter = "Fichiers texte (*.txt)|*.txt|Tous les fichiers (*.*)|*.*"
-                If gExportFolder <> "" AndAlso Directory.Exists(gExportFolder) Then dlg.InitialDirectory = gExportFolder
-                dlg.FileName = "Export_" & gTTMPRad & "_" & Format(Now, "yyyyMMdd_HHmm") & ".txt"
-                If dlg.ShowDialog() <> DialogResult.OK Then Exit Sub
-                sFile = dlg.FileName
-            End Using
+            If gOKAutoExport Then
+                ' AutoExport : l'extrait entier, sans dialogue, dans le dossier des données
+                sFile = dataUserFolder & "autoexport.txt"
+            Else
+                Using dlg As New SaveFileDialog
+                    dlg.Title = "Exporter la vue en tableau"
+                    dlg.Filter = "Fichiers texte (*.txt)|*.txt|Tous les fichiers (*.*)|*.*"
+                    If gExportFolder <> "" AndAlso Directory.Exists(gExportFolder) Then dlg.InitialDirectory = gExportFolder
+                    dlg.FileName = "Export_" & gTTMPRad & "_" & Format(Now, "yyyyMMdd_HHmm") & ".txt"
+                    If dlg.ShowDialog() <> DialogResult.OK Then Exit Sub
+                    sFile = dlg.FileName
+                End Using
+            End If
 
             MouseWait()
+            ' ExportDataViewToFile ajoute au fichier : un fichier remplacé est d'abord effacé.
+            If File.Exists(sFile) Then File.Delete(sFile)
+            nRows = dv.Count
             sErr = ExportDataViewToFile(dv, sFile, sSep, theEncoding, gExportNull, gExportAdded, True)
+            If gOKAutoExport Then
+                For p As Integer = 2 To fTTMP.nPages
+                    If sErr <> "" Then Exit For
+                    fTTMP.TTMPMake(p)
+                    nRows = nRows + tTTMP.Rows.Count
+                    sErr = ExportDataViewToFile(tTTMP.DefaultView, sFile, sSep, theEncoding, gExportNull, gExportAdded, False)
+                Next
+            End If
             MouseBack()
             If sErr <> "" Then
                 MsgBox("Une erreur est survenue dans l'écriture du fichier. Merci de transmettre ce message au support." & vbCrLf & "Détails : " & sErr, MsgBoxStyle.Exclamation, "ERREUR")
             Else
-                LblMsg.Text = dv.Count.ToString & " lignes exportées dans " & Path.GetFileName(sFile)
+                LblMsg.Text = nRows.ToString & " lignes exportées dans " & Path.GetFileName(sFile)
             End If
 
         Catch ex As Exception

@@ -5,8 +5,8 @@ Partial Public Class FrmGOOM
 
     ''' <summary>
     ''' Ouverture du module : barre des coordonnées en haut, carte sur le reste, panneau de commande
-    ''' mobile replié sur son icône ; listes du panneau, ligne en mémoire, puis la carte centrée sur
-    ''' le point en cours.
+    ''' mobile replié sur son icône ; listes du panneau, couleur et épaisseur des lignes, pages
+    ''' publiées, puis la carte centrée sur le point en cours.
     ''' </summary>
     Private Sub FrmGOOM_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim i As Integer

@@ -260,6 +260,8 @@ Partial Public Class FrmHABI
     End Sub
 
     Private Sub CboCateg_Changed(sender As Object, e As EventArgs) Handles CboCateg.SelectedIndexChanged
+        ' Pendant le chargement, fixer CboCateg.Text ne lance pas d'extraction (Load appelle SetupClauses)
+        If blockedEvent Then Exit Sub
         ' A saved query supplies its own where clause, so changing the category must not rebuild
         ' the clauses while REQU is selected.
         If CboExtract.Text Like "*(REQU)*" Then
@@ -430,11 +432,11 @@ Partial Public Class FrmHABI
 
 
     Private Sub CmdAddNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdAddNew.Click
-
+        CmdAddNewClick()
     End Sub
 
     Private Sub CmdEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdEdit.Click
-
+        CmdEditClick()
     End Sub
 
     Private Sub CmdDeleteHM_Click(sender As Object, e As EventArgs) Handles CmdDeleteHM.Click
@@ -448,7 +450,7 @@ Partial Public Class FrmHABI
 
         ' The delete targets one row by HABI_ID and runs without a confirmation prompt.
         myStatus = actionNonQuery(dbMain, "DELETE FROM OBVEVIO_HABI", "HABI_ID = " & Me.currentID.ToString, True)
-        If myStatus <> "" Then
+        If myStatus = "" Then
             MsgBox("L' habitat mixte a été supprimé", MsgBoxStyle.Information, "INFO")
         Else
             MsgBox("La suppression de l' habitat mixte a échoué !", MsgBoxStyle.Exclamation, "ERREUR")

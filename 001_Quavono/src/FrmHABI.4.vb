@@ -40,9 +40,9 @@ Partial Public Class FrmHABI
                 Initialize()
 
             ElseIf flag = "ADDNEW" Then
-
+                CmdNextSave()
             ElseIf flag = "EDIT" Then
-
+                CmdNextSave()
             End If
 
         Catch ex As Exception
@@ -202,6 +202,9 @@ Partial Public Class FrmHABI
                 End If
 
             End If
+
+            CmdAddNew.Enabled = True
+            CmdEdit.Enabled = (rec IsNot Nothing)
 
             ' Update record number and frame 0 highlighting
             LblNo.Text = (rowIndex + 1).ToString

@@ -41,6 +41,7 @@ Partial Public Class FrmMDI
                 .Items.Add(sPort)
             Next
         End With
+        gpsFix = 0
         TxtGPS.Text = ""
         TxtHDOP.Text = "HDOP"
         LblGPS.Text = "Choisir le port du GPS"

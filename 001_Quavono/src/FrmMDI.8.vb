@@ -612,6 +612,7 @@ Partial Public Class FrmMDI
             ' Résultat dans presse-papier
             result = ExportDataTabletoFile(dvTable.ToTable, vbTab, True, dataUserFolder & "Mes_Taxons.txt", True, False, "")
             If Not silentmode Then
+                Clipboard_SetText(File.ReadAllText(dataUserFolder & "Mes_Taxons.txt"))
                 MsgBox("Le résultat du trouve-taxon a été déposé dans le presse-papier ...", MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, "TROUVE-TAXONS")
             End If
             MDIMsg("", "")

@@ -176,6 +176,8 @@ Partial Module ModLib
 	Public Sub GetWebDocs(ByRef scdnom As String, ByRef staxoID As String, ByRef slatin As String, ByRef newbmp As Drawing.Bitmap, ByRef dochtm As String)
 		Dim i1, i3 As Integer
 		Dim txt As String
+		' Hors connexion, pas de documentation en ligne (ni signal d'arrêt, ni INPN)
+		If Not ConnectionIsActive Then Exit Sub
 		Dim wwwdoc As String = GetWebData("http://www.obsdata.example/util2/zentadex_signal_StopINPN.txt", "")
 		' The remote stop signal turns web documents off for the rest of the session through
 		' gOKWebDocs.

@@ -179,7 +179,7 @@ Partial Module ModLib
             If IsAmong(sRad & "_LMOD_USER_ID", sAll) Then
                 sFields = sFields & ACF(sRad & "_LMOD_USER_ID")
                 ' En création, pubGuid marque la ligne insérée pour en relire l'identifiant (ActionInsertOld)
-                If theFlag = "ADDNEW" Then sValues = sValues & AFF(SON(pubGuid)) Else sValues = sValues & AFF(SON(myUserID))
+                If theFlag = "ADDNEW" And theKeyValue = "-1" Then sValues = sValues & AFF(SON(pubGuid)) Else sValues = sValues & AFF(SON(myUserID))
             End If
             If Mid(sFields, 1, 1) = "," Then sFields = Mid(sFields, 2) : sValues = Mid(sValues, 2)
 

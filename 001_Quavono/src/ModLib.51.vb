@@ -189,7 +189,7 @@ Partial Module ModLib
         Dim sVal As String
         Try
             Using sw As New StreamWriter(theFile, True, theEncoding)
-                If withHeader Then sw.WriteLine(ListOfColumns(theView.Table).Replace(",", theSep) & theAdded)
+                If withHeader Then sw.WriteLine(ListOfColumns((theView.Table)).Replace(",", theSep) & theAdded)
                 For i As Integer = 0 To theView.Count - 1
                     sLine.Clear()
                     For c As Integer = 0 To theView.Table.Columns.Count - 1

@@ -47,8 +47,10 @@ Module MapsGpsTests
         t.Start()
     End Sub
 
+    ' A new folder for the GIS files of a test (the program leaves GDAL's side files beside them).
     Function MapFolder() As String
         Dim folder = Path.Combine(ModStart.dataUserFolder, "Test_Cartes")
+        If Directory.Exists(folder) Then Directory.Delete(folder, True)
         Directory.CreateDirectory(folder)
         Return folder
     End Function
@@ -163,7 +165,6 @@ Module MapsGpsTests
     Public Sub TestLineInMemorySavedAsShapefile()
         EnsureMain()
         Dim file = Path.Combine(MapFolder(), "Ligne.shp")
-        If IO.File.Exists(file) Then IO.File.Delete(file)
         ModStart.gVertexChain = "LATLON§O,3.88 43.62,3.9 43.62,3.9 43.64,3.88 43.62"
         AnswerFileDialog(file)
         UserClick(ModStart.fMDI.MnuVertexToShp)
@@ -173,12 +174,12 @@ Module MapsGpsTests
     ' J71: a Shapefile converted to a .poly file beside it.
     Public Sub TestConvertSIGShapefileToPoly()
         EnsureMain()
-        Dim shp = Path.Combine(MapFolder(), "Conv.shp")
+        Dim folder = MapFolder()
+        Dim shp = Path.Combine(folder, "Conv.shp")
         ModStart.gVertexChain = "LATLON§O,3.88 43.62,3.9 43.62,3.9 43.64,3.88 43.62"
         Check(ModLib.MultiVertexToSIG(ModStart.gVertexChain, shp) = "" AndAlso IO.File.Exists(shp), "source Shapefile")
         ModStart.gVertexChain = ""
-        Dim poly = Path.Combine(MapFolder(), "Conv.POLY")
-        If IO.File.Exists(poly) Then IO.File.Delete(poly)
+        Dim poly = Path.Combine(folder, "Conv.POLY")
         UserClick(ModStart.fMDI.MnuConvertSIG)
         Check(ModStart.fMDI.FraConvSIG.Visible, "conversion panel shown")
         AnswerFileDialog(shp)
@@ -217,6 +218,44 @@ Module MapsGpsTests
         Finally
             Process.Start("bash", """" & script & """ stop /dev/ttyUSB9").WaitForExit()
         End Try
+    End Sub
+
+    ' The thickness of the lines shown is kept for the user; an empty or zero one is 2.
+    Public Sub TestMapLineThicknessKeptForUser()
+        OpenMapAt("XD43.6301", "XD3.8912")
+        ModStart.fGOOM.TxtThickness.Text = "5"
+        Check(ModStart.gLineThickness = 5 AndAlso ModLib.FetchParameter(ModStart.myUserID, "CARTLineThickness", "") = "5", "thickness 5 kept")
+        ModStart.fGOOM.TxtThickness.Text = ""
+        Check(ModStart.gLineThickness = 2 AndAlso ModLib.FetchParameter(ModStart.myUserID, "CARTLineThickness", "") = "2", "default thickness 2")
+        CloseMap()
+    End Sub
+
+    ' The GPS gives no current point before its first position.
+    Public Sub TestGpsWithoutPositionGivesNoPoint()
+        EnsureMain()
+        ModStart.gCurLat = "XD43.6301"
+        UserClick(ModStart.fMDI.MnuGPS)
+        Messages.Clear()
+        UserClick(ModStart.fMDI.CmdCur)
+        Check(PumpUntil(Function() Messages.Any(Function(m) m.Contains("Pas encore de position GPS")), 10), "no position yet")
+        Check(ModStart.gCurLat = "XD43.6301", "current point unchanged")
+        UserClick(ModStart.fMDI.CmdStopGPS)
+    End Sub
+
+    ' "Sites": the GIS file shown is cut down to the criterion kept in its companion .txt file.
+    Public Sub TestSIGFileOnMapWithItsOwnCriterion()
+        OpenMapAt("XD43.6301", "XD3.8912")
+        Dim file = Path.Combine(MapFolder(), "Espaces.geojson")
+        IO.File.WriteAllText(file, "{""type"":""FeatureCollection"",""features"":[" &
+                             "{""type"":""Feature"",""properties"":{""NOM"":""Mare""},""geometry"":{""type"":""Polygon"",""coordinates"":[[[3.88,43.62],[3.9,43.62],[3.9,43.64],[3.88,43.62]]]}}," &
+                             "{""type"":""Feature"",""properties"":{""NOM"":""Bois""},""geometry"":{""type"":""Polygon"",""coordinates"":[[[3.86,43.63],[3.87,43.63],[3.87,43.64],[3.86,43.63]]]}}]}")
+        IO.File.WriteAllText(Path.ChangeExtension(file, ".txt"), "NOM = Bois", Text.Encoding.GetEncoding("iso-8859-1"))
+        ModStart.fGOOM.ChkSiteNearest.Checked = True
+        AnswerFileDialog(file)
+        UserClick(ModStart.fGOOM.CmdSIG)
+        ModStart.fGOOM.ChkSiteNearest.Checked = False
+        Check(ModStart.chainToWeb.Contains("#ML§Bois§") AndAlso Not ModStart.chainToWeb.Contains("#ML§Mare§"), "only the file's own selection shown: " & ModStart.chainToWeb)
+        CloseMap()
     End Sub
 
 End Module

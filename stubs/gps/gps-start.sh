@@ -6,23 +6,25 @@
 # of a receiver walking slowly east from the given position.
 #   bash stubs/gps/gps-start.sh [port] [latitude] [longitude]    (defaults: /dev/ttyUSB0 43.6301 3.8912)
 #   bash stubs/gps/gps-start.sh stop [port]
-# To be run as root (the link is made in /dev). State (pid files, feeding end) in run/gps.
+# To be run as root (the link is made in /dev). State (pid files, feeding end) in run/gps, named
+# after the port.
 set -e
 cd "$(dirname "$0")/../.."
-st=$PWD/run/gps
 if [ "$1" = stop ]; then
   port=${2:-/dev/ttyUSB0}
-  for p in "$st/feed.pid" "$st/socat.pid"; do [ -f "$p" ] && kill "$(cat "$p")" 2>/dev/null; rm -f "$p"; done
+  st=$PWD/run/gps/$(basename "$port")
+  for p in "$st.feed.pid" "$st.socat.pid"; do [ -f "$p" ] && kill "$(cat "$p")" 2>/dev/null; rm -f "$p"; done
   rm -f "$port"
   exit 0
 fi
 port=${1:-/dev/ttyUSB0}
 lat=${2:-43.6301}
 lon=${3:-3.8912}
-mkdir -p "$st"
-setsid socat pty,raw,echo=0,link="$port" pty,raw,echo=0,link="$st/feed" </dev/null >/dev/null 2>&1 &
-echo $! > "$st/socat.pid"
-for _ in $(seq 1 50); do [ -e "$st/feed" ] && [ -e "$port" ] && break; sleep 0.1; done
+mkdir -p run/gps
+st=$PWD/run/gps/$(basename "$port")
+setsid socat pty,raw,echo=0,link="$port" pty,raw,echo=0,link="$st.feed" </dev/null >/dev/null 2>&1 &
+echo $! > "$st.socat.pid"
+for _ in $(seq 1 50); do [ -e "$st.feed" ] && [ -e "$port" ] && break; sleep 0.1; done
 
 # Sentence with its checksum (exclusive or of the characters between $ and *).
 nmea() {
@@ -45,8 +47,8 @@ feed() {
     nmea "GPRMC,$t,A,$la,$lo,0.5,90.0,$(date -u +%d%m%y),,,A"
     k=$((k + 1))
     sleep 1
-  done > "$st/feed"
+  done > "$st.feed"
 }
 feed </dev/null >/dev/null 2>&1 &
-echo $! > "$st/feed.pid"
+echo $! > "$st.feed.pid"
 echo "GPS : $port"

@@ -1,0 +1,317 @@
+Imports System.IO
+
+Partial Public Class FrmPARA
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' gParamSwitch choisit le cadre montré : PREFER (préférences de l'utilisateur, en deux moitiés
+    ''' que CmdElse alterne), ADMIN (paramètres de la base) ou DASHBOARD (tableau de bord qualité).
+    ''' FraAdmin et FraDashboard sont posés dans FraPrefer : ils sont ramenés en haut à gauche et
+    ''' la fenêtre prend leur taille.
+    ''' </summary>
+    Private Sub FrmPARA_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Try
+            MouseWait()
+            Stt.Font = gAppFont9
+            Me.Top = TileWPosition(iWPosition)
+            Me.Left = Me.Top * 2
+            Select Case gParamSwitch
+                Case "ADMIN"
+                    FraDashboard.Visible = False
+                    FraAdmin.Location = New Point(0, 0)
+                    FraAdmin.BringToFront()
+                    Me.ClientSize = FraAdmin.Size
+                    TxiBaseID.Text = baseID
+                    TxiBaseMasterID.Text = baseMasterID
+                    TxiReplicOptRELV.Text = replicOptRELV
+                    TxiReplicOptSRCE.Text = replicOptSRCE
+                    TxiReplicOptSITE.Text = replicOptSITE
+                    ChkAtlasActiv.Checked = (UCase(gOKAtlas) = "TRUE")
+                    gEventQuidTag = "ADMIN"
+                Case "DASHBOARD"
+                    FraAdmin.Visible = False
+                    FraDashboard.Location = New Point(0, 0)
+                    FraDashboard.BringToFront()
+                    Me.ClientSize = FraDashboard.Size
+                    gEventQuidTag = "DASHBOARD"
+                Case Else
+                    FraAdmin.Visible = False
+                    FraDashboard.Visible = False
+                    PreferDisplay()
+                    ' Première moitié des préférences, la suite par CmdElse.
+                    Me.ClientSize = New Size(CmdElse.Right + 8, FraPrefer.Height)
+                    gEventQuidTag = "PREFER"
+            End Select
+            MouseBack()
+        Catch ex As Exception
+            MouseBack()
+            exMsg = ErrExplain("FrmPARA PARALoad", ex.Message, ex.StackTrace, "")
+            If gDebugmode Then exMsg = exMsg & vbCrLf & "DETAILS - " & ex.StackTrace
+            MsgBox("Erreur dans PARALoad : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
+        End Try
+    End Sub
+
+    Private Sub FrmPARA_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        wPositionIsFree(iWPosition) = True
+        fPARA = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Les préférences en cours (variables globales lues au démarrage) dans les boîtes. Les
+    ''' préférences enregistrées au nom de "admin" ne sont modifiables que par l'administrateur.
+    ''' </summary>
+    Private Sub PreferDisplay()
+        Dim B = Function(s As String) UCase(s) = "TRUE"
+
+        CboExportDelim.Items.AddRange({"TAB", ";", ",", "|"})
+        CboExportEncod.Items.AddRange({"ANSI", "UTF-8"})
+        CboLatLonFormat.Items.AddRange({"XD", "XM", "XS", "GD", "GM", "GS"})
+        CboLL.Items.AddRange({"NON", "OUI"})
+        CboNetN.Items.AddRange({"2", "3"})
+        CboScaleF.Items.AddRange({"0.80", "0.90", "1.00", "1.10", "1.25", "1.50", "1.75", "2.00"})
+        CboDEEGeoProj.Items.AddRange({"LATLON", "L93", "L93F"})
+        CboDEEPrefDetermin.Items.AddRange({"", "PSDETM"})
+
+        ChkObseOpen.Checked = B(gOKObseOpen)
+        ChkGoomOpen.Checked = B(gOKGoomOpen)
+        ChkGoomSep.Checked = B(gOKGoomSep)
+        ChkCartSep.Checked = B(gOKCartSep)
+        ChkSttObsMenu.Checked = B(gOKSttObsMenu)
+        ChkTLoc.Checked = B(gOKTLoc)
+        ChkEffc.Checked = B(gOKEffc)
+        ChkForDups.Checked = B(gOKForDups)
+        ChkTaxoExtend.Checked = B(gOKTaxoExtend)
+        ChkGoomAddress.Checked = B(gOKGoomAddress)
+        ChkGoomDirect.Checked = B(gOKGoomDirect)
+        ChkLatLonCar.Checked = B(gOKLatLonCar)
+        ChkSiteCoorObse.Checked = B(gOKSiteCoorObse)
+        ChkHLText.Checked = B(gOKHLText)
+        ChkOBSEOKUniDp.Checked = B(gOBSEOKUnidp)
+        ChkDefaultSrce.Checked = B(gDefaultSrce)
+        ChkAlphaTeam.Checked = B(gOKAlphaTeam)
+        ChkDEE10.Checked = B(gOKDEE10)
+        ChkUUID.Checked = B(gOKUUID)
+        ChkExtWKT.Checked = B(gOKExtWKT)
+
+        TxtTaxoLimit.Text = gTaxoLimit.ToString
+        TxtObseLimit.Text = gObseLimit.ToString
+        TxtSiteLimit.Text = gOtherLimit.ToString
+        TxtTTMPPagin.Text = gTTMPPagin
+        TxtNearest.Text = CStr(gdNearest)
+        TxtLimitCommune.Text = gLimitCommune
+        TxtAutoRelvSite.Text = gAutoRelvSite
+        TxtLocalTaxoPath.Text = gLocalTaxoPath
+        TxtSigfolder.Text = gSigFolder
+        TxtDocuFolder.Text = gDocuFolder
+        TxtExportFolder.Text = gExportFolder
+        TxtGDALSIGLib.Text = gGDALSIGLib
+        TxtExportNull.Text = gExportNull
+        TxtExportAdded.Text = gExportAdded
+        TxtDEEPSDetermin.Text = gDEEPSDetermin
+        TxtDEEGestDonnees.Text = gDEEGestDonnees
+        TxtDEEdsPubPr.Text = gDEEdsPubPr
+        CboExportDelim.Text = gExportDelim
+        CboExportEncod.Text = gExportEncod
+        CboLatLonFormat.Text = gLatLonFormat
+        CboLL.Text = gLatLonInput
+        CboNetN.Text = gNNTaxo
+        CboScaleF.Text = Format(gscaleFactor, "0.00").Replace(",", ".")
+        CboDEEGeoProj.Text = gDEEGeoProj
+        CboDEEPrefDetermin.Text = gDEEPrefDetermin
+        gNNTaxo0 = gNNTaxo
+
+        If myUserID <> "admin" Then
+            For Each ctl As Control In New Control() {ChkSttObsMenu, ChkTLoc, ChkEffc, ChkTaxoExtend, ChkGoomAddress, ChkGoomDirect, ChkLatLonCar, ChkHLText, ChkAlphaTeam, ChkDEE10, ChkUUID, ChkExtWKT,
+                                                       TxtAutoRelvSite, TxtLocalTaxoPath, TxtSigfolder, TxtDocuFolder, TxtGDALSIGLib, CboLatLonFormat, CboDEEGeoProj, CboDEEPrefDetermin, TxtDEEPSDetermin, TxtDEEGestDonnees, TxtDEEdsPubPr}
+                ctl.Enabled = False
+            Next
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Contrôle puis enregistre les préférences (SYS_PARA) et les met en service.
+    ''' </summary>
+    Private Sub CmdOKPrefer_Click(sender As Object, e As EventArgs) Handles CmdOKPrefer.Click
+        Dim S = Function(c As CheckBox) If(c.Checked, "True", "False")
+        Dim N = Function(t As String) Val(Replace(Trim(t), ",", "."))
+        Dim sMsg As String = ""
+        Dim okRestart As Boolean
+
+        ' Valeurs hors limites : la saisie est refusée et rien n'est enregistré.
+        For Each t As TextBox In New TextBox() {TxtTaxoLimit, TxtObseLimit, TxtSiteLimit, TxtNearest}
+            If Not IsNumeric(t.Text) OrElse N(t.Text) < 1 Then sMsg = sMsg & "- " & Trim(t.Text) & " : nombre entier positif attendu" & vbCrLf
+        Next
+        For Each t As TextBox In New TextBox() {TxtTTMPPagin, TxtLimitCommune}
+            If Not IsNumeric(t.Text) OrElse N(t.Text) < 0 Then sMsg = sMsg & "- " & Trim(t.Text) & " : nombre positif ou nul attendu" & vbCrLf
+        Next
+        If N(CboScaleF.Text) < 0.5 Or N(CboScaleF.Text) > 2 Then sMsg = sMsg & "- facteur d'échelle " & CboScaleF.Text & " : entre 0.50 et 2.00" & vbCrLf
+        If Not IsAmong(UCase(Trim(TxtAutoRelvSite.Text)), ",0,R,S,RS,SR") Then sMsg = sMsg & "- création automatique " & TxtAutoRelvSite.Text & " : R, S ou RS" & vbCrLf
+        If Trim(TxtExportFolder.Text) <> "" AndAlso Not Directory.Exists(Trim(TxtExportFolder.Text)) Then sMsg = sMsg & "- dossier d'exportation inexistant : " & TxtExportFolder.Text & vbCrLf
+        If sMsg <> "" Then
+            MsgBox("Préférences non enregistrées, à corriger :" & vbCrLf & sMsg, MsgBoxStyle.Exclamation, "ERREUR")
+            Exit Sub
+        End If
+
+        Try
+            MouseWait()
+            okRestart = (CboNetN.Text <> gNNTaxo0) Or (N(CboScaleF.Text) <> gscaleFactor) Or (S(ChkDEE10) <> gOKDEE10)
+
+            gOKObseOpen = S(ChkObseOpen) : StoreParameter(myUserID, "ALLOKObseOpen", gOKObseOpen, "")
+            gOKGoomOpen = S(ChkGoomOpen) : StoreParameter(myUserID, "ALLOKGoomOpen", gOKGoomOpen, "")
+            gOKGoomSep = S(ChkGoomSep) : StoreParameter(myUserID, "ALLOKGoomSep", gOKGoomSep, "")
+            gOKCartSep = S(ChkCartSep) : StoreParameter(myUserID, "ALLOKCartSep", gOKCartSep, "")
+            gOKForDups = S(ChkForDups) : StoreParameter(myUserID, "OBSEOKForDups", gOKForDups, "")
+            gOKSiteCoorObse = S(ChkSiteCoorObse) : StoreParameter(myUserID, "ALLOKSiteCoorObse", gOKSiteCoorObse, "")
+            gOBSEOKUnidp = S(ChkOBSEOKUniDp) : StoreParameter(myUserID, "OBSEOKUniDp", gOBSEOKUnidp, "")
+            gDefaultSrce = S(ChkDefaultSrce) : StoreParameter(myUserID, "DEFAULTSrce", gDefaultSrce, "")
+            gTaxoLimit = CInt(N(TxtTaxoLimit.Text)) : StoreParameter(myUserID, "LOADTaxoLimit", gTaxoLimit.ToString, "")
+            gObseLimit = CInt(N(TxtObseLimit.Text)) : StoreParameter(myUserID, "LOADObseLimit", gObseLimit.ToString, "")
+            gOtherLimit = CInt(N(TxtSiteLimit.Text)) : StoreParameter(myUserID, "LOADSiteLimit", gOtherLimit.ToString, "")
+            gTTMPPagin = CInt(N(TxtTTMPPagin.Text)).ToString : StoreParameter(myUserID, "TTMPPagin", gTTMPPagin, "")
+            gdNearest = N(TxtNearest.Text) : StoreParameter(myUserID, "ALLDNearest", CStr(gdNearest), "")
+            gLimitCommune = Trim(TxtLimitCommune.Text) : StoreParameter(myUserID, "ALLLimitCommune", gLimitCommune, "")
+            gExportFolder = Trim(TxtExportFolder.Text) : StoreParameter(myUserID, "ALLExportFolder", gExportFolder, "")
+            gExportDelim = CboExportDelim.Text : StoreParameter(myUserID, "ALLExportDelim", gExportDelim, "")
+            gExportEncod = CboExportEncod.Text : StoreParameter(myUserID, "ALLExportEncod", gExportEncod, "")
+            gExportNull = TxtExportNull.Text : StoreParameter(myUserID, "ALLExportNull", gExportNull, "")
+            gExportAdded = TxtExportAdded.Text : StoreParameter(myUserID, "ALLExportAdded", gExportAdded, "")
+            gLatLonInput = CboLL.Text : StoreParameter(myUserID, "ALLLatLonInput", gLatLonInput, "")
+            gNNTaxo = CboNetN.Text : StoreParameter(myUserID, "ALLNNTaxo", gNNTaxo, "")
+            StoreParameter(myUserID, "USERScaleFactor", Replace(CboScaleF.Text, ",", "."), "")
+
+            If myUserID = "admin" Then
+                gOKSttObsMenu = S(ChkSttObsMenu) : StoreParameter("admin", "ALLSttObsMenu", gOKSttObsMenu, "")
+                gOKTLoc = S(ChkTLoc) : StoreParameter("admin", "OBSEOKTLoc", gOKTLoc, "")
+                gOKEffc = S(ChkEffc) : StoreParameter("admin", "OBSEOKEffc", gOKEffc, "")
+                gOKTaxoExtend = S(ChkTaxoExtend) : StoreParameter("admin", "ALLOKTaxoExtend", gOKTaxoExtend, "")
+                gOKGoomAddress = S(ChkGoomAddress) : StoreParameter("admin", "ALLOKGoomAddress", gOKGoomAddress, "")
+                gOKGoomDirect = S(ChkGoomDirect) : StoreParameter("admin", "ALLOKGoomDirect", gOKGoomDirect, "")
+                gOKLatLonCar = S(ChkLatLonCar) : StoreParameter("admin", "ALLOKLatLonCar", gOKLatLonCar, "")
+                gOKHLText = S(ChkHLText) : StoreParameter("admin", "OBSEOKHLText", gOKHLText, "")
+                gOKAlphaTeam = S(ChkAlphaTeam) : StoreParameter("admin", "SRCEAlphaTeam", gOKAlphaTeam, "")
+                gOKDEE10 = S(ChkDEE10) : StoreParameter("admin", "ALLDEE10", gOKDEE10, "")
+                gOKUUID = S(ChkUUID) : StoreParameter("admin", "ALLOKUUID", gOKUUID, "")
+                gOKExtWKT = S(ChkExtWKT) : StoreParameter("admin", "ALLOKExtWKT", gOKExtWKT, "")
+                gAutoRelvSite = UCase(Trim(TxtAutoRelvSite.Text)) : StoreParameter("admin", "ALLOKAutoRelvSite", gAutoRelvSite, "")
+                gLocalTaxoPath = Trim(TxtLocalTaxoPath.Text) : StoreParameter("admin", "ALLLocalTaxoPath", gLocalTaxoPath, "")
+                gSigFolder = Trim(TxtSigfolder.Text) : StoreParameter("admin", "ALLSIGfolder", gSigFolder, "")
+                gDocuFolder = Trim(TxtDocuFolder.Text) : StoreParameter("admin", "ALLDocuFolder", gDocuFolder, "")
+                gGDALSIGLib = Trim(TxtGDALSIGLib.Text) : StoreParameter("admin", "GDALSIGLib", gGDALSIGLib, "")
+                gLatLonFormat = CboLatLonFormat.Text : StoreParameter("admin", "ALLLatLonFormat", gLatLonFormat, "")
+                gDEEGeoProj = CboDEEGeoProj.Text : StoreParameter("admin", "ALLDEEGeoProj", gDEEGeoProj, "")
+                gDEEPrefDetermin = CboDEEPrefDetermin.Text : StoreParameter("admin", "ALLDEEPrefDetermin", gDEEPrefDetermin, "")
+                gDEEPSDetermin = TxtDEEPSDetermin.Text : StoreParameter("admin", "ALLDEEChoiDetermin", gDEEPSDetermin, "")
+                gDEEGestDonnees = TxtDEEGestDonnees.Text : StoreParameter("admin", "ALLDEEGestDonnees", gDEEGestDonnees, "")
+                gDEEdsPubPr = TxtDEEdsPubPr.Text : StoreParameter("admin", "ALLDEEdsPubPr", gDEEdsPubPr, "")
+            End If
+            MouseBack()
+            If okRestart Then MsgBox("Certaines préférences (échelle, codes espèces, noms DEE) ne seront effectives qu'au prochain démarrage de Zentadex.", MsgBoxStyle.Information, "PREFERENCES")
+            Close()
+        Catch ex As Exception
+            MouseBack()
+            exMsg = ErrExplain("FrmPARA CmdOKPrefer", ex.Message, ex.StackTrace, "")
+            If gDebugmode Then exMsg = exMsg & vbCrLf & "DETAILS - " & ex.StackTrace
+            MsgBox("Erreur dans CmdOKPrefer : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
+        End Try
+    End Sub
+
+    Private Sub CmdCancelPrefer_Click(sender As Object, e As EventArgs) Handles CmdCancelPrefer.Click, CmdCancelParams.Click, CmdCloseDashB.Click
+        Close()
+    End Sub
+
+    ''' <summary>
+    ''' Alterne entre la première moitié des préférences et la fenêtre entière ("suite").
+    ''' </summary>
+    Private Sub CmdElse_Click(sender As Object, e As EventArgs) Handles CmdElse.Click
+        If Me.ClientSize.Width < FraPrefer.Width Then
+            Me.ClientSize = New Size(FraPrefer.Width, FraPrefer.Height)
+        Else
+            Me.ClientSize = New Size(CmdElse.Right + 8, FraPrefer.Height)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Exemple d'affichage d'une latitude dans le format choisi.
+    ''' </summary>
+    Private Sub CboLatLonFormat_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CboLatLonFormat.SelectedIndexChanged
+        Stt.SetToolTip(CboLatLonFormat, "Exemple : " & DisplayedCoor("XD45.5125", "T", CboLatLonFormat.Text))
+    End Sub
+
+    Private Sub ChkDEE10_CheckedChanged(sender As Object, e As EventArgs) Handles ChkDEE10.CheckedChanged
+        If Not Me.Visible Then Exit Sub
+        MsgBox("Le changement des noms de champs DEE ne sera effectif qu'au prochain démarrage de Zentadex (et les colonnes DEE de la vue en tableau seront à choisir à nouveau).", MsgBoxStyle.Information, "PREFERENCES")
+    End Sub
+
+    ''' <summary>
+    ''' L'utilisateur n'est proposé comme observateur que s'il est lié à une source.
+    ''' </summary>
+    Private Sub ChkDefaultSrce_CheckedChanged(sender As Object, e As EventArgs) Handles ChkDefaultSrce.CheckedChanged
+        If ChkDefaultSrce.Checked And myUserSrceID <= 0 Then
+            MsgBox("Votre identifiant d'utilisateur n'est lié à aucune source (module UTILISATEURS) : option impossible.", MsgBoxStyle.Exclamation, "PREFERENCES")
+            ChkDefaultSrce.Checked = False
+        End If
+    End Sub
+
+    Private Sub ChkOBSEOKUniDp_CheckedChanged(sender As Object, e As EventArgs) Handles ChkOBSEOKUniDp.CheckedChanged
+        If Not Me.Visible Then Exit Sub
+        If fOBSE IsNot Nothing Then MsgBox("Option effective à la prochaine ouverture du module OBSERVATIONS.", MsgBoxStyle.Information, "PREFERENCES")
+    End Sub
+
+    ''' <summary>
+    ''' Comme au chargement de la fenêtre principale : pas d'UUID sans identifiant de base, ni pour
+    ''' une base subordonnée.
+    ''' </summary>
+    Private Sub ChkUUID_CheckedChanged(sender As Object, e As EventArgs) Handles ChkUUID.CheckedChanged
+        If ChkUUID.Checked And (Trim(baseID) = "" Or Trim(baseMasterID) <> "") Then
+            MsgBox("Les UUID ne peuvent être stockés que pour une base dotée d'un identifiant et non subordonnée.", MsgBoxStyle.Exclamation, "PREFERENCES")
+            ChkUUID.Checked = False
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Indicateurs de qualité des observations de la base en cours (pourcentages, sauf les deux
+    ''' nombres d'observations sans taxon).
+    ''' </summary>
+    Private Sub CmdRefreshDashB_Click(sender As Object, e As EventArgs) Handles CmdRefreshDashB.Click
+        Dim dt As New DataTable
+        Dim nTot, nNoT, nNoRef, nDir, nGlob, nCom As Integer
+        Dim sRes As String
+        Dim refIDs As HashSet(Of Integer)
+        Dim pc = Function(k As Integer) If(nTot = 0, "-", Format(100.0 * k / nTot, "0.0"))
+        Try
+            MouseWait()
+            Const sFrom As String = "OBVEVIO_OBSE LEFT JOIN OBVEVIO_SITE ON OBVEVIO_OBSE.OBSE_SITE_ID = OBVEVIO_SITE.SITE_ID"
+            sRes = ActionMakeDataTable(dbMain, dt, "OBSE_TAXO_ID,OBSE_LAT,SITE_LAT,SITE_COMMUNE_CHOI_ID", sFrom, "", "", 0, False, True)
+            If sRes <> "" Then
+                MouseBack()
+                MsgBox(sRes, MsgBoxStyle.Exclamation, "ERREUR")
+                Exit Sub
+            End If
+            nTot = dt.Rows.Count
+            refIDs = New HashSet(Of Integer)(If(lAllTaxoId, New List(Of Integer)))
+            For Each r As DataRow In dt.Rows
+                If LnN(r("OBSE_TAXO_ID")) <= 0 Then
+                    nNoT += 1
+                ElseIf Not refIDs.Contains(LnN(r("OBSE_TAXO_ID"))) Then
+                    nNoRef += 1
+                End If
+                If Trim(SnN(r("OBSE_LAT"))) <> "" Then nDir += 1
+                If Trim(SnN(r("OBSE_LAT"))) <> "" Or Trim(SnN(r("SITE_LAT"))) <> "" Then nGlob += 1
+                If LnN(r("SITE_COMMUNE_CHOI_ID")) > 0 Then nCom += 1
+            Next
+            LblNoTEnr.Text = nNoT.ToString
+            LblNoTRef.Text = nNoRef.ToString
+            LblGeodir.Text = pc(nDir)
+            LblGeoglob.Text = pc(nGlob)
+            LblCommune.Text = pc(nCom)
+            LblEsprot.Text = "-"
+            MouseBack()
+        Catch ex As Exception
+            MouseBack()
+            exMsg = ErrExplain("FrmPARA CmdRefreshDashB", ex.Message, ex.StackTrace, "")
+            If gDebugmode Then exMsg = exMsg & vbCrLf & "DETAILS - " & ex.StackTrace
+            MsgBox("Erreur dans CmdRefreshDashB : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
+        End Try
+    End Sub
+
+End Class

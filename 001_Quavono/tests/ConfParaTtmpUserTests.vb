@@ -1,0 +1,268 @@
+' J17, J27, J48, J52 (FrmPARA), J110–J112 (FrmCONF), J119–J123 (FrmTTMP, FrmExpo), J124 (FrmUSER):
+' preferences, parameters, base parameters, quality dashboard; configuration, superprotocol
+' assistant, configuration file; table view, columns, export, import template; users.
+Imports System.Windows.Forms
+Imports Quavono
+
+Module ConfParaTtmpUserTests
+
+    Private Function Scalar(sql As String, where As String) As String
+        Return ModLib.ActionScalar(ModStart.dbMain, sql, where, True)
+    End Function
+
+    ' J17: the preferences are saved (SYS_PARA) and put in service.
+    Public Sub TestPreferencesAreSavedAndReadBack()
+        EnsureMain()
+        UserClick(ModStart.fMDI.MnuPrefer)
+        Dim para = ModStart.fPARA
+        Check(para IsNot Nothing AndAlso para.Visible, "preferences window open")
+        para.TxtTTMPPagin.Text = "500"
+        para.ChkForDups.Checked = True
+        UserClick(para.CmdOKPrefer)
+        Check(PumpUntil(Function() ModStart.fPARA Is Nothing, 10), "window closed after saving")
+        Check(ModStart.gTTMPPagin = "500" And ModStart.gOKForDups = "True", "preferences in service")
+        Check(ModLib.FetchParameter(ModStart.myUserID, "TTMPPagin", "") = "500", "pagination stored in SYS_PARA")
+        Check(ModLib.FetchParameter(ModStart.myUserID, "OBSEOKForDups", "") = "True", "duplicate search stored in SYS_PARA")
+    End Sub
+
+    ' The harmless mistake: a preference out of its range is refused and nothing is stored.
+    Public Sub TestPreferenceOutOfRangeIsRefused()
+        EnsureMain()
+        UserClick(ModStart.fMDI.MnuPrefer)
+        Dim para = ModStart.fPARA
+        Dim before = ModLib.FetchParameter(ModStart.myUserID, "ALLDNearest", "")
+        Messages.Clear()
+        para.TxtNearest.Text = "-3"
+        UserClick(para.CmdOKPrefer)
+        Check(PumpUntil(Function() Messages.Any(Function(m) m.Contains("non enregistrées") And m.Contains("-3")), 10), "the program names the wrong value")
+        Check(ModStart.fPARA Is para AndAlso para.Visible, "window stays open for correction")
+        Check(ModLib.FetchParameter(ModStart.myUserID, "ALLDNearest", "") = before, "nothing stored")
+        UserClick(para.CmdCancelPrefer)
+        Check(PumpUntil(Function() ModStart.fPARA Is Nothing, 10), "closed without saving")
+    End Sub
+
+    ' J27: the table-view columns of the user are reset.
+    Public Sub TestTableViewColumnsAreReset()
+        EnsureMain()
+        ModLib.StoreParameter(ModStart.myUserID, "SRCETTMPSeq", "SRCE_ID,SRCE_NOM", "")
+        ModLib.StoreParameter(ModStart.myUserID, "ALLOKObseOpen", "True", "")
+        UserClick(ModStart.fMDI.MnuTtmpCols)
+        Check(ModLib.FetchParameter(ModStart.myUserID, "SRCETTMPSeq", "") = "", "column sequence removed")
+        Check(ModLib.FetchParameter(ModStart.myUserID, "ALLOKObseOpen", "") = "True", "other parameters kept")
+    End Sub
+
+    ' J48: the base parameters are shown.
+    Public Sub TestBaseParametersAreShown()
+        EnsureMain()
+        UserClick(ModStart.fMDI.MnuSysBase)
+        Dim para = ModStart.fPARA
+        Check(para.FraAdmin.Visible And para.FraAdmin.Left = 0, "base parameters frame shown")
+        Check(para.TxiBaseID.Text = ModStart.baseID And para.TxiBaseMasterID.Text = ModStart.baseMasterID, "base identifiers shown")
+        UserClick(para.CmdCancelParams)
+        Check(PumpUntil(Function() ModStart.fPARA Is Nothing, 10), "closed")
+    End Sub
+
+    ' J52: the quality indicators of the example base (every observation has coordinates).
+    Public Sub TestQualityDashboardIsComputed()
+        EnsureMain()
+        UserClick(ModStart.fMDI.MnuDashboard)
+        Dim para = ModStart.fPARA
+        UserClick(para.CmdRefreshDashB)
+        Dim noTaxon = Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_TAXO_ID IS NULL OR OBSE_TAXO_ID = 0")
+        Check(para.LblNoTEnr.Text = noTaxon, "observations without taxon: " & para.LblNoTEnr.Text)
+        Check(Val(para.LblGeodir.Text) = 100 And Val(para.LblGeoglob.Text) = 100, "geolocation rates: " & para.LblGeodir.Text & " / " & para.LblGeoglob.Text)
+        UserClick(para.CmdCloseDashB)
+        Check(PumpUntil(Function() ModStart.fPARA Is Nothing, 10), "closed")
+    End Sub
+
+    Private Function OpenConf() As FrmCONF
+        EnsureMain()
+        If ModStart.fCONF Is Nothing Then UserClick(ModStart.fMDI.TooConf)
+        Check(PumpUntil(Function() ModStart.fCONF IsNot Nothing AndAlso ModStart.fCONF.Visible, 20), "configuration window open")
+        Return ModStart.fCONF
+    End Function
+
+    ' J110: a field trigger is edited and written to SYS_TRIG.
+    Public Sub TestConfTriggerIsEdited()
+        Dim conf = OpenConf()
+        conf.TabForm.SelectedIndex = 0
+        conf.CbcForm.Text = "OBSE"
+        conf.CbcForm.SelectedIndex = conf.CbcForm.Items.IndexOf("OBSE")
+        conf.CbcControl.SelectedIndex = conf.CbcControl.Items.IndexOf("CbcAbond")
+        Check(conf.TxiList.Text = "ABOND", "trigger of CbcAbond shown")
+        UserClick(conf.CmdEdit)
+        conf.TxiCaption.Text = "Abondance (test)"
+        UserClick(conf.CmdNext)
+        Check(Scalar("SELECT T_CAPTION FROM SYS_TRIG", "T_FORM = 'OBSE' AND T_CONTROL = 'CbcAbond' AND T_TRIGVAL = '-1'") = "Abondance (test)", "caption stored")
+        Check(conf.TxiCaption.Text = "Abondance (test)" And conf.TxiCaption.ReadOnly, "read back and shown")
+        ' A new case for a supergroup, given by its label.
+        UserClick(conf.CmdAddNew)
+        conf.TxiCase.Text = "Oiseaux"
+        conf.TxiList.Text = "ABOND"
+        UserClick(conf.CmdNext)
+        Check(Scalar("SELECT COUNT(*) FROM SYS_TRIG", "T_FORM = 'OBSE' AND T_CONTROL = 'CbcAbond' AND T_TRIGVAL = 'OIS'") = "1", "new case stored")
+        Check(conf.LblCount.Text = "2", "two cases for the box")
+    End Sub
+
+    ' A case that is neither a supergroup nor a superprotocol is refused.
+    Public Sub TestConfUnknownCaseIsRefused()
+        Dim conf = OpenConf()
+        conf.TabForm.SelectedIndex = 0
+        UserClick(conf.CmdAddNew)
+        conf.TxiCase.Text = "Dragons"
+        UserClick(conf.CmdNext)
+        Check(conf.TxtMsg.Text.Contains("Cas inconnu"), "the program explains")
+        Check(Scalar("SELECT COUNT(*) FROM SYS_TRIG", "T_TRIGVAL = 'Dragons'") = "0", "nothing stored")
+        conf.TabForm.SelectedIndex = 1
+        Check(conf.TxiCase.ReadOnly, "entry given up")
+    End Sub
+
+    ' J111: a superprotocol is created with its lists and triggers, then gets a list of its own.
+    Public Sub TestSuperprotocolIsCreated()
+        Dim conf = OpenConf()
+        conf.TabForm.SelectedIndex = 2
+        conf.CboSPcoleAction.SelectedIndex = 0
+        conf.TxtSPcole.Text = "TESTSP"
+        conf.TxtSPcoleDesc.Text = "Protocole de test"
+        conf.CboSGroup.Text = "OIS"
+        UserClick(conf.CmdSPColeCrea)
+        Check(ModStart.guTrigval.Contains("ZZZTESTSP"), "superprotocol among the cases")
+        Check(Scalar("SELECT CHOI_NOM FROM OBVEVIO_CHOI", "CHOI_ABBR = 'ZZZTESTSP' AND CHOI_LIST_ID = 'PCOLE_ZZZTESTSP'") = "Protocole de test", "superprotocol choice")
+        Check(Scalar("SELECT COUNT(*) FROM SYS_TRIG", "T_TRIGVAL = 'ZZZTESTSP'") = "4", "seed triggers")
+        Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_CHOI", "CHOI_LIST_ID = 'VALIDAT_ZZZTESTSP'") = Scalar("SELECT COUNT(*) FROM OBVEVIO_CHOI", "CHOI_LIST_ID = 'VALIDAT'"), "validation list copied")
+        conf.CboSPcoleAction.SelectedIndex = 1
+        conf.CboSPcole.Text = "TESTSP"
+        UserClick(conf.CmdSPcoleUpdate)
+        Check(conf.FraUpdate.Visible, "modification frame")
+        conf.CboListsNew.Text = "ABOND"
+        UserClick(conf.CmdListCreate)
+        Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_CHOI", "CHOI_LIST_ID = 'ABOND_ZZZTESTSP'") = Scalar("SELECT COUNT(*) FROM OBVEVIO_CHOI", "CHOI_LIST_ID = 'ABOND'"), "specific list copied")
+        Check(Scalar("SELECT T_LIST FROM SYS_TRIG", "T_CONTROL = 'CbcAbond' AND T_TRIGVAL = 'ZZZTESTSP'") = "ABOND_ZZZTESTSP", "trigger of the specific list")
+    End Sub
+
+    ' A reserved word cannot name a superprotocol.
+    Public Sub TestSuperprotocolReservedNameIsRefused()
+        Dim conf = OpenConf()
+        conf.TabForm.SelectedIndex = 2
+        conf.CboSPcoleAction.SelectedIndex = 0
+        conf.TxtSPcole.Text = "stoc"
+        conf.TxtSPcoleDesc.Text = "x"
+        UserClick(conf.CmdSPColeCrea)
+        Check(conf.TxtMsg.Text.Contains("réservé"), "the program explains")
+        Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_LIST", "LIST_ID = 'PCOLE_ZZZSTOC'") = "0", "nothing created")
+    End Sub
+
+    ' Types this file name in the file dialog dlg when the program shows it, and presses its
+    ' Open / Save button.
+    Private Sub AnswerFileDialog(dlg As FileDialog, fileName As String)
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim t As New Timer With {.Interval = 300}
+        AddHandler t.Tick, Sub()
+                               Dim form = CType(GetType(CommonDialog).GetField("form", flags).GetValue(dlg), Form)
+                               If form Is Nothing OrElse Not form.Visible Then Exit Sub
+                               t.Stop()
+                               CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dlg), ComboBox).Text = fileName
+                               GetType(FileDialog).GetMethod("OnClickOpenSaveButton", flags).Invoke(dlg, {Nothing, EventArgs.Empty})
+                           End Sub
+        t.Start()
+    End Sub
+
+    ' J112: a configuration is exported to a file and imported back.
+    Public Sub TestConfigurationFileExportImport()
+        Dim conf = OpenConf()
+        Dim file = Path.Combine(Path.GetTempPath(), "Quavono_Conf_Test.txt")
+        IO.File.Delete(file)
+        conf.TabForm.SelectedIndex = 3
+        conf.CboForm.SelectedIndex = 0
+        conf.CboTrigVal.SelectedIndex = 0
+        AnswerFileDialog(conf.DiaSave, file)
+        UserClick(conf.CmdExport)
+        Check(IO.File.Exists(file), "file written")
+        Dim n = Scalar("SELECT COUNT(*) FROM SYS_TRIG", "T_FORM = 'OBSE' AND T_TRIGVAL = '-1'")
+        Check(IO.File.ReadAllLines(file).Length = 3 + CInt(n), "one line a setting")
+        ModLib.ActionNonQuery(ModStart.dbMain, "DELETE FROM SYS_TRIG", "T_FORM = 'OBSE' AND T_CONTROL = 'CbcSol' AND T_TRIGVAL = '-1'", True)
+        AnswerFileDialog(conf.DiaOpen, file)
+        UserClick(conf.CmdImport)
+        Check(Scalar("SELECT T_LIST FROM SYS_TRIG", "T_FORM = 'OBSE' AND T_CONTROL = 'CbcSol' AND T_TRIGVAL = '-1'") = "SOL", "setting restored from the file")
+        Check(Scalar("SELECT COUNT(*) FROM SYS_TRIG", "T_FORM = 'OBSE' AND T_TRIGVAL = '-1'") = n, "no duplicate")
+        Check(Scalar("SELECT T_LAYOUT FROM SYS_TRIG", "T_FORM = 'OBSE' AND T_CONTROL = '_Canevas' AND T_TRIGVAL = '-1'").Contains("<br>"), "canvas kept as it was")
+        conf.Close()
+    End Sub
+
+    Private Function OpenTableView() As FrmTTMP
+        EnsureMain()
+        If ModStart.fSRCE Is Nothing Then
+            ModStart.fSRCE = New FrmSRCE With {.MdiParent = ModStart.fMDI}
+            ModStart.fSRCE.Show()
+        End If
+        UserClick(ModStart.fSRCE.CmdTtemp)
+        Check(PumpUntil(Function() ModStart.fTTMP IsNot Nothing AndAlso ModStart.fTTMP.DgvTTMP.Visible, 30), "table view shown")
+        Return ModStart.fTTMP
+    End Function
+
+    ' J119: the current extract of the module as a table.
+    Public Sub TestTableViewShowsTheExtract()
+        Dim ttmp = OpenTableView()
+        Check(ttmp.DgvTTMP.Rows.Count = ModStart.fSRCE.tName.Rows.Count, "one line a record of the extract")
+        Check(ttmp.DgvTTMP.Columns.Contains("SRCE_ID"), "standard columns")
+        ttmp.Close()
+    End Sub
+
+    ' J120: the columns are chosen, and kept for the next table view.
+    Public Sub TestTableViewColumnsAreChosen()
+        Dim ttmp = OpenTableView()
+        UserClick(ttmp.TooSelect)
+        Check(ttmp.FraF.Visible, "column choice shown")
+        While ttmp.LstMyF.Rows.Count > 2
+            ttmp.LstMyF.Rows.RemoveAt(2)
+        End While
+        UserClick(ttmp.CmdOKF)
+        Check(ttmp.DgvTTMP.Columns.Count = 2, "two columns left")
+        ttmp.Close()
+        Application.DoEvents()
+        ttmp = OpenTableView()
+        Check(ttmp.DgvTTMP.Columns.Count = 2, "kept for the next table view")
+        UserClick(ttmp.TooDefault)
+        Check(ttmp.DgvTTMP.Columns.Count > 2, "default columns back")
+        ttmp.Close()
+    End Sub
+
+    ' J122: the whole extract exported to a file (AutoExport mode: no file dialog).
+    Public Sub TestTableViewIsExported()
+        Dim file = ModStart.dataUserFolder & "autoexport.txt"
+        IO.File.WriteAllText(file, "ancien contenu" & vbCrLf)
+        ModStart.gOKAutoExport = True
+        Try
+            Dim ttmp = OpenTableView()
+            Check(PumpUntil(Function() ModStart.fEXPO IsNot Nothing, 10), "export window open")
+            UserClick(ModStart.fEXPO.CmdOK)
+            Dim lines = IO.File.ReadAllLines(file)
+            Check(lines.Length = 1 + ModStart.fSRCE.tName.Rows.Count, "header and one line a record, old content replaced")
+            Check(lines(0).Contains("SRCE_ID"), "header")
+            ModStart.fEXPO.Close()
+            ttmp.Close()
+        Finally
+            ModStart.gOKAutoExport = False
+        End Try
+    End Sub
+
+    ' J123: the import template, from the main window's menu, needs the observations' table view.
+    Public Sub TestImportTemplateNeedsObservationsTableView()
+        Dim ttmp = OpenTableView()
+        Messages.Clear()
+        UserClick(ModStart.fMDI.MnuCCCImportCreate)
+        Check(Messages.Any(Function(m) m.Contains("OBSERVATIONS")), "the program explains")
+        ttmp.Close()
+    End Sub
+
+    ' J124: the users module from the main window, on the logged-in user.
+    Public Sub TestUsersModuleOpens()
+        EnsureMain()
+        UserClick(ModStart.fMDI.MnuUser)
+        Check(PumpUntil(Function() ModStart.fUSER IsNot Nothing AndAlso ModStart.fUSER.Visible, 20), "users window open")
+        Check(ModStart.fUSER.TxiID.Text = "admin" And ModStart.fUSER.TxiOK_Obse.Text <> "", "administrator and rights shown")
+        ModStart.fUSER.Close()
+        Check(PumpUntil(Function() ModStart.fUSER Is Nothing, 10), "closed")
+    End Sub
+
+End Module
