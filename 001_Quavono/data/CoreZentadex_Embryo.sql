@@ -20,6 +20,7 @@ INSERT INTO OBVEVIO_LIST VALUES ('T¤PROT', 'Statuts espèces', 'LISTE DE CHOIX'
 INSERT INTO OBVEVIO_LIST VALUES ('FORMUL', 'Formulaires', 'LISTE DE CHOIX');
 
 -- CHOI_ID, CHOI_NOM, CHOI_CACH, CHOI_LIST_ID, CHOI_ABBR, CHOI_DETAIL, CHOI_FACT, CHOI_SEQU_L, CHOI_PROG, CHOI_COMMENT, CHOI_MARQ_L, dates et auteurs
+INSERT INTO OBVEVIO_CHOI VALUES (251, '¤ Toutes catégories', NULL, 'TAXO', 'ANY', NULL, '0', 0, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100101, 'Amphibiens', NULL, 'TAXO', 'AMP', NULL, '0', 1, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100102, 'Champignons', NULL, 'TAXO', 'CHA', NULL, '0', 2, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100103, 'Insectes', NULL, 'TAXO', 'INS', NULL, '0', 3, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
@@ -33,17 +34,22 @@ INSERT INTO OBVEVIO_CHOI VALUES (100120, '¤¤¤ Corbeille', NULL, 'VALIDAT', 'C
 INSERT INTO OBVEVIO_CHOI VALUES (100121, 'En cours de validation', NULL, 'VALIDAT', 'ENC', NULL, '0', 1, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100122, 'Validé', NULL, 'VALIDAT', 'VAL', NULL, '0', 2, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100123, 'Douteux', NULL, 'VALIDAT', 'DOU', NULL, '0', 3, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
+INSERT INTO OBVEVIO_CHOI VALUES (100373, 'Validé par...', NULL, 'VALIDAT', 'VPA', NULL, '0', 4, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
+INSERT INTO OBVEVIO_CHOI VALUES (100374, 'Non validé', NULL, 'VALIDAT', 'NVA', NULL, '0', 5, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100130, 'Publique', NULL, 'CONFID', 'PUB', NULL, '0', 1, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100131, 'Confidentielle', NULL, 'CONFID', 'CON', NULL, '0', 2, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100005, 'Observateurs', NULL, 'SRCE', 'OBS', NULL, '0', 1, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100140, 'Organismes', NULL, 'SRCE', 'ORG', NULL, '0', 2, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100141, '¤¤¤ Corbeille', NULL, 'SRCE', 'COR', NULL, '0', 0, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
+INSERT INTO OBVEVIO_CHOI VALUES (254, '¤ Toutes catégories', NULL, 'SRCE', 'TOU', NULL, '0', 0, NULL, NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100150, 'Inventaires', NULL, 'RELV', 'INV', NULL, '0', 1, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100151, 'Relevés archivés', NULL, 'RELV', 'ARC', NULL, '0', 2, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100152, '¤¤¤ Corbeille', NULL, 'RELV', 'COR', NULL, '0', 0, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
+INSERT INTO OBVEVIO_CHOI VALUES (252, '¤ Toutes catégories', NULL, 'RELV', 'TOU', NULL, '0', 0, NULL, NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100160, 'Communes et lieux-dits', NULL, 'SITE', 'COM', NULL, '0', 1, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100161, 'Sites d''étude', NULL, 'SITE', 'ETU', NULL, '0', 2, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100162, '¤¤¤ Corbeille', NULL, 'SITE', 'COR', NULL, '0', 0, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
+INSERT INTO OBVEVIO_CHOI VALUES (253, '¤ Toutes catégories', NULL, 'SITE', 'TOU', NULL, '0', 0, NULL, NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100170, 'Habitats naturels', NULL, 'HABI', 'HAB', NULL, '0', 1, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100180, 'Point', NULL, 'TYPESITE', 'PT', NULL, '0', 1, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
 INSERT INTO OBVEVIO_CHOI VALUES (100181, 'Polygone', NULL, 'TYPESITE', 'PO', NULL, '0', 2, 'Std', NULL, NULL, '2024-01-01 00:00:00', 'admin', '2024-01-01 00:00:00', 'admin');
@@ -97,6 +103,14 @@ INSERT INTO SYS_DESC VALUES ('OBSE', 'AN', 'DbuDetm', 'OBSE_DETM_ID,DETM.SRCE_CO
 INSERT INTO SYS_DESC VALUES ('OBSE', 'AN', 'DbuTaxo', 'OBSE_TAXO_ID,TAXO_LATIN_C', 'Observation - taxon (nom latin)', NULL, NULL, 'x');
 INSERT INTO SYS_DESC VALUES ('OBSE', 'AN', 'DbuSite', 'OBSE_SITE_ID,SITE_NOM', 'Observation - site', NULL, NULL, 'x');
 INSERT INTO SYS_DESC VALUES ('OBSE', 'AN', 'DbuHabi', 'OBSE_HABI_ID,HABI_NOM', 'Observation - habitat', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('OBSE', 'AN', 'TxtTaxo', 'TAXO_LATIN_C', 'Observation - nom latin du taxon', NULL, NULL, NULL);
+INSERT INTO SYS_DESC VALUES ('OBSE', 'AN', 'TxtRelv', 'RELV_NOM', 'Observation - nom du relevé', NULL, NULL, NULL);
+INSERT INTO SYS_DESC VALUES ('OBSE', 'AN', 'TxtSite', 'SITE_NOM', 'Observation - nom du site', NULL, NULL, NULL);
+INSERT INTO SYS_DESC VALUES ('OBSE', 'AN', 'TxtObsv', 'OBSV_LIBEL', 'Observation - libellé de l''observateur', NULL, NULL, NULL);
+INSERT INTO SYS_DESC VALUES ('OBSE', 'AN', 'TxtDetm', 'DETM_LIBEL', 'Observation - libellé du déterminateur', NULL, NULL, NULL);
+INSERT INTO SYS_DESC VALUES ('OBSE', 'AN', 'TxtCodHabi', 'HABI_CODE', 'Observation - code de l''habitat', NULL, NULL, NULL);
+INSERT INTO SYS_DESC VALUES ('OBSE', 'AN', 'TxtNomHabi', 'HABI_NOM', 'Observation - nom de l''habitat', NULL, NULL, NULL);
+INSERT INTO SYS_DESC VALUES ('OBSE', 'CHOI', 'TxtHabiCateg', 'HABI_CATEG_CHOI_ID', 'Observation - catégorie de l''habitat', NULL, NULL, NULL);
 INSERT INTO SYS_DESC VALUES ('OBSE', 'CHOI', 'TxtTaxoCateg', 'TAXO_CATEG_CHOI_ID', 'Observation - catégorie du taxon', NULL, NULL, NULL);
 INSERT INTO SYS_DESC VALUES ('OBSE', 'AN', 'TxtVernacul', 'TAXO_VERNACUL', 'Observation - nom commun du taxon', NULL, NULL, 'x');
 INSERT INTO SYS_DESC VALUES ('OBSE', 'CHOI', 'TxtSiteCateg', 'SITE_CATEG_CHOI_ID', 'Observation - catégorie du site', NULL, NULL, NULL);
@@ -155,6 +169,7 @@ INSERT INTO SYS_DESC VALUES ('RELV', 'AN', 'TxiComment', 'RELV_COMMENT', 'Relev�
 INSERT INTO SYS_DESC VALUES ('RELV', 'AN', 'TxiNom', 'RELV_NOM', 'Relevé - nom du relevé', NULL, 'x', 'x');
 INSERT INTO SYS_DESC VALUES ('RELV', 'CHOI', 'CbcCateg', 'RELV_CATEG_CHOI_ID', 'Relevé - catégorie', NULL, 'x', 'x');
 INSERT INTO SYS_DESC VALUES ('RELV', 'AN', 'DbuProp', 'RELV_PROP_ID,RELV_PROP_LIBEL', 'Relevé - propriétaire', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('RELV', 'AN', 'TxtProp', 'PROP_LIBEL', 'Relevé - propriétaire (libellé)', NULL, NULL, NULL);
 INSERT INTO SYS_DESC VALUES ('RELV', 'AN', 'Txt1Date', 'RELV_1DATE_C', 'Relevé - date de début', NULL, NULL, 'x');
 INSERT INTO SYS_DESC VALUES ('RELV', 'AN', 'Txt2Date', 'RELV_2DATE_C', 'Relevé - date de fin', NULL, NULL, 'x');
 INSERT INTO SYS_DESC VALUES ('SITE', 'NUM', 'TxtID', 'SITE_ID', 'Site - identifiant', NULL, NULL, 'x');

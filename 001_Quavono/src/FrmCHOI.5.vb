@@ -103,6 +103,8 @@ Partial Public Class FrmCHOI
     End Sub
 
     Private Sub FrmCHOI_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        Dim msge As String
+
         e.Cancel = False
         If quitIsAllowed = False Then
             MessageBox.Show("Le module ne peut pas être fermé à ce stade!", "AVERTISSEMENT", MessageBoxButtons.OK)
@@ -111,9 +113,9 @@ Partial Public Class FrmCHOI
 
         Select Case flag
             Case "EDIT", "ADDNEW"
-                exMsg = "Attention: fermer ce module maintenant va vous faire perdre la saisie effectuée depuis que vous êtes passé en mode création/modification. " &
+                msge = "Attention: fermer ce module maintenant va vous faire perdre la saisie effectuée depuis que vous êtes passé en mode création/modification. " &
                     "Voulez-vous réellement renoncer à votre saisie?"
-                Select Case MessageBox.Show(exMsg, "AVERTISSEMENT", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2)
+                Select Case MessageBox.Show(msge, "AVERTISSEMENT", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2)
                     Case System.Windows.Forms.DialogResult.Yes
                         flag = "READY"
                         MouseBack()

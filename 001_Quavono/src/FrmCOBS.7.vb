@@ -233,6 +233,11 @@ Partial Public Class FrmCOBS
         End Select
     End Sub
 
+    Private Sub CmdClauseReceiv_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdClauseReceiv.Click
+        ' la clause restrictive de la clé COBS, à coller ailleurs
+        Clipboard_SetText(TxtCobsRestrictReceivClause.Text)
+    End Sub
+
     Private Sub CmdNext_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdNext.Click
         MouseWait()
         ' Les changements de combos faits par CmdNextClick ne relancent pas d'extraction

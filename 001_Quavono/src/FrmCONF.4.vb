@@ -31,8 +31,11 @@ Partial Public Class FrmCONF
         CbcForm.Enabled = (TabForm.SelectedIndex <= 1)
         CbcControl.Enabled = (TabForm.SelectedIndex <= 1)
         TxtMsg.Text = ""
-        If TabForm.SelectedIndex = 3 And CboForm.Items.Count = 0 Then
-            CboForm.Items.AddRange(modNames)
+        If TabForm.SelectedIndex = 3 Then
+            ' Les cas (supergroupes, superprotocoles) ont pu changer depuis l'ouverture.
+            CboTrigVal.Items.Clear()
+            CboTrigVal.Items.AddRange(guTrigvalLibel.Take(guTrigvalLibel.Length - 1).ToArray)
+            If CboForm.Items.Count = 0 Then CboForm.Items.AddRange(modNames)
             CboForm.SelectedIndex = 0
             CboTrigVal.SelectedIndex = 0
         End If
@@ -421,7 +424,10 @@ Partial Public Class FrmCONF
         s = "ZZZ" & vSPcole
         spLists = SPcoleLists(s)
         TxtDesc.Text = ActionScalar(dbMain, "SELECT CHOI_NOM FROM OBVEVIO_CHOI", "CHOI_ABBR = " & SON(s) & " AND CHOI_LIST_ID = " & SON("PCOLE_" & s), True)
-        CboLists.Items.Clear() : CboListsNew.Items.Clear() : CboLDs.Items.Clear() : CboLDsNew.Items.Clear()
+        For Each cbo As ComboBox In {CboLists, CboListsNew, CboLDs, CboLDsNew}
+            cbo.Items.Clear()
+            cbo.Text = ""
+        Next
         For Each sList As String In spLists
             If InStr(sList, "¤") > 0 Then CboLDs.Items.Add(sList) Else CboLists.Items.Add(sList)
         Next
@@ -640,7 +646,7 @@ Partial Public Class FrmCONF
     ''' supergroupe ou superprotocole).
     ''' </summary>
     Private Sub CboForm_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CboForm.SelectedIndexChanged, CboTrigVal.SelectedIndexChanged
-        If tAllTrig Is Nothing Then Exit Sub
+        If tAllTrig Is Nothing Or TabForm.SelectedIndex <> 3 Then Exit Sub
         confExportFile = "Zentadex_Configuration_" & ConfFormCode() & "_" & ConfTrigCode() & ".txt"
         TxtMsg.Text = tAllTrig.Select("T_FORM = " & SON(ConfFormCode()) & " AND T_TRIGVAL = " & SON(ConfTrigCode())).Length.ToString & " réglage(s) pour " & CboForm.Text & " / " & CboTrigVal.Text
     End Sub

@@ -60,7 +60,7 @@ Partial Public Class FrmDOCU
                         Else
                             FileCopy(BackSlashed(gDocuFolder) & docName, tempFolder & "temp_fromserver." & cCateg)
                         End If
-                        System.Diagnostics.Process.Start(tempFolder & "temp_fromserver." & cCateg)
+                        System.Diagnostics.Process.Start(Replace(tempFolder & "temp_fromserver." & cCateg, "\", Path.DirectorySeparatorChar))
                     End If
                 End If
                 Exit Sub
@@ -227,7 +227,7 @@ Partial Public Class FrmDOCU
                 ' A missing or unreadable thumbnail leaves the cell with the template background
                 ' only.
                 Try
-                    im = New Bitmap(cVign)
+                    im = New Bitmap(New MemoryStream(File.ReadAllBytes(cVign)))
                     eRect = New Rectangle(2, 2, 120, 120)
                     g.DrawImage(im, eRect)
                     im.Dispose()

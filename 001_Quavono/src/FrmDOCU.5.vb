@@ -74,6 +74,8 @@ Partial Public Class FrmDOCU
     End Sub
 
     Private Sub FrmDOCU_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        Dim msge As String
+
         e.Cancel = False
         If quitIsAllowed = False Then
             MessageBox.Show("Le module ne peut pas être fermé à ce stade!", "AVERTISSEMENT", MessageBoxButtons.OK)
@@ -81,9 +83,9 @@ Partial Public Class FrmDOCU
         End If
 
         If flag = "EDIT" Or flag = "ADDNEW" Then
-            exMsg = "Attention: fermer ce module maintenant va vous faire perdre la saisie effectuée depuis que vous êtes passé en mode création/modification. " &
+            msge = "Attention: fermer ce module maintenant va vous faire perdre la saisie effectuée depuis que vous êtes passé en mode création/modification. " &
                 "Voulez-vous réellement renoncer à votre saisie?"
-            If MessageBox.Show(exMsg, "AVERTISSEMENT", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
+            If MessageBox.Show(msge, "AVERTISSEMENT", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                 flag = "READY"
                 MouseBack()
                 e.Cancel = False
@@ -367,26 +369,29 @@ Partial Public Class FrmDOCU
     End Sub
 
     ''' <summary>
-    ''' Vignette JPEG 120 x 120 d'une image, lue par PicList_Paint dans le dossier Vignettes.
+    ''' Vignette JPEG 120 x 120 d'une image, lue par PicList_Paint dans le dossier Vignettes ; les
+    ''' fichiers sont ouverts en flux, leurs chemins pouvant s'écrire avec des "\".
     ''' </summary>
     Private Sub DocuThumbnail(ByVal sFile As String, ByVal sThumb As String)
         Dim gx, gy, gw, gh As Integer
-        Using n As New Bitmap(sFile), thumb As New Bitmap(120, 120)
+        Using fIn As New FileStream(sFile, FileMode.Open, FileAccess.Read), n As New Bitmap(fIn), thumb As New Bitmap(120, 120)
             ImageResize(120, n.Width, n.Height, gx, gy, gw, gh)
             Using graphic As Graphics = Graphics.FromImage(thumb)
                 graphic.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
                 graphic.DrawImage(n, gx, gy, gw, gh)
             End Using
-            thumb.Save(sThumb, Imaging.ImageFormat.Jpeg)
+            Using fOut As New FileStream(sThumb, FileMode.Create)
+                thumb.Save(fOut, Imaging.ImageFormat.Jpeg)
+            End Using
         End Using
     End Sub
 
     Private Sub CmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdDelete.Click
         Dim SQLWhere, okSql As String
         Try
-            If MsgBox("Supprimer le lien documentaire '" & TxiNom.Text & "' de la fiche " & TxiTabRad.Text & " " & TxiTabID.Text & " ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "SUPPRESSION") <> MsgBoxResult.Yes Then Exit Sub
             MouseWait()
-            ' Seul le lien est supprimé : le fichier peut servir à d'autres liens.
+            ' Bouton offert en modification seulement. Seul le lien est supprimé : le fichier peut
+            ' servir à d'autres liens.
             SQLWhere = "DDAT_TABRAD = " & SON(TxiTabRad.Text, False) & " AND DDAT_TAB_ID = " & Val(TxiTabID.Text).ToString & " AND DDAT_NOM = " & SON(TxiNom.Text, False)
             okSql = ActionNonQuery(dbMain, "DELETE FROM OBVEVIO_DDAT", SQLWhere, True)
             If okSql <> "" Then MsgBox("Erreur suppression : " & okSql, MsgBoxStyle.Exclamation, "ERREUR")
@@ -420,6 +425,8 @@ Partial Public Class FrmDOCU
                 MsgBox("Le fichier du document est introuvable : " & sFile, MsgBoxStyle.Exclamation, "DOCUMENT ABSENT")
                 Exit Sub
             End If
+            ' le visualiseur de la machine reçoit un chemin à ses séparateurs
+            If cCateg <> "WWW" Then sFile = Replace(sFile, "\", Path.DirectorySeparatorChar)
             System.Diagnostics.Process.Start(sFile)
         Catch ex As Exception
             exMsg = ErrExplain("FrmDOCU CmdOpen", ex.Message, ex.StackTrace, "")

@@ -220,9 +220,8 @@ Partial Public Class FrmMDI
                     'Dézippage si le fichier est .gz (compressé) sinon on traite directement le fichier
                     If UCase(sExt) = ".GZ" Then
                         DecompressGZip(sGZFile)
-                        ' Only the bare file name is kept here, so the decompressed file is opened
-                        ' relative to the current directory.
-                        sFile = sBaseName
+                        ' The decompressed file is beside the .gz file.
+                        sFile = Path.Combine(Path.GetDirectoryName(sGZFile), sBaseName)
                     Else
                         sFile = sGZFile
                     End If

@@ -379,7 +379,7 @@ Partial Public Class FrmMDI
 
         conn.ConnectionString = myAtlasConn
         conn.Open()
-        SQL = "SELECT DATE_FORMAT(MAX(ATLS_LMOD_DATH),'%Y-%m-%d %H:%i:%s') AS MAXDATE FROM WWW_ATLS WHERE ATLS_BASEID = @baseID;"
+        SQL = "DELETE FROM WWW_ATLS WHERE ATLS_BASEID = @baseID;"
         cmd = New MySqlCommand(SQL, conn)
         cmd.Parameters.AddWithValue("@baseID", ModStart.baseID)
 

@@ -11,6 +11,8 @@ Partial Public Class FrmMDI
     Public Sub SetLog(ByVal sText As String, Optional ByVal sColor As Color = Nothing, Optional ByVal bBold As Boolean = False)
         Dim iStart As Integer
         With RtfLog
+            ' "$$$Clear$$$" vide le journal
+            If sText = "$$$Clear$$$" Then .Clear() : Exit Sub
             If sColor.IsEmpty Then sColor = .ForeColor
             iStart = .TextLength
             .AppendText(sText)

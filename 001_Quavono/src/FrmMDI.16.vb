@@ -52,7 +52,7 @@ Partial Public Class FrmMDI
     ''' Mode saisie terrain : le chargement n'ouvre pas OBSERVATIONS d'office, c'est ce bouton qui
     ''' l'ouvre pour la saisie.
     ''' </summary>
-    Private Sub TooFieldClick()
+    Private Sub TooFieldClick() Handles TooField.Click
         OpenObse()
     End Sub
 
@@ -60,7 +60,7 @@ Partial Public Class FrmMDI
     ''' Aide (F1) : ouvre l'aide à la rubrique du dernier contexte (gEventQuidTag), au sommaire
     ''' sans contexte.
     ''' </summary>
-    Public Sub TooQuidClick()
+    Public Sub TooQuidClick() Handles TooQuid.Click
         Dim argSearch As String
 
         If fHELP Is Nothing Then

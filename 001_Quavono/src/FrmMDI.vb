@@ -26,11 +26,11 @@ Partial Public Class FrmMDI
     Dim nattempts As Integer
     Dim thisWeekOfYear As String
     ''' <summary>
-    ''' These arrays stay Nothing, not empty, until they are dimensioned. Reading Length or UBound
-    ''' before a ReDim throws NullReferenceException.
+    ''' Names and dates of the files listed by the server's filedatetimes.txt (QuavonoMàJ1), at
+    ''' most 1000 like the lists of SilentRecup.
     ''' </summary>
-    Dim filenam() As String
-    Dim fdatetim() As String
+    Dim filenam(999) As String
+    Dim fdatetim(999) As String
     Dim vTab0 As String
     Dim ImportText As String
     Dim importFilePath As String

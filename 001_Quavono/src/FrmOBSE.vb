@@ -216,10 +216,10 @@ Partial Public Class FrmOBSE
     Dim dochtm As String
 
     ''' <summary>
-    ''' Starts at 0. Dividing a Single by it gives Infinity or NaN instead of an exception, so a
-    ''' scale applied before it is set produces silently wrong sizes.
+    ''' Single is a value type, so the scale factor is copied once when the form is constructed, and
+    ''' later changes to gscaleFactor do not reach this form.
     ''' </summary>
-    Dim scaleF As Single
+    Dim scaleF As Single = gscaleFactor
     ''' <summary>
     ''' Nothing until created. Adding to it or reading it before then throws.
     ''' </summary>

@@ -30,6 +30,8 @@ Partial Public Class FrmPARA
                     gEventQuidTag = "ADMIN"
                 Case "DASHBOARD"
                     FraAdmin.Visible = False
+                    ' Le contrôle d'une base subordonnée (FraMissing) n'est pas de ce tableau de bord.
+                    FraMissing.Visible = False
                     FraDashboard.Location = New Point(0, 0)
                     FraDashboard.BringToFront()
                     Me.ClientSize = FraDashboard.Size
@@ -139,10 +141,10 @@ Partial Public Class FrmPARA
 
         ' Valeurs hors limites : la saisie est refusée et rien n'est enregistré.
         For Each t As TextBox In New TextBox() {TxtTaxoLimit, TxtObseLimit, TxtSiteLimit, TxtNearest}
-            If Not IsNumeric(t.Text) OrElse N(t.Text) < 1 Then sMsg = sMsg & "- " & Trim(t.Text) & " : nombre entier positif attendu" & vbCrLf
+            If Not IsNumeric(t.Text) OrElse N(t.Text) < 1 Then sMsg = sMsg & "- " & PreferLabel(t) & " " & Trim(t.Text) & " : nombre entier positif attendu" & vbCrLf
         Next
         For Each t As TextBox In New TextBox() {TxtTTMPPagin, TxtLimitCommune}
-            If Not IsNumeric(t.Text) OrElse N(t.Text) < 0 Then sMsg = sMsg & "- " & Trim(t.Text) & " : nombre positif ou nul attendu" & vbCrLf
+            If Not IsNumeric(t.Text) OrElse N(t.Text) < 0 Then sMsg = sMsg & "- " & PreferLabel(t) & " " & Trim(t.Text) & " : nombre positif ou nul attendu" & vbCrLf
         Next
         If N(CboScaleF.Text) < 0.5 Or N(CboScaleF.Text) > 2 Then sMsg = sMsg & "- facteur d'échelle " & CboScaleF.Text & " : entre 0.50 et 2.00" & vbCrLf
         If Not IsAmong(UCase(Trim(TxtAutoRelvSite.Text)), ",0,R,S,RS,SR") Then sMsg = sMsg & "- création automatique " & TxtAutoRelvSite.Text & " : R, S ou RS" & vbCrLf
@@ -214,6 +216,20 @@ Partial Public Class FrmPARA
             MsgBox("Erreur dans CmdOKPrefer : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Libellé d'une boîte de saisie des préférences, pour les messages.
+    ''' </summary>
+    Private Function PreferLabel(t As TextBox) As String
+        Select Case t.Name
+            Case "TxtTaxoLimit" : Return Label15.Text & " (chargement rapide) :"
+            Case "TxtObseLimit" : Return Label19.Text & " (chargement rapide) :"
+            Case "TxtSiteLimit" : Return Label17.Text & " (chargement rapide) :"
+            Case "TxtNearest" : Return LblNearest.Text & " :"
+            Case "TxtTTMPPagin" : Return Label40.Text & " :"
+            Case Else : Return Label38.Text & " :"
+        End Select
+    End Function
 
     Private Sub CmdCancelPrefer_Click(sender As Object, e As EventArgs) Handles CmdCancelPrefer.Click, CmdCancelParams.Click, CmdCloseDashB.Click
         Close()

@@ -3,7 +3,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class FrmPARA
     Inherits System.Windows.Forms.Form
 
-    Private Sub ChkAtlasActiv_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub ChkAtlasActiv_CheckedChanged(sender As Object, e As EventArgs) Handles ChkAtlasActiv.CheckedChanged
 
         MouseWait()
 

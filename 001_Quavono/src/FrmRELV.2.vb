@@ -408,7 +408,7 @@ Partial Public Class FrmRELV
         End Try
     End Sub
 
-    Private Sub TimInfo_Tick(sender As Object, e As EventArgs)
+    Private Sub TimInfo_Tick(sender As Object, e As EventArgs) Handles TimInfo.Tick
         ' The timer is stopped first so the queries run once per reposition. They use currentID as
         ' it is when the tick fires.
         TimInfo.Enabled = False

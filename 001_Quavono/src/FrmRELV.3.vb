@@ -43,16 +43,16 @@ Partial Public Class FrmRELV
         MouseBack()
     End Sub
 
-    Private Sub CmdMovFirst_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub CmdMovFirst_Click(sender As System.Object, e As System.EventArgs) Handles CmdMovFirst.Click
         CmdMovFirstClick()
     End Sub
-    Private Sub CmdMovPrev_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub CmdMovPrev_Click(sender As System.Object, e As System.EventArgs) Handles CmdMovPrev.Click
         CmdMovPrevClick()
     End Sub
-    Private Sub CmdMovNext_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub CmdMovNext_Click(sender As System.Object, e As System.EventArgs) Handles CmdMovNext.Click
         CmdMovNextClick()
     End Sub
-    Private Sub CmdMovLast_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub CmdMovLast_Click(sender As System.Object, e As System.EventArgs) Handles CmdMovLast.Click
         CmdMovLastClick()
     End Sub
 
@@ -198,7 +198,7 @@ Partial Public Class FrmRELV
         Marq(currentID)
         iMarked = iMarking - iUnMarking
     End Sub
-    Private Sub CmdDeleteMarq_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub CmdDeleteMarq_Click(sender As System.Object, e As System.EventArgs) Handles CmdDeleteMarq.Click
         MarqDelete(myUserID, tabRad)
         ' All of this user's marks for the table have just been deleted, so the counters restart
         ' and the next mark gets sequence 1.
@@ -397,7 +397,9 @@ Partial Public Class FrmRELV
             ' The owner is taken from the record shown in the open SOURCES window, then the list
             ' is rebuilt with it selected.
             selectedPropName = fSRCE.currentName : selectedPropID = fSRCE.currentID
+            blockedEvent = True
             PropInitialize()
+            blockedEvent = False
         End If
     End Sub
     Private Sub TxtProp_DoubleClick(sender As System.Object, e As System.EventArgs) Handles TxtProp.DoubleClick

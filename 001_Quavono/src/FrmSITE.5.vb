@@ -706,7 +706,7 @@ Partial Public Class FrmSITE
         '
     End Sub
     '
-    Private Sub CmdDeleteMarq_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmdDeleteMarq_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdDeleteMarq.Click
         '
         MarqDelete(myUserID, tabRad)
         ' After all of this user's marks for tabRad are deleted, the counters restart at zero, so
@@ -913,7 +913,7 @@ Partial Public Class FrmSITE
         '
     End Sub
     '
-    Private Sub TxtColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtColor.Click
         '
         Try
             '
@@ -944,7 +944,7 @@ Partial Public Class FrmSITE
         '
     End Sub
 
-    Private Sub TxtThickness_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TxtThickness_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtThickness.TextChanged
         '
         Try
             '

@@ -562,7 +562,7 @@ Partial Public Class FrmSITE
     Private Sub FrmSITE_Paint(sender As System.Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         ControlPaint.DrawBorder(e.Graphics, Me.ClientRectangle, SystemColors.ControlDark, ButtonBorderStyle.Solid)
     End Sub
-    Private Sub CmdImportCoor_Click(sender As Object, e As EventArgs)
+    Private Sub CmdImportCoor_Click(sender As Object, e As EventArgs) Handles CmdImportCoor.Click
         CmdImportCoorClick()
     End Sub
     Private Sub CmdImportCoor2_Click(sender As Object, e As EventArgs)

@@ -17,7 +17,7 @@ Imports LidorSystems.IntegralUI
 Partial Public Class FrmSITE
     Inherits System.Windows.Forms.Form
 
-    Private Sub CmdGoom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmdGoom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdGoom.Click
         gOKGoomSite = "True" : gOKGoomObse = "False" : gOKGoomCobs = "False"
         Me.Left = 0 : Me.Top = 0
 

@@ -73,7 +73,7 @@ Partial Public Class FrmSRCE
             ' that space when the reference is empty, so "ACME" plus "" gives "ACME".
             selectClause = "trim(" & FnSQLConcat(dbMain, "SRCE_COMPNOM_C,' ',SRCE_REFERENCE") & ") AS SRCE_LIBEL" & ACF(colSeq)
 
-            fromClause = "RNF_SRCE"
+            fromClause = "OBVEVIO_SRCE"
 
             '' dernier ID FICHE utilise par l'utilisateur en cours :
             currentID = Val(FetchParameter(myUserID, tabRad & "LatestID", "1001"))

@@ -45,7 +45,16 @@ Public Class FrmStart
         winIdentity = Environment.UserName
         itemdb = ""
         serverHttp = "http://127.0.0.1:8088"
-        myVPSConn = ""
+        ' Bases centrales derrière les services (noms de connexion), atlas MySQL et VPS (SFTP)
+        myCobsConn = "cobs"
+        orbitalDBConn = "orbital"
+        myAtlasConn = "Server=127.0.0.1;Port=3307;Database=atlas;Uid=quavono;Pwd=quavono;CharSet=utf8mb4;"
+        myVPSConn = "Server=127.0.0.1;Port=5434;User Id=quavono;Password=quavono;Database=pgserena;SSHLogin=quavono;SSHPassword=quavono;SSHPort=2222;varwww=/var/www/html;"
+        myVPSIP = "127.0.0.1"
+        myVPSLogin = "quavono"
+        myVPSPassword = "quavono"
+        imyVPSPort = 2222
+        myVPSvarwww = "/var/www/html"
 
         LblVersion.Text = "Version " & TrimmedVersion(gCurrentVersion) & " " & gCurrentVersionSuffix
         CenterToScreen()

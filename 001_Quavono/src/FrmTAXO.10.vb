@@ -58,6 +58,7 @@ Partial Public Class FrmTAXO
             dvDesc = New DataView(tAllDesc, "D_FORM IN ('TAXO') ", "D_FIELD", DataViewRowState.CurrentRows)
 
             FraList.Parent = Me
+            FraTree.Parent = Me
 
             '--- Effacer les marques d'un ancien module s'il y a lieu
             MarqDeleteT(myUserID, tabRad)
@@ -78,6 +79,9 @@ Partial Public Class FrmTAXO
                     lAllTaxoProt.Add(SnN(sLine))
                 Loop
             End Using
+            ' Listes chargées : l'arbre et la liste des taxons sont disponibles
+            CmdTree.Enabled = True
+            CmdList.Enabled = True
 
             FillWithChoix(CboCateg, tabRad, "")
 

@@ -56,6 +56,8 @@ Partial Public Class FrmTTMP
                 If IsAmong(tabRad, "OBSE,RELV,SITE,SRCE") Then optPrefilter = frm.optionPrefilter
             End If
             wDEESeq = If(tabRad = "OBSE", gDEESeq, "")
+            ' Clé des lignes du tableau (colonne ID).
+            vcolkey = If(tabRad = "ATLAS", "OBSE_ID", tabRad & "_ID")
             ' La copie du tableau (menu contextuel) suit le droit de modification du module.
             OKExport = (InStr(sRights, "E") > 0)
 

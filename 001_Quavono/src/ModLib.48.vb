@@ -178,7 +178,7 @@ Partial Module ModLib
 		Dim txt As String
 		' Hors connexion, pas de documentation en ligne (ni signal d'arrêt, ni INPN)
 		If Not ConnectionIsActive Then Exit Sub
-		Dim wwwdoc As String = GetWebData("http://www.obsdata.example/util2/zentadex_signal_StopINPN.txt", "")
+		Dim wwwdoc As String = GetWebData(serverHttp & "/util2/zentadex_signal_StopINPN.txt", "")
 		' The remote stop signal turns web documents off for the rest of the session through
 		' gOKWebDocs.
 		If wwwdoc Like "*STOPINPN*" Then gOKWebDocs = False
@@ -211,7 +211,7 @@ Partial Module ModLib
 			dochtm += "<style type=§text/css§> img {max-width: 100%;height: auto;} " + vbNewLine
 			dochtm += "#alamy  {float: right;} </style></head>" + vbNewLine
 			dochtm += "<body  bgcolor = #CDAE8C link=yellow alink=yellow vlink=yellow  >"
-			doc = GetWebData("http://www.obsdata.example/util2/chant_mp3_2.txt", "")
+			doc = GetWebData(serverHttp & "/util2/chant_mp3_2.txt", "")
 			rdr = New IO.StringReader(doc)
 			Do
 				line = rdr.ReadLine
@@ -321,7 +321,7 @@ Partial Module ModLib
 			Else
 				If InStr(dochtm, "</audio") > 0 Then
 					Dim wc = New System.Net.WebClient
-					Dim bytes As Byte() = wc.DownloadData("http://www.obsdata.example/v2/playsound.jpg")
+					Dim bytes As Byte() = wc.DownloadData(serverHttp & "/v2/playsound.jpg")
 					Dim ms = New System.IO.MemoryStream(bytes)
 					newbmp = New System.Drawing.Bitmap(ms)
 				End If

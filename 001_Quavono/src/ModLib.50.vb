@@ -30,7 +30,9 @@ Partial Module ModLib
                     Else
                         dbMain = "PGSQLWEB" : dbTaxo = "PGSQLWEBTAXO"
                     End If
-                    dbMarq = dbMain
+                    ' Les marques de taxons restent dans la référence locale PPZentadex.mdb (comme
+                    ' MarqAllFast), sauf pour une base web
+                    dbMarq = "JETMDBTAXO" : If sExt = ".pgweb" Then dbMarq = dbMain
                     gTaxoe = "serenarefe."
                     sConn = Trim(My.Computer.FileSystem.ReadAllText(theDbPath, Encoding.UTF8))
                     sConn = Replace(Replace(sConn, vbCr, ""), vbLf, "")
@@ -111,9 +113,9 @@ Partial Module ModLib
             sRad = TableRadical(theForm.Name)
             sDbSys = dbMain
             If sRad = "TAXO" Then sDbSys = dbTaxo
-            sTab = "OBVEVIO_" & sRad
-            ' Les choix créés par l'application prennent leurs identifiants à partir de 101000 (cf. ActionInsertOld)
-            If sRad = "CHOI" Then sTab = "RNF_CHOI"
+            ' ActionInsertOld lit le radical dans un nom RNF_* (et les choix créés par l'application
+            ' y prennent leurs identifiants à partir de 101000)
+            sTab = "RNF_" & sRad
             bMaybeList = IsAmong(UCase(theForm.Name), "FRMCHOI,FRMCOBS,FRMHABI")
 
             sFields = Trim(theAddFields)

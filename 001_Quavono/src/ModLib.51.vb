@@ -119,17 +119,22 @@ Partial Module ModLib
         Dim sVals() As String
         Dim aRow As DataRow
         Dim enc As Encoding = Encoding.UTF8
+        Dim iCols() As Integer = Nothing
         Try
             If UCase(theEncoding) = "ANSI" Then enc = Encoding.GetEncoding("iso-8859-1")
             Using sr As New StreamReader(theFile, enc)
-                If withHeader Then sr.ReadLine()
+                ' Avec en-tête, chaque valeur va à la colonne de la table qui porte son nom
+                Dim cols As DataColumnCollection = theTable.Columns
+                If withHeader Then iCols = Split(sr.ReadLine(), theSep).Select(Function(x) cols.IndexOf(Trim(x))).ToArray()
                 Do While sr.Peek() > -1
                     sLine = sr.ReadLine()
                     If Trim(sLine) = "" Then Continue Do
                     sVals = Split(sLine, theSep)
                     aRow = theTable.NewRow()
-                    For c As Integer = 0 To Math.Min(sVals.Length, theTable.Columns.Count) - 1
-                        If Trim(sVals(c)) = "" Then aRow(c) = DBNull.Value Else aRow(c) = sVals(c)
+                    For c As Integer = 0 To Math.Min(sVals.Length, If(iCols Is Nothing, theTable.Columns.Count, iCols.Length)) - 1
+                        Dim k As Integer = If(iCols Is Nothing, c, iCols(c))
+                        If k < 0 Then Continue For
+                        If Trim(sVals(c)) = "" Then aRow(k) = DBNull.Value Else aRow(k) = sVals(c)
                     Next
                     theTable.Rows.Add(aRow)
                 Loop

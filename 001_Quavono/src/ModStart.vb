@@ -452,10 +452,14 @@ Module ModStart
         Dim VolumeSerNr As Integer
         Dim temp1 As String
 
-        ' Win32 expects a volume root path with a trailing backslash.
+        ' Win32 expects a volume root path with a trailing backslash. Without kernel32 (Mono on
+        ' Linux) the call throws and the serial number stays 0.
+        Try
         Call GetVolumeInformation("c:\",
                     VolNaam, 260,
                     VolumeSerNr, 0, 0, SysNaam, 260)
+        Catch ex As Exception
+        End Try
 
         ' VolumeSerNr is a signed Integer, so a serial with the high bit set comes out negative,
         ' e.g. &H80000000 gives "-2147483648". An empty format string gives the same text as

@@ -575,7 +575,7 @@ Partial Public Class FrmMDI
                 End If
 
                 ' liste distincte des habitats par point d'écoute
-                If okHabitatCalc Then
+                If okHabitatCalc And sProto = "ZZZ!STOC" Then
                     ' One entry per distinct point number and habitat chain, logged so the sites
                     ' can be compared by hand.
                     lHab = New List(Of String)

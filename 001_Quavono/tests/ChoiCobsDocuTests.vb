@@ -1,5 +1,5 @@
-' J104–J109: choice lists (FrmCHOI), the COBS window offline (FrmCOBS), documents (FrmDOCU), each
-' opened from the main window's toolbar on the tests' copy of the example base.
+' J104–J109: choice lists (FrmCHOI), the COBS window offline and its access key (FrmCOBS), documents
+' (FrmDOCU), each opened from the main window's toolbar on the tests' copy of the example base.
 Imports System.Windows.Forms
 Imports Quavono
 
@@ -97,12 +97,25 @@ Module ChoiCobsDocuTests
         f.Close()
     End Sub
 
-    ' The file dialog of "add a document": the user picks the file and confirms.
-    Private Sub PickFileWhenAsked(file As String)
+    Public Sub TestCobsUnusableKeyIsRefused()
+        Dim key = Path.Combine(Path.GetTempPath(), "fausse_cle.cobs")
+        File.WriteAllText(key, "pas une clé COBS" & vbCrLf)
+        Dim f = OpenCobs()
+        Messages.Clear()
+        PickFileWhenAsked(key, "COBS")
+        UserClick(f.CmdChangeKey)
+        Check(PumpUntil(Function() Messages.Any(Function(m) m.Contains("CmdChangeKey")), 10), "an unusable COBS key file is refused")
+        Check(Not f.TxtKey.Text.Contains("fausse_cle"), "no key is taken")
+        ModStart.cobsKeyFile = ""
+        f.Close()
+    End Sub
+
+    ' A file dialog whose title names what is asked: the user picks the file and confirms.
+    Private Sub PickFileWhenAsked(file As String, title As String)
         Dim t As New Timer With {.Interval = 300}
         AddHandler t.Tick, Sub()
                                For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                   If d.AcceptButton Is Nothing OrElse Not d.Text.Contains("document") Then Continue For
+                                   If d.AcceptButton Is Nothing OrElse Not d.Text.Contains(title) Then Continue For
                                    t.Stop()
                                    For Each c As Control In AllControls(d)
                                        If TypeOf c Is ComboBox AndAlso c.Visible Then c.Text = file
@@ -119,11 +132,11 @@ Module ChoiCobsDocuTests
 
     Public Sub TestDocumentIsAddedEditedOpenedAndDeleted()
         EnsureMain()
-        ' The source whose record is documented, opened as the program opens it.
-        ModStart.fSRCE = New FrmSRCE With {.MdiParent = ModStart.fMDI}
-        ModStart.fSRCE.Show()
-        Check(PumpUntil(Function() ModStart.fSRCE.currentRec IsNot Nothing), "a source is shown")
-        Dim srceID = CInt(ModStart.fSRCE.currentRec("SRCE_ID"))
+        ' The record to document: the source that SOURCES holds as its current record.
+        Dim tSrce As New DataTable
+        ModLib.ActionMakeDataTable(ModStart.dbMain, tSrce, "SRCE_ID,SRCE_NOM", "OBVEVIO_SRCE", "SRCE_ID = 1001", "", 0, False, True)
+        ModStart.fSRCE = New FrmSRCE With {.currentRec = tSrce.Rows(0)}
+        Dim srceID = 1001
         Dim picture = Path.Combine(Path.GetTempPath(), "grenouille_test.jpg")
         Using b As New Drawing.Bitmap(200, 100)
             b.Save(picture, Drawing.Imaging.ImageFormat.Jpeg)
@@ -133,7 +146,7 @@ Module ChoiCobsDocuTests
         Check(PumpUntil(Function() ModStart.fDOCU IsNot Nothing AndAlso ModStart.fDOCU.Visible), "documents window open")
         Dim f = ModStart.fDOCU
         f.CboCateg.Text = "SRCE"
-        PickFileWhenAsked(picture)
+        PickFileWhenAsked(picture, "document")
         UserClick(f.CmdAddNew)
         Check(f.TxiNom.Text = "grenouille_test.jpg", "the chosen file is named")
         f.TxiComment.Text = "Photo de terrain"
@@ -161,7 +174,8 @@ Module ChoiCobsDocuTests
         Check(PumpUntil(Function() Scalar("SELECT COUNT(*) FROM OBVEVIO_DDAT", where) = "0", 10), "the link is deleted")
         Check(f.LblCount.Text = "0 documents", "the list is empty again")
         f.Close()
-        ModStart.fSRCE.Close()
+        ModStart.fSRCE.Dispose()
+        ModStart.fSRCE = Nothing
         Check(ModStart.fDOCU Is Nothing, "documents window closed")
     End Sub
 

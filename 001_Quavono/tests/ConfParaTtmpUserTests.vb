@@ -75,6 +75,23 @@ Module ConfParaTtmpUserTests
         Check(PumpUntil(Function() ModStart.fPARA Is Nothing, 10), "closed")
     End Sub
 
+    ' J52 on the local PostgreSQL base: the same indicators from its observations.
+    Public Sub TestQualityDashboardOnPostgreSQLBase()
+        StartToMain(Path.Combine(ModStart.dataUserFolder, "Ma_Base_PostgreSQL.pgloc"))
+        Try
+            Check(ModStart.dbMain = "PGSQLLOC", "PostgreSQL base")
+            UserClick(ModStart.fMDI.MnuDashboard)
+            Dim para = ModStart.fPARA
+            UserClick(para.CmdRefreshDashB)
+            Dim noTaxon = Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_TAXO_ID IS NULL OR OBSE_TAXO_ID = 0")
+            Check(noTaxon <> "" And para.LblNoTEnr.Text = noTaxon, "observations without taxon: " & para.LblNoTEnr.Text)
+            Check(IsNumeric(para.LblGeodir.Text) Or para.LblGeodir.Text = "-", "direct geolocation rate: " & para.LblGeodir.Text)
+            UserClick(para.CmdCloseDashB)
+        Finally
+            CloseProgram()
+        End Try
+    End Sub
+
     Private Function OpenConf() As FrmCONF
         EnsureMain()
         If ModStart.fCONF Is Nothing Then UserClick(ModStart.fMDI.TooConf)
@@ -189,22 +206,23 @@ Module ConfParaTtmpUserTests
         conf.Close()
     End Sub
 
+    ' The table view of the taxa module on its extract of birds (two taxa in the example reference).
     Private Function OpenTableView() As FrmTTMP
         EnsureMain()
-        If ModStart.fSRCE Is Nothing Then
-            ModStart.fSRCE = New FrmSRCE With {.MdiParent = ModStart.fMDI}
-            ModStart.fSRCE.Show()
-        End If
-        UserClick(ModStart.fSRCE.CmdTtemp)
-        Check(PumpUntil(Function() ModStart.fTTMP IsNot Nothing AndAlso ModStart.fTTMP.DgvTTMP.Visible, 30), "table view shown")
+        If ModStart.fTAXO Is Nothing Then UserClick(ModStart.fMDI.TooTaxo)
+        Check(PumpUntil(Function() ModStart.fTAXO IsNot Nothing AndAlso ModStart.fTAXO.Visible, 30), "taxa module open")
+        ModStart.fTAXO.CboCateg.Text = "Oiseaux"
+        UserClick(ModStart.fTAXO.CmdTtemp)
+        Check(PumpUntil(Function() ModStart.fTTMP IsNot Nothing AndAlso (ModStart.fTTMP.DgvTTMP.Visible Or ModStart.gOKAutoExport), 30), "table view shown")
         Return ModStart.fTTMP
     End Function
 
     ' J119: the current extract of the module as a table.
     Public Sub TestTableViewShowsTheExtract()
         Dim ttmp = OpenTableView()
-        Check(ttmp.DgvTTMP.Rows.Count = ModStart.fSRCE.tName.Rows.Count, "one line a record of the extract")
-        Check(ttmp.DgvTTMP.Columns.Contains("SRCE_ID"), "standard columns")
+        Check(ModStart.fTAXO.tName.Rows.Count = 2 And ttmp.DgvTTMP.Rows.Count = 2, "one line a bird of the extract")
+        Check(ttmp.DgvTTMP.Columns.Contains("TAXO_LATIN_C"), "standard columns")
+        Check(ttmp.DgvTTMP.Rows.Cast(Of DataGridViewRow).Any(Function(r) CStr(r.Cells("TAXO_LATIN_C").Value) = "Turdus merula"), "the birds' names")
         ttmp.Close()
     End Sub
 
@@ -237,8 +255,8 @@ Module ConfParaTtmpUserTests
             Check(PumpUntil(Function() ModStart.fEXPO IsNot Nothing, 10), "export window open")
             UserClick(ModStart.fEXPO.CmdOK)
             Dim lines = IO.File.ReadAllLines(file)
-            Check(lines.Length = 1 + ModStart.fSRCE.tName.Rows.Count, "header and one line a record, old content replaced")
-            Check(lines(0).Contains("SRCE_ID"), "header")
+            Check(lines.Length = 3, "header and one line a bird, old content replaced")
+            Check(lines(0).Contains("TAXO_LATIN_C") And lines.Any(Function(l) l.Contains("Turdus merula")), "header and data")
             ModStart.fEXPO.Close()
             ttmp.Close()
         Finally

@@ -30,11 +30,13 @@ Module MapsGpsTests
         ModStart.ConnectionIsActive = False
     End Sub
 
-    ' Answers the next file dialog of the program with a path, as a user types it and presses the
-    ' dialog's Open/Save button.
+    ' Answers the next file dialog of the program (within a minute) with a path, as a user types it
+    ' and presses the dialog's Open/Save button.
     Sub AnswerFileDialog(path As String)
         Dim t As New Timer With {.Interval = 300}
+        Dim limit = Date.Now.AddMinutes(1)
         AddHandler t.Tick, Sub()
+                               If Date.Now > limit Then t.Stop()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                    If f.GetType().Name <> "DialogForm" Then Continue For
                                    Dim dlg = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
@@ -255,6 +257,40 @@ Module MapsGpsTests
         UserClick(ModStart.fGOOM.CmdSIG)
         ModStart.fGOOM.ChkSiteNearest.Checked = False
         Check(ModStart.chainToWeb.Contains("#ML§Bois§") AndAlso Not ModStart.chainToWeb.Contains("#ML§Mare§"), "only the file's own selection shown: " & ModStart.chainToWeb)
+        CloseMap()
+    End Sub
+
+    ' J115: the current extract of OBSERVATIONS on the map, as markers (superposed observations
+    ' grouped), then grouped by 1 km grid square; "Effacer tout" clears them.
+    Public Sub TestMapExtractWithGridSquares()
+        OpenMapAt("XD43.6301", "XD3.8912")
+        GetType(FrmMDI).GetMethod("OpenObse", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ModStart.fMDI, Nothing)
+        Check(PumpUntil(Function() ModStart.fOBSE IsNot Nothing AndAlso ModStart.fOBSE.tName IsNot Nothing AndAlso ModStart.fOBSE.tName.Rows.Count > 0, 30), "extract of OBSERVATIONS")
+        ModStart.fGOOM.CboMarker.SelectedIndex = 0
+        ModStart.fGOOM.TxtLegend.Text = "Extrait"
+        UserClick(ModStart.fGOOM.CmdObse)
+        Check(ModStart.chainToWeb.Contains("#OB§") AndAlso ModStart.chainToWeb.Contains("§c140707nr§§§LATLON§"), "markers of the extract: " & ModStart.chainToWeb)
+        ModStart.fGOOM.CboSquare.SelectedIndex = 0
+        UserClick(ModStart.fGOOM.CmdSquare)
+        Check(ModStart.chainToWeb.Contains("#SQ§01km") AndAlso ModStart.chainToWeb.Contains(" obs.§c140707nr§"), "grid squares with their counts: " & ModStart.chainToWeb)
+        Check(ModStart.fGOOM.LblNObseSets.Text = "2", "two sets shown")
+        UserClick(ModStart.fGOOM.CmdDelAll)
+        Check(Not ModStart.chainToWeb.Contains("#OB§") AndAlso Not ModStart.chainToWeb.Contains("#SQ§"), "sets erased")
+        ModStart.fOBSE.Close()
+        CloseMap()
+    End Sub
+
+    ' J113 from SITES: its map button opens the map to the right of the window, following its sites.
+    Public Sub TestMapOpensFromSites()
+        EnsureMain()
+        ModStart.ConnectionIsActive = True
+        If ModStart.fGOOM IsNot Nothing Then ModStart.fGOOM.Close()
+        ModStart.fMDI.TooSiteClick()
+        UserClick(ModStart.fSITE.CmdGoom)
+        Check(PumpUntil(Function() ModStart.fGOOM IsNot Nothing AndAlso ModStart.fGOOM.Visible, 20), "map window open")
+        Check(ModStart.gOKGoomSite = "True" AndAlso ModStart.fGOOM.Left = ModStart.fSITE.Width + 4, "map beside SITES, following its sites")
+        Check(ModStart.chainToWeb.StartsWith("TOWEB#"), "map page built")
+        ModStart.fSITE.Close()
         CloseMap()
     End Sub
 

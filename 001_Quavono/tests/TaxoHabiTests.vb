@@ -70,7 +70,6 @@ Module TaxoHabiTests
     ' The taxa window from the main window's toolbar (on the given taxon and category, as another
     ' module asks for it).
     Private Function OpenTaxo(Optional latestID As String = "", Optional latestCategID As String = "") As FrmTAXO
-        EnsureMain()
         If ModStart.fTAXO IsNot Nothing Then ModStart.fTAXO.Close() : Application.DoEvents()
         If latestID <> "" Then
             ModLib.StoreParameter(ModStart.myUserID, "TAXOLatestID", latestID, "")
@@ -92,11 +91,13 @@ Module TaxoHabiTests
         Check(f.currentID = 4117 AndAlso f.TxtLatin.Text = "Turdus merula", "the latest taxon is shown")
         UserClick(f.CmdMovFirst)
         Check(f.currentID = 4001 AndAlso f.TxtLatin.Text = "Erithacus rubecula", "first bird")
+        Check(PumpUntil(Function() f.DboProtect.Text = "1 statut", 10), "its protection status is shown")
         Check(Not Messages.Any(Function(m) m.StartsWith("ERREUR")), "no error")
         f.Close()
     End Sub
 
     Public Sub TestTaxoExtractByCriteria()
+        EnsureMain()
         Dim f = OpenTaxo()
         f.CboCateg.Text = "Oiseaux"
         f.CboExtract.Text = "Saisir critères puis extraire (CRIT)"
@@ -107,6 +108,7 @@ Module TaxoHabiTests
     End Sub
 
     Public Sub TestTaxoSynButtonExtractsDisplayedTaxon()
+        EnsureMain()
         Dim f = OpenTaxo()
         f.CboCateg.Text = "Oiseaux"
         UserClick(f.CmdMovLast)
@@ -118,6 +120,7 @@ Module TaxoHabiTests
     End Sub
 
     Public Sub TestTaxoEditUserData()
+        EnsureMain()
         Dim f = OpenTaxo()
         f.CboCateg.Text = "Oiseaux"
         UserClick(f.CmdMovFirst)
@@ -135,6 +138,7 @@ Module TaxoHabiTests
     End Sub
 
     Public Sub TestTaxoCopyPastePseudoFields()
+        EnsureMain()
         Dim f = OpenTaxo()
         f.CboCateg.Text = "Oiseaux"
         ModLib.ActionNonQuery(ModStart.dbMain, "DELETE FROM OBVEVIO_UDAT", "UDAT_TAXO_ID IN (4001, 4117)", True)
@@ -155,6 +159,7 @@ Module TaxoHabiTests
     End Sub
 
     Public Sub TestTaxoNewTaxonRequestNeedsConnection()
+        EnsureMain()
         Dim f = OpenTaxo()
         Messages.Clear()
         f.CboExtract.Text = "Créer un taxon absent du référentiel, via le GBIF (CREA)"
@@ -201,7 +206,6 @@ Module TaxoHabiTests
     ' The habitats window from the main window's toolbar (on the given habitat, as another module
     ' asks for it).
     Private Function OpenHabi(Optional latestID As String = "") As FrmHABI
-        EnsureMain()
         If ModStart.fHABI IsNot Nothing Then ModStart.fHABI.Close() : Application.DoEvents()
         If latestID <> "" Then
             ModLib.StoreParameter(ModStart.myUserID, "HABILatestID", latestID, "")
@@ -217,6 +221,7 @@ Module TaxoHabiTests
     End Function
 
     Public Sub TestHabiCreateEditAndBrowse()
+        EnsureMain()
         Dim f = OpenHabi()
         Messages.Clear()
         f.CboCateg.Text = "Habitats naturels"
@@ -239,6 +244,7 @@ Module TaxoHabiTests
     End Sub
 
     Public Sub TestHabiExtractMarked()
+        EnsureMain()
         Dim f = OpenHabi()
         f.CboCateg.Text = "Habitats naturels"
         UserClick(f.CmdBack)
@@ -279,6 +285,36 @@ Module TaxoHabiTests
         Check(Messages.Any(Function(m) m.Contains("Il ne s'agit pas d'un habitat mixte")), "a reference habitat is not deleted")
         Check(HabiName(1001) <> "", "and it stays")
         f.Close()
+    End Sub
+
+    ' The same windows on the local PostgreSQL base: the taxa (reference and their marks in
+    ' PPZentadex.mdb), a habitat created, shown, then deleted as a mixed habitat.
+    Public Sub TestTaxoAndHabiOnPostgreSQLBase()
+        ' A new process starts with these tables of the main window's load empty (the base's lists
+        ' are added to them at every load, and the PostgreSQL base was maybe opened before).
+        ModStart.htLIST.Clear()
+        ModStart.htDerivInfo.Clear()
+        StartToMain(Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Zentadex2Data", "Ma_Base_PostgreSQL.pgloc")))
+        Try
+            Check(ModStart.dbMain = "PGSQLLOC", "PostgreSQL base opened")
+            Dim f = OpenTaxo("4001", "100106")
+            Check(f.TxtLatin.Text = "Erithacus rubecula", "the taxon is shown")
+            Check(PumpUntil(Function() f.DboProtect.Text = "1 statut", 10), "with its protection")
+            f.Close()
+            Dim h = OpenHabi()
+            h.CboCateg.Text = "Habitats naturels"
+            UserClick(h.CmdBack)
+            UserClick(h.CmdAddNew)
+            h.TxiNom.Text = "Mégaphorbiaies"
+            UserClick(h.CmdNext)
+            Dim id = h.currentID
+            Check(id > 3000000 AndAlso HabiName(id) = "Mégaphorbiaies" AndAlso h.TxiNom.Text = "Mégaphorbiaies", "the habitat is written and shown")
+            UserClick(h.CmdDeleteHM)
+            Check(HabiName(id) = "", "and deleted")
+            h.Close()
+        Finally
+            CloseProgram()
+        End Try
     End Sub
 
 End Module

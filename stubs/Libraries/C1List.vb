@@ -617,6 +617,9 @@ Namespace Global.C1.Win.C1List
         Public Event SelectedValueChanged As EventHandler
         Public Event FetchRowStyle As FetchRowStyleEventHandler
         Public Event ColFootClick As ColEventHandler
+        ' Texte modifié par la saisie de l'utilisateur (pas par le programme).
+        Public Event Change As EventHandler
+        Private handingFocus As Boolean
 
         Public Sub New()
             editor.BorderStyle = BorderStyle.None
@@ -632,6 +635,8 @@ Namespace Global.C1.Win.C1List
             AddHandler editor.KeyPress, AddressOf EditorKeyPress
             AddHandler editor.KeyDown, AddressOf EditorKeyDown
             AddHandler editor.TextChanged, AddressOf EditorTextChanged
+            ' Le focus est dans la zone d'édition : la quitter, c'est quitter la liste.
+            AddHandler editor.LostFocus, Sub(s, e) OnLostFocus(e)
             AddHandler grid.List.MouseUp, AddressOf ListMouseUp
             AddHandler grid.List.KeyDown, AddressOf ListKeyDown
             AddHandler grid.FetchRowStyle, Sub(s, e) RaiseEvent FetchRowStyle(Me, e)
@@ -831,6 +836,7 @@ Namespace Global.C1.Win.C1List
         ' choisie, la fin de son texte sélectionnée pour être remplacée par la frappe suivante.
         Private Sub EditorTextChanged(sender As Object, e As EventArgs)
             OnTextChanged(e)
+            If Not settingText Then RaiseEvent Change(Me, e)
             If settingText OrElse Not typed Then Return
             typed = False
             If Not AutoCompletion Then Return
@@ -853,7 +859,14 @@ Namespace Global.C1.Win.C1List
 
         Protected Overrides Sub OnGotFocus(e As EventArgs)
             MyBase.OnGotFocus(e)
+            handingFocus = True
             editor.Focus()
+            handingFocus = False
+        End Sub
+
+        ' Le passage du focus à la zone d'édition n'est pas une sortie de la liste.
+        Protected Overrides Sub OnLostFocus(e As EventArgs)
+            If Not handingFocus Then MyBase.OnLostFocus(e)
         End Sub
 
         Protected Overrides Sub OnLayout(e As LayoutEventArgs)

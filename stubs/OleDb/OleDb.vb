@@ -131,7 +131,7 @@ Namespace Global.System.Data.OleDb
 
         Friend Function ExecuteReader(behavior As CommandBehavior) As OleDbDataReader
             Dim cmd As SqliteCommand = Prepared()
-            Return New OleDbDataReader(cmd, cmd.ExecuteReader(behavior))
+            Return New OleDbDataReader(cmd, cmd.ExecuteReader(behavior), behavior)
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
@@ -157,36 +157,54 @@ Namespace Global.System.Data.OleDb
     Public Class OleDbDataReader
         Implements IDisposable
 
-        Private ReadOnly _cmd As SqliteCommand
-        Private ReadOnly _reader As SqliteDataReader
+        ' Jet laisse une autre connexion écrire dans la base pendant une lecture, SQLite non (verrou de
+        ' lecture jusqu'à la fin du parcours) : les lignes sont lues d'emblée et le verrou rendu.
+        Private ReadOnly _rows As New List(Of Object())
+        Private ReadOnly _names As New List(Of String)
+        Private ReadOnly _types As New List(Of String)
+        Private ReadOnly _schema As DataTable
+        Private _pos As Integer = -1
 
-        Friend Sub New(cmd As SqliteCommand, reader As SqliteDataReader)
-            _cmd = cmd
-            _reader = reader
+        Friend Sub New(cmd As SqliteCommand, reader As SqliteDataReader, behavior As CommandBehavior)
+            Do While reader.Read()
+                Dim v(reader.FieldCount - 1) As Object
+                For i As Integer = 0 To reader.FieldCount - 1
+                    v(i) = JetSql.JetValue(reader, i)
+                Next
+                _rows.Add(v)
+            Loop
+            For i As Integer = 0 To reader.FieldCount - 1
+                _names.Add(reader.GetName(i))
+                _types.Add(reader.GetDataTypeName(i))
+            Next
+            If (behavior And CommandBehavior.KeyInfo) <> 0 Then _schema = reader.GetSchemaTable()
+            reader.Close()
+            cmd.Dispose()
         End Sub
 
         Public Function Read() As Boolean
-            Return _reader.Read()
+            _pos += 1
+            Return _pos < _rows.Count
         End Function
 
         Public ReadOnly Property HasRows As Boolean
             Get
-                Return _reader.HasRows
+                Return _rows.Count > 0
             End Get
         End Property
 
         Public ReadOnly Property FieldCount As Integer
             Get
-                Return _reader.FieldCount
+                Return _names.Count
             End Get
         End Property
 
         Public Function GetName(ordinal As Integer) As String
-            Return _reader.GetName(ordinal)
+            Return _names(ordinal)
         End Function
 
         Public Function GetValue(ordinal As Integer) As Object
-            Return JetSql.JetValue(_reader, ordinal)
+            Return _rows(_pos)(ordinal)
         End Function
 
         Public Function GetString(ordinal As Integer) As String
@@ -201,22 +219,20 @@ Namespace Global.System.Data.OleDb
 
         Default Public ReadOnly Property Item(name As String) As Object
             Get
-                Return GetValue(_reader.GetOrdinal(name))
+                Return GetValue(_names.FindIndex(Function(x) String.Equals(x, name, StringComparison.OrdinalIgnoreCase)))
             End Get
         End Property
 
         ' type .NET de la colonne : celui de son type Jet déclaré, Nothing pour une expression
         Friend Function FieldType(ordinal As Integer) As Type
-            Return JetSql.JetType(_reader.GetDataTypeName(ordinal))
+            Return JetSql.JetType(_types(ordinal))
         End Function
 
         Friend Function GetSchemaTable() As DataTable
-            Return _reader.GetSchemaTable()
+            Return _schema
         End Function
 
         Public Sub Close()
-            _reader.Close()
-            _cmd.Dispose()
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose

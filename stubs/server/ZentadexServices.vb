@@ -1,8 +1,8 @@
 ' Remplaçant local du service Web ZentadexServices.Service1 de l'éditeur (WSvc du programme) :
-' registre des identifiants de bases (table BASEIDS de la base orbital), requêtes SQL sur les bases
-' centrales (COBS, orbital) et demandes de création de taxons sur le référentiel maître
-' (OBVEVIO_TAXO de la base cobs), faites sur les bases MariaDB locales. Seules les méthodes que le
-' programme appelle sont là.
+' registre des identifiants de bases (table BASEIDS de la base orbital) et zone de transit entre
+' bases répliquées (TRANSIT), requêtes SQL sur les bases centrales (COBS, orbital) et demandes de
+' création de taxons sur le référentiel maître (OBVEVIO_TAXO de la base cobs), faites sur les bases
+' MariaDB locales. Seules les méthodes que le programme appelle sont là.
 Imports System.Web.Services
 Imports MySql.Data.MySqlClient
 
@@ -125,6 +125,41 @@ Namespace ZentadexServices
                 ExcError = ex.Message
                 Return False
             End Try
+        End Function
+
+        ''' <summary>
+        ''' Lit la zone de transit (TRANSIT de la base orbital) avec la requête Query. DSet comme pour
+        ''' AnySelectQuery.
+        ''' </summary>
+        <WebMethod()>
+        Public Function RecoverFromTransit(ByRef Query As String, ByRef DSet As String, ByRef ExcError As String) As Boolean
+            Return AnySelectQuery("orbital", Query, DSet, ExcError)
+        End Function
+
+        ''' <summary>
+        ''' Dépose dans TRANSIT les enregistrements DValues : des listes de valeurs
+        ''' "(ORI, DES, TAB, NID, TST, REC)", chacune suivie de ¥.
+        ''' </summary>
+        <WebMethod()>
+        Public Function InsertIntoTransit(ByRef DValues As String, ByRef ExcError As String) As Boolean
+            Dim sql As New StringBuilder
+            For Each v As String In DValues.Split(Central.RowSep(0))
+                If v.Trim() <> "" Then sql.Append("INSERT INTO TRANSIT (TRAN_ORI, TRAN_DES, TRAN_TAB, TRAN_NID, TRAN_TST, TRAN_REC) VALUES ").Append(v).Append(Central.RowSep)
+            Next
+            Return MultipleNonQuery("orbital", sql.ToString(), ExcError)
+        End Function
+
+        ''' <summary>
+        ''' Retire de TRANSIT les enregistrements qui répondent à la clause DClause (plusieurs clauses
+        ''' séparées par ¥).
+        ''' </summary>
+        <WebMethod()>
+        Public Function DeleteFromTransit(ByRef DClause As String, ByRef ExcError As String) As Boolean
+            Dim sql As New StringBuilder
+            For Each c As String In DClause.Split(Central.RowSep(0))
+                If c.Trim() <> "" Then sql.Append("DELETE FROM TRANSIT WHERE ").Append(c).Append(Central.RowSep)
+            Next
+            Return MultipleNonQuery("orbital", sql.ToString(), ExcError)
         End Function
 
         ''' <summary>

@@ -1,8 +1,9 @@
 -- Remplaçant local des bases MySQL de l'éditeur : centrale d'observations (cobs : WWW_COBS,
 -- TEMP_LTAXO et le référentiel maître OBVEVIO_TAXO), registre des identifiants de bases
--- (orbital : BASEIDS), et SerenAtlas (atlas : WWW_ATLS, WWW_PARA, lue directement par le
--- programme avec myAtlasConn). Colonnes telles que le SQL du programme les nomme ; types du
--- fichier des types du programme (CoreInit_LOC_MSACCESS*.txt). Rejouable (server-start.sh).
+-- (orbital : BASEIDS, et TRANSIT, la zone de transit entre bases répliquées), et SerenAtlas
+-- (atlas : WWW_ATLS, WWW_PARA, lue directement par le programme avec myAtlasConn). Colonnes telles
+-- que le SQL du programme les nomme ; types du fichier des types du programme
+-- (CoreInit_LOC_MSACCESS*.txt). Rejouable (server-start.sh).
 CREATE DATABASE IF NOT EXISTS cobs CHARACTER SET utf8mb4;
 CREATE DATABASE IF NOT EXISTS orbital CHARACTER SET utf8mb4;
 CREATE DATABASE IF NOT EXISTS atlas CHARACTER SET utf8mb4;
@@ -15,6 +16,9 @@ CREATE TABLE IF NOT EXISTS orbital.BASEIDS (
   BIDS_ID VARCHAR(50) NOT NULL PRIMARY KEY, BIDS_TYPE VARCHAR(10), BIDS_PARENT VARCHAR(50),
   BIDS_KEY TEXT, BIDS_HOSTPFX VARCHAR(255), BIDS_CREA_LICENBR VARCHAR(255),
   BIDS_CREA_LICENOM VARCHAR(255), BIDS_CREA_DATH DATETIME);
+CREATE TABLE IF NOT EXISTS orbital.TRANSIT (
+  TRAN_ORI VARCHAR(50), TRAN_DES VARCHAR(50), TRAN_TAB VARCHAR(50), TRAN_NID BIGINT, TRAN_TST VARCHAR(20),
+  TRAN_REC LONGTEXT);
 
 CREATE TABLE IF NOT EXISTS cobs.WWW_COBS (
   COBS_BASEID VARCHAR(50) NOT NULL, COBS_ID INT NOT NULL, COBS_ORIGID VARCHAR(50), COBS_TAXO_ID INT,

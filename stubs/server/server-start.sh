@@ -69,7 +69,7 @@ asdb env PGOPTIONS="-c client_min_messages=warning" "$pgbin/psql" -h "$pg" -p 54
 mkdir -p "$www"
 cp -r -u "$srv/www/." "$www/"
 mkdir -p "$www/quavonocore/app" "$www/quavonocore/dat" "$www/quavonocore/fwt" "$www/carto" "$www/quavonodocu"
-(cd "$www/quavonocore" && find app dat fwt -maxdepth 1 -type f ! -name filedatetimes.txt \
+(cd "$www/quavonocore" && find app dat fwt -maxdepth 1 -type f ! -name 'filedatetimes.txt*' \
   -printf '%f\t %TY-%Tm-%Td %TH:%TM:%TS\n' | sed 's/\.[0-9]*$//') > "$www/quavonocore/app/filedatetimes.txt.new"
 mv "$www/quavonocore/app/filedatetimes.txt.new" "$www/quavonocore/app/filedatetimes.txt"
 ref=$repo/run/Zentadex2Data/PPZentadex.mdb

@@ -1,0 +1,339 @@
+' J14, J18, J20–J22, J24–J27 (taxonomy caches), J39, J40, J46, J59–J64, J66: the main window's menus for
+' import, data upkeep, diagnostics, base management and the clipboard tools (CCC), run from their menu
+' items on the tests' copy of the example base (J60 on the local PostgreSQL base).
+Imports System.Reflection
+Imports System.Text
+Imports System.Windows.Forms
+Imports Quavono
+
+Module MdiMenuTests
+
+    Private yesTitles As New List(Of String)
+    Private answering As Timer
+
+    ' While a job runs: message boxes whose title is in titles are answered Yes, the others are
+    ' closed (as Program.WatchMessages does, whose timer is paused meanwhile); every text is kept
+    ' in Program.Messages.
+    Private Sub AnswerYes(ParamArray titles() As String)
+        yesTitles = titles.ToList()
+        Dim watch = CType(GetType(Program).GetField("watch", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Timer)
+        If answering Is Nothing Then
+            answering = New Timer With {.Interval = 100}
+            AddHandler answering.Tick, Sub()
+                                           For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                               If f.GetType().Name <> "MessageBoxForm" Then Continue For
+                                               Dim text = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
+                                               Messages.Add(f.Text & ": " & text)
+                                               Console.WriteLine("  [message] " & f.Text & ": " & text)
+                                               If yesTitles.Contains(f.Text) Then f.DialogResult = DialogResult.Yes Else f.Close()
+                                           Next
+                                       End Sub
+        End If
+        watch.Enabled = (titles.Length = 0)
+        answering.Enabled = (titles.Length > 0)
+    End Sub
+
+    ' Answers the next showing of a file dialog of the program with the file path, as a user does.
+    Private Sub AnswerFileDialog(dialog As FileDialog, filePath As String)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               Dim form = CType(GetType(FileDialog).GetField("form", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), Form)
+                               If form Is Nothing OrElse Not form.Visible Then Exit Sub
+                               t.Stop()
+                               CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), ComboBox).Text = filePath
+                               GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, {Nothing, EventArgs.Empty})
+                           End Sub
+        t.Start()
+    End Sub
+
+    Private Function Scalar(sql As String, Optional where As String = "") As String
+        Return ModLib.ActionScalar(ModStart.dbMain, sql, where, True)
+    End Function
+
+    Private Function LastMessage() As String
+        Return If(Messages.Count = 0, "", Messages.Last())
+    End Function
+
+    Private Function DataFolder() As String
+        Return Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Zentadex2Data"))
+    End Function
+
+    ' A protocol choice: the example base has none, and an imported observation needs one.
+    Private Sub EnsureProtocolChoice()
+        If ModLib.ChoiID("PCOLE_", "Observation libre") <> 0 Then Exit Sub
+        ModLib.ActionNonQuery("JETMDB", "INSERT INTO OBVEVIO_CHOI (CHOI_ID, CHOI_NOM, CHOI_LIST_ID, CHOI_ABBR) VALUES (100270, 'Observation libre', 'PCOLE_', 'LIB')", "", True)
+        Dim r = ModStart.tAllChoi.NewRow()
+        r("CHOI_ID") = 100270 : r("CHOI_NOM") = "Observation libre" : r("CHOI_LIST_ID") = "PCOLE_" : r("CHOI_ABBR") = "LIB"
+        ModStart.tAllChoi.Rows.Add(r)
+    End Sub
+
+    Private ReadOnly importHeader As String() = {"OBSE_ID", "OBSE_NOM", "OBSE_TAXO_ID", "OBSE_RELV_ID", "OBSE_SITE_ID", "OBSE_HABI_ID", "OBSE_OBSV_ID", "OBSE_DETM_ID", "OBSE_DATE", "OBSE_NOMBRE", "OBSE_PCOLE_CHOI", "OBSE_CONFID_CHOI", "OBSE_VALIDAT_CHOI"}
+    Private ReadOnly goodLines As String()() = {
+        New String() {"", "Essai import", "Bufo bufo", "1000", "1001", "", "1001", "1001", "15/03/2024", "4", "Observation libre", "Publique", "Validé"},
+        New String() {"", "Essai import", "Rana temporaria", "1000", "1001", "", "1001", "1001", "15/03/2024", "7", "Observation libre", "Publique", "Validé"},
+        New String() {"", "Essai import", "Turdus merula", "1001", "1002", "", "1002", "1002", "16/03/2024", "1", "Observation libre", "Publique", "Validé"}}
+
+    Private Function ImportLines(lines As IEnumerable(Of String())) As List(Of String)
+        Dim l As New List(Of String) From {"ZENTADEX_SHEET_IMPORT", "OBSE", "Essai d'importation de MdiMenuTests", String.Join(vbTab, importHeader), "définitions"}
+        For Each cells In lines
+            l.Add(String.Join(vbTab, cells))
+        Next
+        Return l
+    End Function
+
+    ' J18: a text file with three good lines and one unknown taxon: the import stops, its log names the
+    ' bad line and nothing is written; the same good lines from a workbook (.xlsx) then land.
+    Public Sub TestImportObservationsFromTextAndWorkbook()
+        EnsureMain()
+        EnsureProtocolChoice()
+        Dim before = CInt(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE"))
+        Dim bad = goodLines.ToList()
+        bad.Add(New String() {"", "Essai import", "Taxus inventus", "1000", "1001", "", "1001", "1001", "15/03/2024", "1", "Observation libre", "Publique", "Validé"})
+        Dim txt = Path.Combine(DataFolder(), "Essai_import_obs.txt")
+        File.WriteAllLines(txt, ImportLines(bad), Encoding.UTF8)
+        AnswerYes("CONFIRMATION")
+        AnswerFileDialog(ModStart.fMDI.DiaOpen, txt)
+        UserClick(ModStart.fMDI.MnuImportData)
+        Check(ModStart.fMDI.FraImport.Visible, "import log shown")
+        Check(ModStart.fMDI.RtfLog.Text.Contains("Taxons absents du référentiel") AndAlso ModStart.fMDI.RtfLog.Text.Contains("Ligne 9 > Taxus inventus"), "the bad line is reported in the log")
+        Check(CInt(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE")) = before, "nothing written while a line is wrong")
+
+        Dim xlsx = Path.Combine(DataFolder(), "Essai_import_obs.xlsx")
+        Dim book As New C1.C1Excel.C1XLBook()
+        Dim lines = ImportLines(goodLines)
+        For r = 0 To lines.Count - 1
+            Dim cells = lines(r).Split(CChar(vbTab))
+            For c = 0 To cells.Length - 1
+                book.Sheets(0)(r, c).Value = cells(c)
+            Next
+        Next
+        book.Save(xlsx)
+        AnswerFileDialog(ModStart.fMDI.DiaOpen, xlsx)
+        UserClick(ModStart.fMDI.MnuImportData)
+        AnswerYes()
+        Check(CInt(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE")) = before + 3, "the three good lines landed")
+        Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_NOM = 'Essai import' AND OBSE_TAXO_ID = 4117 AND OBSE_SITE_ID = 1002 AND OBSE_DATE = '20240316'") = "1", "a landed line read back")
+        Check(Not ModStart.fMDI.RtfLog.Text.Contains("Taxus"), "the log is cleared for the new import")
+        Check(File.ReadAllText(Path.Combine(DataFolder(), "LogImport.rtf")).Contains("Essai d'importation"), "log saved to LogImport.rtf")
+        ModStart.fMDI.FraImport.Visible = False
+    End Sub
+
+    ' J24: the geographic tables are emptied and filled again.
+    Public Sub TestGeoTablesRecomputed()
+        EnsureMain()
+        ModLib.ActionNonQuery("JETMDB", "UPDATE TMP_OGLL SET OGLL_LAT = NULL", "", True)
+        UserClick(ModStart.fMDI.MnuGeoLL)
+        Check(LastMessage().Contains("Tables géographiques recalculées"), "done message")
+        Check(Scalar("SELECT COUNT(*) FROM TMP_OGLL") = Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE"), "one row per observation")
+        Check(Scalar("SELECT COUNT(*) FROM TMP_OGLL", "OGLL_LAT IS NULL") = "0", "no empty latitude left")
+        Check(Scalar("SELECT COUNT(*) FROM TMP_SGLL") = Scalar("SELECT COUNT(*) FROM OBVEVIO_SITE"), "one row per site")
+    End Sub
+
+    ' J25: the site tree (ascending chain, the site first) and the relevés' extreme dates.
+    Public Sub TestSiteTreeAndRelevéDatesRecomputed()
+        EnsureMain()
+        ModLib.ActionNonQuery("JETMDB", "UPDATE OBVEVIO_SITE SET SITE_ASCEND_C = ''", "SITE_ID = 1001", True)
+        UserClick(ModStart.fMDI.MnuRefreshSite)
+        Check(Scalar("SELECT SITE_ASCEND_C FROM OBVEVIO_SITE", "SITE_ID = 1001") = "_1001_1000_", "site chain rebuilt")
+        ModLib.ActionNonQuery("JETMDB", "UPDATE OBVEVIO_RELV SET RELV_1DATE_C = NULL, RELV_2DATE_C = NULL", "", True)
+        UserClick(ModStart.fMDI.MnuRefreshRelv)
+        Check(Scalar("SELECT RELV_1DATE_C FROM OBVEVIO_RELV", "RELV_ID = 1000") = Scalar("SELECT MIN(OBSE_DATE) FROM OBVEVIO_OBSE", "OBSE_RELV_ID = 1000"), "first date of relevé 1000")
+        Check(Scalar("SELECT RELV_2DATE_C FROM OBVEVIO_RELV", "RELV_ID = 1000") = Scalar("SELECT MAX(OBSE_DATE) FROM OBVEVIO_OBSE", "OBSE_RELV_ID = 1000"), "last date of relevé 1000")
+    End Sub
+
+    ' J26: the taxonomy caches: normalised Latin names, local taxa, reference buffer, protection lists.
+    Public Sub TestTaxonomyCachesRecomputed()
+        EnsureMain()
+        Dim app = ModStart.appUserFolder
+        ' The reference of the tests' run is shared: its strings are put back at the end.
+        Dim seed As New DataTable
+        ModLib.ActionMakeDataTable("JETMDBTAXO", seed, "TAXO_ID,TAXO_TEMP1,TAXO_TEMP2", "OBVEVIO_TAXO", "", "", 0, False, True)
+        ModLib.ActionNonQuery("JETMDBTAXO", "UPDATE OBVEVIO_TAXO SET TAXO_TEMP2 = 'x'", "TAXO_ID = 212", True)
+        UserClick(ModStart.fMDI.MnuRefreshNormalizedLatin)
+        Check(ModLib.ActionScalar("JETMDBTAXO", "SELECT TAXO_TEMP2 FROM OBVEVIO_TAXO", "TAXO_ID = 212", True) = ModLib.TaxNorm("Bufo bufo", True, False), "normalised Latin name written")
+
+        File.Delete(app & "CoreLocalTaxaBuffer.txt")
+        UserClick(ModStart.fMDI.MnuRefreshLocalTaxa)
+        Check(File.Exists(app & "CoreLocalTaxaBuffer.txt") AndAlso ModStart.tTaxoLoc.Rows.Count > 0, "local taxa buffer written and loaded")
+
+        File.Delete(app & "VertAllTaxo.txt")
+        ModStart.lAllTaxoId.Clear()
+        UserClick(ModStart.fMDI.MnuRefreshRefBuffer)
+        Check(File.Exists(app & "VertAllTaxo.txt") AndAlso ModStart.lAllTaxoId.Contains(212), "reference buffer written and loaded")
+
+        UserClick(ModStart.fMDI.MnuRefreshProtect)
+        Check(ModLib.ActionScalar("JETMDBTAXO", "SELECT TAXO_TEMP1 FROM OBVEVIO_TAXO", "TAXO_ID = 212", True) = "PN", "protection list from the taxon's statuses")
+        Check(ModLib.ActionScalar("JETMDBTAXO", "SELECT COUNT(*) FROM OBVEVIO_TAXO", "TAXO_ID = 60585 AND TAXO_TEMP1 IS NULL", True) = "1", "a taxon without status has none")
+        For Each r As DataRow In seed.Rows
+            ModLib.ActionNonQuery("JETMDBTAXO", "UPDATE OBVEVIO_TAXO SET TAXO_TEMP1 = " & ModLib.SON(ModLib.SnN(r("TAXO_TEMP1"))) & ", TAXO_TEMP2 = " & ModLib.SON(ModLib.SnN(r("TAXO_TEMP2"))), "TAXO_ID = " & r("TAXO_ID").ToString(), True)
+        Next
+    End Sub
+
+    ' J14 and J46 rest on the maker's server: offline, the program says so and changes nothing.
+    Public Sub TestReferenceUpdatesNeedTheServer()
+        EnsureMain()
+        Check(Not ModStart.ConnectionIsActive, "the program runs offline")
+        UserClick(ModStart.fMDI.MnuRefUpdate)
+        Check(LastMessage().Contains("connecté à Internet"), "reference update refused offline")
+        Check(File.Exists(ModStart.appUserFolder & "VertAllTaxo.txt"), "reference buffer kept")
+        Messages.Clear()
+        UserClick(ModStart.fMDI.MnuStatutsNHP)
+        Check(LastMessage().Contains("connecté à Internet"), "bird statuses refused offline")
+    End Sub
+
+    ' Rows of a table in an .mdb file, through the program's Jet stand-in.
+    Private Function CountIn(mdbPath As String, table As String) As Integer
+        Dim cnnType = GetType(ModStart).Assembly.GetType("System.Data.OleDb.OleDbConnection")
+        Dim cmdType = GetType(ModStart).Assembly.GetType("System.Data.OleDb.OleDbCommand")
+        Dim cnn As Object = Activator.CreateInstance(cnnType, {"Provider = Microsoft.Jet.OLEDB.4.0; Data Source = " & mdbPath})
+        cnn.Open()
+        Dim cmd As Object = Activator.CreateInstance(cmdType, {"SELECT COUNT(*) FROM " & table, cnn})
+        CountIn = CInt(cmd.ExecuteScalar())
+        cnn.Close()
+    End Function
+
+    ' J39: the compressed diagnostic copies, full and without the observations.
+    Public Sub TestDiagnosticCopies()
+        EnsureMain()
+        Dim zip = Path.Combine(DataFolder(), "Test_Jobs_diagnostic_sans_obs_" & Now.ToString("yyyyMMdd") & ".zip")
+        UserClick(ModStart.fMDI.MnuDBLight)
+        Check(File.Exists(zip), "light copy zipped in the data folder")
+        Dim unzipped = Path.Combine(Path.GetTempPath(), "j8diag")
+        If Directory.Exists(unzipped) Then Directory.Delete(unzipped, True)
+        Ionic.Zip.ZipFile.Read(zip).ExtractAll(unzipped)
+        Dim mdb = Path.Combine(unzipped, "Test_Jobs_diagnostic_sans_obs.mdb")
+        Check(CountIn(mdb, "OBVEVIO_OBSE") = 0 AndAlso CountIn(mdb, "OBVEVIO_SITE") > 0, "no observation, the rest kept")
+        UserClick(ModStart.fMDI.MnuDBFull)
+        Check(File.Exists(Path.Combine(DataFolder(), "Test_Jobs_diagnostic_" & Now.ToString("yyyyMMdd") & ".zip")), "full copy zipped")
+    End Sub
+
+    ' J40: orphan records and observations whose taxon is not in the reference, listed to the clipboard.
+    Public Sub TestOrphansAndBadTaxaListed()
+        EnsureMain()
+        ModLib.ActionNonQuery("JETMDB", "INSERT INTO OBVEVIO_ODAT (ODAT_OBSE_ID, ODAT_C_LIST_ID, ODAT_CHOI_ID, ODAT_NOM) VALUES (999999, 'O¤DIVERS', 1, 'x')", "", True)
+        UserClick(ModStart.fMDI.MnuOrphans)
+        Check(ModLib.Clipboard_GetText().Contains("ODAT" & vbTab & "999999" & vbTab & "observation absente"), "orphan pseudo-field listed")
+        Check(LastMessage().Contains("orphelin"), "count shown")
+        ModLib.ActionNonQuery("JETMDB", "DELETE FROM OBVEVIO_ODAT", "ODAT_OBSE_ID = 999999", True)
+        ModLib.ActionNonQuery("JETMDB", "UPDATE OBVEVIO_OBSE SET OBSE_TAXO_ID = 9999999", "OBSE_ID = 1001", True)
+        UserClick(ModStart.fMDI.MnuBadTaxo)
+        Check(ModLib.Clipboard_GetText().Contains("1001" & vbTab & "9999999"), "observation with an unknown taxon listed")
+        ModLib.ActionNonQuery("JETMDB", "UPDATE OBVEVIO_OBSE SET OBSE_TAXO_ID = 351", "OBSE_ID = 1001", True)
+    End Sub
+
+    ' J59: the migration panel creates the PostgreSQL tables in a new schema of the local server.
+    Public Sub TestMigrationCreatesPostgreSQLTables()
+        EnsureMain()
+        Dim conn = File.ReadAllText(Path.Combine(DataFolder(), "Ma_Base_PostgreSQL.pgloc")).Trim().Replace("Schema=serenabase;", "Schema=j8_migration;")
+        UserClick(ModStart.fMDI.MnuPGAction)
+        Check(ModStart.fMDI.FraPGAction.Visible, "migration panel shown")
+        ModStart.fMDI.TxtPGAction.Text = "TOUT"
+        ModStart.fMDI.TxtConn.Text = conn
+        UserClick(ModStart.fMDI.CmdPGAction)
+        Check(LastMessage().Contains("Création terminée"), "creation done")
+        Dim pg As Object = ModStart.odbpg
+        pg.Open()
+        Dim cmd As Object = pg.CreateCommand()
+        cmd.CommandText = "SELECT COUNT(*) FROM information_schema.tables WHERE table_schema = 'j8_migration' AND table_name = 'obvevio_obse'"
+        Dim found = CInt(cmd.ExecuteScalar())
+        cmd.CommandText = "DROP SCHEMA j8_migration CASCADE"
+        cmd.ExecuteNonQuery()
+        pg.Close()
+        Check(found = 1, "OBVEVIO_OBSE created in the new schema")
+        ModStart.fMDI.FraPGAction.Visible = False
+    End Sub
+
+    ' J60: the backup of the PostgreSQL base to .gz, a plain dump the conversion to .mdb (J61) reads.
+    Public Sub TestPostgreSQLBackup()
+        StartToMain(Path.Combine(DataFolder(), "Ma_Base_PostgreSQL.pgloc"))
+        Dim gz = Path.Combine(DataFolder(), "Sauvegarde_test_j8.gz")
+        If File.Exists(gz) Then File.Delete(gz)
+        AnswerFileDialog(ModStart.fMDI.DiaSave, gz)
+        UserClick(ModStart.fMDI.MnuSavePostgre)
+        Check(LastMessage().Contains("Base sauvegardée"), "done message")
+        Using s As New Compression.GZipStream(File.OpenRead(gz), Compression.CompressionMode.Decompress), r As New StreamReader(s)
+            Check(r.ReadToEnd().Contains("COPY serenabase.obvevio_obse ("), "dump of the base's tables")
+        End Using
+        CloseProgram()
+    End Sub
+
+    ' J62, J63: site outline colours; the reference COPY file is for PostgreSQL bases only.
+    Public Sub TestSiteColoursAndReferenceFile()
+        EnsureMain()
+        ModLib.ActionNonQuery("JETMDB", "UPDATE OBVEVIO_SITE SET SITE_POLY = 'LATLON43.6 3.8;43.7 3.9', SITE_COULEUR = NULL", "SITE_ID IN (1001, 1002)", True)
+        UserClick(ModStart.fMDI.MnuColorSites)
+        Dim c1 = Scalar("SELECT SITE_COULEUR FROM OBVEVIO_SITE", "SITE_ID = 1001")
+        Dim c2 = Scalar("SELECT SITE_COULEUR FROM OBVEVIO_SITE", "SITE_ID = 1002")
+        Check(c1 <> "" AndAlso c2 <> "" AndAlso c1 <> c2, "two distinct colours")
+        UserClick(ModStart.fMDI.MnuRefPostgreFile)
+        Check(LastMessage().Contains("seulement aux bases de données PostgreSQL"), "refused on an Access base")
+    End Sub
+
+    ' J64: compacting the open base keeps its content and the base stays open.
+    Public Sub TestCompactDatabase()
+        EnsureMain()
+        Dim n = Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE")
+        UserClick(ModStart.fMDI.MnuCompactDB)
+        Check(LastMessage().Contains("Base compactée"), "done message")
+        Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE") = n, "same observations, base reopened")
+    End Sub
+
+    ' J66: every observation gets its UUID (the base needs an identifier).
+    Public Sub TestPopulateUUID()
+        EnsureMain()
+        ModStart.baseID = "TESTJ8"
+        ModLib.ActionNonQuery("JETMDB", "UPDATE OBVEVIO_OBSE SET OBSE_UUID = NULL", "", True)
+        UserClick(ModStart.fMDI.MnuPopulateUUID)
+        ModStart.baseID = ""
+        Check(LastMessage().Contains("UUID manquants ont été générés"), "done message")
+        Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_UUID IS NULL OR OBSE_UUID = ''") = "0", "no observation without UUID")
+        Check(Scalar("SELECT OBSE_UUID FROM OBVEVIO_OBSE", "OBSE_ID = 1000") = ModLib.NewNamespaceUuid(ModStart.gGuidSeed, "Zentadex-TESTJ8-1000", 5).ToString(), "name-based UUID of the base and id")
+    End Sub
+
+    Private Function RunCCC(item As ToolStripItem, input As String) As String
+        Clipboard.SetText(input)
+        UserClick(item)
+        Return ModLib.Clipboard_GetText()
+    End Function
+
+    ' J20: reshaping a table copied to the clipboard.
+    Public Sub TestClipboardReshaping()
+        EnsureMain()
+        Dim m = ModStart.fMDI
+        Check(RunCCC(m.MnuCCCAddHashtag, "pluie" & vbCrLf & "vent") = "#pluie" & vbCrLf & "#vent", "hashtags added")
+        Check(RunCCC(m.MnuCCCLinearize, "12" & vbTab & "15" & vbCrLf & "18") = "12, 15, 18", "table linearised")
+        Check(RunCCC(m.MnuCCCTabularize, "12, 15,18") = "12" & vbCrLf & "15" & vbCrLf & "18", "list put in a column")
+        Check(RunCCC(m.MnuCCCTwoCols, "Bufo" & vbTab & "bufo" & vbCrLf & "Rana" & vbTab & "temporaria") = "Bufo bufo" & vbCrLf & "Rana temporaria", "columns merged")
+        Check(RunCCC(m.MnuCCCDistinct, "a" & vbCrLf & "b" & vbCrLf & "a") = "a" & vbCrLf & "b", "distinct values")
+    End Sub
+
+    ' J21: a pivot table from (row, column, value) lines in a memorised frame; numbers of a cell add up.
+    Public Sub TestClipboardPivot()
+        EnsureMain()
+        Dim m = ModStart.fMDI
+        RunCCC(m.MnuCCCPivotFrame, "Taxon" & vbTab & "2023" & vbTab & "2024" & vbCrLf & "Bufo bufo" & vbCrLf & "Rana temporaria")
+        Dim result = RunCCC(m.MnuCCCPivotData, "Bufo bufo" & vbTab & "2024" & vbTab & "3" & vbCrLf & "Bufo bufo" & vbTab & "2024" & vbTab & "2" & vbCrLf & "Rana temporaria" & vbTab & "2023" & vbTab & "1")
+        Check(result = "Taxon" & vbTab & "2023" & vbTab & "2024" & vbCrLf & "Bufo bufo" & vbTab & vbTab & "5" & vbCrLf & "Rana temporaria" & vbTab & "1" & vbTab, "frame filled")
+    End Sub
+
+    ' J22: the translator, direct and inverse, from a memorised correspondence table.
+    Public Sub TestClipboardTranslator()
+        EnsureMain()
+        Dim m = ModStart.fMDI
+        RunCCC(m.MnuCCCTransData, "Crapaud commun" & vbTab & "Bufo bufo" & vbCrLf & "Merle noir" & vbTab & "Turdus merula")
+        Check(RunCCC(m.MnuCCCTransDirect, "Merle noir" & vbTab & "3" & vbCrLf & "Renard" & vbTab & "1") = "Turdus merula" & vbTab & "3" & vbCrLf & "Renard" & vbTab & "1", "direct translation, unknown kept")
+        Check(LastMessage().Contains("1 valeur traduite"), "count of translations")
+        Check(RunCCC(m.MnuCCCTransInvert, "Bufo bufo") = "Crapaud commun", "inverse translation")
+    End Sub
+
+    ' The harmless mistake: a CCC function run with an empty clipboard says so and changes nothing.
+    Public Sub TestEmptyClipboardIsReported()
+        EnsureMain()
+        Clipboard.Clear()
+        Messages.Clear()
+        UserClick(ModStart.fMDI.MnuCCCDistinct)
+        Check(LastMessage().Contains("Le presse-papier est vide"), "empty clipboard reported")
+        Check(ModLib.Clipboard_GetText() = "", "clipboard left empty")
+    End Sub
+
+End Module
