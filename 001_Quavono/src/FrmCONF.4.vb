@@ -155,7 +155,7 @@ Partial Public Class FrmCONF
     Private Sub CmdNext_Click(sender As Object, e As EventArgs) Handles CmdNext.Click
         Dim sRes As String = ""
         Dim sTrig As String = ShownTrig()
-        Dim sKey, sVals As String
+        Dim sKey As String
         Dim i As Integer
         Try
             Select Case flag
@@ -172,23 +172,20 @@ Partial Public Class FrmCONF
                         MakeItBlink(Me, TxiCase, "Ce cas existe déjà pour cette boîte")
                         Exit Sub
                     End If
-                    sVals = SON(vTabRad) & "," & SON(vBoxName) & "," & TrigValues() & "," & VON(TxiLayout.Text, "M", False, True) & "," & SON(TxiEvent.Text) & "," & SON(sTrig) & "," & SON(TxiTrigobj.Text)
-                    sRes = ActionNonQuery(dbMain, "INSERT INTO SYS_TRIG (T_FORM,T_CONTROL,T_LIST,T_CAPTION,T_TOOLTIP,T_MANDAT,T_DEFAULT,T_INVIS,T_DISABL,T_LAYOUT,T_EVENT,T_TRIGVAL,T_TRIGOBJ) VALUES (" & sVals & ")", "", True)
+                    sRes = ActionNonQueryP(dbMain, "INSERT INTO SYS_TRIG (T_FORM,T_CONTROL,T_LIST,T_CAPTION,T_TOOLTIP,T_MANDAT,T_DEFAULT,T_INVIS,T_DISABL,T_LAYOUT,T_EVENT,T_TRIGVAL,T_TRIGOBJ) VALUES (?,?,?,?,?,?,?,?,?,?,?,?,?)",
+                                           vTabRad, vBoxName, TxiList.Text, TxiCaption.Text, TxiTooltip.Text, TxiMandat.Text, TxiDefault.Text, TxiInvis.Text, TxiDisabl.Text, TxiLayout.Text, TxiEvent.Text, sTrig, TxiTrigobj.Text)
                 Case "EDIT"
                     If TabForm.SelectedIndex = 1 Then
                         sKey = "D_FORM = " & SON(vTabRad) & " AND D_CONTROL = " & SON(vBoxName)
                         If tAllDesc.Select(sKey).Length = 0 Then
-                            sRes = ActionNonQuery(dbMain, "INSERT INTO SYS_DESC (D_FORM,D_CONTROL) VALUES (" & SON(vTabRad) & "," & SON(vBoxName) & ")", "", True)
+                            sRes = ActionNonQueryP(dbMain, "INSERT INTO SYS_DESC (D_FORM,D_CONTROL) VALUES (?,?)", vTabRad, vBoxName)
                         End If
-                        If sRes = "" Then sRes = ActionNonQuery(dbMain, "UPDATE SYS_DESC SET D_FIELD = " & SON(TxiField.Text) & ", D_DEFI = " & VON(TxiDefi.Text, "M") &
-                                                 ", D_PROCESS = " & SON(TxiProcess.Text) & ", D_TAB = " & SON(TxiTab.Text) & ", D_UPDATE = " & SON(TxiUpdate.Text) &
-                                                 ", D_EXTRACT = " & SON(TxiExtract.Text), sKey, True)
+                        If sRes = "" Then sRes = ActionNonQueryP(dbMain, "UPDATE SYS_DESC SET D_FIELD = ?, D_DEFI = ?, D_PROCESS = ?, D_TAB = ?, D_UPDATE = ?, D_EXTRACT = ? WHERE D_FORM = ? AND D_CONTROL = ?",
+                                                 TxiField.Text, TxiDefi.Text, TxiProcess.Text, TxiTab.Text, TxiUpdate.Text, TxiExtract.Text, vTabRad, vBoxName)
                     Else
-                        sRes = ActionNonQuery(dbMain, "UPDATE SYS_TRIG SET T_LIST = " & SON(TxiList.Text) & ", T_CAPTION = " & SON(TxiCaption.Text) &
-                                              ", T_TOOLTIP = " & VON(TxiTooltip.Text, "M") & ", T_MANDAT = " & SON(TxiMandat.Text) & ", T_DEFAULT = " & SON(TxiDefault.Text) &
-                                              ", T_INVIS = " & SON(TxiInvis.Text) & ", T_DISABL = " & SON(TxiDisabl.Text) & ", T_EVENT = " & SON(TxiEvent.Text) &
-                                              ", T_TRIGOBJ = " & SON(TxiTrigobj.Text),
-                                              "T_FORM = " & SON(vTabRad) & " AND T_CONTROL = " & SON(vBoxName) & " AND T_TRIGVAL = " & SON(sTrig), True)
+                        sRes = ActionNonQueryP(dbMain, "UPDATE SYS_TRIG SET T_LIST = ?, T_CAPTION = ?, T_TOOLTIP = ?, T_MANDAT = ?, T_DEFAULT = ?, T_INVIS = ?, T_DISABL = ?, T_EVENT = ?, T_TRIGOBJ = ?" &
+                                              " WHERE T_FORM = ? AND T_CONTROL = ? AND T_TRIGVAL = ?", TxiList.Text, TxiCaption.Text, TxiTooltip.Text, TxiMandat.Text, TxiDefault.Text,
+                                              TxiInvis.Text, TxiDisabl.Text, TxiEvent.Text, TxiTrigobj.Text, vTabRad, vBoxName, sTrig)
                     End If
                 Case Else
                     Exit Sub
@@ -217,14 +214,6 @@ Partial Public Class FrmCONF
     End Function
 
     ''' <summary>
-    ''' T_LIST à T_DISABL, dans l'ordre des colonnes de SYS_TRIG.
-    ''' </summary>
-    Private Function TrigValues() As String
-        Return SON(TxiList.Text) & "," & SON(TxiCaption.Text) & "," & VON(TxiTooltip.Text, "M") & "," & SON(TxiMandat.Text) & "," &
-            SON(TxiDefault.Text) & "," & SON(TxiInvis.Text) & "," & SON(TxiDisabl.Text)
-    End Function
-
-    ''' <summary>
     ''' Supprime le cas affiché ; le cas général (-1) de la boîte reste.
     ''' </summary>
     Private Sub CmdDelete_Click(sender As Object, e As EventArgs) Handles CmdDelete.Click
@@ -240,7 +229,7 @@ Partial Public Class FrmCONF
             Exit Sub
         End If
         If MsgBox("Supprimer le cas " & TxiCase.Text & " de la boîte " & vBoxName & " ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "SUPPRESSION") <> MsgBoxResult.Yes Then Exit Sub
-        sRes = ActionNonQuery(dbMain, "DELETE FROM SYS_TRIG", "T_FORM = " & SON(vTabRad) & " AND T_CONTROL = " & SON(vBoxName) & " AND T_TRIGVAL = " & SON(ShownTrig()), True)
+        sRes = ActionNonQueryP(dbMain, "DELETE FROM SYS_TRIG WHERE T_FORM = ? AND T_CONTROL = ? AND T_TRIGVAL = ?", vTabRad, vBoxName, ShownTrig())
         If sRes <> "" Then
             MsgBox("L'opération a échoué ! " & sRes, MsgBoxStyle.Exclamation, "ERREUR")
             Exit Sub
@@ -366,8 +355,8 @@ Partial Public Class FrmCONF
             sBase = Mid(sTemplate, 1, InStr(sTemplate, "_") - 1)
             If sBase = "PCOLE" Then
                 sErr &= ListAdd(sList, "Protocoles - " & sName, "")
-                sErr &= ActionNonQuery(dbMain, "INSERT INTO OBVEVIO_CHOI (CHOI_NOM,CHOI_LIST_ID,CHOI_ABBR,CHOI_DETAIL,CHOI_CREA_DATH,CHOI_CREA_USER_ID,CHOI_LMOD_DATH,CHOI_LMOD_USER_ID) VALUES (" &
-                                       SON(sDesc) & "," & SON(sList) & "," & SON(s) & "," & VON(sGroup, "M") & "," & VON(Now, "D") & "," & SON(myUserID) & "," & VON(Now, "D") & "," & SON(myUserID) & ")", "", True)
+                sErr &= ActionNonQueryP(dbMain, "INSERT INTO OBVEVIO_CHOI (CHOI_NOM,CHOI_LIST_ID,CHOI_ABBR,CHOI_DETAIL,CHOI_CREA_DATH,CHOI_CREA_USER_ID,CHOI_LMOD_DATH,CHOI_LMOD_USER_ID) VALUES (?,?,?,?,?,?,?,?)",
+                                        sDesc, sList, s, sGroup, Now, myUserID, Now, myUserID)
             Else
                 sErr &= ListAdd(sList, "", sBase)
             End If
@@ -375,8 +364,8 @@ Partial Public Class FrmCONF
         If dtseed IsNot Nothing Then
             sCols = ListOfColumns(dtseed)
             For Each r As DataRow In dtseed.Rows
-                sErr &= ActionNonQuery(dbMain, "INSERT INTO SYS_TRIG (" & sCols & ") VALUES (" &
-                                       String.Join(",", dtseed.Columns.Cast(Of DataColumn).Select(Function(c) VON(Replace(SnN(r(c)), "$$$S$$$", s), If(c.ColumnName = "T_LAYOUT" Or c.ColumnName = "T_TOOLTIP", "M", "S"), False, True))) & ")", "", True)
+                sErr &= ActionNonQueryP(dbMain, "INSERT INTO SYS_TRIG (" & sCols & ") VALUES (" & String.Join(",", dtseed.Columns.Cast(Of DataColumn).Select(Function(c) "?")) & ")",
+                                        dtseed.Columns.Cast(Of DataColumn).Select(Function(c) CObj(Replace(SnN(r(c)), "$$$S$$$", s))).ToArray())
             Next
         End If
         Return sErr
@@ -389,11 +378,10 @@ Partial Public Class FrmCONF
     Private Function ListAdd(sList As String, sNom As String, sBase As String) As String
         Dim sErr As String
         Const sChoiCols As String = "CHOI_NOM,CHOI_CACH,CHOI_ABBR,CHOI_DETAIL,CHOI_FACT,CHOI_SEQU_L,CHOI_PROG,CHOI_COMMENT"
-        If sBase <> "" Then sNom = ActionScalar(dbMain, "SELECT LIST_NOM FROM OBVEVIO_LIST", "LIST_ID = " & SON(sBase), True) & " - " & Mid(sList, Len(sBase) + 5)
-        sErr = ActionNonQuery(dbMain, "INSERT INTO OBVEVIO_LIST (LIST_ID,LIST_NOM,LIST_COMMENT) VALUES (" & SON(sList) & "," & SON(sNom) & "," &
-                              SON(If(InStr(sList, "¤") > 0, "LISTE DE PSEUDO-CHAMPS", "LISTE DE CHOIX")) & ")", "", True)
+        If sBase <> "" Then sNom = ActionScalarP(dbMain, "SELECT LIST_NOM FROM OBVEVIO_LIST WHERE LIST_ID = ?", sBase) & " - " & Mid(sList, Len(sBase) + 5)
+        sErr = ActionNonQueryP(dbMain, "INSERT INTO OBVEVIO_LIST (LIST_ID,LIST_NOM,LIST_COMMENT) VALUES (?,?,?)", sList, sNom, If(InStr(sList, "¤") > 0, "LISTE DE PSEUDO-CHAMPS", "LISTE DE CHOIX"))
         If sErr = "" And sBase <> "" And InStr(sList, "¤") = 0 Then
-            sErr = ActionNonQuery(dbMain, "INSERT INTO OBVEVIO_CHOI (CHOI_LIST_ID," & sChoiCols & ") SELECT " & SON(sList) & "," & sChoiCols & " FROM OBVEVIO_CHOI", "CHOI_LIST_ID = " & SON(sBase), True)
+            sErr = ActionNonQueryP(dbMain, "INSERT INTO OBVEVIO_CHOI (CHOI_LIST_ID," & sChoiCols & ") SELECT ?," & sChoiCols & " FROM OBVEVIO_CHOI WHERE CHOI_LIST_ID = ?", sList, sBase)
         End If
         Return sErr
     End Function
@@ -423,7 +411,7 @@ Partial Public Class FrmCONF
         vSPcole = CboSPcole.Text
         s = "ZZZ" & vSPcole
         spLists = SPcoleLists(s)
-        TxtDesc.Text = ActionScalar(dbMain, "SELECT CHOI_NOM FROM OBVEVIO_CHOI", "CHOI_ABBR = " & SON(s) & " AND CHOI_LIST_ID = " & SON("PCOLE_" & s), True)
+        TxtDesc.Text = ActionScalarP(dbMain, "SELECT CHOI_NOM FROM OBVEVIO_CHOI WHERE CHOI_ABBR = ? AND CHOI_LIST_ID = ?", s, "PCOLE_" & s)
         For Each cbo As ComboBox In {CboLists, CboListsNew, CboLDs, CboLDsNew}
             cbo.Items.Clear()
             cbo.Text = ""
@@ -450,8 +438,8 @@ Partial Public Class FrmCONF
             MakeItBlink(Me, TxtDesc, "La description courte ne peut pas être vide")
             Exit Sub
         End If
-        sRes = ActionNonQuery(dbMain, "UPDATE OBVEVIO_CHOI SET CHOI_NOM = " & SON(Trim(TxtDesc.Text)) & ", CHOI_LMOD_DATH = " & VON(Now, "D") & ", CHOI_LMOD_USER_ID = " & SON(myUserID),
-                              "CHOI_ABBR = " & SON(s) & " AND CHOI_LIST_ID = " & SON("PCOLE_" & s), True)
+        sRes = ActionNonQueryP(dbMain, "UPDATE OBVEVIO_CHOI SET CHOI_NOM = ?, CHOI_LMOD_DATH = ?, CHOI_LMOD_USER_ID = ? WHERE CHOI_ABBR = ? AND CHOI_LIST_ID = ?",
+                               TxtDesc.Text, Now, myUserID, s, "PCOLE_" & s)
         If sRes <> "" Then MsgBox("L'opération a échoué ! " & sRes, MsgBoxStyle.Exclamation, "ERREUR") Else TxtMsg.Text = "Description du superprotocole " & vSPcole & " modifiée"
         ConfReload()
     End Sub
@@ -470,9 +458,8 @@ Partial Public Class FrmCONF
             MouseWait()
             sErr = ListAdd(sList, "", sBase)
             For Each r As DataRow In tAllTrig.Select("T_FORM = 'OBSE' AND T_TRIGVAL = '-1' AND T_LIST = " & SON(sBase))
-                sErr &= ActionNonQuery(dbMain, "INSERT INTO SYS_TRIG (T_FORM,T_CONTROL,T_LIST,T_CAPTION,T_TOOLTIP,T_MANDAT,T_DEFAULT,T_INVIS,T_DISABL,T_EVENT,T_TRIGVAL,T_TRIGOBJ) VALUES ('OBSE'," &
-                                       SON(SnN(r("T_CONTROL"))) & "," & SON(sList) & "," & SON(SnN(r("T_CAPTION"))) & "," & VON(SnN(r("T_TOOLTIP")), "M") & "," & SON(SnN(r("T_MANDAT"))) & "," &
-                                       SON(SnN(r("T_DEFAULT"))) & "," & SON(SnN(r("T_INVIS"))) & "," & SON(SnN(r("T_DISABL"))) & "," & SON(SnN(r("T_EVENT"))) & "," & SON(s) & "," & SON(SnN(r("T_TRIGOBJ"))) & ")", "", True)
+                sErr &= ActionNonQueryP(dbMain, "INSERT INTO SYS_TRIG (T_FORM,T_CONTROL,T_LIST,T_CAPTION,T_TOOLTIP,T_MANDAT,T_DEFAULT,T_INVIS,T_DISABL,T_EVENT,T_TRIGVAL,T_TRIGOBJ) VALUES ('OBSE',?,?,?,?,?,?,?,?,?,?,?)",
+                                        r("T_CONTROL"), sList, r("T_CAPTION"), r("T_TOOLTIP"), r("T_MANDAT"), r("T_DEFAULT"), r("T_INVIS"), r("T_DISABL"), r("T_EVENT"), s, r("T_TRIGOBJ"))
             Next
             ConfReload()
             MouseBack()
@@ -515,7 +502,7 @@ Partial Public Class FrmCONF
         End With
         Try
             MouseWait()
-            sErr = ActionNonQuery(dbMain, "DELETE FROM OBVEVIO_PCOL", "PCOL_FORMUL = " & SON(vSPcole), True)
+            sErr = ActionNonQueryP(dbMain, "DELETE FROM OBVEVIO_PCOL WHERE PCOL_FORMUL = ?", vSPcole)
             For Each sLine As String In File.ReadAllLines(confImportFile, Encoding.UTF8)
                 sVal = Trim(Split(sLine, vbTab)(0))
                 If sVal = "" Then Continue For
@@ -526,8 +513,8 @@ Partial Public Class FrmCONF
                 End If
                 If Not done.Add(lAllTaxoId(i)) Then Continue For
                 n += 1
-                sErr &= ActionNonQuery(dbMain, "INSERT INTO OBVEVIO_PCOL (PCOL_FORMUL,PCOL_TAXO_ID,PCOL_SEQ,PCOL_TAXO_LATIN_C,PCOL_TAXO_VERNACUL) VALUES (" &
-                                       SON(vSPcole) & "," & lAllTaxoId(i).ToString & "," & n.ToString & "," & SON(lAllTaxoLatin(i)) & "," & SON(lAllTaxoVernacul(i)) & ")", "", True)
+                sErr &= ActionNonQueryP(dbMain, "INSERT INTO OBVEVIO_PCOL (PCOL_FORMUL,PCOL_TAXO_ID,PCOL_SEQ,PCOL_TAXO_LATIN_C,PCOL_TAXO_VERNACUL) VALUES (?,?,?,?,?)",
+                                        vSPcole, lAllTaxoId(i), n, lAllTaxoLatin(i), lAllTaxoVernacul(i))
             Next
             MouseBack()
             If sErr <> "" Then MsgBox("L'opération a échoué ! " & sErr, MsgBoxStyle.Exclamation, "ERREUR")
@@ -548,20 +535,22 @@ Partial Public Class FrmCONF
         Dim sName As String = CboSPcole.Text
         Dim s As String = "ZZZ" & sName
         Dim sIn, sErr, n As String
+        Dim lists As List(Of String)
         If sName = "" Then Exit Sub
-        sIn = String.Join(",", SPcoleLists(s).Select(Function(x) SON(x)))
-        If sIn = "" Then sIn = "''"
-        n = ActionScalar(dbMain, "SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_PCOLE_CHOI_ID IN (SELECT CHOI_ID FROM OBVEVIO_CHOI WHERE CHOI_LIST_ID IN (" & sIn & "))", True)
+        lists = SPcoleLists(s)
+        If lists.Count = 0 Then lists.Add("")
+        sIn = String.Join(",", lists.Select(Function(x) "?"))
+        n = ActionScalarP(dbMain, "SELECT COUNT(*) FROM OBVEVIO_OBSE WHERE OBSE_PCOLE_CHOI_ID IN (SELECT CHOI_ID FROM OBVEVIO_CHOI WHERE CHOI_LIST_ID IN (" & sIn & "))", lists.ToArray())
         If Val(n) > 0 Then
             MsgBox(n & " observation(s) utilisent le superprotocole " & sName & " : suppression impossible.", MsgBoxStyle.Exclamation, "SUPPRESSION")
             Exit Sub
         End If
         If MsgBox("Supprimer définitivement le superprotocole " & sName & " (réglages, listes propres, taxons) ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "SUPPRESSION") <> MsgBoxResult.Yes Then Exit Sub
         MouseWait()
-        sErr = ActionNonQuery(dbMain, "DELETE FROM SYS_TRIG", "T_TRIGVAL = " & SON(s), True)
-        sErr &= ActionNonQuery(dbMain, "DELETE FROM OBVEVIO_CHOI", "CHOI_LIST_ID IN (" & sIn & ")", True)
-        sErr &= ActionNonQuery(dbMain, "DELETE FROM OBVEVIO_LIST", "LIST_ID IN (" & sIn & ")", True)
-        sErr &= ActionNonQuery(dbMain, "DELETE FROM OBVEVIO_PCOL", "PCOL_FORMUL = " & SON(sName), True)
+        sErr = ActionNonQueryP(dbMain, "DELETE FROM SYS_TRIG WHERE T_TRIGVAL = ?", s)
+        sErr &= ActionNonQueryP(dbMain, "DELETE FROM OBVEVIO_CHOI WHERE CHOI_LIST_ID IN (" & sIn & ")", lists.ToArray())
+        sErr &= ActionNonQueryP(dbMain, "DELETE FROM OBVEVIO_LIST WHERE LIST_ID IN (" & sIn & ")", lists.ToArray())
+        sErr &= ActionNonQueryP(dbMain, "DELETE FROM OBVEVIO_PCOL WHERE PCOL_FORMUL = ?", sName)
         ConfReload()
         MouseBack()
         If sErr <> "" Then MsgBox("L'opération a échoué ! " & sErr, MsgBoxStyle.Exclamation, "ERREUR") Else TxtMsg.Text = "Superprotocole " & sName & " supprimé"
@@ -576,6 +565,7 @@ Partial Public Class FrmCONF
         Dim s As String = "ZZZ" & sName
         Dim tList, tChoi, tTrig, tPcol As New DataTable
         Dim sIn, sErr As String
+        Dim lists As List(Of String)
         With DiaSave
             .Title = "Exporter le superprotocole " & sName
             .Filter = "Fichiers texte (*.txt)|*.txt"
@@ -583,12 +573,13 @@ Partial Public Class FrmCONF
             If .ShowDialog() <> DialogResult.OK Then Exit Sub
             confExportFile = .FileName
         End With
-        sIn = String.Join(",", SPcoleLists(s).Select(Function(x) SON(x)))
-        If sIn = "" Then sIn = "''"
-        sErr = ActionMakeDataTable(dbMain, tList, "LIST_ID,LIST_NOM,LIST_COMMENT", "OBVEVIO_LIST", "LIST_ID IN (" & sIn & ")", "LIST_ID", 0, False, True)
-        sErr &= ActionMakeDataTable(dbMain, tChoi, "CHOI_NOM,CHOI_CACH,CHOI_LIST_ID,CHOI_ABBR,CHOI_DETAIL,CHOI_FACT,CHOI_SEQU_L,CHOI_PROG,CHOI_COMMENT", "OBVEVIO_CHOI", "CHOI_LIST_ID IN (" & sIn & ")", "CHOI_LIST_ID", 0, False, True)
-        sErr &= ActionMakeDataTable(dbMain, tTrig, ColSeqAll("TRIG"), "SYS_TRIG", "T_TRIGVAL = " & SON(s), "T_FORM,T_CONTROL", 0, False, True)
-        sErr &= ActionMakeDataTable(dbMain, tPcol, "PCOL_FORMUL,PCOL_TAXO_ID,PCOL_SEQ,PCOL_TAXO_LATIN_C,PCOL_TAXO_VERNACUL", "OBVEVIO_PCOL", "PCOL_FORMUL = " & SON(sName), "PCOL_SEQ", 0, False, True)
+        lists = SPcoleLists(s)
+        If lists.Count = 0 Then lists.Add("")
+        sIn = String.Join(",", lists.Select(Function(x) "?"))
+        sErr = ActionMakeDataTableP(dbMain, tList, "SELECT LIST_ID,LIST_NOM,LIST_COMMENT FROM OBVEVIO_LIST WHERE LIST_ID IN (" & sIn & ") ORDER BY LIST_ID", lists.ToArray())
+        sErr &= ActionMakeDataTableP(dbMain, tChoi, "SELECT CHOI_NOM,CHOI_CACH,CHOI_LIST_ID,CHOI_ABBR,CHOI_DETAIL,CHOI_FACT,CHOI_SEQU_L,CHOI_PROG,CHOI_COMMENT FROM OBVEVIO_CHOI WHERE CHOI_LIST_ID IN (" & sIn & ") ORDER BY CHOI_LIST_ID", lists.ToArray())
+        sErr &= ActionMakeDataTableP(dbMain, tTrig, "SELECT " & ColSeqAll("TRIG") & " FROM SYS_TRIG WHERE T_TRIGVAL = ? ORDER BY T_FORM,T_CONTROL", s)
+        sErr &= ActionMakeDataTableP(dbMain, tPcol, "SELECT PCOL_FORMUL,PCOL_TAXO_ID,PCOL_SEQ,PCOL_TAXO_LATIN_C,PCOL_TAXO_VERNACUL FROM OBVEVIO_PCOL WHERE PCOL_FORMUL = ? ORDER BY PCOL_SEQ", sName)
         tList.TableName = "OBVEVIO_LIST" : tChoi.TableName = "OBVEVIO_CHOI" : tTrig.TableName = "SYS_TRIG" : tPcol.TableName = "OBVEVIO_PCOL"
         If sErr = "" Then sErr = ConfWrite(confExportFile, "SUPERPROTOCOLE" & foi & sNewName, {tList, tChoi, tTrig, tPcol}, sName, sNewName)
         If sErr <> "" Then MsgBox("L'opération a échoué ! " & sErr, MsgBoxStyle.Exclamation, "ERREUR") Else TxtMsg.Text = "Superprotocole " & sName & " exporté dans " & confExportFile
@@ -661,7 +652,7 @@ Partial Public Class FrmCONF
             If .ShowDialog() <> DialogResult.OK Then Exit Sub
             confExportFile = .FileName
         End With
-        sErr = ActionMakeDataTable(dbMain, tTrig, ColSeqAll("TRIG"), "SYS_TRIG", "T_FORM = " & SON(ConfFormCode()) & " AND T_TRIGVAL = " & SON(ConfTrigCode()), "T_CONTROL", 0, False, True)
+        sErr = ActionMakeDataTableP(dbMain, tTrig, "SELECT " & ColSeqAll("TRIG") & " FROM SYS_TRIG WHERE T_FORM = ? AND T_TRIGVAL = ? ORDER BY T_CONTROL", ConfFormCode(), ConfTrigCode())
         tTrig.TableName = "SYS_TRIG"
         If sErr = "" Then sErr = ConfWrite(confExportFile, "CONFIGURATION" & foi & ConfFormCode() & foi & ConfTrigCode(), {tTrig}, "", "")
         If sErr <> "" Then MsgBox("L'opération a échoué ! " & sErr, MsgBoxStyle.Exclamation, "ERREUR") Else TxtMsg.Text = tTrig.Rows.Count.ToString & " réglage(s) enregistré(s) dans " & confExportFile
@@ -689,7 +680,7 @@ Partial Public Class FrmCONF
             End If
             MouseWait()
             For Each r As DataRow In tabs(0).Rows
-                sErr &= ActionNonQuery(dbMain, "DELETE FROM SYS_TRIG", "T_FORM = " & SON(SnN(r("T_FORM"))) & " AND T_CONTROL = " & SON(SnN(r("T_CONTROL"))) & " AND T_TRIGVAL = " & SON(SnN(r("T_TRIGVAL"))), True)
+                sErr &= ActionNonQueryP(dbMain, "DELETE FROM SYS_TRIG WHERE T_FORM = ? AND T_CONTROL = ? AND T_TRIGVAL = ?", r("T_FORM"), r("T_CONTROL"), r("T_TRIGVAL"))
             Next
             sErr &= ConfInsert(tabs(0))
             ConfReload()
@@ -766,8 +757,8 @@ Partial Public Class FrmCONF
             sTyp.Add(TypeOfColumn(c.ColumnName))
         Next
         For Each r As DataRow In t.Rows
-            sErr &= ActionNonQuery(dbMain, "INSERT INTO " & t.TableName & " (" & ListOfColumns(t) & ") VALUES (" &
-                                   String.Join(",", t.Columns.Cast(Of DataColumn).Select(Function(c, k) VON(SnN(r(c)), sTyp(k), False, True))) & ")", "", True)
+            sErr &= ActionNonQueryP(dbMain, "INSERT INTO " & t.TableName & " (" & ListOfColumns(t) & ") VALUES (" & String.Join(",", sTyp.Select(Function(x) "?")) & ")",
+                                    t.Columns.Cast(Of DataColumn).Select(Function(c, k) ValueOfType(SnN(r(c)), sTyp(k))).ToArray())
         Next
         Return sErr
     End Function

@@ -27,8 +27,7 @@ Partial Public Class FrmDOCU
     ''' = données Exif), puis rechargement de la liste sur ce lien.
     ''' </summary>
     Public Sub DocuRegister(ByVal sDocuPath As String, ByVal sExif As String)
-        Dim colHD, sNom, sT, SQLWhere, okSql As String
-        Dim args(0 To 9) As String
+        Dim colHD, sNom, okSql As String
         Dim iTabID As Integer
 
         Try
@@ -39,23 +38,11 @@ Partial Public Class FrmDOCU
             If Not IO.File.Exists(BackSlashed(gDocuFolder) & sNom) Then IO.File.Copy(sDocuPath, BackSlashed(gDocuFolder) & sNom)
 
             colHD = "DDAT_TABRAD,DDAT_TAB_ID,DDAT_NOM,DDAT_CATEG,DDAT_PATH,DDAT_COMMENT,DDAT_CREA_DATH,DDAT_CREA_USER_ID,DDAT_LMOD_DATH,DDAT_LMOD_USER_ID"
-            args(0) = SON("OBSE", False)
-            args(1) = AFF(iTabID.ToString)
-            args(2) = AFF(SON(sNom, False))
-            ' La catégorie est l'extension en majuscules : "photo.jpg" donne "JPG".
-            args(3) = AFF(SON(FirstCharOff(UCase(IO.Path.GetExtension(sNom))), False))
-            args(4) = AFF(SON(IO.Path.GetDirectoryName(sDocuPath), False))
-            args(5) = AFF(VON(sExif, "M", False, False))
-            args(6) = AFF(VON(Now, "D", False, False))
-            args(7) = AFF(SON(myUserID, False))
-            args(8) = AFF(VON(Now, "D", False, False))
-            args(9) = AFF(SON(myUserID, False))
-            sT = String.Concat(args)
-
             ' Un lien de même nom pour la même fiche est remplacé.
-            SQLWhere = "DDAT_TABRAD = 'OBSE' AND DDAT_TAB_ID = " & iTabID.ToString & " AND DDAT_NOM = " & SON(sNom, False)
-            okSql = ActionNonQuery(dbMain, "DELETE FROM OBVEVIO_DDAT", SQLWhere, True)
-            okSql = ActionNonQuery(dbMain, "INSERT INTO OBVEVIO_DDAT (" & colHD & ") VALUES (" & Replace(sT, foi, ",") & ")", "", True)
+            okSql = ActionNonQueryP(dbMain, "DELETE FROM OBVEVIO_DDAT WHERE DDAT_TABRAD = 'OBSE' AND DDAT_TAB_ID = ? AND DDAT_NOM = ?", iTabID, sNom)
+            ' La catégorie est l'extension en majuscules : "photo.jpg" donne "JPG".
+            okSql = ActionNonQueryP(dbMain, "INSERT INTO OBVEVIO_DDAT (" & colHD & ") VALUES ('OBSE',?,?,?,?,?,?,?,?,?)", iTabID, sNom, FirstCharOff(UCase(IO.Path.GetExtension(sNom))),
+                                    IO.Path.GetDirectoryName(sDocuPath), sExif, Now, myUserID, Now, myUserID)
 
             ' Initialize resélectionne ce lien.
             currentTabRad = "OBSE"

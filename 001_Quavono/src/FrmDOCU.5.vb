@@ -301,8 +301,7 @@ Partial Public Class FrmDOCU
     ''' lien web) ou la modification (chemin et commentaire) du lien OBVEVIO_DDAT.
     ''' </summary>
     Private Sub CmdNextClick()
-        Dim sNom, sSource, sCateg, sT, colHD, SQLWhere, okSql As String
-        Dim args(0 To 9) As String
+        Dim sNom, sSource, sCateg, colHD, okSql As String
         Try
             Select Case flag
                 Case "ADDNEW"
@@ -330,30 +329,18 @@ Partial Public Class FrmDOCU
                     If IsImageFile(sNom) Then DocuThumbnail(sSource, BackSlashed(gDocuFolder) & "Vignettes\thb_" & Path.ChangeExtension(sNom, Nothing) & ".jpg")
 
                     colHD = "DDAT_TABRAD,DDAT_TAB_ID,DDAT_NOM,DDAT_CATEG,DDAT_PATH,DDAT_COMMENT,DDAT_CREA_DATH,DDAT_CREA_USER_ID,DDAT_LMOD_DATH,DDAT_LMOD_USER_ID"
-                    args(0) = SON(currentTabRad, False)
-                    args(1) = AFF(currentID.ToString)
-                    args(2) = AFF(SON(sNom, False))
-                    args(3) = AFF(SON(sCateg, False))
-                    args(4) = AFF(SON(TxiPath.Text, False))
-                    args(5) = AFF(VON(TxiComment.Text, "M", False, False))
-                    args(6) = AFF(VON(Now, "D", False, False))
-                    args(7) = AFF(SON(myUserID, False))
-                    args(8) = AFF(VON(Now, "D", False, False))
-                    args(9) = AFF(SON(myUserID, False))
-                    sT = String.Concat(args)
                     ' Un lien de même nom pour la même fiche est remplacé.
-                    SQLWhere = "DDAT_TABRAD = " & SON(currentTabRad, False) & " AND DDAT_TAB_ID = " & currentID.ToString & " AND DDAT_NOM = " & SON(sNom, False)
-                    okSql = ActionNonQuery(dbMain, "DELETE FROM OBVEVIO_DDAT", SQLWhere, True)
-                    okSql = ActionNonQuery(dbMain, "INSERT INTO OBVEVIO_DDAT (" & colHD & ") VALUES (" & Replace(sT, foi, ",") & ")", "", True)
+                    okSql = ActionNonQueryP(dbMain, "DELETE FROM OBVEVIO_DDAT WHERE DDAT_TABRAD = ? AND DDAT_TAB_ID = ? AND DDAT_NOM = ?", currentTabRad, currentID, sNom)
+                    okSql = ActionNonQueryP(dbMain, "INSERT INTO OBVEVIO_DDAT (" & colHD & ") VALUES (?,?,?,?,?,?,?,?,?,?)", currentTabRad, currentID, sNom, sCateg, TxiPath.Text,
+                                            TxiComment.Text, Now, myUserID, Now, myUserID)
                     If okSql <> "" Then MsgBox("Erreur création : " & okSql, MsgBoxStyle.Exclamation, "ERREUR") : Exit Sub
 
                     DocuExtract()
                     ShowTxtMsg(Me, "Nouveau lien documentaire créé : " & sNom, False, False)
 
                 Case "EDIT"
-                    SQLWhere = "DDAT_TABRAD = " & SON(TxiTabRad.Text, False) & " AND DDAT_TAB_ID = " & Val(TxiTabID.Text).ToString & " AND DDAT_NOM = " & SON(TxiNom.Text, False)
-                    okSql = ActionNonQuery(dbMain, "UPDATE OBVEVIO_DDAT SET DDAT_PATH = " & SON(TxiPath.Text, False) & ", DDAT_COMMENT = " & VON(TxiComment.Text, "M", False, False) &
-                                           ", DDAT_LMOD_DATH = " & VON(Now, "D", False, False) & ", DDAT_LMOD_USER_ID = " & SON(myUserID, False), SQLWhere, True)
+                    okSql = ActionNonQueryP(dbMain, "UPDATE OBVEVIO_DDAT SET DDAT_PATH = ?, DDAT_COMMENT = ?, DDAT_LMOD_DATH = ?, DDAT_LMOD_USER_ID = ? WHERE DDAT_TABRAD = ? AND DDAT_TAB_ID = ? AND DDAT_NOM = ?",
+                                            TxiPath.Text, TxiComment.Text, Now, myUserID, TxiTabRad.Text, Val(TxiTabID.Text), TxiNom.Text)
                     If okSql <> "" Then MsgBox("Erreur modification : " & okSql, MsgBoxStyle.Exclamation, "ERREUR") : Exit Sub
 
                     currentTabRad = TxiTabRad.Text
@@ -387,13 +374,12 @@ Partial Public Class FrmDOCU
     End Sub
 
     Private Sub CmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdDelete.Click
-        Dim SQLWhere, okSql As String
+        Dim okSql As String
         Try
             MouseWait()
             ' Bouton offert en modification seulement. Seul le lien est supprimé : le fichier peut
             ' servir à d'autres liens.
-            SQLWhere = "DDAT_TABRAD = " & SON(TxiTabRad.Text, False) & " AND DDAT_TAB_ID = " & Val(TxiTabID.Text).ToString & " AND DDAT_NOM = " & SON(TxiNom.Text, False)
-            okSql = ActionNonQuery(dbMain, "DELETE FROM OBVEVIO_DDAT", SQLWhere, True)
+            okSql = ActionNonQueryP(dbMain, "DELETE FROM OBVEVIO_DDAT WHERE DDAT_TABRAD = ? AND DDAT_TAB_ID = ? AND DDAT_NOM = ?", TxiTabRad.Text, Val(TxiTabID.Text), TxiNom.Text)
             If okSql <> "" Then MsgBox("Erreur suppression : " & okSql, MsgBoxStyle.Exclamation, "ERREUR")
             Initialize()
             MouseBack()

@@ -49,7 +49,7 @@ Partial Public Class FrmHABI
             Exit Sub
         End If
         currentID = CInt(Val(sKey))
-        currentName = ActionScalar(dbMain, "SELECT " & nameField & " FROM OBVEVIO_HABI", "HABI_ID = " & currentID.ToString, True)
+        currentName = ActionScalarP(dbMain, "SELECT " & nameField & " FROM OBVEVIO_HABI WHERE HABI_ID = ?", currentID)
         sRet = ActionRestoreDataTable("HABI", "HABI_ID,HABI_CODE,HABI_NOM,HABI_CATEG_CHOI_ID,HABI_PARENT_ID,HABI_SYNONYM_ID,HABI_LMOD_DATH")
         If flag = "ADDNEW" Then
             sRet = "Nouvel habitat créé avec l'identifiant " & currentID.ToString & "..."

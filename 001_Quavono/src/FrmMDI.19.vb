@@ -55,7 +55,7 @@ Partial Public Class FrmMDI
     ''' </summary>
     Private Sub MnuParam_Click(sender As Object, e As EventArgs) Handles MnuParam.Click
         If MsgBox("Tous vos paramètres (préférences, dernières fiches, colonnes ...) vont être remis à leur valeur par défaut. Continuer ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "PARAMETRES") <> MsgBoxResult.Yes Then Exit Sub
-        ParaReset("P_USER_ID = " & SON(myUserID, False))
+        ParaReset("P_USER_ID = ?", myUserID)
     End Sub
 
     ''' <summary>
@@ -74,7 +74,7 @@ Partial Public Class FrmMDI
     ''' Colonnes, largeurs, tri et disposition de la vue en tableau de l'utilisateur remis à défaut.
     ''' </summary>
     Private Sub MnuTtmpCols_Click(sender As Object, e As EventArgs) Handles MnuTtmpCols.Click
-        ParaReset("P_USER_ID = " & SON(myUserID, False) & " AND (P_PARAM_ID LIKE '%TTMPSeq' OR P_PARAM_ID LIKE '%TTMPWidths' OR P_PARAM_ID LIKE '%TTMPSort' OR P_PARAM_ID = 'TTMPLayout')")
+        ParaReset("P_USER_ID = ? AND (P_PARAM_ID LIKE '%TTMPSeq' OR P_PARAM_ID LIKE '%TTMPWidths' OR P_PARAM_ID LIKE '%TTMPSort' OR P_PARAM_ID = 'TTMPLayout')", myUserID)
     End Sub
 
     ''' <summary>
@@ -84,12 +84,12 @@ Partial Public Class FrmMDI
         ParaReset("(P_USER_ID NOT IN (SELECT USER_ID FROM OBVEVIO_USER) AND P_USER_ID <> 'system') OR P_NOM IS NULL OR P_NOM = ''")
     End Sub
 
-    Private Sub ParaReset(sWhere As String)
+    Private Sub ParaReset(sWhere As String, ParamArray theValues() As Object)
         Dim sRes As String
         Dim tPara As New DataTable
         Try
             MouseWait()
-            sRes = ActionNonQuery(dbMain, "DELETE FROM SYS_PARA", sWhere, True)
+            sRes = ActionNonQueryP(dbMain, "DELETE FROM SYS_PARA" & AddWhere(sWhere), theValues)
             ' Relecture du cache lu par FetchParameter2.
             If sRes = "" Then sRes = ActionMakeDataTable(dbMain, tPara, ColSeqAll("PARA"), "SYS_PARA", "", "", 0, False, True)
             If sRes = "" Then dAllPara = New DataView(tPara, "", "P_USER_ID,P_PARAM_ID", DataViewRowState.CurrentRows)

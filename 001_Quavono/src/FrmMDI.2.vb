@@ -52,7 +52,7 @@ Partial Public Class FrmMDI
 #Enable Warning BC42105 ' La fonction ne retourne pas une valeur sur tous les chemins de code
 
 #Disable Warning BC42105 ' La fonction ne retourne pas une valeur sur tous les chemins de code
-            If Not Directory.Exists("C:\Serenomad") Then
+            If Not Directory.Exists(appUserFolder & "..\..\Serenomad") Then
                 MnuSerenomadLinkID.Visible = False
                 MnuSerenomadDataConfig.Visible = False
                 MnuSerenomadConfig.Visible = False
@@ -1770,11 +1770,11 @@ Partial Public Class FrmMDI
             ' Both a connection and the C:\Serenomad folder are needed to look for pending
             ' Serenomad imports.
             If ConnectionIsActive _
-            And Directory.Exists("C:\Serenomad") Then
+            And Directory.Exists(appUserFolder & "..\..\Serenomad") Then
                 tempstr2 = ""
                 PerformanceRecord("début recherche observations Serenomad à importer")
                 MDIMsg("Recherche des données Serenomad à importer ...", "")
-                importFilePath = "C:\Serenomad\DataImport\" & gSerenomadLinkID & "-Serenomad_DataImport.txt"
+                importFilePath = appUserFolder & "..\..\Serenomad\DataImport\" & gSerenomadLinkID & "-Serenomad_DataImport.txt"
                 tempstr = SSHDownloadFile(myVPSConn, importFilePath, myVPSvarwww & "/serenomad/dataimport")
                 If tempstr = "" Then
                     MouseWait()

@@ -147,7 +147,7 @@ Partial Public Class FrmMDI
         MDIMsg("Recalcul des dates extrêmes des relevés ...", "")
         sRet = ActionMakeDataTable2(dbMain, dt, "SELECT OBSE_RELV_ID, MIN(OBSE_DATE), MAX(OBSE_DATE) FROM OBVEVIO_OBSE WHERE OBSE_RELV_ID > 0 GROUP BY OBSE_RELV_ID", True)
         For Each aRow As DataRow In dt.Rows
-            If sRet = "" Then sRet = ParamNonQuery(dbMain, "UPDATE OBVEVIO_RELV SET RELV_1DATE_C = ?, RELV_2DATE_C = ? WHERE RELV_ID = ?", SnN(aRow(1)), SnN(aRow(2)), LnN(aRow(0)))
+            If sRet = "" Then sRet = ActionNonQueryP(dbMain, "UPDATE OBVEVIO_RELV SET RELV_1DATE_C = ?, RELV_2DATE_C = ? WHERE RELV_ID = ?", SnN(aRow(1)), SnN(aRow(2)), LnN(aRow(0)))
             n += 1
         Next
         MDIMsg("", "")
@@ -207,7 +207,7 @@ Partial Public Class FrmMDI
         Next
         If sRet = "" Then sRet = ActionNonQuery(dbTaxo, "UPDATE OBVEVIO_TAXO SET TAXO_TEMP1 = NULL", "NOT TAXO_TEMP1 IS NULL", True)
         For Each aPair As KeyValuePair(Of Integer, String) In htProt
-            If sRet = "" Then sRet = ParamNonQuery(dbTaxo, "UPDATE OBVEVIO_TAXO SET TAXO_TEMP1 = ? WHERE TAXO_ID = ?", aPair.Value, aPair.Key)
+            If sRet = "" Then sRet = ActionNonQueryP(dbTaxo, "UPDATE OBVEVIO_TAXO SET TAXO_TEMP1 = ? WHERE TAXO_ID = ?", aPair.Value, aPair.Key)
         Next
         MDIMsg("", "")
         MouseBack()
@@ -217,38 +217,6 @@ Partial Public Class FrmMDI
             MsgBox("Listes de protections recalculées pour " & SiPl(htProt.Count, "taxon", "taxons", True), MsgBoxStyle.Information, "INFO")
         End If
     End Sub
-
-    ''' <summary>
-    ''' Exécute sSql, dont les valeurs sont des paramètres ? liés dans l'ordre, sur la base dbSys.
-    ''' </summary>
-    Private Function ParamNonQuery(ByVal dbSys As String, ByVal sSql As String, ParamArray theValues() As Object) As String
-        Dim k As Integer
-        Try
-            If dbSys Like "PGSQL*" Then
-                ReOpenNpgsql(If(dbSys Like "*TAXO", "serenarefe", gPgSchema))
-                Using cmd As New Npgsql.NpgsqlCommand("", odbpg)
-                    For i As Integer = 0 To theValues.Length - 1
-                        k = InStr(sSql, "?")
-                        sSql = Mid(sSql, 1, k - 1) & "@p" & i.ToString & Mid(sSql, k + 1)
-                        cmd.Parameters.AddWithValue("p" & i.ToString, theValues(i))
-                    Next
-                    cmd.CommandText = sSql
-                    cmd.ExecuteNonQuery()
-                End Using
-            Else
-                Using cmd As New OleDb.OleDbCommand(sSql, If(dbSys = "JETMDBTAXO", odbjTaxo, odbj))
-                    For Each aValue As Object In theValues
-                        cmd.Parameters.AddWithValue("@p", aValue)
-                    Next
-                    cmd.ExecuteNonQuery()
-                End Using
-            End If
-            Return ""
-        Catch ex As Exception
-            exMsg = ErrExplain("FrmMDI ParamNonQuery", ex.Message, ex.StackTrace, "")
-            Return "Erreur dans ParamNonQuery : " & exMsg
-        End Try
-    End Function
 
 #End Region
 

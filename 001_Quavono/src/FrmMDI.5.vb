@@ -85,14 +85,14 @@ Partial Public Class FrmMDI 'MDI = Multiple Document Interface, donc fenêtre pa
         MDIMsg("Récupération des photos prises avec Serenomad", "")
 
         'on rapatrie du VPS toutes les photos Serenomad qui viennent juste d'être prises par l'observateur
-        fscSerenomad = SSHDownloadDirForLinkID(myVPSConn, "C:\Serenomad\DataPhoto", myVPSvarwww & "/serenomad/dataphoto")
+        fscSerenomad = SSHDownloadDirForLinkID(myVPSConn, appUserFolder & "..\..\Serenomad\DataPhoto", myVPSvarwww & "/serenomad/dataphoto")
         ' SSHDownloadDirForLinkID returns an empty string on success and an error text otherwise.
         If fscSerenomad <> "" Then
             MsgBox("Erreur dans la récupération des photos !" & vbCrLf & fscSerenomad, MsgBoxStyle.Exclamation, "ERREUR")
         Else
             MDIMsg("Les photos prises avec Serenomad ont été récupérées", "")
             'on supprime sur le VPS les photos qui viennent d'être récupérées, afin qu'au prochain tour on ne les récupère pas à nouveau si elles viennent à être prises (normalement non !)
-            For Each fscFile In IO.Directory.GetFiles("C:\Serenomad\DataPhoto\", "*.jpg")
+            For Each fscFile In IO.Directory.GetFiles(appUserFolder & "..\..\Serenomad\DataPhoto\", "*.jpg")
                 fscFN = Path.GetFileName(fscFile)
                 SSHDeleteFileForLinkID(myVPSConn, fscFN, myVPSvarwww & "/serenomad/dataphoto")
             Next
@@ -129,7 +129,7 @@ Partial Public Class FrmMDI 'MDI = Multiple Document Interface, donc fenêtre pa
         myObseSub = IO.File.ReadAllText(appUserFolder & "temp$obsedump.txt")
 
         'renommage du fichier récupéré
-        fscFile2 = "C:\Serenomad\DataImport\temp$Book_import.txt"
+        fscFile2 = appUserFolder & "..\..\Serenomad\DataImport\temp$Book_import.txt"
 
 
         Using srLect As New StreamReader(importFilePath, System.Text.Encoding.UTF8)
@@ -195,7 +195,7 @@ Partial Public Class FrmMDI 'MDI = Multiple Document Interface, donc fenêtre pa
             Else
                 'on n'a pas pu importer 
                 '='''''''''''''''''''''
-                fscFile3 = "C:\Serenomad\DataImport\ImportErroné.txt"
+                fscFile3 = appUserFolder & "..\..\Serenomad\DataImport\ImportErroné.txt"
                 ' The purged file is copied under a fixed name so it can be imported by hand. Any
                 ' earlier copy is overwritten.
                 FileCopy(fscFile2, fscFile3)

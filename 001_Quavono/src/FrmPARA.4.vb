@@ -5,7 +5,8 @@ Partial Public Class FrmPARA
 
     ''' <summary>
     ''' gParamSwitch choisit le cadre montré : PREFER (préférences de l'utilisateur, en deux moitiés
-    ''' que CmdElse alterne), ADMIN (paramètres de la base) ou DASHBOARD (tableau de bord qualité).
+    ''' que CmdElse alterne), ADMIN (paramètres de la base), DASHBOARD (tableau de bord qualité) ou
+    ''' MISSING (données non transmises par une base subordonnée).
     ''' FraAdmin et FraDashboard sont posés dans FraPrefer : ils sont ramenés en haut à gauche et
     ''' la fenêtre prend leur taille.
     ''' </summary>
@@ -36,6 +37,16 @@ Partial Public Class FrmPARA
                     FraDashboard.BringToFront()
                     Me.ClientSize = FraDashboard.Size
                     gEventQuidTag = "DASHBOARD"
+                Case "MISSING"
+                    ' Seul le contrôle d'une base subordonnée, posé dans FraDashboard
+                    FraAdmin.Visible = False
+                    FraDashboard.Location = New Point(0, 0)
+                    FraDashboard.BringToFront()
+                    FraMissing.Location = New Point(0, 0)
+                    FraMissing.BringToFront()
+                    Me.ClientSize = FraMissing.Size
+                    SlavesList()
+                    gEventQuidTag = "REPLICATION"
                 Case Else
                     FraAdmin.Visible = False
                     FraDashboard.Visible = False

@@ -90,7 +90,7 @@ Partial Public Class FrmTAXO
 
                             TxtMsg.Text = "Recherche du nom canonique du GBIF présentant la meilleure correspondance et ne correspondant à aucun taxon déjà présent dans le référentiel ..."
                             gnRank = "species"
-                            curName = GetWebData("http://api.gbif.org/v1/" & gnRank & "/match?name=" & Replace(cand, " ", "%20"), "")
+                            curName = GetWebData(serverHttp & "/v1/" & gnRank & "/match?name=" & Replace(cand, " ", "%20"), "")
 
                             rowcount = 1
                             canonName = ""

@@ -127,7 +127,7 @@ GT_NextRecord:
 
             ' lire le tableau de configuration s'il existe
             titre = "Serenomad (appareil mobile Android)Then"
-            fn = "C:\Serenomad\" & gSerenomadLinkID & "-Serenomad_DataConfig.xls"
+            fn = appUserFolder & "..\..\Serenomad\" & gSerenomadLinkID & "-Serenomad_DataConfig.xls"
 
             If File.Exists(fn) Then
                 xlb.Load(fn) : xs = xlb.Sheets(0) : ok = True

@@ -66,7 +66,7 @@ Partial Module ModLib
 
         'lecture du DataConfigFile
         Try
-            sConf = "C:\Serenomad\" & gSerenomadLinkID & "-Serenomad_DataConfig.xls"
+            sConf = appUserFolder & "..\..\Serenomad\" & gSerenomadLinkID & "-Serenomad_DataConfig.xls"
 
             If File.Exists(sConf) Then
 

@@ -419,7 +419,7 @@ Partial Module ModLib
                 Thread.Sleep(1000)
             End If
 
-            sTpFolder = "C:\tempmapcorrect"
+            sTpFolder = appUserFolder & "..\..\tempmapcorrect"
             ' Expected layout is C:\tempmapcorrect\<any>\<zoom folder>\<tiles>.
             For Each subfold In Directory.GetDirectories(sTpFolder)
                 For Each subZfold In Directory.GetDirectories(subfold)

@@ -396,7 +396,7 @@ Partial Module ModLib
 		parts = boxes.Length
 		ActionString = "species"
 		' Spaces become %20 in the match query.
-		results = GetWebData("http://api.gbif.org/v1/" + ActionString + "/match?name=" + Replace(post, " ", "%20"), "")
+		results = GetWebData(serverHttp & "/v1/" + ActionString + "/match?name=" + Replace(post, " ", "%20"), "")
 		i1 = 1
 		idkey = ""
 		post = TagParsing(results, "speciesKey" + Chr(34) + ":", ",", i1, pos, False, irow)

@@ -218,10 +218,10 @@ Partial Module ModLib
                     sList = ""
                     Dim dvChoi As New DataView(tAllChoi, "CHOI_ID = " & iChoi.ToString, "", DataViewRowState.CurrentRows)
                     If dvChoi.Count > 0 Then sList = SnN(dvChoi(0)("CHOI_LIST_ID"))
-                    sErr = ActionNonQuery(dbMain, "DELETE FROM OBVEVIO_" & sTabRad2, sTabRad2 & "_" & sRad & "_ID = " & Format(Val(theKeyValue), "") & " AND " & sTabRad2 & "_CHOI_ID = " & iChoi.ToString, True)
+                    sErr = ActionNonQueryP(dbMain, "DELETE FROM OBVEVIO_" & sTabRad2 & " WHERE " & sTabRad2 & "_" & sRad & "_ID = ? AND " & sTabRad2 & "_CHOI_ID = ?", Val(theKeyValue), iChoi)
                     If sErr = "" And sVal <> "" Then
-                        sErr = ActionNonQuery(dbMain, "INSERT INTO OBVEVIO_" & sTabRad2 & " (" & sTabRad2 & "_" & sRad & "_ID," & sTabRad2 & "_C_LIST_ID," & sTabRad2 & "_CHOI_ID," & sTabRad2 & "_NOM) VALUES (" _
-                                              & Format(Val(theKeyValue), "") & "," & SON(sList) & "," & iChoi.ToString & "," & VON(sVal, "S255") & ")", "", True)
+                        sErr = ActionNonQueryP(dbMain, "INSERT INTO OBVEVIO_" & sTabRad2 & " (" & sTabRad2 & "_" & sRad & "_ID," & sTabRad2 & "_C_LIST_ID," & sTabRad2 & "_CHOI_ID," & sTabRad2 & "_NOM) VALUES (?,?,?,?)",
+                                               Val(theKeyValue), sList, iChoi, sVal)
                     End If
                     If sErr <> "" Then Return sErr
                 Next

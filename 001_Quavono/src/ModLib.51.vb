@@ -21,7 +21,7 @@ Partial Module ModLib
         Dim sCols(), sVals(), sTyp() As String
         Dim bNever() As Boolean
         Dim nTables, nRows, iSize As Integer
-        Dim sbb As New StringBuilder
+        Dim lMarks As New List(Of String), lVals As New List(Of Object)
         sErr = ""
         Try
             Using sr As New StreamReader(theFile, Encoding.UTF8)
@@ -36,25 +36,22 @@ Partial Module ModLib
                     ReDim sTyp(sCols.Length - 1) : ReDim bNever(sCols.Length - 1)
                     For c As Integer = 0 To sCols.Length - 1
                         sTyp(c) = TypeOfColumn(sCols(c), iSize, "System.String")
-                        If sTyp(c) = "S" Then sTyp(c) = "S" & iSize.ToString
                         bNever(c) = IsAmong(sCols(c), gListOfNeverNulls)
                     Next
                     MDIMsg("Table " & sTable, "")
-                    sbb.Clear()
                     For r As Integer = 1 To nRows
                         sVals = Split(sr.ReadLine(), foi)
-                        sbb.Append("INSERT INTO " & sTable & " (" & Join(sCols, ",") & ") VALUES (")
+                        lMarks.Clear() : lVals.Clear()
                         For c As Integer = 0 To sCols.Length - 1
-                            If c > 0 Then sbb.Append(",")
-                            If c < sVals.Length Then sbb.Append(VON(sVals(c), sTyp(c), bNever(c))) Else sbb.Append("NULL")
+                            ' Champ jamais nul et vide : ''
+                            If c < sVals.Length AndAlso bNever(c) AndAlso Trim(sVals(c)) = "" Then
+                                lMarks.Add("''")
+                            Else
+                                lMarks.Add("?") : lVals.Add(If(c < sVals.Length, ValueOfType(sVals(c), sTyp(c)), Nothing))
+                            End If
                         Next
-                        sbb.Append(")" & Chr(165))
-                        ' Envoi par lots de 1000 lignes
-                        If r Mod 1000 = 0 Or r = nRows Then
-                            sRet = ActionMultipleNonQuery(dbMain, sbb.ToString, True)
-                            If sRet <> "" Then sErr = sErr & sTable & " : " & sRet & vbCrLf
-                            sbb.Clear()
-                        End If
+                        sRet = ActionNonQueryP(dbMain, "INSERT INTO " & sTable & " (" & Join(sCols, ",") & ") VALUES (" & Join(lMarks.ToArray(), ",") & ")", lVals.ToArray())
+                        If sRet <> "" Then sErr = sErr & sTable & " : " & sRet & vbCrLf
                     Next
                 Next
             End Using
@@ -482,12 +479,13 @@ Partial Module ModLib
 
 #Region "Taxons"
 
-    ' Lignes de la référence taxonomique (dbTaxo) dont theField est dans theValues (littéraux SQL), par lots
+    ' Lignes de la référence taxonomique (dbTaxo) dont theField est dans theValues, par lots
     Private Function TaxaQuery(ByVal theCols As String, ByVal theField As String, ByVal theValues As List(Of String)) As DataTable
         Dim dtAll As New DataTable, dtPart As New DataTable
         Dim sRet As String
         For i As Integer = 0 To theValues.Count - 1 Step 500
-            sRet = ActionMakeDataTable(dbTaxo, dtPart, theCols, "OBVEVIO_TAXO", theField & " IN (" & String.Join(",", theValues.GetRange(i, Math.Min(500, theValues.Count - i))) & ")", "TAXO_ID", 0, False, True)
+            Dim lPart As List(Of String) = theValues.GetRange(i, Math.Min(500, theValues.Count - i))
+            sRet = ActionMakeDataTableP(dbTaxo, dtPart, "SELECT " & theCols & " FROM OBVEVIO_TAXO WHERE " & theField & " IN (" & String.Join(",", lPart.Select(Function(x) "?")) & ") ORDER BY TAXO_ID", lPart.ToArray())
             If sRet <> "" Then MDIMsg(sRet, "") Else dtAll.Merge(dtPart)
         Next
         Return dtAll
@@ -603,7 +601,7 @@ Partial Module ModLib
                     If IsInteger(s) Then
                         If Not lIds.Contains(s) Then lIds.Add(s)
                     ElseIf s <> "" Then
-                        lNames.Add(SON(s))
+                        lNames.Add(s)
                     End If
                 Next
             End If
@@ -681,7 +679,7 @@ Partial Module ModLib
                 Loop
                 sOld = SnN(aRow("SITE_ASCEND_C"))
                 If sChain <> sOld And (theFlag Or sOld = "") Then
-                    sRet = ActionNonQuery(dbMain, "UPDATE OBVEVIO_SITE SET SITE_ASCEND_C = " & SON(sChain, False), "SITE_ID = " & LnN(aRow("SITE_ID")).ToString, True)
+                    sRet = ActionNonQueryP(dbMain, "UPDATE OBVEVIO_SITE SET SITE_ASCEND_C = ? WHERE SITE_ID = ?", sChain, LnN(aRow("SITE_ID")))
                 End If
             Next
             MouseBack()
@@ -775,7 +773,7 @@ Partial Module ModLib
         Dim sQuery, sDSet, sErr, sRad, sRet, sTst As String
         Dim aFields(), sCols(), sVals(), sTyp() As String
         Dim iSize, nDone As Integer
-        Dim sb As StringBuilder
+        Dim lMarks As New List(Of String), lVals As New List(Of Object)
         Try
             sDSet = "" : sErr = "" : sTst = "" : nDone = 0
             sQuery = "SELECT TRAN_TAB,TRAN_NID,TRAN_TST,TRAN_REC FROM TRANSIT WHERE TRAN_DES = " & SON(baseID, True) & " ORDER BY TRAN_TST"
@@ -792,15 +790,18 @@ Partial Module ModLib
                 sVals = Split(aFields(3), foi)
                 If sCols.Length < 2 Or sVals.Length <> sCols.Length Then Continue For
                 ReDim sTyp(sCols.Length - 1)
-                sb = New StringBuilder
+                lMarks.Clear() : lVals.Clear()
                 For c As Integer = 0 To sCols.Length - 1
                     sTyp(c) = TypeOfColumn(sCols(c), iSize, "System.String")
-                    If sTyp(c) = "S" Then sTyp(c) = "S" & iSize.ToString
-                    If c > 0 Then sb.Append(",")
-                    sb.Append(VON(sVals(c), sTyp(c), IsAmong(sCols(c), gListOfNeverNulls)))
+                    ' Champ jamais nul et vide : ''
+                    If IsAmong(sCols(c), gListOfNeverNulls) And Trim(sVals(c)) = "" Then
+                        lMarks.Add("''")
+                    Else
+                        lMarks.Add("?") : lVals.Add(ValueOfType(sVals(c), sTyp(c)))
+                    End If
                 Next
-                sRet = ActionNonQuery(dbMain, "DELETE FROM OBVEVIO_" & sRad, sRad & "_ID = " & Format(Val(aFields(1)), "0"), True)
-                sRet = ActionNonQuery(dbMain, "INSERT INTO OBVEVIO_" & sRad & " (" & Join(sCols, ",") & ") VALUES (" & sb.ToString & ")", "", True)
+                sRet = ActionNonQueryP(dbMain, "DELETE FROM OBVEVIO_" & sRad & " WHERE " & sRad & "_ID = ?", Val(aFields(1)))
+                sRet = ActionNonQueryP(dbMain, "INSERT INTO OBVEVIO_" & sRad & " (" & Join(sCols, ",") & ") VALUES (" & Join(lMarks.ToArray(), ",") & ")", lVals.ToArray())
                 If sRet = "" Then
                     If Not IsAmong(sRad, gRecupTabRad) Then gRecupTabRad = gRecupTabRad & "," & sRad
                     nDone += 1

@@ -229,8 +229,9 @@ Module MdiMenuTests
         Check(ModStart.fMDI.FraPGAction.Visible, "migration panel shown")
         ModStart.fMDI.TxtPGAction.Text = "TOUT"
         ModStart.fMDI.TxtConn.Text = conn
+        Messages.Clear()
         UserClick(ModStart.fMDI.CmdPGAction)
-        Check(LastMessage().Contains("Création terminée"), "creation done")
+        Check(Messages.Exists(Function(m) m.Contains("Création terminée")), "creation done")
         Dim pg As Object = ModStart.odbpg
         pg.Open()
         Dim cmd As Object = pg.CreateCommand()

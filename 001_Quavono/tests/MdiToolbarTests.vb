@@ -95,6 +95,9 @@ Module MdiToolbarTests
         File.Delete(done)
         File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo ok > '" & done & "'" & vbLf)
         Process.Start("chmod", "+x '" & script & "'").WaitForExit()
+        ' The dialog opens in the script's folder (Mono's dialog can lock up while making
+        ' thumbnails of the images of another folder).
+        ModStart.fMDI.DiaOpen.InitialDirectory = folder
         ModStart.fMDI.DiaOpen.Title = "Lancer une commande externe"
         ChooseFile(ModStart.fMDI.DiaOpen, script)
         UserClick(ModStart.fMDI.MnuCommand)

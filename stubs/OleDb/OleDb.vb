@@ -256,6 +256,10 @@ Namespace Global.System.Data.OleDb
             _select = New OleDbCommand(selectCommandText, selectConnection)
         End Sub
 
+        Public Sub New(selectCommand As OleDbCommand)
+            _select = selectCommand
+        End Sub
+
         ''' <summary>
         ''' Ajoute les lignes de la requête à la table (colonnes créées au besoin, typées comme Jet).
         ''' </summary>
