@@ -27,7 +27,7 @@ Partial Public Class FrmMDI
             MsgBox("Vous devez être connecté à Internet pour utiliser cette fonctionnalité !", MsgBoxStyle.Exclamation, "ERREUR")
             Return ""
         End If
-        sID = UCase(Trim(InputBox("Saisissez l'identifiant mnémonique : 12 caractères au plus, uniquement A-Z, 0-9 ou '_', majuscule au début (ex. BOISNOIR)", theTitle, "")))
+        sID = UCase(Trim(InputBox("Identifiant mnémonique (ex. BOISNOIR) :", theTitle, "")))
         If sID = "" Then
             MsgBox("Opération annulée !", vbInformation, "ANNULATION")
             Return ""
@@ -454,7 +454,8 @@ Partial Public Class FrmMDI
             Threading.Thread.Sleep(20)
         Loop
         MouseBack()
-        MsgBox("Service Web PgService : " & (Split(Clipboard_GetText(), vbLf).Length - 1).ToString & " ligne(s) lue(s), dans le presse-papier" & vbCrLf & "Téléchargement : " & gDownloadSpeed, MsgBoxStyle.Information, "TEST DU SERVICE WEB")
+        ' La feuille : la ligne des noms de colonnes puis une ligne par ligne lue
+        MsgBox("Service Web PgService : " & (Split(Clipboard_GetText().TrimEnd(ControlChars.Cr, ControlChars.Lf), vbLf).Length - 1).ToString & " ligne(s) lue(s), dans le presse-papier" & vbCrLf & "Téléchargement : " & gDownloadSpeed, MsgBoxStyle.Information, "TEST DU SERVICE WEB")
     End Sub
 
 #End Region

@@ -422,6 +422,8 @@ Partial Public Class FrmOBSE
         sLinks = ActionScalar(dbMain,
                               "SELECT T_LAYOUT FROM SYS_TRIG ",
                               "T_FORM = 'OBSE' AND T_CONTROL = '_Canevas' AND T_TRIGVAL = '" & Replace(sGPe, "'", "''") & "'", True)
+        ' Sans canevas propre au supergroupe, le formulaire est disposé selon le canevas par défaut.
+        If sLinks = "" Then sLinks = ActionScalar(dbMain, "SELECT T_LAYOUT FROM SYS_TRIG ", "T_FORM = 'OBSE' AND T_CONTROL = '_Canevas' AND T_TRIGVAL = '-1'", True)
 
         tCanv = New DataTable
         Try

@@ -188,12 +188,14 @@ Partial Public Class FrmOBSE
             flag = "ADDNEW"
             ControlsAddNewEdit()
 
-            TaxoInitialize()
+            ' TaxoInitialize en dernier : il rend les événements des listes, qui sinon prendraient la
+            ' première ligne de chaque liste rechargée au lieu de la donnée présélectionnée.
             RelvInitialize()
             SiteInitialize()
             HabiInitialize()
             ObsvInitialize()
             DetmInitialize()
+            TaxoInitialize()
 
             DbuTaxo.Focus()
             blockedEvent = False

@@ -134,12 +134,14 @@ Partial Public Class FrmOBSE
             PrepareForEdit(Me, Fra0, flag, scaleF)
             ControlsAddNewEdit()
 
-            TaxoInitialize()
+            ' TaxoInitialize en dernier : il rend les événements des listes, qui sinon prendraient la
+            ' première ligne de chaque liste rechargée au lieu de la donnée présélectionnée.
             RelvInitialize()
             SiteInitialize()
             HabiInitialize()
             ObsvInitialize()
             DetmInitialize()
+            TaxoInitialize()
 
             ' Les coordonnées au début de la modification (comparées à l'enregistrement).
             currentLocation = TxiLat.Text & TxiLon.Text & TxiCar.Text
@@ -366,7 +368,7 @@ Partial Public Class FrmOBSE
         Catch ex As Exception
             exMsg = ErrExplain("FrmOBSE CmdBioSearch", ex.Message, ex.StackTrace, url)
             If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
-            MsgBox("Erreur dans CmdBioSearch : " & exMsg & vbCrLf & url, MsgBoxStyle.Exclamation, "ERREUR")
+            MsgBox("Erreur dans CmdBioSearch : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
         End Try
     End Sub
 
@@ -427,23 +429,19 @@ Partial Public Class FrmOBSE
     End Sub
 
     Private Sub CmdSave_Click(sender As Object, e As EventArgs) Handles CmdSave.Click
-        Dim sTrigVal, chainLay, chainCols, chainValues, theResult As String
+        Dim sTrigVal, sResult As String
         Try
             MouseWait()
             FraDragDestroy()
             CanvasCapture()
-            ' Une ligne de canevas par supergroupe : créée si absente, sinon remplacée (comme
-            ' BackToDefaultCanvas).
+            ' Une ligne de canevas par supergroupe : créée si absente, sinon remplacée.
             sTrigVal = CanvasTrigVal()
-            theResult = ""
-            chainLay = "T_FORM = 'OBSE' AND T_CONTROL = '_Canevas' AND T_TRIGVAL = '" & Replace(sTrigVal, "'", "''") & "'"
-            chainCols = "T_FORM,T_CONTROL,T_TRIGVAL"
-            chainValues = SON("OBSE", False) & AFF(SON("_Canevas", False)) & AFF(SON(sTrigVal, False))
-            If Val(ActionScalar(dbMain, "SELECT COUNT(*) FROM SYS_TRIG ", chainLay, True)) = 0 Then
-                ActionInsertOld(dbMain, "SYS_TRIG", chainCols, chainValues, "T_LAYOUT", VON(newCanvas, "M", False, True), theResult, True)
+            If Val(ActionScalarP(dbMain, "SELECT COUNT(*) FROM SYS_TRIG WHERE T_FORM = 'OBSE' AND T_CONTROL = '_Canevas' AND T_TRIGVAL = ?", sTrigVal)) = 0 Then
+                sResult = ActionNonQueryP(dbMain, "INSERT INTO SYS_TRIG (T_FORM, T_CONTROL, T_TRIGVAL, T_LAYOUT) VALUES ('OBSE', '_Canevas', ?, ?)", sTrigVal, newCanvas)
             Else
-                ActionUpdate(dbMain, "SYS_TRIG", chainCols, chainValues, "T_LAYOUT", VON(newCanvas, "M", False, True), "", theResult, True)
+                sResult = ActionNonQueryP(dbMain, "UPDATE SYS_TRIG SET T_LAYOUT = ? WHERE T_FORM = 'OBSE' AND T_CONTROL = '_Canevas' AND T_TRIGVAL = ?", newCanvas, sTrigVal)
             End If
+            If sResult <> "" Then MsgBox(sResult, MsgBoxStyle.Exclamation, "ERREUR")
             DragBoardClose()
             MouseBack()
         Catch ex As Exception

@@ -61,6 +61,7 @@ Partial Class FrmOBSE
         Me.CmdDrag = New System.Windows.Forms.Button()
         Me.FraHide = New System.Windows.Forms.Panel()
         Me.LblSGroup2 = New System.Windows.Forms.Label()
+        Me.LblID2 = New System.Windows.Forms.Label()
         Me.CmdMinus = New System.Windows.Forms.Button()
         Me.CmdPlus = New System.Windows.Forms.Button()
         Me.PicTaxo = New System.Windows.Forms.PictureBox()
@@ -137,7 +138,6 @@ Partial Class FrmOBSE
         Me.LblRelv = New System.Windows.Forms.Label()
         Me.DbuRelv = New C1.Win.C1List.C1Combo()
         Me.TxtRelv = New System.Windows.Forms.TextBox()
-        Me.LblID2 = New System.Windows.Forms.Label()
         Me.TxiNom = New System.Windows.Forms.TextBox()
         Me.LblDate = New System.Windows.Forms.Label()
         Me.TxiDate = New System.Windows.Forms.TextBox()
@@ -812,6 +812,7 @@ Partial Class FrmOBSE
         '
         Me.FraHide.BackColor = System.Drawing.Color.FromArgb(CType(CType(210, Byte), Integer), CType(CType(240, Byte), Integer), CType(CType(195, Byte), Integer))
         Me.FraHide.Controls.Add(Me.LblSGroup2)
+        Me.FraHide.Controls.Add(Me.LblID2)
         Me.FraHide.Controls.Add(Me.CmdMinus)
         Me.FraHide.Controls.Add(Me.CmdPlus)
         Me.FraHide.Controls.Add(Me.PicTaxo)
@@ -827,6 +828,14 @@ Partial Class FrmOBSE
         Me.LblSGroup2.Location = New System.Drawing.Point(4, 8)
         Me.LblSGroup2.Name = "LblSGroup2"
         Me.LblSGroup2.Size = New System.Drawing.Size(66, 20)
+        '
+        'LblID2
+        '
+        Me.LblID2.BackColor = System.Drawing.Color.Transparent
+        Me.LblID2.ForeColor = System.Drawing.Color.Green
+        Me.LblID2.Location = New System.Drawing.Point(4, 354)
+        Me.LblID2.Name = "LblID2"
+        Me.LblID2.Size = New System.Drawing.Size(66, 17)
         '
         'CmdMinus
         '
@@ -967,9 +976,9 @@ Partial Class FrmOBSE
         'CmdCancelR
         '
         Me.CmdCancelR.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.CmdCancelR.Location = New System.Drawing.Point(484, 22)
+        Me.CmdCancelR.Location = New System.Drawing.Point(484, 21)
         Me.CmdCancelR.Name = "CmdCancelR"
-        Me.CmdCancelR.Size = New System.Drawing.Size(160, 22)
+        Me.CmdCancelR.Size = New System.Drawing.Size(160, 24)
         Me.CmdCancelR.Text = "Annuler les répétitions"
         '
         'FraCalendar
@@ -1326,7 +1335,6 @@ Partial Class FrmOBSE
         Me.Fra0.Controls.Add(Me.LblRelv)
         Me.Fra0.Controls.Add(Me.DbuRelv)
         Me.Fra0.Controls.Add(Me.TxtRelv)
-        Me.Fra0.Controls.Add(Me.LblID2)
         Me.Fra0.Controls.Add(Me.TxiNom)
         Me.Fra0.Controls.Add(Me.LblDate)
         Me.Fra0.Controls.Add(Me.TxiDate)
@@ -1452,6 +1460,7 @@ Partial Class FrmOBSE
         Me.TxtTaxoCateg.BackColor = System.Drawing.Color.White
         Me.TxtTaxoCateg.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtTaxoCateg.Multiline = True
+        Me.TxtTaxoCateg.WordWrap = False
         Me.TxtTaxoCateg.Location = New System.Drawing.Point(116, 8)
         Me.TxtTaxoCateg.Name = "TxtTaxoCateg"
         Me.TxtTaxoCateg.Size = New System.Drawing.Size(200, 20)
@@ -1494,6 +1503,7 @@ Partial Class FrmOBSE
         Me.TxtTaxo.BackColor = System.Drawing.Color.White
         Me.TxtTaxo.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtTaxo.Multiline = True
+        Me.TxtTaxo.WordWrap = False
         Me.TxtTaxo.Location = New System.Drawing.Point(116, 32)
         Me.TxtTaxo.Name = "TxtTaxo"
         Me.TxtTaxo.Size = New System.Drawing.Size(320, 20)
@@ -1533,6 +1543,7 @@ Partial Class FrmOBSE
         Me.TxtVernacul.BackColor = System.Drawing.Color.White
         Me.TxtVernacul.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtVernacul.Multiline = True
+        Me.TxtVernacul.WordWrap = False
         Me.TxtVernacul.Location = New System.Drawing.Point(116, 56)
         Me.TxtVernacul.Name = "TxtVernacul"
         Me.TxtVernacul.Size = New System.Drawing.Size(320, 20)
@@ -1603,17 +1614,10 @@ Partial Class FrmOBSE
         Me.TxtRelv.BackColor = System.Drawing.Color.White
         Me.TxtRelv.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtRelv.Multiline = True
+        Me.TxtRelv.WordWrap = False
         Me.TxtRelv.Location = New System.Drawing.Point(116, 104)
         Me.TxtRelv.Name = "TxtRelv"
         Me.TxtRelv.Size = New System.Drawing.Size(200, 20)
-        '
-        'LblID2
-        '
-        Me.LblID2.BackColor = System.Drawing.Color.Transparent
-        Me.LblID2.Location = New System.Drawing.Point(330, 106)
-        Me.LblID2.Name = "LblID2"
-        Me.LblID2.Size = New System.Drawing.Size(104, 17)
-        Me.LblID2.Text = "Repère"
         '
         'TxiNom
         '
@@ -1621,6 +1625,7 @@ Partial Class FrmOBSE
         Me.TxiNom.BackColor = System.Drawing.Color.White
         Me.TxiNom.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxiNom.Multiline = True
+        Me.TxiNom.WordWrap = False
         Me.TxiNom.Location = New System.Drawing.Point(438, 104)
         Me.TxiNom.Name = "TxiNom"
         Me.TxiNom.Size = New System.Drawing.Size(198, 20)
@@ -1639,6 +1644,7 @@ Partial Class FrmOBSE
         Me.TxiDate.BackColor = System.Drawing.Color.White
         Me.TxiDate.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxiDate.Multiline = True
+        Me.TxiDate.WordWrap = False
         Me.TxiDate.Location = New System.Drawing.Point(116, 128)
         Me.TxiDate.Name = "TxiDate"
         Me.TxiDate.Size = New System.Drawing.Size(90, 20)
@@ -1657,6 +1663,7 @@ Partial Class FrmOBSE
         Me.TxiTime.BackColor = System.Drawing.Color.White
         Me.TxiTime.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxiTime.Multiline = True
+        Me.TxiTime.WordWrap = False
         Me.TxiTime.Location = New System.Drawing.Point(266, 128)
         Me.TxiTime.Name = "TxiTime"
         Me.TxiTime.Size = New System.Drawing.Size(70, 20)
@@ -1667,6 +1674,7 @@ Partial Class FrmOBSE
         Me.TxiDur.BackColor = System.Drawing.Color.White
         Me.TxiDur.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxiDur.Multiline = True
+        Me.TxiDur.WordWrap = False
         Me.TxiDur.Location = New System.Drawing.Point(340, 128)
         Me.TxiDur.Name = "TxiDur"
         Me.TxiDur.Size = New System.Drawing.Size(60, 20)
@@ -1709,6 +1717,7 @@ Partial Class FrmOBSE
         Me.TxtObsv.BackColor = System.Drawing.Color.White
         Me.TxtObsv.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtObsv.Multiline = True
+        Me.TxtObsv.WordWrap = False
         Me.TxtObsv.Location = New System.Drawing.Point(116, 152)
         Me.TxtObsv.Name = "TxtObsv"
         Me.TxtObsv.Size = New System.Drawing.Size(200, 20)
@@ -1729,6 +1738,7 @@ Partial Class FrmOBSE
         Me.TxtDetm.BackColor = System.Drawing.Color.White
         Me.TxtDetm.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtDetm.Multiline = True
+        Me.TxtDetm.WordWrap = False
         Me.TxtDetm.Location = New System.Drawing.Point(438, 152)
         Me.TxtDetm.Name = "TxtDetm"
         Me.TxtDetm.Size = New System.Drawing.Size(198, 20)
@@ -1785,6 +1795,7 @@ Partial Class FrmOBSE
         Me.TxtSite.BackColor = System.Drawing.Color.White
         Me.TxtSite.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtSite.Multiline = True
+        Me.TxtSite.WordWrap = False
         Me.TxtSite.Location = New System.Drawing.Point(116, 200)
         Me.TxtSite.Name = "TxtSite"
         Me.TxtSite.Size = New System.Drawing.Size(180, 20)
@@ -1795,6 +1806,7 @@ Partial Class FrmOBSE
         Me.TxtSiteCateg.BackColor = System.Drawing.Color.White
         Me.TxtSiteCateg.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtSiteCateg.Multiline = True
+        Me.TxtSiteCateg.WordWrap = False
         Me.TxtSiteCateg.Location = New System.Drawing.Point(300, 200)
         Me.TxtSiteCateg.Name = "TxtSiteCateg"
         Me.TxtSiteCateg.Size = New System.Drawing.Size(86, 20)
@@ -1813,6 +1825,7 @@ Partial Class FrmOBSE
         Me.TxtCommune.BackColor = System.Drawing.Color.White
         Me.TxtCommune.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtCommune.Multiline = True
+        Me.TxtCommune.WordWrap = False
         Me.TxtCommune.Location = New System.Drawing.Point(458, 200)
         Me.TxtCommune.Name = "TxtCommune"
         Me.TxtCommune.Size = New System.Drawing.Size(178, 20)
@@ -1831,6 +1844,7 @@ Partial Class FrmOBSE
         Me.TxiLat.BackColor = System.Drawing.Color.White
         Me.TxiLat.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxiLat.Multiline = True
+        Me.TxiLat.WordWrap = False
         Me.TxiLat.Location = New System.Drawing.Point(116, 224)
         Me.TxiLat.Name = "TxiLat"
         Me.TxiLat.Size = New System.Drawing.Size(90, 20)
@@ -1841,6 +1855,7 @@ Partial Class FrmOBSE
         Me.TxiLon.BackColor = System.Drawing.Color.White
         Me.TxiLon.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxiLon.Multiline = True
+        Me.TxiLon.WordWrap = False
         Me.TxiLon.Location = New System.Drawing.Point(210, 224)
         Me.TxiLon.Name = "TxiLon"
         Me.TxiLon.Size = New System.Drawing.Size(90, 20)
@@ -1851,6 +1866,7 @@ Partial Class FrmOBSE
         Me.TxiCar.BackColor = System.Drawing.Color.White
         Me.TxiCar.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxiCar.Multiline = True
+        Me.TxiCar.WordWrap = False
         Me.TxiCar.Location = New System.Drawing.Point(304, 224)
         Me.TxiCar.Name = "TxiCar"
         Me.TxiCar.Size = New System.Drawing.Size(110, 20)
@@ -1861,6 +1877,7 @@ Partial Class FrmOBSE
         Me.TxiDatum.BackColor = System.Drawing.Color.White
         Me.TxiDatum.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxiDatum.Multiline = True
+        Me.TxiDatum.WordWrap = False
         Me.TxiDatum.Location = New System.Drawing.Point(418, 224)
         Me.TxiDatum.Name = "TxiDatum"
         Me.TxiDatum.Size = New System.Drawing.Size(60, 20)
@@ -1880,6 +1897,7 @@ Partial Class FrmOBSE
         Me.TxtZP.BackColor = System.Drawing.Color.White
         Me.TxtZP.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtZP.Multiline = True
+        Me.TxtZP.WordWrap = False
         Me.TxtZP.Location = New System.Drawing.Point(528, 224)
         Me.TxtZP.Name = "TxtZP"
         Me.TxtZP.Size = New System.Drawing.Size(108, 20)
@@ -1899,6 +1917,7 @@ Partial Class FrmOBSE
         Me.TxiPlace.BackColor = System.Drawing.Color.White
         Me.TxiPlace.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxiPlace.Multiline = True
+        Me.TxiPlace.WordWrap = False
         Me.TxiPlace.Location = New System.Drawing.Point(116, 248)
         Me.TxiPlace.Name = "TxiPlace"
         Me.TxiPlace.Size = New System.Drawing.Size(170, 20)
@@ -1917,6 +1936,7 @@ Partial Class FrmOBSE
         Me.TxiWaypoint.BackColor = System.Drawing.Color.White
         Me.TxiWaypoint.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxiWaypoint.Multiline = True
+        Me.TxiWaypoint.WordWrap = False
         Me.TxiWaypoint.Location = New System.Drawing.Point(360, 248)
         Me.TxiWaypoint.Name = "TxiWaypoint"
         Me.TxiWaypoint.Size = New System.Drawing.Size(90, 20)
@@ -1946,6 +1966,7 @@ Partial Class FrmOBSE
         Me.TxiNombre.BackColor = System.Drawing.Color.White
         Me.TxiNombre.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxiNombre.Multiline = True
+        Me.TxiNombre.WordWrap = False
         Me.TxiNombre.Location = New System.Drawing.Point(116, 272)
         Me.TxiNombre.Name = "TxiNombre"
         Me.TxiNombre.Size = New System.Drawing.Size(70, 20)
@@ -2027,6 +2048,7 @@ Partial Class FrmOBSE
         Me.TxtID.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtID.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.TxtID.Multiline = True
+        Me.TxtID.WordWrap = False
         Me.TxtID.Location = New System.Drawing.Point(116, 392)
         Me.TxtID.Name = "TxtID"
         Me.TxtID.Size = New System.Drawing.Size(100, 20)
@@ -2046,6 +2068,7 @@ Partial Class FrmOBSE
         Me.TxtReplDatH.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtReplDatH.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.TxtReplDatH.Multiline = True
+        Me.TxtReplDatH.WordWrap = False
         Me.TxtReplDatH.Location = New System.Drawing.Point(286, 392)
         Me.TxtReplDatH.Name = "TxtReplDatH"
         Me.TxtReplDatH.Size = New System.Drawing.Size(120, 20)
@@ -2057,6 +2080,7 @@ Partial Class FrmOBSE
         Me.TxtReplOrig.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtReplOrig.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.TxtReplOrig.Multiline = True
+        Me.TxtReplOrig.WordWrap = False
         Me.TxtReplOrig.Location = New System.Drawing.Point(410, 392)
         Me.TxtReplOrig.Name = "TxtReplOrig"
         Me.TxtReplOrig.Size = New System.Drawing.Size(226, 20)
@@ -2076,6 +2100,7 @@ Partial Class FrmOBSE
         Me.TxtCreaDatH.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtCreaDatH.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.TxtCreaDatH.Multiline = True
+        Me.TxtCreaDatH.WordWrap = False
         Me.TxtCreaDatH.Location = New System.Drawing.Point(116, 416)
         Me.TxtCreaDatH.Name = "TxtCreaDatH"
         Me.TxtCreaDatH.Size = New System.Drawing.Size(120, 20)
@@ -2087,6 +2112,7 @@ Partial Class FrmOBSE
         Me.TxtCreaUser.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtCreaUser.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.TxtCreaUser.Multiline = True
+        Me.TxtCreaUser.WordWrap = False
         Me.TxtCreaUser.Location = New System.Drawing.Point(240, 416)
         Me.TxtCreaUser.Name = "TxtCreaUser"
         Me.TxtCreaUser.Size = New System.Drawing.Size(80, 20)
@@ -2106,6 +2132,7 @@ Partial Class FrmOBSE
         Me.TxtLModDatH.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtLModDatH.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.TxtLModDatH.Multiline = True
+        Me.TxtLModDatH.WordWrap = False
         Me.TxtLModDatH.Location = New System.Drawing.Point(438, 416)
         Me.TxtLModDatH.Name = "TxtLModDatH"
         Me.TxtLModDatH.Size = New System.Drawing.Size(120, 20)
@@ -2117,6 +2144,7 @@ Partial Class FrmOBSE
         Me.TxtLModUser.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtLModUser.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.TxtLModUser.Multiline = True
+        Me.TxtLModUser.WordWrap = False
         Me.TxtLModUser.Location = New System.Drawing.Point(562, 416)
         Me.TxtLModUser.Name = "TxtLModUser"
         Me.TxtLModUser.Size = New System.Drawing.Size(74, 20)
@@ -2145,6 +2173,7 @@ Partial Class FrmOBSE
         Me.TxtCodHabi.BackColor = System.Drawing.Color.White
         Me.TxtCodHabi.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtCodHabi.Multiline = True
+        Me.TxtCodHabi.WordWrap = False
         Me.TxtCodHabi.Location = New System.Drawing.Point(116, 440)
         Me.TxtCodHabi.Name = "TxtCodHabi"
         Me.TxtCodHabi.Size = New System.Drawing.Size(60, 20)
@@ -2155,6 +2184,7 @@ Partial Class FrmOBSE
         Me.TxtNomHabi.BackColor = System.Drawing.Color.White
         Me.TxtNomHabi.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtNomHabi.Multiline = True
+        Me.TxtNomHabi.WordWrap = False
         Me.TxtNomHabi.Location = New System.Drawing.Point(180, 440)
         Me.TxtNomHabi.Name = "TxtNomHabi"
         Me.TxtNomHabi.Size = New System.Drawing.Size(196, 20)
@@ -2165,6 +2195,7 @@ Partial Class FrmOBSE
         Me.TxtHabiCateg.BackColor = System.Drawing.Color.White
         Me.TxtHabiCateg.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxtHabiCateg.Multiline = True
+        Me.TxtHabiCateg.WordWrap = False
         Me.TxtHabiCateg.Location = New System.Drawing.Point(382, 440)
         Me.TxtHabiCateg.Name = "TxtHabiCateg"
         Me.TxtHabiCateg.Size = New System.Drawing.Size(120, 20)
@@ -2190,6 +2221,7 @@ Partial Class FrmOBSE
         Me.TxiAlt.BackColor = System.Drawing.Color.White
         Me.TxiAlt.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxiAlt.Multiline = True
+        Me.TxiAlt.WordWrap = False
         Me.TxiAlt.Location = New System.Drawing.Point(116, 464)
         Me.TxiAlt.Name = "TxiAlt"
         Me.TxiAlt.Size = New System.Drawing.Size(90, 20)
@@ -2200,6 +2232,7 @@ Partial Class FrmOBSE
         Me.TxiSIGObjID.BackColor = System.Drawing.Color.White
         Me.TxiSIGObjID.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxiSIGObjID.Multiline = True
+        Me.TxiSIGObjID.WordWrap = False
         Me.TxiSIGObjID.Location = New System.Drawing.Point(210, 464)
         Me.TxiSIGObjID.Name = "TxiSIGObjID"
         Me.TxiSIGObjID.Size = New System.Drawing.Size(106, 20)
@@ -2342,6 +2375,7 @@ Partial Class FrmOBSE
         Me.TxiAge.BackColor = System.Drawing.Color.White
         Me.TxiAge.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxiAge.Multiline = True
+        Me.TxiAge.WordWrap = False
         Me.TxiAge.Location = New System.Drawing.Point(116, 584)
         Me.TxiAge.Name = "TxiAge"
         Me.TxiAge.Size = New System.Drawing.Size(90, 20)
@@ -2504,6 +2538,7 @@ Partial Class FrmOBSE
         Me.TxiBague.BackColor = System.Drawing.Color.White
         Me.TxiBague.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxiBague.Multiline = True
+        Me.TxiBague.WordWrap = False
         Me.TxiBague.Location = New System.Drawing.Point(116, 728)
         Me.TxiBague.Name = "TxiBague"
         Me.TxiBague.Size = New System.Drawing.Size(200, 20)
@@ -2522,6 +2557,7 @@ Partial Class FrmOBSE
         Me.TxiTaxoRef.BackColor = System.Drawing.Color.White
         Me.TxiTaxoRef.BorderStyle = System.Windows.Forms.BorderStyle.None
         Me.TxiTaxoRef.Multiline = True
+        Me.TxiTaxoRef.WordWrap = False
         Me.TxiTaxoRef.Location = New System.Drawing.Point(438, 728)
         Me.TxiTaxoRef.Name = "TxiTaxoRef"
         Me.TxiTaxoRef.Size = New System.Drawing.Size(198, 20)

@@ -2,7 +2,6 @@ Imports System.IO
 Imports System.Text
 Imports System.Globalization
 Imports System.Data.OleDb
-Imports System.Data.SQLite
 Imports System.Security.Cryptography
 Imports Npgsql
 
@@ -727,8 +726,8 @@ Partial Module ModLib
         Try
             MouseWait()
             TryToKill(sFile)
-            SQLiteConnection.CreateFile(sFile)
-            Using cn As New SQLiteConnection("Data Source=" & sFile & ";Version=3;")
+            Global.Mono.Data.Sqlite.SqliteConnection.CreateFile(sFile)
+            Using cn As New Global.Mono.Data.Sqlite.SqliteConnection("Data Source=" & sFile & ";Version=3;")
                 cn.Open()
                 For Each sRad As String In New String() {"CHOI", "LIST", "SITE", "SRCE"}
                     dt = New DataTable
@@ -737,11 +736,11 @@ Partial Module ModLib
                     sCols = Split(ColSeqAll(sRad), ",")
                     ReDim sPars(sCols.Length - 1)
                     For c As Integer = 0 To sCols.Length - 1 : sPars(c) = "@p" & c.ToString : Next
-                    Using cmd As New SQLiteCommand("CREATE TABLE OBVEVIO_" & sRad & " (" & Join(sCols, " TEXT,") & " TEXT)", cn)
+                    Using cmd As New Global.Mono.Data.Sqlite.SqliteCommand("CREATE TABLE OBVEVIO_" & sRad & " (" & Join(sCols, " TEXT,") & " TEXT)", cn)
                         cmd.ExecuteNonQuery()
                     End Using
-                    Using tr As SQLiteTransaction = cn.BeginTransaction()
-                        Using cmd As New SQLiteCommand("INSERT INTO OBVEVIO_" & sRad & " (" & Join(sCols, ",") & ") VALUES (" & Join(sPars, ",") & ")", cn, tr)
+                    Using tr As Global.Mono.Data.Sqlite.SqliteTransaction = cn.BeginTransaction()
+                        Using cmd As New Global.Mono.Data.Sqlite.SqliteCommand("INSERT INTO OBVEVIO_" & sRad & " (" & Join(sCols, ",") & ") VALUES (" & Join(sPars, ",") & ")", cn, tr)
                             For Each aRow As DataRow In dt.Rows
                                 cmd.Parameters.Clear()
                                 For c As Integer = 0 To sCols.Length - 1

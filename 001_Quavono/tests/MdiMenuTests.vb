@@ -225,6 +225,16 @@ Module MdiMenuTests
     Public Sub TestMigrationCreatesPostgreSQLTables()
         EnsureMain()
         Dim conn = File.ReadAllText(Path.Combine(DataFolder(), "Ma_Base_PostgreSQL.pgloc")).Trim().Replace("Schema=serenabase;", "Schema=j8_migration;")
+        ' The shared connection as a fresh start on an Access base has it (an earlier test on the
+        ' PostgreSQL base leaves it open), and no schema left by an earlier run.
+        Dim pg As Object = ModStart.odbpg
+        pg.Close()
+        pg.ConnectionString = conn.Split("§"c)(0)
+        pg.Open()
+        Dim cmd As Object = pg.CreateCommand()
+        cmd.CommandText = "DROP SCHEMA IF EXISTS j8_migration CASCADE"
+        cmd.ExecuteNonQuery()
+        pg.Close()
         UserClick(ModStart.fMDI.MnuPGAction)
         Check(ModStart.fMDI.FraPGAction.Visible, "migration panel shown")
         ModStart.fMDI.TxtPGAction.Text = "TOUT"
@@ -232,9 +242,8 @@ Module MdiMenuTests
         Messages.Clear()
         UserClick(ModStart.fMDI.CmdPGAction)
         Check(Messages.Exists(Function(m) m.Contains("Création terminée")), "creation done")
-        Dim pg As Object = ModStart.odbpg
         pg.Open()
-        Dim cmd As Object = pg.CreateCommand()
+        cmd = pg.CreateCommand()
         cmd.CommandText = "SELECT COUNT(*) FROM information_schema.tables WHERE table_schema = 'j8_migration' AND table_name = 'obvevio_obse'"
         Dim found = CInt(cmd.ExecuteScalar())
         cmd.CommandText = "DROP SCHEMA j8_migration CASCADE"
@@ -284,9 +293,11 @@ Module MdiMenuTests
         EnsureMain()
         ModStart.baseID = "TESTJ8"
         ModLib.ActionNonQuery("JETMDB", "UPDATE OBVEVIO_OBSE SET OBSE_UUID = NULL", "", True)
+        ' The main window's TimReady may show its own box meanwhile (a fresh start by an earlier test).
+        Messages.Clear()
         UserClick(ModStart.fMDI.MnuPopulateUUID)
         ModStart.baseID = ""
-        Check(LastMessage().Contains("UUID manquants ont été générés"), "done message")
+        Check(Messages.Exists(Function(m) m.Contains("UUID manquants ont été générés")), "done message")
         Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_UUID IS NULL OR OBSE_UUID = ''") = "0", "no observation without UUID")
         Check(Scalar("SELECT OBSE_UUID FROM OBVEVIO_OBSE", "OBSE_ID = 1000") = ModLib.NewNamespaceUuid(ModStart.gGuidSeed, "Zentadex-TESTJ8-1000", 5).ToString(), "name-based UUID of the base and id")
     End Sub

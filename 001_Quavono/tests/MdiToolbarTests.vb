@@ -74,6 +74,19 @@ Module MdiToolbarTests
         Check(ModStart.fMDI.RtfBuffer.Text.Contains("<<CONTENTS>>") AndAlso ModStart.fMDI.RtfBuffer.Text.Contains("<<OBSE>>"), "help file loaded in the workspace")
     End Sub
 
+    Public Sub TestMdiMissingHelpIsReported()
+        EnsureMain()
+        Dim help = ModStart.appUserFolder & "CoreQuavonoQuidFR.rtf"
+        File.Move(help, help & ".cache")
+        Try
+            ModStart.fMDI.TimLoadHelp.Enabled = True
+            Check(PumpUntil(Function() Not ModStart.fMDI.TimLoadHelp.Enabled, 5), "TimLoadHelp has run")
+            Check(ModStart.fMDI.LblMsg.Text.StartsWith("Aide indisponible"), "the workspace says the help is unavailable")
+        Finally
+            File.Move(help & ".cache", help)
+        End Try
+    End Sub
+
     ' Answers the next file dialog titled as dialog with file.
     Private Sub ChooseFile(dialog As FileDialog, file As String)
         Dim t As New Timer With {.Interval = 50}

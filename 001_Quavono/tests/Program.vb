@@ -74,6 +74,8 @@ Module Program
         StartToLogin(basePath)
         LogIn("admin", "")
         Check(PumpUntil(Function() ModStart.fMDI IsNot Nothing AndAlso ModStart.fPASS Is Nothing, 120), "FrmMDI loaded and FrmPass closed")
+        ' TimReady's last word (a box of its own on a base without identifier) before the test's jobs.
+        PumpUntil(Function() Not ModStart.fMDI.TimReady.Enabled, 30)
     End Sub
 
     ' The main window on the tests' own copy of the example base, started once and kept for the

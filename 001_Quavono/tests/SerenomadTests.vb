@@ -2,7 +2,7 @@
 ' the example base. The mobile app's files are made here in the folders the program reads (the
 ' Serenomad folder beside Zentadex2Data, SerenomadAll in Zentadex2Data); the maker's server is not
 ' running, so the downloads and uploads take their offline path.
-Imports System.Data.SQLite
+Imports Mono.Data.Sqlite
 Imports System.Reflection
 Imports System.Text
 Imports System.Windows.Forms

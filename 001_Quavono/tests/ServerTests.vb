@@ -28,7 +28,7 @@ Module ServerTests
     End Function
 
     Private Sub ServerScript(arg As String)
-        Dim p = Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(Repo, "stubs", "server", "server-start.sh") & """ " & arg) With {.UseShellExecute = False})
+        Dim p = Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(Repo, "stubs", "server", "server-start.sh") & """ " & arg) With {.UseShellExecute = False, .WorkingDirectory = Repo})
         Check(p.WaitForExit(300000) AndAlso p.ExitCode = 0, "server-start.sh " & arg)
     End Sub
 
@@ -42,6 +42,8 @@ Module ServerTests
     End Sub
 
     Private Sub ServerDone()
+        ' The silent update of an online start ends before the stand-in goes.
+        If ModStart.fMDI IsNot Nothing Then PumpUntil(Function() ModStart.quitIsAllowed, 60)
         CloseProgram()
         If startedHere Then ServerScript("stop")
         startedHere = False
@@ -508,7 +510,7 @@ Module ServerTests
             ModLib.ActionNonQuery("JETMDBTAXO", "UPDATE OBVEVIO_TAXO SET TAXO_LMOD_USER_ID = 'TAXREF 17'", "TAXO_ID = 100000", True)
             CloseProgram()
             File.Delete(old)
-            Dim psi As New ProcessStartInfo("mono", """" & GetType(ServerTests).Assembly.Location & """ TestServerReferenceUpdateAtStart") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+            Dim psi As New ProcessStartInfo("mono", """" & GetType(ServerTests).Assembly.Location & """ TestServerReferenceUpdateAtStart") With {.UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory}
             psi.EnvironmentVariables("QUAVONO_J14") = "1"
             psi.EnvironmentVariables("MONO_IOMAP") = "all"
             Dim child = Process.Start(psi)

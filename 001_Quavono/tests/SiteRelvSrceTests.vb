@@ -142,7 +142,9 @@ Module SiteRelvSrceTests
         UserClick(r.CmdMovLast)
         UserClick(r.CmdMovFirst)
         Check(r.currentName = "Inventaire des amphibiens 2024", "first relevé shown")
-        Check(PumpUntil(Function() r.TxtNObse.Text = "2", 10), "its 2 observations counted")
+        ' Earlier tests add observations to the shared base: its count there when the test runs.
+        Dim n = Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_RELV_ID = " & r.currentID.ToString)
+        Check(CInt(n) >= 2 AndAlso PumpUntil(Function() r.TxtNObse.Text = n, 10), "its observations counted")
         r.Close()
         Check(PumpUntil(Function() ModStart.fRELV Is Nothing, 10), "RELEVÉS closed")
     End Sub

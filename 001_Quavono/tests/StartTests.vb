@@ -167,13 +167,15 @@ Module StartTests
     End Sub
 
     ' Answers as a user the next window titled title (message box or input box): types text if
-    ' any, then presses the button giving result. The fixture's watcher waits meanwhile.
+    ' any, then presses the button giving result. The fixture's watcher is paused meanwhile.
     Private Sub AnswerWhenShown(title As String, result As DialogResult, Optional text As String = "")
         Dim watch = CType(GetType(Program).GetField("watch", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Timer)
         Dim t As New Timer With {.Interval = 20}
         If watch IsNot Nothing Then watch.Stop()
         AddHandler t.Tick, Sub()
                                Dim f = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Text = title AndAlso x.Visible)
+                               ' Meanwhile the other boxes (one an earlier test's main window shows late) are closed as the watcher does.
+                               If f Is Nothing AndAlso watch IsNot Nothing Then GetType(Timer).GetMethod("OnTick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(watch, {EventArgs.Empty})
                                If f Is Nothing Then Exit Sub
                                t.Stop()
                                If watch IsNot Nothing Then watch.Start()

@@ -33,8 +33,14 @@ wait_port() {
 my_sql() { mariadb --no-defaults --socket="$my/mysqld.sock" -u root "$@"; }
 
 if [ "$1" = stop ]; then
-  alive "$st/standin.pid" && kill "$(cat "$st/standin.pid")"
-  alive "$ssh/sshd.pid" && kill "$(cat "$ssh/sshd.pid")"
+  # les ports ne sont libres qu'une fois ServerStandIn et sshd sortis
+  for pidf in "$st/standin.pid" "$ssh/sshd.pid"; do
+    if alive "$pidf"; then
+      pid=$(cat "$pidf")
+      kill "$pid"
+      while kill -0 "$pid" 2>/dev/null; do sleep 0.2; done
+    fi
+  done
   port_up 3307 && mariadb-admin --no-defaults --socket="$my/mysqld.sock" -u root shutdown
   [ -f "$pg/PG_VERSION" ] && asdb "$pgbin/pg_ctl" -D "$pg" status >/dev/null 2>&1 && asdb "$pgbin/pg_ctl" -D "$pg" -m fast stop >/dev/null
   exit 0
