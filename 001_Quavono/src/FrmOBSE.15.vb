@@ -396,6 +396,10 @@ Partial Public Class FrmOBSE
         For Each ctl As Control In Fra0.Controls
             ctl.Enabled = True
         Next
+        ' Les bandes retirées reviennent ; celles absentes du canevas enregistré sont recachées.
+        For Each sCtl As String In Split(removedControls, ",")
+            If sCtl <> "" AndAlso Fra0.Controls(sCtl) IsNot Nothing Then Fra0.Controls(sCtl).Visible = True
+        Next
         OKDrag = 0
         draggedStrip = ""
         FraDragBoard.Visible = False
@@ -503,13 +507,8 @@ Partial Public Class FrmOBSE
     End Sub
 
     Private Sub CmdSOS_Click(sender As Object, e As EventArgs) Handles CmdSOS.Click
-        FraDragDestroy()
-        For Each ctl As Control In Fra0.Controls
-            ctl.Enabled = True
-        Next
-        OKDrag = 0
-        draggedStrip = ""
-        FraDragBoard.Visible = False
+        DragBoardClose()
+        ' Le canevas par défaut remplace celui du supergroupe et le formulaire est redisposé.
         oldTrigger = "X"
         BackToDefaultCanvas(tabRad, CanvasTrigVal(), True)
     End Sub

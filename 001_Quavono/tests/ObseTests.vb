@@ -396,4 +396,19 @@ Module ObseTests
         Check(f.flag = "READY", "creation abandoned")
     End Sub
 
+    ' J84's way back: a strip taken off the layout is hidden, and cancelling gives back the form as
+    ' it was, nothing stored.
+    Public Sub TestObseLayoutEditingCancelled()
+        Dim f = Obse()
+        UserClick(f.CmdMovFirst)
+        Dim rows = Scalar("SELECT COUNT(*) FROM SYS_TRIG WHERE T_CONTROL = '_Canevas'")
+        UserClick(f.CmdDrag)
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.Fra0, {New MouseEventArgs(MouseButtons.Left, 1, 20, f.TxiNombre.Top + 4, 0)})
+        UserClick(f.CmdDelStrip)
+        Check(Not f.TxiNombre.Visible AndAlso Not f.LblNombre.Visible, "count strip taken off")
+        UserClick(f.CmdCancel)
+        Check(Not f.FraDragBoard.Visible AndAlso f.TxiNombre.Visible AndAlso f.LblNombre.Visible AndAlso f.TxiNombre.Enabled, "form as it was")
+        Check(Scalar("SELECT COUNT(*) FROM SYS_TRIG WHERE T_CONTROL = '_Canevas'") = rows, "no layout stored")
+    End Sub
+
 End Module
