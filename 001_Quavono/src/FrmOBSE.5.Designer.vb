@@ -1002,25 +1002,25 @@ Partial Class FrmOBSE
         Me.FraSpatial.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(242, Byte), Integer), CType(CType(157, Byte), Integer))
         Me.FraSpatial.Controls.Add(Me.LblSpatial)
         Me.FraSpatial.Controls.Add(Me.CboSpatial)
-        Me.FraSpatial.Location = New System.Drawing.Point(6, 111)
+        Me.FraSpatial.Location = New System.Drawing.Point(200, 1)
         Me.FraSpatial.Name = "FraSpatial"
-        Me.FraSpatial.Size = New System.Drawing.Size(402, 24)
+        Me.FraSpatial.Size = New System.Drawing.Size(216, 22)
         Me.FraSpatial.Visible = False
         '
         'LblSpatial
         '
         Me.LblSpatial.BackColor = System.Drawing.Color.Transparent
-        Me.LblSpatial.Location = New System.Drawing.Point(2, 4)
+        Me.LblSpatial.Location = New System.Drawing.Point(2, 3)
         Me.LblSpatial.Name = "LblSpatial"
-        Me.LblSpatial.Size = New System.Drawing.Size(90, 17)
-        Me.LblSpatial.Text = "Critère spatial"
+        Me.LblSpatial.Size = New System.Drawing.Size(70, 16)
+        Me.LblSpatial.Text = "Spatial :"
         '
         'CboSpatial
         '
         Me.CboSpatial.DropDownWidth = 420
-        Me.CboSpatial.Location = New System.Drawing.Point(94, 1)
+        Me.CboSpatial.Location = New System.Drawing.Point(72, 0)
         Me.CboSpatial.Name = "CboSpatial"
-        Me.CboSpatial.Size = New System.Drawing.Size(304, 21)
+        Me.CboSpatial.Size = New System.Drawing.Size(142, 21)
         '
         'FraConvert
         '
