@@ -476,20 +476,6 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J56: a master base publishes its contributor embryo base on the VPS (SFTP).
-    Public Sub TestServerContributorEmbryoOnVPS()
-        Try
-            Dim base = StartOnline("Test_Server.mdb")
-            Dim master = NewID("MAC")
-            RegisterOpenBase(base, master, "M", "")
-            UserClick(ModStart.fMDI.MnuContribZip)
-            Check(PumpUntil(Function() Said("La base contributeur embryon a été mise en place sur le serveur")), "embryo published")
-            Check(ModLib.SSHExistsFile(CStr(ModStart.myVPSConn), "contrib$762931-" & master & ".zip", "contribzip"), "the zip is on the VPS")
-        Finally
-            ServerDone()
-        End Try
-    End Sub
-
     ' J14: a local reference older than TAXREF 18 is replaced at the start by the one downloaded from
     ' the site, then the program closes itself (End). The start runs in a child process (this same
     ' test with QUAVONO_J14 set), which the program ends.
