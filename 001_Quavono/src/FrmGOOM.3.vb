@@ -131,7 +131,7 @@ Partial Public Class FrmGOOM
         FraWelcome.Visible = False
     End Sub
 
-    Private Sub CmdPublish_Click(sender As Object, e As EventArgs) Handles CmdPublish.Click
+    Private Sub CmdPublish_Click(sender As Object, e As EventArgs) Handles CmdPublish.Click, HoverButton2.Click
         Dim ichar1 As Integer
         Dim chain1 As String
         Dim chain2 As String
@@ -200,7 +200,11 @@ Partial Public Class FrmGOOM
         r1aa = GSvc.UploadTextFile("/carto/" & vPublish, chain1, s1ab)
         If r1aa Then
             MsgBox("La page a été publiée sur le serveur sous le nom '" & serverHttp & "/carto/" & vPublish & "', et cette page Web va s'ouvrir dans votre navigateur.", vbInformation, "ENVOI REUSSI")
-            Process.Start(serverHttp & "/carto/" & vPublish)
+            Try
+                Process.Start(serverHttp & "/carto/" & vPublish)
+            Catch ex As Exception
+                MsgBox("Erreur dans CmdPublish : " & ErrExplain("FrmGOOM CmdPublish", ex.Message, ex.StackTrace, serverHttp & "/carto/" & vPublish), vbExclamation, "ERREUR")
+            End Try
             SaveI("GoomWebPublish")
         Else
             MsgBox("La page Web n'a pas pu être postée sur le serveur ...", vbExclamation, "ERREUR")
@@ -250,6 +254,8 @@ Partial Public Class FrmGOOM
         chain1 = ""
         res = GSvc.FolderFileInfo("carto", chain1, s2)
         pageSource = chain1
+        ' Lines come back from the web service ending in vbLf only (as in FrmMDI SilentRecup).
+        pageSource = Replace(pageSource, vbLf, vbCrLf)
         deb1 = -1
         With CboWebPublished
             .Items.Clear()

@@ -120,7 +120,11 @@ Partial Public Class FrmGOOM
     ''' Ouvre dans le navigateur la page publiée choisie (voir CmdPublish).
     ''' </summary>
     Private Sub CmdOpenPage_Click(sender As Object, e As EventArgs) Handles CmdOpenPage.Click
-        Process.Start(serverHttp & "/carto/" & CboWebPublished.Text)
+        Try
+            Process.Start(serverHttp & "/carto/" & CboWebPublished.Text)
+        Catch ex As Exception
+            MsgBox("Erreur dans CmdOpenPage : " & ErrExplain("FrmGOOM CmdOpenPage", ex.Message, ex.StackTrace, serverHttp & "/carto/" & CboWebPublished.Text), vbExclamation, "ERREUR")
+        End Try
     End Sub
 
     Private Sub CmdRestart_Click(sender As Object, e As EventArgs) Handles CmdRestart.Click

@@ -75,9 +75,9 @@ Partial Public Class FrmMDI
         If j >= 0 Then sLatin = lAllTaxoLatin(j)
         Select Case CboWebDocs.Text
             Case "Documentation GBIF"
-                WebDocs.WebView.LoadUrl("https://www.gbif.org/species/search?q=" & Uri.EscapeDataString(sLatin))
+                WebDocs.WebView.LoadUrl(serverHttp & "/biosearch.htm?q=" & Uri.EscapeDataString(sLatin))
             Case "Freshwater biology - Edmonson"
-                WebDocs.WebView.LoadUrl("https://www.biodiversitylibrary.org/search?searchTerm=" & Uri.EscapeDataString("Freshwater biology Edmondson " & sLatin))
+                WebDocs.WebView.LoadUrl(serverHttp & "/biosearch.htm?q=" & Uri.EscapeDataString("Freshwater biology Edmondson " & sLatin))
         End Select
     End Sub
 

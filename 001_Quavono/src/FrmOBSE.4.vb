@@ -845,6 +845,8 @@ Partial Public Class FrmOBSE
                     '20140109
                     selectClause = StringDistinct(selectClause & ",OGLL_LAT,OGLL_LON,OBSE_ALT", ",")
                     fromClause = fromSQL
+                    ' OGLL_LAT and OGLL_LON come from TMP_OGLL, which only some extracts have joined.
+                    If InStr(fromClause, "JOIN TMP_OGLL") = 0 Then fromClause = PlusJoinClause(fromClause, " LEFT JOIN TMP_OGLL ON OBVEVIO_OBSE.OBSE_ID = TMP_OGLL.OGLL_OBSE_ID ")
                     whereClause = whereSQL
                     Initialize()
                     objDT = tName.Copy

@@ -27,6 +27,7 @@ Partial Public Class FrmPARA
                     TxiReplicOptRELV.Text = replicOptRELV
                     TxiReplicOptSRCE.Text = replicOptSRCE
                     TxiReplicOptSITE.Text = replicOptSITE
+                    TxtCobsActivation.Text = cobsActivation
                     ChkAtlasActiv.Checked = (UCase(gOKAtlas) = "TRUE")
                     gEventQuidTag = "ADMIN"
                 Case "DASHBOARD"
@@ -244,6 +245,71 @@ Partial Public Class FrmPARA
 
     Private Sub CmdCancelPrefer_Click(sender As Object, e As EventArgs) Handles CmdCancelPrefer.Click, CmdCancelParams.Click, CmdCloseDashB.Click
         Close()
+    End Sub
+
+    ''' <summary>
+    ''' Colle la clé cryptée du fichier de contrôle .cfg (presse-papier), entre chevrons comme le
+    ''' fichier la garde.
+    ''' </summary>
+    Private Sub CmdMasterKey_Click(sender As Object, e As EventArgs) Handles CmdMasterKey.Click
+        TxiMasterKey.Text = Clipboard_GetText().Trim()
+        If TxiMasterKey.Text <> "" And Mid(TxiMasterKey.Text, 1, 1) <> "<" Then TxiMasterKey.Text = "<" & TxiMasterKey.Text & ">"
+    End Sub
+
+    ''' <summary>
+    ''' Enregistre les paramètres de la base : identifiants et options de réplication (SYS_BASE),
+    ''' code d'activation COBS (SYS_PARA). Pour une base dotée d'un identifiant (ou qui en reçoit
+    ''' un), la clé collée doit être celle que le registre des identifiants tient pour lui, comme
+    ''' au contrôle de la clé à l'ouverture de la base ; elle est alors déposée dans le .cfg.
+    ''' </summary>
+    Private Sub CmdOKParams_Click(sender As Object, e As EventArgs) Handles CmdOKParams.Click
+        Dim sID As String = UCase(Trim(TxiBaseID.Text))
+        Dim sKeyID As String = If(sID <> "", sID, baseID)
+        Dim sAnswer As String = "", sErr As String = ""
+        Try
+            If sKeyID <> "" Then
+                If Not ConnectionIsActive Then
+                    MsgBox("Vous devez être connecté à Internet pour utiliser cette fonctionnalité !", MsgBoxStyle.Exclamation, "ERREUR")
+                    Exit Sub
+                End If
+                If Not WSvc.BaseIDAvailability(sKeyID, sAnswer, sErr) Or sErr <> "" Then
+                    MsgBox("Une erreur s'est produite dans le processus de recherche ! " & sErr, MsgBoxStyle.Exclamation, "ERREUR")
+                    Exit Sub
+                End If
+                If sAnswer = "AVAILABLE" Then
+                    MsgBox("L'identifiant '" & sKeyID & "' n'est pas enregistré ! Paramètres non enregistrés", MsgBoxStyle.Exclamation, "ERREUR")
+                    Exit Sub
+                End If
+                If "<" & sAnswer.Split(Chr(162))(3) & ">" <> TxiMasterKey.Text Then
+                    MsgBox("La clé de contrôle n'est pas valide pour '" & sKeyID & "' ! Paramètres non enregistrés", MsgBoxStyle.Exclamation, "ERREUR")
+                    Exit Sub
+                End If
+            End If
+            MouseWait()
+            ' Une base décentralisée garde sa marque D.
+            If baseType = "D" Then sID = "D"
+            If ActionScalarP(dbMain, "SELECT COUNT(*) FROM SYS_BASE") = "0" Then sErr = ActionNonQueryP(dbMain, "INSERT INTO SYS_BASE (B_ID) VALUES (?)", sID)
+            If sErr = "" Then sErr = ActionNonQueryP(dbMain, "UPDATE SYS_BASE SET B_ID = ?, B_PARENT_ID = ?, B_RELV = ?, B_SITE = ?, B_SRCE = ?", sID, UCase(Trim(TxiBaseMasterID.Text)), TxiReplicOptRELV.Text, TxiReplicOptSITE.Text, TxiReplicOptSRCE.Text)
+            If sErr = "" Then
+                If baseType <> "D" Then baseID = sID
+                baseMasterID = UCase(Trim(TxiBaseMasterID.Text))
+                replicOptRELV = Trim(TxiReplicOptRELV.Text) : replicOptSITE = Trim(TxiReplicOptSITE.Text) : replicOptSRCE = Trim(TxiReplicOptSRCE.Text)
+                cobsActivation = Trim(TxtCobsActivation.Text) : StoreParameter("admin", "COBSActivation", cobsActivation, "")
+                If sKeyID <> "" Then My.Computer.FileSystem.WriteAllText(PathRadical(databasePath) & ".cfg", TxiMasterKey.Text, False, System.Text.Encoding.UTF8)
+            End If
+            MouseBack()
+            If sErr <> "" Then
+                MsgBox("L'opération a échoué : " & sErr, MsgBoxStyle.Exclamation, "ERREUR")
+                Exit Sub
+            End If
+            MsgBox("Paramètres de la base enregistrés. La communication entre bases (identifiants, clé, COBS) n'en tiendra compte qu'au prochain démarrage de Zentadex.", MsgBoxStyle.Information, "PARAMETRES DE LA BASE")
+            Close()
+        Catch ex As Exception
+            MouseBack()
+            exMsg = ErrExplain("FrmPARA CmdOKParams", ex.Message, ex.StackTrace, "")
+            If gDebugmode Then exMsg = exMsg & vbCrLf & "DETAILS - " & ex.StackTrace
+            MsgBox("Erreur dans CmdOKParams : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
+        End Try
     End Sub
 
     ''' <summary>

@@ -57,7 +57,7 @@ Partial Module ModLib
         Try
 
             Dim ResponseMsg As String
-            Dim myDebut As String = "https://maps.googleapis.com/maps/api/elevation/json?locations="
+            Dim myDebut As String = serverHttp & "/maps/api/elevation/json?locations="
             Dim myFin As String = "&key=<GOOGLE_API_KEY>"
             Dim myRequest As String
             Dim myLD As Integer

@@ -62,6 +62,56 @@ Module ConfParaTtmpUserTests
         Check(PumpUntil(Function() ModStart.fPARA Is Nothing, 10), "closed")
     End Sub
 
+    ' J48: base parameters changed and saved on the example base, anonymous (no key to give), then
+    ' read back from SYS_BASE and SYS_PARA and shown again.
+    Public Sub TestBaseParametersAreSaved()
+        EnsureMain()
+        UserClick(ModStart.fMDI.MnuSysBase)
+        Dim para = ModStart.fPARA
+        para.TxiReplicOptRELV.Text = "CENTRAL"
+        para.TxtCobsActivation.Text = "ESSAI"
+        UserClick(para.CmdOKParams)
+        Check(PumpUntil(Function() ModStart.fPARA Is Nothing, 10), "closed after saving")
+        Check(Scalar("SELECT B_RELV FROM SYS_BASE", "") = "CENTRAL" And Scalar("SELECT COUNT(*) FROM SYS_BASE", "") = "1", "option stored in SYS_BASE")
+        Check(ModLib.FetchParameter("admin", "COBSActivation", "") = "ESSAI", "COBS code stored in SYS_PARA")
+        UserClick(ModStart.fMDI.MnuSysBase)
+        Check(ModStart.fPARA.TxiReplicOptRELV.Text = "CENTRAL" And ModStart.fPARA.TxtCobsActivation.Text = "ESSAI", "shown again")
+        UserClick(ModStart.fPARA.CmdCancelParams)
+    End Sub
+
+    ' The steps of ServerTests: the stand-in up and the program online on a copy of the example
+    ' base, an answer to the next dialog of a title, then the program closed and the stand-in down.
+    Private Function ServerStep(name As String, ParamArray args() As Object) As Object
+        Return GetType(ServerTests).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, args)
+    End Function
+
+    ' J48 on a base with an identifier (given online by the program, MnuSetBaseID): a pasted key
+    ' that is not the one of the registry is refused; the key of the base's .cfg is taken.
+    Public Sub TestBaseParametersNeedTheBaseKey()
+        Try
+            Dim base = CStr(ServerStep("StartOnline", "Test_Key.mdb"))
+            Dim id = "KEY" & Date.Now.ToString("HHmmssfff")
+            ServerStep("AnswerWhenShown", "IDENTIFIANT DE LA BASE", id)
+            UserClick(ModStart.fMDI.MnuSetBaseID)
+            Check(PumpUntil(Function() ModStart.baseID = id, 30), "base identified")
+            UserClick(ModStart.fMDI.MnuSysBase)
+            Dim para = ModStart.fPARA
+            para.TxiReplicOptRELV.Text = "CENTRAL"
+            Clipboard.SetText("CLEFAUSSE")
+            UserClick(para.CmdMasterKey)
+            Messages.Clear()
+            UserClick(para.CmdOKParams)
+            Check(PumpUntil(Function() Messages.Any(Function(m) m.Contains("clé de contrôle n'est pas valide")), 10), "wrong key refused")
+            Check(Scalar("SELECT B_RELV FROM SYS_BASE", "") = "" And ModStart.fPARA Is para, "nothing stored, window open")
+            Clipboard.SetText(File.ReadAllText(Path.ChangeExtension(base, "cfg")))
+            UserClick(para.CmdMasterKey)
+            UserClick(para.CmdOKParams)
+            Check(PumpUntil(Function() ModStart.fPARA Is Nothing, 10) AndAlso Scalar("SELECT B_RELV FROM SYS_BASE", "") = "CENTRAL", "saved with the base's key")
+        Finally
+            ServerStep("ServerDone")
+        End Try
+    End Sub
+
     ' J52: the quality indicators of the example base (every observation has coordinates).
     Public Sub TestQualityDashboardIsComputed()
         EnsureMain()
@@ -77,7 +127,7 @@ Module ConfParaTtmpUserTests
 
     ' J52 on the local PostgreSQL base: the same indicators from its observations.
     Public Sub TestQualityDashboardOnPostgreSQLBase()
-        StartToMain(Path.Combine(ModStart.dataUserFolder, "Ma_Base_PostgreSQL.pgloc"))
+        StartToMain(Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Zentadex2Data", "Ma_Base_PostgreSQL.pgloc")))
         Try
             Check(ModStart.dbMain = "PGSQLLOC", "PostgreSQL base")
             UserClick(ModStart.fMDI.MnuDashboard)
@@ -174,6 +224,8 @@ Module ConfParaTtmpUserTests
     Private Sub AnswerFileDialog(dlg As FileDialog, fileName As String)
         Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim t As New Timer With {.Interval = 300}
+        ' The dialog opens in the file's folder (the one Mono remembers may no longer exist).
+        dlg.InitialDirectory = Path.GetDirectoryName(fileName)
         AddHandler t.Tick, Sub()
                                Dim form = CType(GetType(CommonDialog).GetField("form", flags).GetValue(dlg), Form)
                                If form Is Nothing OrElse Not form.Visible Then Exit Sub
@@ -247,6 +299,7 @@ Module ConfParaTtmpUserTests
 
     ' J122: the whole extract exported to a file (AutoExport mode: no file dialog).
     Public Sub TestTableViewIsExported()
+        EnsureMain()
         Dim file = ModStart.dataUserFolder & "autoexport.txt"
         IO.File.WriteAllText(file, "ancien contenu" & vbCrLf)
         ModStart.gOKAutoExport = True
@@ -261,6 +314,9 @@ Module ConfParaTtmpUserTests
             ttmp.Close()
         Finally
             ModStart.gOKAutoExport = False
+            ' AutoExport releases the extract of the observations module (fOBSE.tName): the next
+            ' test starts afresh.
+            CloseProgram()
         End Try
     End Sub
 
@@ -270,6 +326,29 @@ Module ConfParaTtmpUserTests
         Messages.Clear()
         UserClick(ModStart.fMDI.MnuCCCImportCreate)
         Check(Messages.Any(Function(m) m.Contains("OBSERVATIONS")), "the program explains")
+        ttmp.Close()
+    End Sub
+
+    ' J123: the import template built from the observations' table view, from the main window's
+    ' menu, lands on the clipboard; the user's view is put back.
+    Public Sub TestImportTemplateToClipboard()
+        Dim obse = ObseTests.Obse()
+        ' A short click on the table view button of OBSERVATIONS.
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim press = New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)
+        GetType(Control).GetMethod("OnMouseDown", flags).Invoke(obse.CmdTtemp, {press})
+        GetType(Control).GetMethod("OnMouseUp", flags).Invoke(obse.CmdTtemp, {press})
+        Check(PumpUntil(Function() ModStart.fTTMP IsNot Nothing AndAlso ModStart.gTTMPRad = "OBSE" AndAlso ModStart.fTTMP.DgvTTMP.Visible, 30), "observations' table view shown")
+        Dim ttmp = ModStart.fTTMP
+        Dim columns = ttmp.DgvTTMP.Columns.Count
+        Clipboard.Clear()
+        UserClick(ModStart.fMDI.MnuCCCImportCreate)
+        Dim lines = Clipboard.GetText().Replace(vbCr, "").Split(CChar(vbLf))
+        Check(lines.Length > 5 AndAlso lines(0) = "ZENTADEX_SHEET_IMPORT" And lines(1) = "OBSE", "template on the clipboard")
+        Dim header = lines(3).Split(vbTab)
+        Check(header(0) = "OBSE_ID" And header.Contains("OBSE_TAXO_ID") And header.Contains("OBSE_DATE") And Not header.Contains("TAXO_LATIN_C"), "import columns: " & lines(3))
+        Check(lines.Skip(5).Count(Function(l) l <> "") = ttmp.DgvTTMP.Rows.Count, "one line an observation of the view")
+        Check(ttmp.DgvTTMP.Columns.Count = columns, "the user's view put back")
         ttmp.Close()
     End Sub
 

@@ -50,8 +50,13 @@ Module MapsGpsTests
     End Sub
 
     ' A new folder for the GIS files of a test (the program leaves GDAL's side files beside them).
+    ' The SIG folder of the preferences, where the program's file dialogs start, is there as on an
+    ' installed program (Mono's dialog otherwise falls back on a desktop folder this machine lacks).
     Function MapFolder() As String
+        Directory.CreateDirectory(ModStart.gSigFolder)
         Dim folder = Path.Combine(ModStart.dataUserFolder, "Test_Cartes")
+        ' The program may have made this folder the current one: leave it before it is deleted.
+        Environment.CurrentDirectory = ModStart.dataUserFolder
         If Directory.Exists(folder) Then Directory.Delete(folder, True)
         Directory.CreateDirectory(folder)
         Return folder
@@ -131,6 +136,61 @@ Module MapsGpsTests
         ModStart.baseID = id
         Check(PumpUntil(Function() Messages.Any(Function(m) m.Contains("identifiant")), 10), "publishing refused without identifier")
         CloseMap()
+    End Sub
+
+    ' A page of the server stand-in's site (stubs/server) over HTTP, Nothing when it has none.
+    Private Function SitePage(page As String) As String
+        Try
+            Using client As New Net.WebClient With {.Encoding = Text.Encoding.UTF8}
+                Return client.DownloadString("http://127.0.0.1:8088" & page)
+            End Using
+        Catch ex As Net.WebException
+            Return Nothing
+        End Try
+    End Function
+
+    Private Sub ServerScript(arg As String)
+        Dim repo = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
+        Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(repo, "stubs", "server", "server-start.sh") & """ " & arg) With {.UseShellExecute = False}).WaitForExit(300000)
+    End Sub
+
+    ' J118: online, on a base with a registered identifier, the map is published ("Publier") as a
+    ' page of the server's site (/carto/), listed and read over HTTP, then deleted. No browser opens
+    ' the page on this machine: the program says so after the upload.
+    Public Sub TestMapPublishedThenDeleted()
+        Dim startedHere = SitePage("/v2/testconnect.htm") Is Nothing
+        Try
+            If startedHere Then ServerScript("")
+            Check(PumpUntil(Function() SitePage("/v2/testconnect.htm") IsNot Nothing, 60), "the server stand-in answers")
+            Dim base = CopyOfExampleBase("Test_Carto.mdb")
+            Dim id = "CAR" & Date.Now.ToString("HHmmssfff"), confirm = "", err = ""
+            StartToLogin(base)
+            ModStart.WSvc.BaseIDRegister(id & "ªIª", "test", "K" & id, "", confirm, err)
+            ModLib.ActionNonQueryP(ModStart.dbMain, "INSERT INTO SYS_BASE (B_ID) VALUES (?)", id)
+            File.WriteAllText(Path.ChangeExtension(base, "cfg"), "<K" & id & ">")
+            StartToMain(base)
+            Check(ModStart.ConnectionIsActive AndAlso ModStart.baseID = id, "online on the base " & id)
+            ModStart.gCurLat = "XD43.6301" : ModStart.gCurLon = "XD3.8912" : ModStart.gCurCar = ""
+            UserClick(ModStart.fMDI.MnuMapsGoom)
+            Check(PumpUntil(Function() ModStart.fGOOM IsNot Nothing AndAlso ModStart.fGOOM.Visible, 20), "map window open")
+            Dim f = ModStart.fGOOM, page = ModLib.PINCode(id) & "-" & id & "-mares.htm"
+            f.TxtNom.Text = "mares"
+            f.TxtTitle.Text = "Mares du test"
+            Messages.Clear()
+            UserClick(f.HoverButton2)
+            Check(PumpUntil(Function() Messages.Any(Function(m) m.Contains("publiée sur le serveur sous le nom '" & ModStart.serverHttp & "/carto/" & page)), 10), "published: " & String.Join(" | ", Messages))
+            Check(f.CboWebPublished.Items.Contains(page), "page listed")
+            Dim html = SitePage("/carto/" & page)
+            Check(html IsNot Nothing AndAlso html.Contains("<b>Mares du test<br></b>") AndAlso html.Contains("#3.8912000000 43.6301000000""/></body></html>"), "the map page with its title and point, over HTTP")
+            f.CboWebPublished.Text = page
+            Answering("SUPPRESSION PAGE", "Oui", Sub() UserClick(f.CmdDeletePage))
+            Check(Not f.CboWebPublished.Items.Contains(page) AndAlso SitePage("/carto/" & page) Is Nothing, "page deleted from the site")
+        Finally
+            ' The silent update of an online start ends before the stand-in goes.
+            If ModStart.fMDI IsNot Nothing Then PumpUntil(Function() ModStart.quitIsAllowed, 60)
+            CloseProgram()
+            If startedHere Then ServerScript("stop")
+        End Try
     End Sub
 
     ' J67: the CARTES module opens from the menu and is forgotten when closed.

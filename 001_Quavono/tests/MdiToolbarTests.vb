@@ -151,7 +151,7 @@ Module MdiToolbarTests
         ModStart.fMDI.CboWebDocs.SelectedIndex = ModStart.fMDI.CboWebDocs.Items.IndexOf("Documentation GBIF")
         Application.DoEvents()
         Dim url = ModStart.fMDI.WebDocs.WebView.Url
-        Check(url.StartsWith("https://www.gbif.org/") AndAlso url.EndsWith(Uri.EscapeDataString(ModStart.lAllTaxoLatin(i))), "GBIF page of the documented taxon (" & url & ")")
+        Check(url.StartsWith(ModStart.serverHttp & "/") AndAlso url.EndsWith(Uri.EscapeDataString(ModStart.lAllTaxoLatin(i))), "documentation page of the documented taxon (" & url & ")")
         UserClick(ModStart.fMDI.CmdWebDocs)
         Check(Not ModStart.fMDI.FraWebDocs.Visible, "web documents panel closed")
     End Sub

@@ -1,5 +1,5 @@
-' J73–J84: the observations window FrmOBSE, opened from the main window on the tests' copy of the
-' example base: browse, extract, create, edit, geolocate, validate, count, layout.
+' J73–J84: the observations window FrmOBSE, opened from the main window on the module's own copy
+' of the example base: browse, extract, create, edit, geolocate, altitudes, validate, count, layout.
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports Quavono
@@ -7,11 +7,15 @@ Imports Quavono
 Module ObseTests
 
     ' The window OBSERVATIONS as the user opens it (toolbar button of the main window), showing its
-    ' extract.
+    ' extract, on the module's own copy of the example base (made at its first test, so that what
+    ' other modules leave in the shared copy does not count here).
     Function Obse() As FrmOBSE
-        EnsureMain()
+        If ModStart.fMDI Is Nothing OrElse ModStart.fMDI.IsDisposed OrElse Not ModStart.databasePath.EndsWith("Test_Obse.mdb") Then StartToMain(CopyOfExampleBase("Test_Obse.mdb"))
         ' A main window closed by an earlier test leaves its observations window behind.
         If ModStart.fOBSE IsNot Nothing AndAlso (ModStart.fOBSE.IsDisposed OrElse ModStart.fOBSE.MdiParent IsNot ModStart.fMDI) Then ModStart.fOBSE = Nothing
+        ' A window left in creation or edit (a test stopped on a failed check) goes back to
+        ' consultation as the user does it: the back arrow, then Yes.
+        If ModStart.fOBSE IsNot Nothing AndAlso (ModStart.fOBSE.flag = "ADDNEW" OrElse ModStart.fOBSE.flag = "EDIT") Then Answering("AVERTISSEMENT", "Oui", Sub() UserClick(ModStart.fOBSE.CmdBack))
         If ModStart.fOBSE Is Nothing Then UserClick(ModStart.fMDI.TooObse)
         Check(PumpUntil(Function() ModStart.fOBSE IsNot Nothing AndAlso ModStart.fOBSE.flag = "READY"), "OBSERVATIONS opened and ready")
         Return ModStart.fOBSE
@@ -351,6 +355,107 @@ Module ObseTests
             UserClick(f.CmdBack)
         End Try
         Check(f.TxiNombre.Top = top, "default canvas back")
+    End Sub
+
+    ' J78: the EXIF data of a photo (camera, date, position, altitude) fill the fields of a new
+    ' observation, and the photo is registered as its document.
+    Public Sub TestObseExifToFields()
+        Dim f = Obse()
+        Dim photo = Path.Combine(ModStart.dataUserFolder, "photo_test.jpg")
+        Using bmp As New Drawing.Bitmap(32, 32)
+            bmp.Save(photo, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        Process.Start("exiftool", "-q -overwrite_original -Make=Nikon -Model=D90 ""-DateTimeOriginal=2024:06:15 08:30:00"" -GPSLatitude=43.6301 -GPSLatitudeRef=N -GPSLongitude=3.8912 -GPSLongitudeRef=E -GPSAltitude=20 """ & photo & """").WaitForExit()
+        ' The file dialog opens in the current folder, which an earlier test may have removed
+        ' (Linux lets the current folder go): the photo's folder is made current.
+        Environment.CurrentDirectory = ModStart.dataUserFolder
+        Try
+            UserClick(f.CmdAddNew)
+            PickRow(f.DbuTaxo, "Rana temporaria")
+            Answering("Sélectionner le fichier du document à lier à la documentation", photo, Sub() UserClick(f.CmdExif))
+            Check(f.TxiTaxoRef.Text = "Nikon D90", "camera: " & f.TxiTaxoRef.Text)
+            Check(f.TxiDate.Text = "15/06/2024" AndAlso f.TxiTime.Text = "08:30:00", "date and time of the shot")
+            Check(f.TxiLat.Text Like "+43,6301*" AndAlso f.TxiLon.Text Like "+3,8912*" AndAlso f.TxiAlt.Text = "20", "position and altitude: " & f.TxiLat.Text & " " & f.TxiLon.Text & " " & f.TxiAlt.Text)
+            UserClick(f.CmdNext)
+            Dim id = f.TxtID.Text
+            Check(f.flag = "READY" AndAlso Scalar("SELECT OBSE_DATE FROM OBVEVIO_OBSE WHERE OBSE_ID = ?", id) = "20240615", "observation saved")
+            Check(Scalar("SELECT DDAT_COMMENT FROM OBVEVIO_DDAT WHERE DDAT_TABRAD = 'OBSE' AND DDAT_TAB_ID = ? AND DDAT_NOM = 'photo_test.jpg'", id).StartsWith("App. Nikon D90<br>Dat. 15/06/2024 08:30:00<br>"), "photo registered as the observation's document, with its EXIF data")
+        Finally
+            If ModStart.fDOCU IsNot Nothing Then ModStart.fDOCU.Close()
+            If f.flag = "ADDNEW" Then Answering("AVERTISSEMENT", "Oui", Sub() UserClick(f.CmdBack))
+        End Try
+    End Sub
+
+    ' The lists of the entry follow their filters: taxon category and list (reference or local taxa),
+    ' site category.
+    Public Sub TestObseEntryListsFollowTheirFilters()
+        Dim f = Obse()
+        UserClick(f.CmdAddNew)
+        Try
+            f.CboTaxo.Text = "Oiseaux"
+            Application.DoEvents()
+            Dim taxa = CType(f.DbuTaxo.DataSource, DataView)
+            Check(taxa.Count = 2 AndAlso taxa.Cast(Of DataRowView).All(Function(r) CInt(r("TAXO_CATEG_CHOI_ID")) = ModLib.ChoiID("TAXO", "Oiseaux")), "birds of the reference")
+            f.CboTList.SelectedIndex = 1
+            Application.DoEvents()
+            Check(CType(f.DbuTaxo.DataSource, DataView).Table Is ModStart.tTaxoLoc, "list of the local taxa")
+            f.CboSite.Text = "Communes et lieux-dits"
+            Application.DoEvents()
+            Dim sites = CType(f.DbuSite.DataSource, DataView)
+            Check(sites.Count = 1 AndAlso CStr(sites(0)("SITE_NOM")) = "Montpellier", "sites of the category")
+        Finally
+            ' The filters go back to all taxa of the reference and all sites (the next entry keeps them).
+            f.CboTList.SelectedIndex = 0
+            f.CboTaxo.Text = ModStart.allCategories
+            f.CboSite.Text = ModStart.allCategories
+            Answering("AVERTISSEMENT", "Oui", Sub() UserClick(f.CmdBack))
+        End Try
+        Check(f.flag = "READY", "creation abandoned")
+    End Sub
+
+    ' J84's way back: a strip taken off the layout is hidden, and cancelling gives back the form as
+    ' it was, nothing stored.
+    Public Sub TestObseLayoutEditingCancelled()
+        Dim f = Obse()
+        UserClick(f.CmdMovFirst)
+        Dim rows = Scalar("SELECT COUNT(*) FROM SYS_TRIG WHERE T_CONTROL = '_Canevas'")
+        UserClick(f.CmdDrag)
+        Try
+            GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.Fra0, {New MouseEventArgs(MouseButtons.Left, 1, 20, f.TxiNombre.Top + 4, 0)})
+            UserClick(f.CmdDelStrip)
+            Check(Not f.TxiNombre.Visible AndAlso Not f.LblNombre.Visible, "count strip taken off")
+        Finally
+            UserClick(f.CmdCancel)
+        End Try
+        Check(Not f.FraDragBoard.Visible AndAlso f.TxiNombre.Visible AndAlso f.LblNombre.Visible AndAlso f.TxiNombre.Enabled, "form as it was")
+        Check(Scalar("SELECT COUNT(*) FROM SYS_TRIG WHERE T_CONTROL = '_Canevas'") = rows, "no layout stored")
+    End Sub
+
+    ' Closed by its close button just after it showed an observation, the window takes its timers
+    ' with it: the pending display of the taxon's picture does not run on the closed window.
+    Public Sub TestObseClosedWindowStopsItsTimers()
+        Dim f = Obse()
+        UserClick(f.CmdMovNext)
+        UserClick(f.PicClose)
+        Check(f.IsDisposed AndAlso ModStart.fOBSE Is Nothing, "window closed")
+        Check(Not f.TimFra0.Enabled, "its picture timer stopped")
+    End Sub
+
+    ' J80: the altitude of each observation of the extract, asked for its coordinates of the
+    ' elevation service at the program's server address (the stand-in on this machine, started
+    ' as ServerTests starts it), is stored in the observation.
+    Public Sub TestObseAltitudesOfTheExtract()
+        Dim server = GetType(ServerTests)
+        Try
+            server.GetMethod("ServerUp", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
+            Dim f = Obse()
+            PickExtract(f, "TOUT")
+            Answering("CALCUL D'ALTITUDES", "Oui", Sub() PickExtract(f, "ALTITUDES"))
+            Check(Scalar("SELECT OBSE_ALT FROM OBVEVIO_OBSE WHERE OBSE_ID = 1000") = "43" AndAlso Scalar("SELECT OBSE_ALT FROM OBVEVIO_OBSE WHERE OBSE_ID = 1002") = "53", "altitudes of the Lez pond and of the Montmaur wood")
+            Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE WHERE OBSE_ID BETWEEN 1000 AND 1004 AND OBSE_ALT IS NULL") = "0", "every observation of the example")
+        Finally
+            server.GetMethod("ServerDone", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
+        End Try
     End Sub
 
 End Module

@@ -9,6 +9,7 @@ Module Program
 
     Public Messages As New List(Of String)
     Private watch As Timer
+    Private closing As Boolean
 
     ' Lets the program's own message loop run until the condition holds (or the time is over).
     Function PumpUntil(condition As Func(Of Boolean), Optional seconds As Integer = 60) As Boolean
@@ -34,6 +35,12 @@ Module Program
                                        Next
                                        Messages.Add(f.Text & ": " & text.Trim())
                                        Console.WriteLine("  [message] " & f.Text & ": " & text.Trim())
+                                       ' While the program is closed, a module left in creation, edit or layout editing gives
+                                       ' up its changes as the user does it (Yes), else it stays open with the main window.
+                                       If closing AndAlso text.Contains("fermer ce module maintenant va vous faire perdre") Then
+                                           f.Controls.OfType(Of Button).First(Function(b) b.Text = "Yes" OrElse b.Text = "Oui").PerformClick()
+                                           Continue For
+                                       End If
                                        f.Close()
                                    Next
                                End Sub
@@ -96,9 +103,11 @@ Module Program
     End Sub
 
     Sub CloseProgram()
+        closing = True
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Close()
         Next
+        closing = False
         ModStart.fMDI = Nothing
         ModStart.fPASS = Nothing
         ' The lists that FrmMDI's load fills once a process (a new load would add their keys again).

@@ -58,6 +58,33 @@ Module StartTests
         If saved Is Nothing Then File.Delete(recent) Else File.WriteAllText(recent, saved)
     End Sub
 
+    Public Sub TestVersion1BaseIsMigrated()
+        Dim old = CopyOfExampleBase("Test_Ancienne.mdb")
+        Dim migrated = Path.Combine(Path.GetDirectoryName(old), "Test_Ancienne_V2.mdb")
+        File.Delete(migrated)
+        ' A base of the old major version: the copy's SYS_VERS made 1.x through the program.
+        StartToLogin(old)
+        ModLib.ActionNonQuery("JETMDB", "UPDATE SYS_VERS SET V_NOM = '1.9.0'", "", True)
+        Messages.Clear()
+        AnswerWhenShown("MIGRATION DE LA BASE VERS LA VERSION 2", DialogResult.Yes)
+        StartToLogin(old)
+        Check(Messages.Any(Function(m) m.Contains("n'est pas compatible avec la version de votre logiciel")), "the migration is offered")
+        Check(File.Exists(migrated) AndAlso ModStart.databasePath = migrated, "the v2 base is made and opened")
+        Check(ModLib.ActionScalar("JETMDB", "SELECT V_NOM FROM SYS_VERS", "", True).StartsWith("2"), "the v2 base has the program's version")
+        CloseAll()
+    End Sub
+
+    Public Sub TestQuitFromLoginAndMainWindow()
+        StartToLogin(CopyOfExampleBase("Test_Start.mdb"))
+        UserClick(ModStart.fPASS.MnuQuit)
+        Check(PumpUntil(Function() ModStart.fPASS Is Nothing AndAlso Application.OpenForms.Count = 0), "MnuQuit closes the application")
+        StartFresh(CopyOfExampleBase("Test_Start.mdb"))
+        Dim main = ModStart.fMDI
+        UserClick(main.CmdClose)
+        Check(PumpUntil(Function() main.IsDisposed AndAlso Application.OpenForms.Count = 0), "CmdClose closes the main window and the application")
+        CloseAll()
+    End Sub
+
     Public Sub TestRemoteBaseRequestForm()
         StartToLogin(CopyOfExampleBase("Test_Start.mdb"))
         Messages.Clear()
