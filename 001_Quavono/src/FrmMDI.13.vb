@@ -275,9 +275,8 @@ Partial Public Class FrmMDI
                         ' Mid(ligne, 6, 3) gives "x.t".
                         tableName = UCase(Trim(Mid(ligne, 6, startParse - 7)))
                         If tableName Like UCase(gPgSchema) & ".*" Or tableName Like "SERENAREFE.*" Then
-                            ' Strips the first 11 characters, the length of "SERENAREFE.". The
-                            ' gPgSchema prefix is cut by that same count.
-                            tableName = Mid(tableName, 12, Len(tableName) - 11)
+                            ' Strips the schema prefix, up to and including its dot.
+                            tableName = Mid(tableName, InStr(tableName, ".") + 1)
                         End If
                         ' Membership is a substring test against the comma list in tabGrant, not
                         ' an exact match on one entry.
@@ -317,7 +316,7 @@ Partial Public Class FrmMDI
                     If startParse > 0 Then
                         tableName = UCase(Trim(Mid(ligne, 6, startParse - 7)))
                         If tableName Like UCase(gPgSchema) & ".*" Or tableName Like "SERENAREFE.*" Then
-                            tableName = Mid(tableName, 12, Len(tableName) - 11)
+                            tableName = Mid(tableName, InStr(tableName, ".") + 1)
                         End If
                         If InStr(tabGrant, tableName) > 0 Then
                             nbre += 1
@@ -364,7 +363,7 @@ Partial Public Class FrmMDI
                     If startParse > 0 Then
                         tableName = UCase(Trim(Mid(ligne, 6, startParse - 7)))
                         If tableName Like UCase(gPgSchema) & ".*" Or tableName Like "SERENAREFE.*" Then
-                            tableName = Mid(tableName, 12, Len(tableName) - 11)
+                            tableName = Mid(tableName, InStr(tableName, ".") + 1)
                         End If
                         If InStr(tabGrant, tableName) > 0 Then
                             nbre += 1

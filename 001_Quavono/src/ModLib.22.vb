@@ -47,6 +47,9 @@ Partial Module ModLib
         Dim sTabDel As String
         Dim minthres As Integer
 
+        ' The callers name the tables OBVEVIO_*; what follows reads them under their RNF_* names.
+        sTab = Replace(sTab, "OBVEVIO_", "RNF_")
+
         ' Only a JETMDB local base is synced. Any other returns "", which the caller cannot tell
         ' apart from success.
         If dbMain <> "JETMDB" Then
@@ -669,7 +672,7 @@ Partial Module ModLib
             If i = 0 And mode = "AUTO" And dbSys Like "PGSQL*" And IsAmong(UCase(sTab), "RNF_OBSE,RNF_RELV,RNF_SITE,RNF_SRCE,RNF_CHOI") Then
 
                 ' on mets le nextval 
-                RowValues = FnSQLNextVal(sTab, schema)
+                RowValues = FnSQLNextVal(Replace(sTab, "RNF_", "OBVEVIO_"), schema)
 
             Else
 

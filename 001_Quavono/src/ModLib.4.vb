@@ -478,7 +478,7 @@ Partial Module ModLib
 
     ''' <summary>
     ''' Returns the file name without its folder and last extension. For example, "C:\img\photo.jpg"
-    ''' gives "photo". Only "\" is treated as a separator.
+    ''' gives "photo". "\" and "/" are both treated as separators.
     ''' </summary>
     Public Function Radical(ByVal PathOrFile As String) As String
         '---------------------------------------------------------
@@ -494,7 +494,7 @@ Partial Module ModLib
         End If
         ostart = 0
         For j = Len(PathOrFile) To 1 Step -1
-            If Mid(PathOrFile, j, 1) = "\" Then
+            If Mid(PathOrFile, j, 1) = "\" Or Mid(PathOrFile, j, 1) = "/" Then
                 ostart = j
                 Exit For
             End If

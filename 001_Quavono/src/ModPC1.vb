@@ -84,8 +84,10 @@ Module ModPC1
         Return sb.ToString
     End Function
 
-    ' Un texte qui n'est pas de l'hexadécimal produit par PC1Crypt donne ""
+    ' Un texte qui n'est pas de l'hexadécimal produit par PC1Crypt donne "" ; le texte peut être
+    ' donné entre < et > (fichier .pgweb, SYS_BASE.B_PARENT_EMAIL des bases décentralisées)
     Public Function PC1Decrypt(sText As String, sKey As String) As String
+        If sText Like "<*>" Then sText = Mid(sText, 2, Len(sText) - 2)
         If sText Is Nothing OrElse sText.Length Mod 2 <> 0 Then Return ""
         Dim s As PC1State = NewState(sKey)
         Dim bytes(sText.Length \ 2 - 1) As Byte

@@ -79,19 +79,13 @@ Module ConfParaTtmpUserTests
         UserClick(ModStart.fPARA.CmdCancelParams)
     End Sub
 
-    ' The steps of ServerTests: the stand-in up and the program online on a copy of the example
-    ' base, an answer to the next dialog of a title, then the program closed and the stand-in down.
-    Private Function ServerStep(name As String, ParamArray args() As Object) As Object
-        Return GetType(ServerTests).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, args)
-    End Function
-
     ' J48 on a base with an identifier (given online by the program, MnuSetBaseID): a pasted key
     ' that is not the one of the registry is refused; the key of the base's .cfg is taken.
     Public Sub TestBaseParametersNeedTheBaseKey()
         Try
-            Dim base = CStr(ServerStep("StartOnline", "Test_Key.mdb"))
+            Dim base = ServerTests.StartOnline("Test_Key.mdb")
             Dim id = "KEY" & Date.Now.ToString("HHmmssfff")
-            ServerStep("AnswerWhenShown", "IDENTIFIANT DE LA BASE", id)
+            ServerTests.AnswerWhenShown("IDENTIFIANT DE LA BASE", id)
             UserClick(ModStart.fMDI.MnuSetBaseID)
             Check(PumpUntil(Function() ModStart.baseID = id, 30), "base identified")
             UserClick(ModStart.fMDI.MnuSysBase)
@@ -108,7 +102,7 @@ Module ConfParaTtmpUserTests
             UserClick(para.CmdOKParams)
             Check(PumpUntil(Function() ModStart.fPARA Is Nothing, 10) AndAlso Scalar("SELECT B_RELV FROM SYS_BASE", "") = "CENTRAL", "saved with the base's key")
         Finally
-            ServerStep("ServerDone")
+            ServerTests.ServerDone()
         End Try
     End Sub
 
@@ -239,7 +233,7 @@ Module ConfParaTtmpUserTests
     ' J112: a configuration is exported to a file and imported back.
     Public Sub TestConfigurationFileExportImport()
         Dim conf = OpenConf()
-        Dim file = Path.Combine(Path.GetTempPath(), "Quavono_Conf_Test.txt")
+        Dim file = Path.Combine(ModStart.dataUserFolder, "Quavono_Conf_Test.txt")
         IO.File.Delete(file)
         conf.TabForm.SelectedIndex = 3
         conf.CboForm.SelectedIndex = 0

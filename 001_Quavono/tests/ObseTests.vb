@@ -445,16 +445,15 @@ Module ObseTests
     ' elevation service at the program's server address (the stand-in on this machine, started
     ' as ServerTests starts it), is stored in the observation.
     Public Sub TestObseAltitudesOfTheExtract()
-        Dim server = GetType(ServerTests)
         Try
-            server.GetMethod("ServerUp", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
+            ServerTests.ServerUp()
             Dim f = Obse()
             PickExtract(f, "TOUT")
             Answering("CALCUL D'ALTITUDES", "Oui", Sub() PickExtract(f, "ALTITUDES"))
             Check(Scalar("SELECT OBSE_ALT FROM OBVEVIO_OBSE WHERE OBSE_ID = 1000") = "43" AndAlso Scalar("SELECT OBSE_ALT FROM OBVEVIO_OBSE WHERE OBSE_ID = 1002") = "53", "altitudes of the Lez pond and of the Montmaur wood")
             Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE WHERE OBSE_ID BETWEEN 1000 AND 1004 AND OBSE_ALT IS NULL") = "0", "every observation of the example")
         Finally
-            server.GetMethod("ServerDone", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
+            ServerTests.ServerDone()
         End Try
     End Sub
 

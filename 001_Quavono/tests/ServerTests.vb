@@ -33,7 +33,7 @@ Module ServerTests
     End Sub
 
     ' Starts the stand-in if it does not answer; ServerDone stops it again then.
-    Private Sub ServerUp()
+    Friend Sub ServerUp()
         If Not ServerAnswers() Then
             ServerScript("")
             startedHere = True
@@ -41,7 +41,7 @@ Module ServerTests
         Check(PumpUntil(Function() ServerAnswers(), 60), "the stand-in answers")
     End Sub
 
-    Private Sub ServerDone()
+    Friend Sub ServerDone()
         ' The silent update of an online start ends before the stand-in goes.
         If ModStart.fMDI IsNot Nothing Then PumpUntil(Function() ModStart.quitIsAllowed, 60)
         CloseProgram()
@@ -50,7 +50,7 @@ Module ServerTests
     End Sub
 
     ' The program from its start to the main window, online, on its own copy of the example base.
-    Private Function StartOnline(name As String) As String
+    Friend Function StartOnline(name As String) As String
         ServerUp()
         Dim base = CopyOfExampleBase(name)
         File.Delete(Path.ChangeExtension(base, "cfg"))
@@ -67,7 +67,7 @@ Module ServerTests
     Private ReadOnly answering As New Dictionary(Of Form, String)
     Private answerer As Timer
 
-    Private Sub AnswerWhenShown(title As String, Optional text As String = "")
+    Friend Sub AnswerWhenShown(title As String, Optional text As String = "")
         WatchMessages()
         Dim watch = CType(GetType(Program).GetField("watch", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Timer)
         answers(title) = text
@@ -389,6 +389,31 @@ Module ServerTests
         End Try
     End Sub
 
+    ' J37, its sending part: the file the table view "ATLAS" exports (a header, then lines of 18
+    ' values in WWW_ATLS's order, tab-separated, \N for none) goes to the Atlas; a line already
+    ' published is replaced, not doubled.
+    Public Sub TestServerAtlasUpdateSendsExportFile()
+        Dim export As String = ""
+        Try
+            Dim base = StartOnline("Test_Server.mdb")
+            Dim id = NewID("ATU")
+            RegisterOpenBase(base, id, "I", "")
+            Atlas("INSERT INTO WWW_ATLS (ATLS_BASEID, ATLS_ID, ATLS_NOMBRE) VALUES ('" & id & "', 1, '9')")
+            export = ModStart.appUserFolder & "temp_" & id & "_Atlas.txt"
+            File.WriteAllLines(export, {
+                "BASEID" & vbTab & "OBSE_ID",
+                String.Join(vbTab, {id, "1", "120", "120", "Oiseaux", "2024-05-01", "DUPONT Jean", "\N", "Validée", "3", "45.19", "5.72", "38185", "Grenoble", "E091N645", "E090N645", "E09N64", "2024-05-02 10:00:00"}),
+                String.Join(vbTab, {id, "2", "121", "121", "Oiseaux", "2024-05-03", "DUPONT Jean", "\N", "\N", "1", "45.2", "5.7", "38185", "Grenoble", "E091N645", "E090N645", "E09N64", "2024-05-03 08:00:00"})})
+            ModLib.AtlasUpdate()
+            Check(CInt(Atlas("SELECT COUNT(*) FROM WWW_ATLS WHERE ATLS_BASEID = '" & id & "'")) = 2, "two lines in the Atlas")
+            Check(CStr(Atlas("SELECT ATLS_NOMBRE FROM WWW_ATLS WHERE ATLS_BASEID = '" & id & "' AND ATLS_ID = 1")) = "3", "the published line is replaced")
+            Check(IsDBNull(Atlas("SELECT ATLS_CONFID FROM WWW_ATLS WHERE ATLS_BASEID = '" & id & "' AND ATLS_ID = 2")), "\N is sent as NULL")
+        Finally
+            If export <> "" Then File.Delete(export)
+            ServerDone()
+        End Try
+    End Sub
+
     ' J38: the base's data are deleted from the Atlas after a Yes, other bases' data stay.
     Public Sub TestServerAtlasDataDelete()
         Try
@@ -472,6 +497,20 @@ Module ServerTests
             Check(row = "S¢" & master & "¥", "registered as subordinate of the master")
         Finally
             If made IsNot Nothing Then File.Delete(made) : File.Delete(Path.ChangeExtension(made, "cfg"))
+            ServerDone()
+        End Try
+    End Sub
+
+    ' J56: a master base publishes its contributor embryo base on the VPS (SFTP).
+    Public Sub TestServerContributorEmbryoOnVPS()
+        Try
+            Dim base = StartOnline("Test_Server.mdb")
+            Dim master = NewID("MAC")
+            RegisterOpenBase(base, master, "M", "")
+            UserClick(ModStart.fMDI.MnuContribZip)
+            Check(PumpUntil(Function() Said("La base contributeur embryon a été mise en place sur le serveur")), "embryo published")
+            Check(ModLib.SSHExistsFile(CStr(ModStart.myVPSConn), "contrib$762931-" & master & ".zip", "contribzip"), "the zip is on the VPS")
+        Finally
             ServerDone()
         End Try
     End Sub

@@ -5,11 +5,12 @@
 #   - ServerStandIn (ASP.NET de Mono) : http://127.0.0.1:8088/, site run/server/www (copie de www/) ;
 #   - MariaDB : port 3307, bases cobs, orbital, atlas (schema-mariadb.sql), compte quavono/quavono ;
 #   - PostgreSQL : port 5434, bases z_orbital, z_tmaster, pgserena (schema-postgresql.sql) ;
-#   - sshd : port 2222, compte SFTP quavono/quavono enfermé dans run/server/vps.
+#   - sshd : port 2222, compte SFTP quavono/quavono enfermé dans /srv/quavono-vps (sshd n'accepte
+#     un enfermement que sous des dossiers à root où nul autre n'écrit, ce que l'extrait ne garantit pas).
 # N'installe rien (paquets Debian : mono-complete, mariadb-server, postgresql, openssh-server, et
 # zip pour le référentiel proposé au téléchargement ; le SDK dotnet construit ServerStandIn).
 # À lancer en root. Rejouable, rapide quand tout tourne. Arrêt : server-start.sh stop.
-# L'état est dans run/server (l'effacer, serveurs arrêtés, pour repartir de zéro).
+# L'état est dans run/server et /srv/quavono-vps (les effacer, serveurs arrêtés, pour repartir de zéro).
 set -e
 cd "$(dirname "$0")/../.."
 repo=$PWD
@@ -19,7 +20,7 @@ www=$st/www
 my=$st/mariadb
 pg=$st/pgdata
 ssh=$st/ssh
-vps=$st/vps
+vps=/srv/quavono-vps
 exe=$www/bin/ServerStandIn.exe
 pgbin=$(ls -d /usr/lib/postgresql/*/bin | sort -V | tail -1)
 
@@ -43,6 +44,7 @@ if [ "$1" = stop ]; then
   done
   port_up 3307 && mariadb-admin --no-defaults --socket="$my/mysqld.sock" -u root shutdown
   [ -f "$pg/PG_VERSION" ] && asdb "$pgbin/pg_ctl" -D "$pg" status >/dev/null 2>&1 && asdb "$pgbin/pg_ctl" -D "$pg" -m fast stop >/dev/null
+  for d in usr etc; do mountpoint -q "$vps/$d" && umount -l "$vps/$d"; done
   exit 0
 fi
 
@@ -95,7 +97,7 @@ if ! alive "$st/standin.pid"; then
   wait_port 8088
 fi
 
-# sshd : compte SFTP quavono enfermé dans run/server/vps, où les chemins absolus du programme
+# sshd : compte SFTP quavono enfermé dans /srv/quavono-vps, où les chemins absolus du programme
 # (/contribzip, /var/www/html/...) sont des dossiers à lui
 if ! id quavono >/dev/null 2>&1; then
   useradd -M -d / -s /usr/sbin/nologin quavono
@@ -104,6 +106,7 @@ fi
 mkdir -p "$ssh" /run/sshd "$vps/contribzip" "$vps/var/www/html/zentadex-app" \
   "$vps/var/www/html/serenomad/dataimport" "$vps/var/www/html/serenomad/dataphoto"
 chown root: "$vps" "$vps/var" "$vps/var/www"
+chmod 755 "$vps" "$vps/var" "$vps/var/www"
 chown -R quavono: "$vps/contribzip" "$vps/var/www/html"
 [ -f "$ssh/ssh_host_ed25519_key" ] || ssh-keygen -q -t ed25519 -N '' -f "$ssh/ssh_host_ed25519_key"
 cat > "$ssh/sshd_config" <<EOF
@@ -122,6 +125,17 @@ ForceCommand internal-sftp
 AllowTcpForwarding no
 X11Forwarding no
 EOF
+# Commandes SSH du compte quavono (GzBUPGSQLbaseWEB : "cd /tmp; sudo -u postgres pg_dump ... | gzip >
+# /tmp/...", fichier lu ensuite en SFTP) : enfermées comme le SFTP, avec /usr et /etc de la machine en
+# lecture seule (démontés par stop) et un /tmp ; pg_dump joint le PostgreSQL de ce remplaçant par les
+# variables PG* (paquet Debian sudo)
+chsh -s /bin/sh quavono
+mkdir -p "$vps/usr" "$vps/etc" && mkdir -p -m 1777 "$vps/tmp"
+for d in usr etc; do mountpoint -q "$vps/$d" || { mount --bind "/$d" "$vps/$d" && mount -o remount,bind,ro "$vps/$d"; } || echo "server-start : /$d non monté, pas de commandes SSH"; done
+for l in bin lib lib64 sbin; do [ -e "$vps/$l" ] || ln -s "usr/$l" "$vps/$l"; done
+printf 'Defaults:quavono env_keep += "PGHOST PGPORT PGUSER PGPASSWORD"\nquavono ALL=(postgres) NOPASSWD: ALL\n' > /etc/sudoers.d/quavono
+chmod 440 /etc/sudoers.d/quavono
+printf 'Match User quavono\n  ForceCommand none\n  SetEnv PGHOST=127.0.0.1 PGPORT=5434 PGUSER=quavono PGPASSWORD=quavono\n' >> "$ssh/sshd_config"
 alive "$ssh/sshd.pid" || /usr/sbin/sshd -f "$ssh/sshd_config"
 wait_port 2222
 
