@@ -250,17 +250,23 @@ Partial Public Class FrmOBSE
         End If
     End Sub
 
+    ''' <summary>
+    ''' Ligne i choisie dans une liste : son identifiant et son nom (-1 et "" sans choix) ; rend i.
+    ''' </summary>
+    Private Function PickedRow(i As Integer, dv As DataView, idField As String, nameField As String, ByRef id As Integer, ByRef name As String) As Integer
+        If i > -1 Then
+            id = LnN(dv(i)(idField))
+            name = SnN(dv(i)(nameField))
+        Else
+            id = -1
+            name = ""
+        End If
+        Return i
+    End Function
+
     Private Sub DbuRelv_Changed(sender As Object, e As EventArgs) Handles DbuRelv.SelectedValueChanged
         If blockedEvent Then Exit Sub
-        Dim i As Integer = DbuRelv.SelectedIndex
-        If i > -1 Then
-            selectedRelvID = LnN(dvRelv(i)("RELV_ID"))
-            selectedRelvName = SnN(dvRelv(i)("RELV_NOM"))
-        Else
-            selectedRelvID = -1
-            selectedRelvName = ""
-        End If
-        selectedRelvRix = i
+        selectedRelvRix = PickedRow(DbuRelv.SelectedIndex, dvRelv, "RELV_ID", "RELV_NOM", selectedRelvID, selectedRelvName)
     End Sub
 
     ''' <summary>
@@ -269,29 +275,13 @@ Partial Public Class FrmOBSE
     ''' </summary>
     Private Sub DbuSite_Changed(sender As Object, e As EventArgs) Handles DbuSite.SelectedValueChanged
         If blockedEvent Then Exit Sub
-        Dim i As Integer = DbuSite.SelectedIndex
-        If i > -1 Then
-            selectedSiteID = LnN(dvSite(i)("SITE_ID"))
-            selectedSiteName = SnN(dvSite(i)("SITE_NOM"))
-            If UCase(gOKSiteCoorObse) = "TRUE" And (flag = "ADDNEW" Or flag = "EDIT") Then TakeSiteCoor(selectedSiteID, False)
-        Else
-            selectedSiteID = -1
-            selectedSiteName = ""
-        End If
-        selectedSiteRix = i
+        selectedSiteRix = PickedRow(DbuSite.SelectedIndex, dvSite, "SITE_ID", "SITE_NOM", selectedSiteID, selectedSiteName)
+        If selectedSiteRix > -1 And UCase(gOKSiteCoorObse) = "TRUE" And (flag = "ADDNEW" Or flag = "EDIT") Then TakeSiteCoor(selectedSiteID, False)
     End Sub
 
     Private Sub DbuHabi_Changed(sender As Object, e As EventArgs) Handles DbuHabi.SelectedValueChanged
         If blockedEvent Then Exit Sub
-        Dim i As Integer = DbuHabi.SelectedIndex
-        If i > -1 Then
-            selectedHabiID = LnN(dvHabi(i)("HABI_ID"))
-            selectedHabiName = SnN(dvHabi(i)(habiField))
-        Else
-            selectedHabiID = -1
-            selectedHabiName = ""
-        End If
-        selectedHabiRix = i
+        selectedHabiRix = PickedRow(DbuHabi.SelectedIndex, dvHabi, "HABI_ID", habiField, selectedHabiID, selectedHabiName)
     End Sub
 
     ''' <summary>
@@ -308,28 +298,12 @@ Partial Public Class FrmOBSE
 
     Private Sub DbuObsv_Changed(sender As Object, e As EventArgs) Handles DbuObsv.SelectedValueChanged
         If blockedEvent Then Exit Sub
-        Dim i As Integer = DbuObsv.SelectedIndex
-        If i > -1 Then
-            selectedObsvID = LnN(dvObsv(i)("SRCE_ID"))
-            selectedObsvName = SnN(dvObsv(i)("SRCE_LIBEL"))
-        Else
-            selectedObsvID = -1
-            selectedObsvName = ""
-        End If
-        selectedObsvRix = i
+        selectedObsvRix = PickedRow(DbuObsv.SelectedIndex, dvObsv, "SRCE_ID", "SRCE_LIBEL", selectedObsvID, selectedObsvName)
     End Sub
 
     Private Sub DbuDetm_Changed(sender As Object, e As EventArgs) Handles DbuDetm.SelectedValueChanged
         If blockedEvent Then Exit Sub
-        Dim i As Integer = DbuDetm.SelectedIndex
-        If i > -1 Then
-            selectedDetmID = LnN(dvDetm(i)("SRCE_ID"))
-            selectedDetmName = SnN(dvDetm(i)("SRCE_LIBEL"))
-        Else
-            selectedDetmID = -1
-            selectedDetmName = ""
-        End If
-        selectedDetmRix = i
+        selectedDetmRix = PickedRow(DbuDetm.SelectedIndex, dvDetm, "SRCE_ID", "SRCE_LIBEL", selectedDetmID, selectedDetmName)
     End Sub
 
     '******************** ZONE DE PRESENCE, WEB, COMMANDES ***********************************************
