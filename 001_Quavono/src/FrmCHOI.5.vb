@@ -103,27 +103,7 @@ Partial Public Class FrmCHOI
     End Sub
 
     Private Sub FrmCHOI_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Dim msge As String
-
-        e.Cancel = False
-        If quitIsAllowed = False Then
-            MessageBox.Show("Le module ne peut pas être fermé à ce stade!", "AVERTISSEMENT", MessageBoxButtons.OK)
-            e.Cancel = True
-        End If
-
-        Select Case flag
-            Case "EDIT", "ADDNEW"
-                msge = "Attention: fermer ce module maintenant va vous faire perdre la saisie effectuée depuis que vous êtes passé en mode création/modification. " &
-                    "Voulez-vous réellement renoncer à votre saisie?"
-                Select Case MessageBox.Show(msge, "AVERTISSEMENT", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2)
-                    Case System.Windows.Forms.DialogResult.Yes
-                        flag = "READY"
-                        MouseBack()
-                        e.Cancel = False
-                    Case Else
-                        e.Cancel = True
-                End Select
-        End Select
+        e.Cancel = ModuleCloseCancelled(flag)
     End Sub
 
     Private Sub FrmCHOI_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

@@ -74,25 +74,7 @@ Partial Public Class FrmDOCU
     End Sub
 
     Private Sub FrmDOCU_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Dim msge As String
-
-        e.Cancel = False
-        If quitIsAllowed = False Then
-            MessageBox.Show("Le module ne peut pas être fermé à ce stade!", "AVERTISSEMENT", MessageBoxButtons.OK)
-            e.Cancel = True
-        End If
-
-        If flag = "EDIT" Or flag = "ADDNEW" Then
-            msge = "Attention: fermer ce module maintenant va vous faire perdre la saisie effectuée depuis que vous êtes passé en mode création/modification. " &
-                "Voulez-vous réellement renoncer à votre saisie?"
-            If MessageBox.Show(msge, "AVERTISSEMENT", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-                flag = "READY"
-                MouseBack()
-                e.Cancel = False
-            Else
-                e.Cancel = True
-            End If
-        End If
+        e.Cancel = ModuleCloseCancelled(flag)
     End Sub
 
     Private Sub FrmDOCU_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

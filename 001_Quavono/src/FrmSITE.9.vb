@@ -140,23 +140,7 @@ Partial Public Class FrmSITE
     End Sub
 
     Private Sub FrmSITE_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Dim myMsg As String
-
-        e.Cancel = False
-        If Not quitIsAllowed Then
-            MessageBox.Show("Le module ne peut pas être fermé à ce stade!", "AVERTISSEMENT", MessageBoxButtons.OK)
-            e.Cancel = True
-        End If
-        If flag = "EDIT" Or flag = "ADDNEW" Then
-            myMsg = "Attention: fermer ce module maintenant va vous faire perdre la saisie effectuée depuis que vous êtes passé en mode création/modification. Voulez-vous réellement renoncer à votre saisie?"
-            If MessageBox.Show(myMsg, "AVERTISSEMENT", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-                flag = "READY"
-                MouseBack()
-                e.Cancel = False
-            Else
-                e.Cancel = True
-            End If
-        End If
+        e.Cancel = ModuleCloseCancelled(flag)
     End Sub
 
     Private Sub FrmSITE_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

@@ -130,22 +130,7 @@ Partial Public Class FrmTAXO
     End Sub
 
     Private Sub FrmTAXO_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        e.Cancel = False
-        If quitIsAllowed = False Then
-            MessageBox.Show("Le module ne peut pas être fermé à ce stade!", "AVERTISSEMENT", MessageBoxButtons.OK)
-            e.Cancel = True
-        End If
-        If flag = "EDIT" Or flag = "ADDNEW" Then
-            ' Non est le bouton par défaut : Entrée garde la saisie
-            If MessageBox.Show("Attention: fermer ce module maintenant va vous faire perdre la saisie effectuée depuis que vous êtes passé en mode création/modification. Voulez-vous réellement renoncer à votre saisie?",
-                               "AVERTISSEMENT", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
-                flag = "READY"
-                MouseBack()
-                e.Cancel = False
-            Else
-                e.Cancel = True
-            End If
-        End If
+        e.Cancel = ModuleCloseCancelled(flag)
     End Sub
 
     Private Sub FrmTAXO_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

@@ -441,6 +441,30 @@ Partial Module ModLib
     End Sub
 
     ''' <summary>
+    ''' Fermeture d'un module (FormClosing) : refusée tant que quitIsAllowed est faux ; en création ou
+    ''' modification (theFlag EDIT ou ADDNEW), l'utilisateur doit confirmer l'abandon de sa saisie, et
+    ''' theFlag repasse alors à READY. Rend True quand la fermeture est annulée.
+    ''' </summary>
+    Public Function ModuleCloseCancelled(ByRef theFlag As String) As Boolean
+        ModuleCloseCancelled = False
+        If Not quitIsAllowed Then
+            MessageBox.Show("Le module ne peut pas être fermé à ce stade!", "AVERTISSEMENT", MessageBoxButtons.OK)
+            ModuleCloseCancelled = True
+        End If
+        If theFlag = "EDIT" Or theFlag = "ADDNEW" Then
+            ' Non est le bouton par défaut : Entrée garde la saisie
+            If MessageBox.Show("Attention: fermer ce module maintenant va vous faire perdre la saisie effectuée depuis que vous êtes passé en mode création/modification. Voulez-vous réellement renoncer à votre saisie?",
+                               "AVERTISSEMENT", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
+                theFlag = "READY"
+                MouseBack()
+                ModuleCloseCancelled = False
+            Else
+                ModuleCloseCancelled = True
+            End If
+        End If
+    End Function
+
+    ''' <summary>
     ''' Puts the screen in modification mode. Unlike creation, no default or repeated value is
     ''' written; only enabled states, read-only states and colours change, except for the DDAT/DUSR
     ''' fields.
