@@ -112,6 +112,8 @@ Module ChoiCobsDocuTests
 
     ' A file dialog whose title names what is asked: the user picks the file and confirms.
     Private Sub PickFileWhenAsked(file As String, title As String)
+        ' With no folder remembered, Mono's file dialog opens the user's desktop folder.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
         Dim t As New Timer With {.Interval = 300}
         AddHandler t.Tick, Sub()
                                For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
