@@ -354,6 +354,8 @@ Partial Public Class FrmMDI
         End If
         gTTMPRad = "ATLAS"
         gTTMPSel = "ATLAS"
+        ' La vue "ATLAS" n'écrit le fichier que lit AtlasUpdate qu'en mode AutoExport.
+        gOKAutoExport = True
         fTTMP = New FrmTTMP
         fTTMP.MdiParent = Me
         fTTMP.Text = "MISE À JOUR DE L'ATLAS"
@@ -368,6 +370,7 @@ Partial Public Class FrmMDI
                 "MISE À JOUR DE L'ATLAS")
 
         fTTMP.Close()
+        gOKAutoExport = False
 
     End Sub
 

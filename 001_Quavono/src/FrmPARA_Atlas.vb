@@ -39,6 +39,7 @@ Partial Public Class FrmPARA
                         gMessage = " - des paramètres existent déjà pour cet atlas"
                         MsgBox("SerenAtlas a été activé" & gMessage, MsgBoxStyle.Information, "AVERTISSEMENT")
                         gOKAtlas = "True"
+                        StoreParameter("admin", "ALLOKAtlas", gOKAtlas, "")
                         DisplayAtlasPara()
 
                         Threading.Thread.Sleep(2000)
@@ -53,10 +54,49 @@ Partial Public Class FrmPARA
 
                 ' Unchecking always clears the flag and closes the form.
                 gOKAtlas = "False"
+                StoreParameter("admin", "ALLOKAtlas", gOKAtlas, "")
                 Close()
             End If
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Paramètres de l'atlas de la base (hors image, que CmdAtlasImage garde) dans WWW_PARA, puis
+    ''' activation de SerenAtlas.
+    ''' </summary>
+    Private Sub CmdOKAtlas_Click(sender As Object, e As EventArgs) Handles CmdOKAtlas.Click
+        Dim sql As String
+        Try
+            MouseWait()
+            Using AtlasConnection As New MySqlConnection(myAtlasConn)
+                AtlasConnection.Open()
+                sql = "INSERT INTO WWW_PARA (PARA_BASEID, PARA_TITLE, PARA_PRESENT, PARA_COORDEFAULT, PARA_SPDISCOV, PARA_SPSENSI, PARA_OKPOINTS, PARA_SQUARESENSI, PARA_CONSTRAINTS) " &
+                    "VALUES (@baseid, @title, @present, @coor, @discov, @sensi, @points, @square, @constraints) ON DUPLICATE KEY UPDATE " &
+                    "PARA_TITLE = @title, PARA_PRESENT = @present, PARA_COORDEFAULT = @coor, PARA_SPDISCOV = @discov, PARA_SPSENSI = @sensi, " &
+                    "PARA_OKPOINTS = @points, PARA_SQUARESENSI = @square, PARA_CONSTRAINTS = @constraints;"
+                Dim cmd As New MySqlCommand(sql, AtlasConnection)
+                cmd.Parameters.AddWithValue("@baseid", baseID)
+                cmd.Parameters.AddWithValue("@title", TxiAtlasTitle.Text)
+                cmd.Parameters.AddWithValue("@present", TxiAtlasPresent.Text)
+                cmd.Parameters.AddWithValue("@coor", TxiAtlasCoorDefault.Text)
+                cmd.Parameters.AddWithValue("@discov", TxiAtlasSpDiscov.Text)
+                cmd.Parameters.AddWithValue("@sensi", TxiAtlasSpSensi.Text)
+                cmd.Parameters.AddWithValue("@points", ChkAtlasOKPoints.Checked.ToString)
+                cmd.Parameters.AddWithValue("@square", TxiAtlasSquareSensi.Text)
+                cmd.Parameters.AddWithValue("@constraints", TxiAtlasConstraints.Text)
+                cmd.ExecuteNonQuery()
+            End Using
+            gOKAtlas = "True"
+            StoreParameter("admin", "ALLOKAtlas", gOKAtlas, "")
+            DisplayAtlasPara()
+            MouseBack()
+            MsgBox("Paramètres SerenAtlas enregistrés, SerenAtlas est activé", MsgBoxStyle.Information, "SERENATLAS")
+        Catch ex As Exception
+            MouseBack()
+            exMsg = ErrExplain("FrmPARA CmdOKAtlas", ex.Message, ex.StackTrace, "")
+            MsgBox("Erreur dans CmdOKAtlas : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
+        End Try
     End Sub
 
     ''' <summary>

@@ -45,6 +45,18 @@ Partial Public Class FrmTTMP
                 Case "CHOI"
                     frm = fCHOI : sRights = OK_Choi
                     wDerivTSeq = ""
+                Case "ATLAS"
+                    ' SerenAtlas : toutes les observations de la base hors corbeille, le module
+                    ' OBSERVATIONS étant fermé (MnuAtlasUpdate) ; TTMPMake ôte les jointures
+                    ' dont la vue n'a pas l'usage.
+                    vFromSQL = "((((((RNF_OBSE LEFT JOIN " & gTaxoe & "RNF_TAXO ON RNF_OBSE.OBSE_TAXO_ID = RNF_TAXO.TAXO_ID) " &
+                        "LEFT JOIN RNF_SITE ON RNF_OBSE.OBSE_SITE_ID = RNF_SITE.SITE_ID) " &
+                        "LEFT JOIN RNF_RELV ON RNF_OBSE.OBSE_RELV_ID = RNF_RELV.RELV_ID) " &
+                        "LEFT JOIN RNF_SRCE AS OBSV ON RNF_OBSE.OBSE_OBSV_ID = OBSV.SRCE_ID) " &
+                        "LEFT JOIN RNF_SRCE AS DETM ON RNF_OBSE.OBSE_DETM_ID = DETM.SRCE_ID) " &
+                        "LEFT JOIN RNF_HABI ON RNF_OBSE.OBSE_HABI_ID = RNF_HABI.HABI_ID)"
+                    vWhereSQL = "(OBSE_VALIDAT_CHOI_ID <> " & recycleBinValidatID & " OR OBSE_VALIDAT_CHOI_ID IS NULL)"
+                    wDerivTSeq = "TAXO_REFESP_ID,OGLAT,OGLON,OGINSEE,OGCOMMUNE,OBSE_L93F1,OBSE_L93F5,OBSE_L93F10,BASEID"
                 Case "COBS"
                     frm = fCOBS : sRights = OK_Obse
                     wDerivTSeq = "COBS_MGRS1,COBS_MGRS2,COBS_ESPROT_NOM,COBS_COMMUNE_NOM,COBS_DATE_J,COBS_DATE_C,TAXO_REF,TAXFAM_REF,TAXORD_REF,TAXO_REFESP,TAXO_REFESP_ID,BASEID"

@@ -375,6 +375,15 @@ Partial Module ModLib
                 sTabRad2 = "ODAT"
                 sTab2 = "RNF_ODAT"
 
+            Case "ATLAS"
+
+                ' Vue en tableau de SerenAtlas : une colonne par colonne de WWW_ATLS, dans son ordre
+                ' (ATLS_BASEID ... ATLS_LMOD_DATH), sur les observations.
+                sChoix = "BASEID,OBSE_ID,TAXO_ID,TAXO_REFESP_ID,TAXO_CATEG_CHOI,OBSE_DATE,OBSV_LIBEL,OBSE_CONFID_CHOI," _
+                        & "OBSE_VALIDAT_CHOI,OBSE_NOMBRE,OGLAT,OGLON,OGINSEE,OGCOMMUNE,OBSE_L93F1,OBSE_L93F5,OBSE_L93F10,OBSE_LMOD_DATH"
+
+                sTab = "RNF_OBSE"
+
             Case "USER"
 
                 sChoix = "USER_ID,USER_SRCE_ID,USER_PASS,USER_AUTH_CART,USER_AUTH_CHOI," _

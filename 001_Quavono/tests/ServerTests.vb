@@ -389,6 +389,29 @@ Module ServerTests
         End Try
     End Sub
 
+    ' J35: a new Atlas is activated once its parameters are saved in the Atlas; it stays active at
+    ' the next start.
+    Public Sub TestServerAtlasParametersSaved()
+        Try
+            Dim base = StartOnline("Test_Server.mdb")
+            Dim id = NewID("ATP")
+            RegisterOpenBase(base, id, "I", "")
+            ModStart.gOKAtlas = "False"
+            UserClick(ModStart.fMDI.MnuAtlasParams)
+            ModStart.fPARA.ChkAtlasActiv.Checked = True
+            Check(PumpUntil(Function() Said("SerenAtlas sera activé après saisie complète")), "activation waits for the parameters")
+            ModStart.fPARA.TxiAtlasTitle.Text = "Atlas " & id
+            ModStart.fPARA.ChkAtlasOKPoints.Checked = True
+            UserClick(ModStart.fPARA.CmdOKAtlas)
+            Check(CStr(Atlas("SELECT PARA_TITLE FROM WWW_PARA WHERE PARA_BASEID = '" & id & "'")) = "Atlas " & id, "parameters in the Atlas")
+            Check(CStr(Atlas("SELECT PARA_OKPOINTS FROM WWW_PARA WHERE PARA_BASEID = '" & id & "'")) = "True", "display by points allowed")
+            StartToMain(base)
+            Check(ModStart.gOKAtlas = "True" AndAlso ModStart.fMDI.MnuAtlasUpdate.Available, "still active at the next start")
+        Finally
+            ServerDone()
+        End Try
+    End Sub
+
     ' J37, its sending part: the file the table view "ATLAS" exports (a header, then lines of 18
     ' values in WWW_ATLS's order, tab-separated, \N for none) goes to the Atlas; a line already
     ' published is replaced, not doubled.
@@ -410,6 +433,30 @@ Module ServerTests
             Check(IsDBNull(Atlas("SELECT ATLS_CONFID FROM WWW_ATLS WHERE ATLS_BASEID = '" & id & "' AND ATLS_ID = 2")), "\N is sent as NULL")
         Finally
             If export <> "" Then File.Delete(export)
+            ServerDone()
+        End Try
+    End Sub
+
+    ' J37 from its menu: the observations of the base (none with a count of 0, none in the
+    ' recycle bin) reach the Atlas, one line each, its columns from the table view "ATLAS".
+    Public Sub TestServerAtlasUpdateFromMenu()
+        Try
+            Dim base = StartOnline("Test_Server.mdb")
+            Dim id = NewID("ATM")
+            RegisterOpenBase(base, id, "I", "")
+            Dim bin = ModStart.recycleBinValidatID.ToString
+            Dim obse = ModLib.ActionScalar("JETMDB", "SELECT MIN(OBSE_ID) FROM OBVEVIO_OBSE", "", True)
+            ModLib.ActionNonQuery("JETMDB", "UPDATE OBVEVIO_OBSE SET OBSE_NOMBRE = '0' WHERE OBSE_ID = " & obse, "", True)
+            Dim sent = CInt(ModLib.ActionScalar("JETMDB", "SELECT COUNT(*) FROM OBVEVIO_OBSE WHERE OBSE_NOMBRE <> '0' AND (OBSE_VALIDAT_CHOI_ID <> " & bin & " OR OBSE_VALIDAT_CHOI_ID IS NULL)", "", True))
+            Dim one = ModLib.ActionScalar("JETMDB", "SELECT MAX(OBSE_ID) FROM OBVEVIO_OBSE", "OBSE_NOMBRE <> '0' AND (OBSE_VALIDAT_CHOI_ID <> " & bin & " OR OBSE_VALIDAT_CHOI_ID IS NULL)", True)
+            Dim taxon = ModLib.ActionScalar("JETMDB", "SELECT OBSE_TAXO_ID FROM OBVEVIO_OBSE", "OBSE_ID = " & one, True)
+            UserClick(ModStart.fMDI.MnuAtlasUpdate)
+            Check(Said("L'Atlas a été mis à jour"), "the update is told")
+            Check(sent > 0 AndAlso CInt(Atlas("SELECT COUNT(*) FROM WWW_ATLS WHERE ATLS_BASEID = '" & id & "'")) = sent, "one line an observation sent")
+            Check(CInt(Atlas("SELECT COUNT(*) FROM WWW_ATLS WHERE ATLS_BASEID = '" & id & "' AND ATLS_ID = " & obse)) = 0, "a count of 0 stays out")
+            Check(CStr(Atlas("SELECT ATLS_TAXO_ID FROM WWW_ATLS WHERE ATLS_BASEID = '" & id & "' AND ATLS_ID = " & one)) = CStr(taxon), "the observation's taxon")
+            Check(Not ModStart.gOKAutoExport, "the next table view is shown again")
+        Finally
             ServerDone()
         End Try
     End Sub
