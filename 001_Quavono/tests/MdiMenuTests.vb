@@ -34,7 +34,7 @@ Module MdiMenuTests
     End Sub
 
     ' Answers the next showing of a file dialog of the program with the file path, as a user does.
-    Private Sub AnswerFileDialog(dialog As FileDialog, filePath As String)
+    Friend Sub AnswerFileDialog(dialog As FileDialog, filePath As String)
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                Dim form = CType(GetType(FileDialog).GetField("form", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), Form)

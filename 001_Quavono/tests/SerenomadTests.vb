@@ -36,35 +36,11 @@ Module SerenomadTests
         ModStart.gSerenomadLinkID = Replace(ModStart.baseID, "-", "z") & "-" & ModStart.myUserID
     End Sub
 
-    Private ReadOnly Repo As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", ".."))
-    Private startedHere As Boolean
-
-    Private Function PortAnswers(port As Integer) As Boolean
-        Try
-            Using c As New Net.Sockets.TcpClient("127.0.0.1", port)
-            End Using
-            Return True
-        Catch
-            Return False
-        End Try
-    End Function
-
-    ' Starts the server stand-in (site and VPS) when it does not answer; VpsDone stops it again then.
-    Private Sub VpsUp()
-        If PortAnswers(2222) AndAlso PortAnswers(8088) Then Exit Sub
-        Dim p = Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(Repo, "stubs", "server", "server-start.sh") & """") With {.UseShellExecute = False})
-        Check(p.WaitForExit(300000) AndAlso p.ExitCode = 0, "server-start.sh")
-        startedHere = True
-    End Sub
-
+    ' The server stand-in (site and VPS) as the other server tests start and stop it, with the
+    ' answers of AnswerYes ended first.
     Private Sub VpsDone()
         AnswersDone()
-        If Not startedHere Then Exit Sub
-        ' The silent update of an online start ends before the stand-in goes.
-        If ModStart.fMDI IsNot Nothing Then PumpUntil(Function() ModStart.quitIsAllowed, 60)
-        CloseProgram()
-        Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(Repo, "stubs", "server", "server-start.sh") & """ stop") With {.UseShellExecute = False}).WaitForExit(300000)
-        startedHere = False
+        ServerTests.ServerDone()
     End Sub
 
     ' The VPS folder of the mobile app ("dataimport", "dataphoto" or ""), as the program names it.
@@ -171,7 +147,7 @@ Module SerenomadTests
     ' photos (not another user's) come into DataPhoto and are deleted on the VPS.
     Public Sub TestSerenomadImportObservationsAndPhotos()
         Try
-            VpsUp()
+            ServerTests.ServerUp()
             EnsureSerenomadMain()
             EnsureProtocolChoice()
             Dim link = ModStart.gSerenomadLinkID
@@ -204,7 +180,7 @@ Module SerenomadTests
     ' is proposed as the main window opens; answered Oui, its observation lands.
     Public Sub TestSerenomadImportProposedAtLoad()
         Try
-            VpsUp()
+            ServerTests.ServerUp()
             SerenomadFolder()
             Dim base = CopyOfExampleBase("Test_Serenomad.mdb")
             File.Delete(Path.ChangeExtension(base, "cfg"))
@@ -235,7 +211,7 @@ Module SerenomadTests
     ' import; J34, the administrator's bulk import, empties its folder and says the same.
     Public Sub TestSerenomadImportFolderWithoutFile()
         Try
-            VpsUp()
+            ServerTests.ServerUp()
             EnsureSerenomadMain()
             ClearVps(VpsFolder("dataimport"), ModStart.baseID & "-*")
             For Each f In Directory.GetFiles(Path.Combine(SerenomadFolder(), "DataImport"))
@@ -259,7 +235,7 @@ Module SerenomadTests
     ' parameters, a SQLite base of the choices, lists, sites and sources, zipped.
     Public Sub TestSerenomadPackageSent()
         Try
-            VpsUp()
+            ServerTests.ServerUp()
             EnsureSerenomadMain()
             Dim name = ModStart.gSerenomadLinkID & "-Serenomad_DBParams"
             ClearVps(VpsFolder(""), ModStart.gSerenomadLinkID & "-*")
@@ -294,7 +270,7 @@ Module SerenomadTests
     ' fetched file chosen by the user imported.
     Public Sub TestSerenomadRecoverAndImportRecovered()
         Try
-            VpsUp()
+            ServerTests.ServerUp()
             EnsureSerenomadMain()
             EnsureProtocolChoice()
             Dim f = Path.Combine(SerenomadFolder(), "DataImport", ModStart.gSerenomadLinkID & "-Recup.txt")
@@ -309,16 +285,7 @@ Module SerenomadTests
             Check(LastMessage().Contains("Les données de terrain ont été récupérées") AndAlso File.Exists(f), "field data fetched")
             UserClick(ModStart.fMDI.MnuSerenomadPhotoRecup)
             Check(LastMessage().Contains("Les photos prises avec Serenomad ont été récupérées") AndAlso File.Exists(photo), "photos fetched")
-            Dim t As New Timer With {.Interval = 100}
-            AddHandler t.Tick, Sub()
-                                   Dim dialog = ModStart.fMDI.DiaOpen
-                                   Dim form = CType(GetType(FileDialog).GetField("form", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), Form)
-                                   If form Is Nothing OrElse Not form.Visible Then Exit Sub
-                                   t.Stop()
-                                   CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), ComboBox).Text = f
-                                   GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, {Nothing, EventArgs.Empty})
-                               End Sub
-            t.Start()
+            MdiMenuTests.AnswerFileDialog(ModStart.fMDI.DiaOpen, f)
             UserClick(ModStart.fMDI.MnuSerenomadImportRecup)
             Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_NOM = 'SA:T17-0101'") = "1", "recovered observation imported")
             ModStart.fMDI.FraImport.Visible = False
@@ -332,7 +299,7 @@ Module SerenomadTests
     ' parameters sent to the users whose observations were imported.
     Public Sub TestSerenomadAdminImportsAllObservations()
         Try
-            VpsUp()
+            ServerTests.ServerUp()
             EnsureSerenomadMain()
             EnsureProtocolChoice()
             Dim u17 = ModStart.baseID & "-u17", u18 = ModStart.baseID & "-u18"
