@@ -325,7 +325,7 @@ Partial Public Class FrmMDI
                 ' registered as a subordinate of this master.
                 If newBID = "?" Then
                     retourA = True
-                    sql = "SELECT MAX(BIDS_ID) FROM BASEIDS WHERE BIDS_ID LIKE '" & Strings.Replace(baseID, "'", "''") & "#___'"
+                    sql = "SELECT MAX(BIDS_ID) FROM BASEIDS WHERE BIDS_ID LIKE '" & Strings.Replace(baseID, "'", "''") & "-___'"
                     tUpload = ""
                     retourWS = WSvc.AnySelectQuery(orbitalDBConn, sql, newfinalBID, tUpload)
                     If retourWS And tUpload = "" Then
@@ -372,9 +372,11 @@ Partial Public Class FrmMDI
                                 My.Computer.FileSystem.WriteAllText(BackSlashed(Path.GetDirectoryName(databasePath)) & newBName & ".cfg", nwCFGline, False, System.Text.Encoding.UTF8)
                                 MsgBox("L'identifiant " & newBID & " a été enregistré et le fichier de contrôle a été déposé dans le dossier de la nouvelle base " & vbNewLine & "(" & BackSlashed(Path.GetDirectoryName(databasePath)) & newBName & ".cfg) ...", MsgBoxStyle.Information, "INFO")
                             Else
+                                retourA = False
                                 MsgBox("L'identifiant existe déjà...", MsgBoxStyle.Information, "INFO")
                             End If
                         End If
+                        If Not retourA Then Exit Sub
                     Else
                         MsgBox("Erreur dans ActionNonQuery, récupération interrompue ...")
                         Exit Sub

@@ -144,6 +144,8 @@ Partial Public Class FrmMDI
             End If
             My.Computer.FileSystem.WriteAllText(PathRadical(databasePath) & ".cfg", "<" & sKey & ">", False, System.Text.Encoding.UTF8)
             baseID = sID : baseType = "I"
+            ' Identifiant de liaison Serenomad, construit comme au chargement
+            gSerenomadLinkID = Replace(Replace(baseID, "-", "z") & "-" & myUserID, "#", "")
             MsgBox("L'identifiant " & sID & " a été attribué à la base et sa clé de contrôle a été déposée dans " & PathRadical(databasePath) & ".cfg", MsgBoxStyle.Information, "IDENTIFIANT DE LA BASE")
         Catch ex As Exception
             exMsg = ErrExplain("FrmMDI MnuSetBaseID_Click", ex.Message, ex.StackTrace, "")
@@ -182,6 +184,10 @@ Partial Public Class FrmMDI
     End Sub
 
     Private Sub MnuRecupPost_Click(sender As Object, e As EventArgs) Handles MnuRecupPost.Click
+        RecupCommunicated()
+    End Sub
+
+    Private Sub MnuRecupPostMsg_Click(sender As Object, e As EventArgs) Handles MnuRecupPostMsg.Click
         RecupCommunicated()
     End Sub
 

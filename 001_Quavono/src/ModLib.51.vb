@@ -764,18 +764,23 @@ Partial Module ModLib
 
     ''' <summary>
     ''' Récupère les enregistrements communiqués à cette base par le TRANSIT du serveur (TRAN_TAB =
-    ''' radical de table, TRAN_NID = identifiant, TRAN_REC = valeurs séparées par foi dans
-    ''' l'ordre de ColSeqAll) : chaque enregistrement remplace celui de même identifiant, le
-    ''' radical est ajouté à gRecupTabRad, puis les lignes traitées sont retirées du TRANSIT.
+    ''' radical de table, TRAN_NID = identifiant chez la base d'origine TRAN_ORI, TRAN_REC = valeurs
+    ''' séparées par foi dans l'ordre de ColSeqAll). Les tables systèmes de la maîtresse (sans
+    ''' *_REPL_ORIG : choix, listes...) gardent ses identifiants : l'enregistrement remplace celui de
+    ''' même identifiant. Ailleurs, l'enregistrement garde son origine *_REPL_ORIG "base¶id" (celle
+    ''' qu'il porte, sinon TRAN_ORI¶TRAN_NID) : il met à jour la ligne locale de cette origine, ou est
+    ''' ajouté sous un nouvel identifiant local ; un enregistrement de cette base qui lui revient met
+    ''' à jour sa propre ligne. Le radical est ajouté à gRecupTabRad, puis les lignes traitées sont
+    ''' retirées du TRANSIT.
     ''' </summary>
     Public Sub WebRecupProcess(ByVal theFlag As Boolean)
-        Dim sQuery, sDSet, sErr, sRad, sRet, sTst As String
+        Dim sQuery, sDSet, sErr, sRad, sRet, sTst, sKey, sOrig, sBid, sId, sLocal As String
         Dim aFields(), sCols(), sVals(), sTyp() As String
-        Dim iSize, nDone As Integer
-        Dim lMarks As New List(Of String), lVals As New List(Of Object)
+        Dim iSize, nDone, iOrig As Integer
+        Dim lCols As New List(Of String), lMarks As New List(Of String), lVals As New List(Of Object)
         Try
             sDSet = "" : sErr = "" : sTst = "" : nDone = 0
-            sQuery = "SELECT TRAN_TAB,TRAN_NID,TRAN_TST,TRAN_REC FROM TRANSIT WHERE TRAN_DES = " & SON(baseID, True) & " ORDER BY TRAN_TST"
+            sQuery = "SELECT TRAN_TAB,TRAN_NID,TRAN_TST,TRAN_REC,TRAN_ORI FROM TRANSIT WHERE TRAN_DES = " & SON(baseID, True) & " ORDER BY TRAN_TST"
             If Not WSvc.RecoverFromTransit(sQuery, sDSet, sErr) Or sErr <> "" Then
                 MDIMsg("Récupération des données communiquées impossible : " & sErr, "")
                 Exit Sub
@@ -783,14 +788,32 @@ Partial Module ModLib
             For Each sRow As String In Split(sDSet, Chr(165))
                 If Trim(sRow) = "" Then Continue For
                 aFields = Split(sRow, cen)
-                If aFields.Length < 4 Then Continue For
+                If aFields.Length < 5 Then Continue For
                 sRad = Trim(aFields(0))
+                sKey = sRad & "_ID"
                 sCols = Split(ColSeqAll(sRad), ",")
                 sVals = Split(aFields(3), foi)
                 If sCols.Length < 2 Or sVals.Length <> sCols.Length Then Continue For
+                iOrig = Array.IndexOf(sCols, sRad & "_REPL_ORIG")
+                sBid = "" : sId = "" : sLocal = ""
+                If iOrig >= 0 Then
+                    sOrig = Trim(sVals(iOrig))
+                    If sOrig = "" Then sOrig = Trim(aFields(4)) & "¶" & Trim(aFields(1))
+                    DecomposeOrig(sOrig, sBid, sId)
+                    If sBid = baseID Then
+                        sVals(iOrig) = ""
+                        sLocal = ActionScalarP(dbMain, "SELECT " & sKey & " FROM OBVEVIO_" & sRad & " WHERE " & sKey & " = ? AND (" & sRad & "_REPL_ORIG IS NULL OR " & sRad & "_REPL_ORIG = '')", Val(sId))
+                    Else
+                        sVals(iOrig) = sOrig
+                        sLocal = ActionScalarP(dbMain, "SELECT " & sKey & " FROM OBVEVIO_" & sRad & " WHERE " & sRad & "_REPL_ORIG = ?", sOrig)
+                    End If
+                End If
                 ReDim sTyp(sCols.Length - 1)
-                lMarks.Clear() : lVals.Clear()
+                lCols.Clear() : lMarks.Clear() : lVals.Clear()
                 For c As Integer = 0 To sCols.Length - 1
+                    ' Un enregistrement de données prend l'identifiant de sa ligne locale
+                    If iOrig >= 0 And sCols(c) = sKey Then Continue For
+                    lCols.Add(sCols(c))
                     sTyp(c) = TypeOfColumn(sCols(c), iSize, "System.String")
                     ' Champ jamais nul et vide : ''
                     If IsAmong(sCols(c), gListOfNeverNulls) And Trim(sVals(c)) = "" Then
@@ -799,8 +822,19 @@ Partial Module ModLib
                         lMarks.Add("?") : lVals.Add(ValueOfType(sVals(c), sTyp(c)))
                     End If
                 Next
-                sRet = ActionNonQueryP(dbMain, "DELETE FROM OBVEVIO_" & sRad & " WHERE " & sRad & "_ID = ?", Val(aFields(1)))
-                sRet = ActionNonQueryP(dbMain, "INSERT INTO OBVEVIO_" & sRad & " (" & Join(sCols, ",") & ") VALUES (" & Join(lMarks.ToArray(), ",") & ")", lVals.ToArray())
+                If iOrig >= 0 And IsNumeric(sLocal) Then
+                    For c As Integer = 0 To lCols.Count - 1
+                        lCols(c) = lCols(c) & " = " & lMarks(c)
+                    Next
+                    lVals.Add(Val(sLocal))
+                    sRet = ActionNonQueryP(dbMain, "UPDATE OBVEVIO_" & sRad & " SET " & Join(lCols.ToArray(), ",") & " WHERE " & sKey & " = ?", lVals.ToArray())
+                ElseIf iOrig >= 0 And sBid = baseID Then
+                    ' Enregistrement de cette base supprimé ici depuis : il ne revient pas
+                    sRet = "-"
+                Else
+                    If iOrig < 0 Then sRet = ActionNonQueryP(dbMain, "DELETE FROM OBVEVIO_" & sRad & " WHERE " & sKey & " = ?", Val(aFields(1)))
+                    sRet = ActionNonQueryP(dbMain, "INSERT INTO OBVEVIO_" & sRad & " (" & Join(lCols.ToArray(), ",") & ") VALUES (" & Join(lMarks.ToArray(), ",") & ")", lVals.ToArray())
+                End If
                 If sRet = "" Then
                     If Not IsAmong(sRad, gRecupTabRad) Then gRecupTabRad = gRecupTabRad & "," & sRad
                     nDone += 1

@@ -3,7 +3,7 @@
 ' MDBToPGCreateTables makes a base), the decentralised Access base that the program makes from it
 ' (pg_dump through SSH, SFTP download), and the two kept in step from the menus. Making the base
 ' ends the program (its End statement), so that job runs in a second test process, which the test
-' starts on itself.
+' starts on itself. Then a master base and its subordinates (J55), kept in step through the TRANSIT (J51).
 Imports Mono.Data.Sqlite
 Imports Quavono
 
@@ -142,6 +142,91 @@ Module DecentralTests
             Check(Scalar("SELECT SRCE_COMMENT FROM OBVEVIO_SRCE", "SRCE_ID = 1000") = "changé encore au centre", "the web base's change recovered")
             Check(Scalar("SELECT SRCE_COMMENT FROM OBVEVIO_SRCE", "SRCE_ID = 999") = "changé en local", "the local change kept")
             Check(Scalar("SELECT RELV_NOM FROM OBVEVIO_RELV", "RELV_ID = " & relv) = "relevé local", "the relevé back under the web base's ID")
+        Finally
+            ServerTests.ServerDone()
+        End Try
+    End Sub
+
+    ' The master's subordinate base made by MnuEmptySlave with "?" in the data folder; the base and
+    ' its .cfg key.
+    Private Function MakeSubordinate(name As String) As String
+        Dim made = Path.Combine(DataFolder, name & ".mdb")
+        File.Delete(made) : File.Delete(Path.ChangeExtension(made, "cfg"))
+        ServerTests.AnswerWhenShown("FICHIER DE BASE", name)
+        ServerTests.AnswerWhenShown("IDENTIFIANT", "?")
+        UserClick(ModStart.fMDI.MnuEmptySlave)
+        Return made
+    End Function
+
+    ' J55 with "?" twice: the subordinates get <master>-001 and -002, each with its .cfg key. When the
+    ' ID proposed is already taken, the job stops after saying so and makes no base.
+    Public Sub TestReplicSubordinatesNumbered()
+        Try
+            Dim base = ServerTests.StartOnline("Test_Repl.mdb")
+            Dim master = ServerTests.NewID("MAN")
+            ServerTests.RegisterOpenBase(base, master, "M", "")
+            For n = 1 To 2
+                Dim made = MakeSubordinate("Test_Repl_Sub" & n)
+                Dim id = master & "-00" & n
+                Check(ServerTests.Said("La nouvelle base subordonnée " & id & " a été créée"), "subordinate " & id & " made")
+                Check(File.Exists(made) AndAlso File.Exists(Path.ChangeExtension(made, "cfg")), "base file and .cfg of " & id)
+            Next
+            ' Sorted after -002, "-A01" makes -001 the ID proposed, which is taken.
+            Dim confirm As String = "", err As String = ""
+            ModStart.WSvc.BaseIDRegister(master & "-A01ªSª" & master, "test", "K", "", confirm, err)
+            Dim third = MakeSubordinate("Test_Repl_Sub3")
+            Check(ServerTests.Said("L'identifiant existe déjà"), "the taken ID is told")
+            Check(Not File.Exists(third) AndAlso Not File.Exists(Path.ChangeExtension(third, "cfg")), "no base made under a taken ID")
+        Finally
+            ServerTests.ServerDone()
+        End Try
+    End Sub
+
+    ' J51 at the start of each base: the master's sites, published, update the subordinate's rows
+    ' that carry their origin; an observation of the subordinate with the number of one of the
+    ' master's reaches the master as a record of its own with its origin, the master's stays, and
+    ' J43 finds nothing missing.
+    Public Sub TestReplicSubordinateRecordKeepsOrigin()
+        Try
+            Dim base = ServerTests.StartOnline("Test_Repl.mdb")
+            Dim master = ServerTests.NewID("MAO")
+            ServerTests.RegisterOpenBase(base, master, "M", "")
+            Dim subId = master & "-001"
+            Dim made = MakeSubordinate("Test_Repl_Sub")
+            Dim sites = Scalar("SELECT COUNT(*) FROM OBVEVIO_SITE", "")
+            Dim own = Scalar("SELECT OBSE_COMMENT FROM OBVEVIO_OBSE", "OBSE_ID = 1000")
+            UserClick(ModStart.fMDI.MnuReplicStruct)
+            StartToMain(made)
+            Check(ModStart.baseID = subId AndAlso ModStart.baseType = "S" AndAlso ModStart.WebCommIsActive, "the subordinate online")
+            Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_SITE", "") = sites AndAlso Scalar("SELECT SITE_REPL_ORIG FROM OBVEVIO_SITE", "SITE_ID = 1000") = master & "¶1000", "the master's sites on the rows of their origin")
+            ModLib.ActionNonQueryP("JETMDB", "INSERT INTO OBVEVIO_OBSE (OBSE_ID, OBSE_COMMENT, OBSE_LMOD_DATH) VALUES (1000, 'obs de la subordonnée', ?)", Date.Now)
+            ServerTests.AnswerWhenShown("RÉPLICATION DES OBSERVATIONS")
+            UserClick(ModStart.fMDI.MnuReplicExtractObse)
+            StartToMain(base)
+            Check(own <> "" AndAlso Scalar("SELECT OBSE_COMMENT FROM OBVEVIO_OBSE", "OBSE_ID = 1000") = own, "the master's observation stays")
+            Check(Scalar("SELECT OBSE_COMMENT FROM OBVEVIO_OBSE", "OBSE_REPL_ORIG = '" & subId & "¶1000'") = "obs de la subordonnée", "the subordinate's observation with its origin")
+            ServerTests.CentralDo("cobs", "INSERT INTO WWW_COBS (COBS_BASEID, COBS_ID) VALUES ('" & subId & "', 1000)")
+            UserClick(ModStart.fMDI.MnuMissingDataSlave)
+            UserClick(ModStart.fPARA.CmdMissing)
+            Check(ModStart.fPARA.LblMissingResults.Text.StartsWith("0 observation(s) de " & subId), "J43: " & ModStart.fPARA.LblMissingResults.Text)
+        Finally
+            ServerTests.ServerDone()
+        End Try
+    End Sub
+
+    ' J51 from the base identifiers' menu: an observation posted by a subordinate is recovered as a
+    ' record of its own, with its origin.
+    Public Sub TestReplicRecoveryFromIdentifiersMenu()
+        Try
+            Dim base = ServerTests.StartOnline("Test_Repl.mdb")
+            Dim master = ServerTests.NewID("MAP")
+            ServerTests.RegisterOpenBase(base, master, "M", "")
+            Dim vals = ModLib.ColSeqAll("OBSE").Split(","c).Select(Function(c) If(c = "OBSE_ID", "1000", If(c = "OBSE_NOM", "postée", "")))
+            Dim err As String = ""
+            ModStart.WSvc.InsertIntoTransit("('" & master & "-001', '" & master & "', 'OBSE', 1000, '20990101000000', " & ModLib.VON(String.Join("ª", vals), "M") & ")¥", err)
+            UserClick(ModStart.fMDI.MnuRecupPostMsg)
+            Check(ServerTests.Said("1 enregistrement(s) communiqué(s) récupéré(s)"), "one record recovered")
+            Check(Scalar("SELECT OBSE_NOM FROM OBVEVIO_OBSE", "OBSE_REPL_ORIG = '" & master & "-001¶1000'") = "postée", "the posted observation with its origin")
         Finally
             ServerTests.ServerDone()
         End Try

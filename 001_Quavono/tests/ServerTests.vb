@@ -114,7 +114,7 @@ Module ServerTests
         answerer.Start()
     End Sub
 
-    Private Function Said(part As String) As Boolean
+    Friend Function Said(part As String) As Boolean
         Return Messages.Any(Function(m) m.Contains(part))
     End Function
 
@@ -126,24 +126,24 @@ Module ServerTests
     End Function
 
     ' Rows of a central base (cobs, orbital) read back through the program's own service proxy.
-    Private Function Central(conn As String, sql As String) As String
+    Friend Function Central(conn As String, sql As String) As String
         Dim dset As String = "", err As String = ""
         Check(ModStart.WSvc.AnySelectQuery(conn, sql, dset, err) AndAlso err = "", "central query " & sql & " " & err)
         Return dset
     End Function
 
-    Private Sub CentralDo(conn As String, sql As String)
+    Friend Sub CentralDo(conn As String, sql As String)
         Dim err As String = ""
         Check(ModStart.WSvc.MultipleNonQuery(conn, sql & "¥", err) AndAlso err = "", "central statement " & sql & " " & err)
     End Sub
 
     ' A fresh identifier (the registry keeps those of earlier runs): 3 letters and the time of day.
-    Private Function NewID(prefix As String) As String
+    Friend Function NewID(prefix As String) As String
         Return prefix & Date.Now.ToString("HHmmssfff")
     End Function
 
     ' Makes the open base a registered one (type I, M or S) with its .cfg key, then restarts on it.
-    Private Sub RegisterOpenBase(base As String, id As String, type As String, parent As String)
+    Friend Sub RegisterOpenBase(base As String, id As String, type As String, parent As String)
         Dim key = "K" & id
         Dim confirm As String = "", err As String = ""
         ModStart.WSvc.BaseIDRegister(id & "ª" & type & "ª" & parent, "test", key, "", confirm, err)
@@ -220,6 +220,8 @@ Module ServerTests
             AnswerWhenShown("IDENTIFIANT DE LA BASE", id)
             UserClick(ModStart.fMDI.MnuSetBaseID)
             Check(PumpUntil(Function() Said("L'identifiant " & id & " a été attribué")), "ID given")
+            UserClick(ModStart.fMDI.MnuSerenomadLinkID)
+            Check(Said(id & "-admin"), "J28: the Serenomad link ID of the new identifier")
             Check(ModLib.ActionScalar("JETMDB", "SELECT B_ID FROM SYS_BASE", "", True) = id, "SYS_BASE holds the ID")
             Dim row = Central("orbital", "SELECT BIDS_TYPE, BIDS_KEY FROM BASEIDS WHERE BIDS_ID = '" & id & "'").Split("¢"c)
             Check(row(0) = "I" AndAlso File.ReadAllText(Path.ChangeExtension(base, "cfg")).Contains("<" & row(1).TrimEnd("¥"c) & ">"), "registered as I with the key of the .cfg")
