@@ -47,6 +47,8 @@ Partial Public Class FrmSRCE
                         errstring = ExecuteUpdates(Me, Fra0, flag, "SRCE_ID", pid, L2, localCriterlist, msg)
                         If errstring <> "" Then MsgBox("Erreur création : " & errstring, MsgBoxStyle.Exclamation, "ERREUR") : Exit Sub
                         addedID = CInt(Val(pid))
+                        errstring = StoreCompNom(addedID)
+                        If errstring <> "" Then MsgBox("Erreur création : " & errstring, MsgBoxStyle.Exclamation, "ERREUR") : Exit Sub
                         ' currentID est posé avant Initialize pour que la nouvelle source soit resélectionnée.
                         currentID = addedID
                         DBHasChanged()
@@ -56,6 +58,7 @@ Partial Public Class FrmSRCE
                     Else
                         selID = CInt(dvName.Item(currentRix).Item("SRCE_ID"))
                         errstring = ExecuteUpdates(Me, Fra0, flag, "SRCE_ID", selID.ToString, L2, localCriterlist, msg)
+                        If errstring = "" Then errstring = StoreCompNom(selID)
                         If errstring <> "" Then MsgBox("Erreur modification : " & errstring, MsgBoxStyle.Exclamation, "ERREUR") : Exit Sub
                         DBHasChanged()
                         Initialize()
@@ -78,6 +81,27 @@ Partial Public Class FrmSRCE
             MsgBox("Erreur dans CmdNextClick : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Identifiant(s) et nom composés de la source enregistrée, sous la forme des sources 998/999 :
+    ''' une source individuelle a son propre identifiant et son nom suivi du prénom ; une équipe ou
+    ''' une référence a les identifiants de ses membres (TxiCompID, "1000 998") et leurs noms joints
+    ''' par " & ".
+    ''' </summary>
+    Private Function StoreCompNom(sID As Integer) As String
+        Dim sCompID As String = sID.ToString
+        Dim sCompNom As String = Trim(Trim(TxiNom.Text) & " " & Trim(TxiPrenom.Text))
+        If CboType.SelectedIndex <> 0 Then
+            sCompID = Trim(TxiCompID.Text) : sCompNom = ""
+            Dim dvSrce As New DataView(tAllSrce, "", "SRCE_ID", DataViewRowState.CurrentRows)
+            For Each sTok As String In Split(sCompID, " ")
+                Dim i As Integer = dvSrce.Find(Val(sTok))
+                If i > -1 Then sCompNom = sCompNom & " & " & SnN(dvSrce(i)("SRCE_COMPNOM_C"))
+            Next
+            sCompNom = Mid(sCompNom, 4)
+        End If
+        Return ActionNonQueryP(dbMain, "UPDATE OBVEVIO_SRCE SET SRCE_COMPID = ?, SRCE_COMPNOM_C = ? WHERE SRCE_ID = ?", sCompID, Mid(sCompNom, 1, 255), sID)
+    End Function
 
     ''' <summary>
     ''' Passe en modification de la source affichée, avec son organisme présélectionné.

@@ -249,6 +249,35 @@ Module SiteRelvSrceTests
         CloseWindow(s, "flag")
     End Sub
 
+    ' J93/J94: a source and a team created are shown by their names, in SOURCES and in the
+    ' observer lists of OBSERVATIONS.
+    Public Sub TestSrceCreatedShownByNameInObserverLists()
+        Dim s = OpenSrce()
+        UserClick(s.CmdAddNew)
+        s.TxiNom.Text = "Lefèvre" : s.TxiPrenom.Text = "Anne"
+        s.CbcCateg.Text = "Observateurs"
+        UserClick(s.CmdNext)
+        Dim id = s.currentID
+        Check(s.currentName = "Lefèvre Anne" AndAlso Scalar("SELECT SRCE_COMPID FROM OBVEVIO_SRCE", "SRCE_ID = " & id) = id.ToString, "source named, its own ID as its composition")
+        UserClick(s.CmdAddNew)
+        s.CboType.SelectedIndex = 1
+        ' The IDs as the team panel leaves them.
+        s.TxiCompID.Text = "1001 " & id
+        s.CbcCateg.Text = "Observateurs"
+        UserClick(s.CmdNext)
+        Check(s.currentName = "Martin Claire & Lefèvre Anne", "team named after its members: " & s.currentName)
+        ' An observation begun: its observer lists.
+        If ModStart.fOBSE Is Nothing Then UserClick(ModStart.fMDI.TooObse)
+        Check(PumpUntil(Function() ModStart.fOBSE IsNot Nothing AndAlso ModStart.fOBSE.flag = "READY"), "OBSERVATIONS open")
+        Dim o = ModStart.fOBSE
+        UserClick(o.CmdAddNew)
+        For Each combo In {o.DbuObsv, o.DbuDetm}
+            Dim names = CType(combo.DataSource, DataView).Cast(Of DataRowView).Select(Function(r) CStr(r("SRCE_LIBEL"))).ToList()
+            Check(names.Contains("Lefèvre Anne") AndAlso names.Contains("Martin Claire & Lefèvre Anne"), combo.Name & " lists both by name")
+        Next
+        Answering("AVERTISSEMENT", "Oui", Sub() UserClick(o.CmdBack))
+    End Sub
+
     ' J91/J92 on the local PostgreSQL base: SOURCES opens, a source is marked and extracted alone.
     Public Sub TestSrceOpenOnPostgreSQLBase()
         StartToMain(Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Zentadex2Data", "Ma_Base_PostgreSQL.pgloc")))
