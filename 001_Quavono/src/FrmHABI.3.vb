@@ -92,6 +92,9 @@ Partial Public Class FrmHABI
             ' mettre le panneau de consultation au premier plan
             FraList.Parent = Me
 
+            ' L'arbre des habitats se construit sur le référentiel des habitats chargé par le menu principal.
+            dvIDHabi = dAllHabi
+
             '--- Effacer les marques d'un ancien module s'il y a lieu
             MarqDelete(myUserID, tabRad)
 

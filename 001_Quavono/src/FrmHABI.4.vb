@@ -396,6 +396,7 @@ Partial Public Class FrmHABI
             .Width = FraList.Width
             ' The list starts at 36 to sit below TxtInput at top 12.
             .Height = FraList.Height - 36
+            .DataSource = dvName
             .Caption = ""
             .ColumnHeaders = False
             .DeadAreaBackColor = Color.LightYellow

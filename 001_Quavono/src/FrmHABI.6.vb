@@ -50,7 +50,8 @@ Partial Public Class FrmHABI
         End If
         currentID = CInt(Val(sKey))
         currentName = ActionScalarP(dbMain, "SELECT " & nameField & " FROM OBVEVIO_HABI WHERE HABI_ID = ?", currentID)
-        sRet = ActionRestoreDataTable("HABI", "HABI_ID,HABI_CODE,HABI_NOM,HABI_CATEG_CHOI_ID,HABI_PARENT_ID,HABI_SYNONYM_ID,HABI_LMOD_DATH")
+        sRet = ActionRestoreDataTable("HABI", "HABI_ID,HABI_CODE,HABI_NOM,HABI_CATEG_CHOI_ID,HABI_PARENT_ID,HABI_SYNONYM_ID,HABI_RAN_CHOI_ID,HABI_VALI_CHOI_ID,HABI_LMOD_DATH")
+        dvIDHabi = dAllHabi
         If flag = "ADDNEW" Then
             sRet = "Nouvel habitat créé avec l'identifiant " & currentID.ToString & "..."
         Else

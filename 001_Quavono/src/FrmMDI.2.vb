@@ -1481,7 +1481,7 @@ Partial Public Class FrmMDI
                 '--------------------------------------------------------------------------------------------------------------------------------------------------
                 PerformanceRecord("sources chargées")
 
-                tempstr = ActionRestoreDataTable("HABI", "HABI_ID,HABI_CODE,HABI_NOM,HABI_CATEG_CHOI_ID,HABI_PARENT_ID,HABI_SYNONYM_ID,HABI_LMOD_DATH")
+                tempstr = ActionRestoreDataTable("HABI", "HABI_ID,HABI_CODE,HABI_NOM,HABI_CATEG_CHOI_ID,HABI_PARENT_ID,HABI_SYNONYM_ID,HABI_RAN_CHOI_ID,HABI_VALI_CHOI_ID,HABI_LMOD_DATH")
                 MDIMsg("(... référentiel des habitats et syntaxons chargé)", "")
 
                 PerformanceRecord("habitats chargés")
