@@ -38,6 +38,8 @@ Partial Public Class FrmTAXO
             KeyPreview = True
 
             tabRad = TableRadical(Me.Name)
+            recycleBinID = ChoiID(tabRad, recycleBin)
+            anyCategID = ChoiID(tabRad, allCategories)
 
             '--- champs de la liste des taxons et de la fiche complète
             selectClause = ColSeqAll(tabRad)

@@ -107,6 +107,18 @@ Module TaxoHabiTests
         f.Close()
     End Sub
 
+    Public Sub TestTaxoAllCategoriesAndExtractAcross()
+        EnsureMain()
+        Dim f = OpenTaxo()
+        f.CboCateg.Text = ModStart.allCategories
+        Check(f.LblCount.Text = ModLib.ActionScalar("JETMDBTAXO", "SELECT COUNT(*) FROM OBVEVIO_TAXO", "TAXO_CATEG_CHOI_ID > 0", True), "all taxa of the reference: " & f.LblCount.Text)
+        f.CboExtract.Text = "Saisir critères puis extraire (CRIT)"
+        f.TxtLatin.Text = "P*"
+        UserClick(f.CmdNext)
+        Check(f.LblCount.Text = "2" AndAlso f.TxtLatin.Text Like "P*", "Papilio and Podarcis, across categories")
+        f.Close()
+    End Sub
+
     Public Sub TestTaxoSynButtonExtractsDisplayedTaxon()
         EnsureMain()
         Dim f = OpenTaxo()
@@ -284,6 +296,29 @@ Module TaxoHabiTests
         UserClick(f.CmdDeleteHM)
         Check(Messages.Any(Function(m) m.Contains("Il ne s'agit pas d'un habitat mixte")), "a reference habitat is not deleted")
         Check(HabiName(1001) <> "", "and it stays")
+        f.Close()
+    End Sub
+
+    ' J95: the list of the habitats by name; the tree of a habitat up to its parent, after a start
+    ' that loads the habitats' reference.
+    Public Sub TestHabiListAndTreeOfParents()
+        EnsureMain()
+        ModLib.ActionNonQuery(ModStart.dbMain, "DELETE FROM OBVEVIO_HABI", "HABI_ID IN (3000101, 3000102)", True)
+        ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_HABI (HABI_ID, HABI_CODE, HABI_NOM, HABI_CATEG_CHOI_ID, HABI_PARENT_ID) VALUES (3000101, '4', 'Forêts', 100170, 0)", "", True)
+        ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_HABI (HABI_ID, HABI_CODE, HABI_NOM, HABI_CATEG_CHOI_ID, HABI_PARENT_ID) VALUES (3000102, '41', 'Forêts caducifoliées', 100170, 3000101)", "", True)
+        StartToMain(ModStart.databasePath)
+        Dim f = OpenHabi("3000102")
+        UserClick(f.CmdList)
+        Dim names = Enumerable.Range(0, f.tName.Rows.Count).Select(Function(i) f.DblList.GetItemText(i, "HABI_NOM")).ToList()
+        Check(f.FraList.Visible AndAlso names.Contains("Forêts") AndAlso names.Contains("Forêts caducifoliées"), "the list shows the habitats' names")
+        UserClick(f.CmdListBack)
+        UserClick(f.CmdTree)
+        Messages.Clear()
+        UserClick(f.CmdTreeUp)
+        Check(Not Messages.Any(), "no error")
+        Dim key = Function(n As TreeNode) CType(n, LidorSystems.IntegralUI.Lists.TreeNode).Key
+        Check(f.Treev.Nodes.Count = 1 AndAlso key(f.Treev.Nodes(0)) = "3000101" AndAlso key(f.Treev.Nodes(0).Nodes(0)) = "3000102", "the tree shows the habitat under its parent")
+        UserClick(f.CmdTreeBack)
         f.Close()
     End Sub
 
