@@ -1646,7 +1646,7 @@ Partial Class FrmCOBS
         Me.Controls.Add(Me.TxtMsg)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Name = "FrmCOBS"
-        Me.Text = "è"
+        Me.Text = "COBS (BASE CENTRALE D'OBSERVATIONS)"
         Me.Fra0.ResumeLayout(False)
         Me.Fra0.PerformLayout()
         Me.FraKey.ResumeLayout(False)

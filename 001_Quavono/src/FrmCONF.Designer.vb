@@ -1804,7 +1804,7 @@ Partial Class FrmCONF
         Me.Controls.Add(Me.TxtMsg)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Name = "FrmCONF"
-        Me.Text = "è"
+        Me.Text = "CONFIGURATION"
         Me.TabForm.ResumeLayout(False)
         Me.TabPage1.ResumeLayout(False)
         Me.Fra0.ResumeLayout(False)

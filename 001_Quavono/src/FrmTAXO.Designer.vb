@@ -2156,6 +2156,7 @@ Partial Class FrmTAXO
         Me.Controls.Add(Me.FraEdit)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Name = "FrmTAXO"
+        Me.Text = "TAXONS"
         CType(Me.PicDocu, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.DboName, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PicTaxo, System.ComponentModel.ISupportInitialize).EndInit()
