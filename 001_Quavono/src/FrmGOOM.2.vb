@@ -15,6 +15,11 @@ Partial Public Class FrmGOOM
 
     End Sub
 
+    Private Sub CmdObse2_Click(sender As Object, e As EventArgs) Handles CmdObse2.Click
+        ' Option 2 : marqueurs et légende automatiques, sans choix préalable.
+        CmdObseClick()
+    End Sub
+
     Private Sub CmdObseClick()
 
         Dim t As String

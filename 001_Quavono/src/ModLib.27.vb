@@ -431,6 +431,11 @@ Partial Module ModLib
                 lingroup = TagParsing(sourcepart, "<gml:LineString", "</gml:LineString>", p, pt, False, 0)
                 If lingroup <> "" Then
                     coordlist = TagParsing(sourcepart, CoordListTag("0", sVersSIG), CoordListTag("1", sVersSIG), p, pt, False, 0)
+                    'supprimer tout ce qui est avant ">" si v3, comme pour les polygones
+                    If sVersSIG = "V3" Then
+                        r = InStr(coordlist, ">")
+                        If r > 0 And r < 50 Then coordlist = Mid(coordlist, r + 1, Len(coordlist) - r)
+                    End If
                     part = GMLCoorToPoly(coordlist, sVersSIG, q)
                     If part <> "" Then geom = geom & lprefix & part
                 Else

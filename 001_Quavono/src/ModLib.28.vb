@@ -188,6 +188,8 @@ Partial Module ModLib
             gmlFileName = PathRadical(sigPath) & ".GML"
             ' The writer below opens in append mode, so an old file must be deleted first.
             If File.Exists(gmlFileName) Then File.Delete(gmlFileName)
+            ' The file of the name given is replaced by the one written (see below).
+            If File.Exists(sigPath) Then File.Delete(sigPath)
 
             Dim sw As StreamWriter = New StreamWriter(gmlFileName, True, utf8WithoutBom)
 
@@ -212,7 +214,11 @@ Partial Module ModLib
 
             ' Conversion GML=>selon format choisi
 
+            ' The converter names the file written with the upper-case extension: it takes the
+            ' name given where the two differ.
             msg = GDALConvertSIGToSIG(gmlFileName, "GML", extension)
+            Dim sigWritten As String = PathRadical(sigPath) & "." & extension
+            If File.Exists(sigWritten) And Not File.Exists(sigPath) Then File.Move(sigWritten, sigPath)
 
         Catch ex As Exception
             exMsg = ErrExplain("ModLib MultiVertexToSIG", ex.Message, ex.StackTrace)

@@ -261,6 +261,55 @@ Module MapsGpsTests
         CloseMap()
     End Sub
 
+    ' Two lines (one MultiLineString) in a GeoJSON file, or in the Shapefile ogr2ogr makes of it.
+    Function TwoLinesFile(ext As String) As String
+        Dim file = Path.Combine(MapFolder(), "Haies.geojson")
+        IO.File.WriteAllText(file, "{""type"":""FeatureCollection"",""features"":[{""type"":""Feature"",""properties"":{""NOM"":""Haies""}," &
+                             """geometry"":{""type"":""MultiLineString"",""coordinates"":[[[2.3,45.3],[2.32,45.31]],[[2.34,45.3],[2.36,45.32]]]}}]}")
+        If ext = ".geojson" Then Return file
+        Process.Start("ogr2ogr", "-f ""ESRI Shapefile"" """ & Path.ChangeExtension(file, ext) & """ """ & file & """").WaitForExit()
+        Return Path.ChangeExtension(file, ext)
+    End Function
+
+    ' J68: the two lines of a GeoJSON file and of a Shapefile put in memory as they are written.
+    Public Sub TestSIGLinesToLineInMemory()
+        EnsureMain()
+        For Each item In {(".geojson", ModStart.fMDI.MnuGjsonToVertex), (".shp", ModStart.fMDI.MnuShpToVertex)}
+            ModStart.gVertexChain = ""
+            AnswerFileDialog(TwoLinesFile(item.Item1))
+            UserClick(item.Item2)
+            Check(ModStart.gVertexChain = "LATLON§L,2.3 45.3,2.32 45.31§L,2.34 45.3,2.36 45.32",
+                  item.Item1 & " lines in memory: " & ModStart.gVertexChain)
+        Next
+    End Sub
+
+    ' J116: a GIS file's lines on the map, with their centroid among them.
+    Public Sub TestSIGLinesCentroidOnMap()
+        OpenMapAt("XD45.31", "XD2.33")
+        AnswerFileDialog(TwoLinesFile(".geojson"))
+        UserClick(ModStart.fGOOM.CmdSIG)
+        Dim chain = ModStart.chainToWeb, at = InStr(chain, "#CE§")
+        Check(at > 0, "centroid in the page: " & chain)
+        Dim lonLat = Split(Split(Split(Mid(chain, at), "§LATLON§")(1), "#")(0), " ")
+        Check(Val(lonLat(0)) > 2.3 And Val(lonLat(0)) < 2.36 And Val(lonLat(1)) > 45.3 And Val(lonLat(1)) < 45.32, "centroid among the lines: " & Join(lonLat))
+        CloseMap()
+    End Sub
+
+    ' J69: the line in memory saved as x.geojson is found under that name and read back by GDAL.
+    Public Sub TestLineInMemorySavedAsGeoJson()
+        EnsureMain()
+        Dim folder = MapFolder()
+        ModStart.gVertexChain = "LATLON§L,2.3 45.3,2.32 45.31"
+        AnswerFileDialog(Path.Combine(folder, "x.geojson"))
+        UserClick(ModStart.fMDI.MnuVertexToGjson)
+        Check(Directory.GetFiles(folder, "x.*").Contains(Path.Combine(folder, "x.geojson")), "x.geojson made: " & Join(Directory.GetFiles(folder)))
+        Dim psi As New ProcessStartInfo("ogrinfo", "-al """ & Path.Combine(folder, "x.geojson") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p = Process.Start(psi)
+            Dim info = p.StandardOutput.ReadToEnd()
+            Check(info.Contains("(2.3 45.3,2.32 45.31)"), "line read back by ogrinfo: " & info)
+        End Using
+    End Sub
+
     ' J70: the GPS (serial port stand-in fed with NMEA sentences) gives the current point.
     Public Sub TestGpsPositionBecomesCurrentPoint()
         EnsureMain()
@@ -336,6 +385,19 @@ Module MapsGpsTests
         Check(ModStart.fGOOM.LblNObseSets.Text = "2", "two sets shown")
         UserClick(ModStart.fGOOM.CmdDelAll)
         Check(Not ModStart.chainToWeb.Contains("#OB§") AndAlso Not ModStart.chainToWeb.Contains("#SQ§"), "sets erased")
+        ModStart.fOBSE.Close()
+        CloseMap()
+    End Sub
+
+    ' J115, option 2: "Ajouter les points de l'extrait" (markers and legend without choice) adds
+    ' the current extract of OBSERVATIONS to the map.
+    Public Sub TestMapExtractOption2()
+        OpenMapAt("XD43.6301", "XD3.8912")
+        GetType(FrmMDI).GetMethod("OpenObse", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ModStart.fMDI, Nothing)
+        Check(PumpUntil(Function() ModStart.fOBSE IsNot Nothing AndAlso ModStart.fOBSE.tName IsNot Nothing AndAlso ModStart.fOBSE.tName.Rows.Count > 0, 30), "extract of OBSERVATIONS")
+        UserClick(ModStart.fGOOM.CmdObse2)
+        Check(Split(ModStart.chainToWeb, "#OB§").Length = 4, "the extract's three groups of points: " & ModStart.chainToWeb)
+        Check(ModStart.fGOOM.LblNObseSets.Text = "1", "one set shown")
         ModStart.fOBSE.Close()
         CloseMap()
     End Sub
