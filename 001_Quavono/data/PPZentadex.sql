@@ -16,6 +16,8 @@ INSERT INTO OBVEVIO_TDAT VALUES (212, 'T¤PROT', 100250, 'Protection nationale',
 INSERT INTO OBVEVIO_TDAT VALUES (351, 'T¤PROT', 100250, 'Protection nationale', 'admin');
 INSERT INTO OBVEVIO_TDAT VALUES (4001, 'T¤PROT', 100250, 'Protection nationale', 'admin');
 INSERT INTO OBVEVIO_TDAT VALUES (77756, 'T¤PROT', 100250, 'Protection nationale', 'admin');
+-- Protection des oiseaux (arrêté de 2009, choix 2009), que le correctif NHPCorrection précise.
+INSERT INTO OBVEVIO_TDAT VALUES (4001, 'T¤PROT', 2009, 'Article 3', 'admin');
 CREATE TABLE OBVEVIO_VERN (VERN_GRAM TEXT(255), VERN_TAXO_ID LONG, CONSTRAINT PrimaryKey PRIMARY KEY (VERN_GRAM));
 INSERT INTO OBVEVIO_VERN VALUES ('20221207', -1);
 INSERT INTO OBVEVIO_VERN VALUES ('Crapaud commun', 212);

@@ -1,9 +1,10 @@
 ' Jobs through the stand-in of the maker's servers (stubs/server): the online start and its service
 ' test, remote control (J15), reference update (J14), silent update (J16), Atlas (J35–J38), service
-' and download test (J44), COBS (J65, J42), base identity (J47, J49, J50, with an ID already taken
-' refused), reference against the master (J41), replication (J51, J53), subordinate and
-' contributor bases (J55, J56). A test starts the stand-in when it does not answer (and stops it
-' at its end), then starts the program on its own copy of the example base, so that it goes online.
+' and download test (J44), bird statuses (J46), communes outlines (J68), COBS (J65, J42), base
+' identity (J47, J49, J50, with an ID already taken refused), reference against the master (J41),
+' replication (J51, J53), subordinate and contributor bases (J55, J56). A test starts the stand-in
+' when it does not answer (and stops it at its end), then starts the program on its own copy of the
+' example base, so that it goes online.
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports Quavono
@@ -558,6 +559,48 @@ Module ServerTests
             Check(PumpUntil(Function() Said("La base contributeur embryon a été mise en place sur le serveur")), "embryo published")
             Check(ModLib.SSHExistsFile(CStr(ModStart.myVPSConn), "contrib$762931-" & master & ".zip", "contribzip"), "the zip is on the VPS")
         Finally
+            ServerDone()
+        End Try
+    End Sub
+
+    ' J46: after a Yes, the bird-protection corrections that the site serves are stamped into the
+    ' reference.
+    Public Sub TestServerBirdStatusCorrection()
+        Dim ref = Path.Combine(Repo, "run", "Zentadex2Data", "PPZentadex.mdb")
+        Dim saved = ref & ".test"
+        ServerUp()
+        File.Copy(ref, saved, True)
+        Try
+            StartOnline("Test_Server.mdb")
+            AnswerWhenShown("Correctif statuts de protection")
+            UserClick(ModStart.fMDI.MnuStatutsNHP)
+            Check(PumpUntil(Function() Said("de passage (local) mis en place")), "correction said")
+            Check(ModLib.ActionScalar("JETMDBTAXO", "SELECT TDAT_NOM FROM OBVEVIO_TDAT", "TDAT_TAXO_ID = 4001 AND TDAT_CHOI_ID = 2009 AND TDAT_LMOD_USER_ID = 'OBVEVIO2610'", True) = "Nicheur, hivernant et de passage : Article 3", "the status corrected and stamped")
+        Finally
+            CloseProgram()
+            File.Delete(ref)
+            File.Move(saved, ref)
+            ServerDone()
+        End Try
+    End Sub
+
+    ' J68: after a Yes the communes file is downloaded from the site, then the outlines of the two
+    ' communes whose INSEE codes are given are put in memory.
+    Public Sub TestServerCommunesToVertex()
+        Dim communes = Path.Combine(Repo, "run", "Zentadex2Data", "serdat_communes_osm20170111")
+        Try
+            File.Delete(communes & ".sht")
+            File.Delete(communes & ".zip")
+            StartOnline("Test_Server.mdb")
+            ModStart.gVertexChain = ""
+            AnswerWhenShown("COMMUNES")
+            AnswerWhenShown("LISTE DES CODES INSEE", "34172, 34057")
+            UserClick(ModStart.fMDI.MnuCommunesToVertex)
+            Check(PumpUntil(Function() Said("La (multi-)ligne des communes saisies a été mise en mémoire")), "outlines put in memory")
+            Check(ModStart.gVertexChain Like "LATLON§O,3.900 43.566,*§O,3.960 43.600,*" AndAlso ModStart.gVertexChain.Split("§"c).Length = 3, "the two outlines: " & ModStart.gVertexChain)
+        Finally
+            File.Delete(communes & ".sht")
+            File.Delete(communes & ".zip")
             ServerDone()
         End Try
     End Sub

@@ -8,7 +8,8 @@
 #   - sshd : port 2222, compte SFTP quavono/quavono enfermé dans /srv/quavono-vps (sshd n'accepte
 #     un enfermement que sous des dossiers à root où nul autre n'écrit, ce que l'extrait ne garantit pas).
 # N'installe rien (paquets Debian : mono-complete, mariadb-server, postgresql, openssh-server, et
-# zip pour le référentiel proposé au téléchargement ; le SDK dotnet construit ServerStandIn).
+# zip pour le référentiel et les contours de communes proposés au téléchargement ; le SDK dotnet
+# construit ServerStandIn).
 # À lancer en root. Rejouable, rapide quand tout tourne. Arrêt : server-start.sh stop.
 # L'état est dans run/server et /srv/quavono-vps (les effacer, serveurs arrêtés, pour repartir de zéro).
 set -e
@@ -73,7 +74,7 @@ asdb "$pgbin/pg_ctl" -D "$pg" status >/dev/null 2>&1 || asdb "$pgbin/pg_ctl" -D 
 asdb env PGOPTIONS="-c client_min_messages=warning" "$pgbin/psql" -h "$pg" -p 5434 -U postgres -d postgres -qAtX -v ON_ERROR_STOP=1 -f "$srv/schema-postgresql.sql" >/dev/null
 
 # Site : fichiers de www/, dossiers de dépôt, liste datée des fichiers de mise à jour publiés
-# ("nom<tab> aaaa-MM-jj HH:mm:ss"), référentiel local proposé au téléchargement
+# ("nom<tab> aaaa-MM-jj HH:mm:ss"), référentiel local et contours de communes proposés au téléchargement
 mkdir -p "$www"
 cp -r -u "$srv/www/." "$www/"
 mkdir -p "$www/quavonocore/app" "$www/quavonocore/dat" "$www/quavonocore/fwt" "$www/carto" "$www/quavonodocu"
@@ -84,6 +85,12 @@ ref=$repo/run/Zentadex2Data/PPZentadex.mdb
 if [ -f "$ref" ] && command -v zip >/dev/null && [ ! "$www/util2/T18_PPZentadex.zip" -nt "$ref" ]; then
   rm -f "$www/util2/T18_PPZentadex.zip"
   zip -q -j "$www/util2/T18_PPZentadex.zip" "$ref"
+fi
+communes=$srv/serdat_communes_osm20170111.txt
+if command -v zip >/dev/null && [ ! "$www/util2/serdat_communes_osm20170111.zip" -nt "$communes" ]; then
+  grep -v '^#' "$communes" > "$st/serdat_communes_osm20170111.sht"
+  rm -f "$www/util2/serdat_communes_osm20170111.zip"
+  zip -q -j -m "$www/util2/serdat_communes_osm20170111.zip" "$st/serdat_communes_osm20170111.sht"
 fi
 
 # ServerStandIn : construit quand ses sources ont changé, puis lancé
