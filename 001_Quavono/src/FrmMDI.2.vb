@@ -1716,6 +1716,13 @@ Partial Public Class FrmMDI
 
             End If
 
+            ' Base dont la communication COBS est active : transfert des observations créées ou
+            ' modifiées depuis le dernier transfert
+            If ConnectionIsActive And CobsCommIsActive Then
+                CobsTableUpdate("UPDATES")
+                MDIMsg("", "")
+            End If
+
             '----End comm. test--------------------------------------------------------------------------
 
             If UCase(gOKSttObsMenu) = "TRUE" Then

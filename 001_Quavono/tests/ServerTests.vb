@@ -273,6 +273,26 @@ Module ServerTests
         End Try
     End Sub
 
+    ' J65, the transfer of changes: on a base whose COBS communication is active, the start sends
+    ' the base's observations to the COBS, and at the next start an observation changed since then.
+    Public Sub TestServerCobsUpdatesAtStart()
+        Try
+            Dim base = StartOnline("Test_Server.mdb")
+            Dim id = NewID("CUP")
+            ModLib.StoreParameter("admin", "COBSActivation", id, "")
+            RegisterOpenBase(base, id, "I", "")
+            Dim obse = ModLib.ActionScalar("JETMDB", "SELECT MIN(OBSE_ID) FROM OBVEVIO_OBSE", "", True)
+            Dim nombre = ModLib.ActionScalar("JETMDB", "SELECT OBSE_NOMBRE FROM OBVEVIO_OBSE", "OBSE_ID = " & obse, True)
+            Dim sent = "SELECT COBS_NOMBRE FROM WWW_COBS WHERE COBS_BASEID = '" & id & "' AND COBS_ID = " & obse
+            Check(ModStart.CobsCommIsActive AndAlso Central("cobs", sent) = nombre & "¥", "the observation sent at the start")
+            ModLib.ActionNonQuery("JETMDB", "UPDATE OBVEVIO_OBSE SET OBSE_NOMBRE = '77', OBSE_LMOD_DATH = " & ModLib.VON(Date.Now.ToString("yyyy-MM-dd HH:mm:ss"), "D"), "OBSE_ID = " & obse, True)
+            StartToMain(base)
+            Check(Central("cobs", sent) = "77¥", "its change sent at the next start")
+        Finally
+            ServerDone()
+        End Try
+    End Sub
+
     ' J42: the base's observations that the COBS lacks are counted and their IDs put on the clipboard.
     Public Sub TestServerMissingCobsObservations()
         Dim clip As String = Nothing
