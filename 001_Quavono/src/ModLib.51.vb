@@ -465,13 +465,19 @@ Partial Module ModLib
     End Sub
 
     ''' <summary>
-    ''' Mode de contribution Serenomad de l'utilisateur d'un linkID "base-utilisateur", gardé
-    ''' dans ses paramètres.
+    ''' Mode de contribution Serenomad ("CONTRIB" ou "") de l'utilisateur d'un linkID
+    ''' "base-utilisateur" : contributeur dans une base contributeur ouverte en mode contributeur
+    ''' (J08), ou quand le registre des identifiants connaît l'utilisateur comme base contributeur
+    ''' rattachée à la base ouverte (ContribRoot : sa base maîtresse est baseID).
     ''' </summary>
     Public Function FContribMode(ByVal theLinkID As String) As String
         Dim sUser As String = theLinkID
+        Dim sMaster As String = "", sPfx As String = ""
         If InStrRev(sUser, "-") > 0 Then sUser = Mid(sUser, InStrRev(sUser, "-") + 1)
-        Return FetchParameter(sUser, "SerenomadContribMode", "")
+        If contribMode Then Return "CONTRIB"
+        If WebServicesActive And baseID <> "" Then ContribRoot(sUser, sMaster, sPfx)
+        If sMaster <> "" And sMaster = baseID Then Return "CONTRIB"
+        Return ""
     End Function
 
 #End Region

@@ -295,11 +295,13 @@ Module SerenomadTests
     End Sub
 
     ' J34: the administrator's imports of the observations users left on the VPS, those of the users
-    ' without contribution mode, then those of the contributors, each followed by the new base
-    ' parameters sent to the users whose observations were imported.
+    ' without contribution mode, then those of the contributors (u18, whom the registry knows as a
+    ' contributor base of this base), each followed by the new base parameters sent to the users
+    ' whose observations were imported. The main window is opened online, where the registry answers.
     Public Sub TestSerenomadAdminImportsAllObservations()
         Try
             ServerTests.ServerUp()
+            CloseProgram()
             EnsureSerenomadMain()
             EnsureProtocolChoice()
             Dim u17 = ModStart.baseID & "-u17", u18 = ModStart.baseID & "-u18"
@@ -313,7 +315,9 @@ Module SerenomadTests
             File.WriteAllLines(f, {"2020-01-01 00:00:00", "2020-01-01 00:00:00", "2020-01-01 00:00:00"})
             PutOnVps(VpsFolder(""), u17 & "-Serenomad_Filesdt.txt", f)
             File.Delete(f)
-            ModLib.StoreParameter("u18", "SerenomadContribMode", "CONTRIB", "")
+            Dim confirm = "", err = ""
+            ModStart.WSvc.BaseIDRegister(ModStart.baseID & "ªMª", "test", "K", "", confirm, err)
+            ModStart.WSvc.BaseIDRegister("u18ªCª" & ModStart.baseID, "test", "K", "", confirm, err)
             AnswerYes("LANCER L'IMPORTATION", "MISE A JOUR DES PARAMETRES DE BASE")
             UserClick(ModStart.fMDI.MnuSerenomadImportAllObse)
             Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_NOM = 'SA:T17-0201'") = "1" AndAlso Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_NOM = 'SA:T17-0202'") = "0", "the observation of the user without mode imported, not the contributor's")
