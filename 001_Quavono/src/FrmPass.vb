@@ -239,7 +239,7 @@ Public Class FrmPass
             LblBD.Refresh()
             Exit Sub
         End If
-        If UCase(databasePath) Like "*\BASE_CONTRIBUTEUR_POUR_*.MDB" And Not UCase(databasePath) Like "C:\ZENTADEX2DATA\BASE_CONTRIBUTEUR_POUR_*.MDB" Then
+        If UCase(Path.GetFileName(databasePath)) Like "BASE_CONTRIBUTEUR_POUR_*.MDB" And Not UCase(databasePath) Like UCase(dataUserFolder) & "BASE_CONTRIBUTEUR_POUR_*.MDB" Then
             MsgBox("Votre base contributeur doit rester localisée dans 'C:\Zentadex2Data !", MsgBoxStyle.Information, "ERREUR")
             LblBD.Text = "(replacer votre base contributeur ...)"
             LblBD.Refresh()
@@ -620,7 +620,7 @@ Public Class FrmPass
             nattempts = 0
             ' La base de données principale est-elle une base contributeur ?
             contribMode = False
-            If UCase(databasePath) Like "C:\ZENTADEX2DATA\BASE_CONTRIBUTEUR_POUR_*.MDB" Then
+            If UCase(databasePath) Like UCase(dataUserFolder) & "BASE_CONTRIBUTEUR_POUR_*.MDB" Then
                 contribBaseID = baseID : dStr = "" : hStr = UCase(Radical(databasePath))
                 pk = InStr(hStr, "_POUR_") : dStr = Mid(hStr, pk + 6, 255)
 

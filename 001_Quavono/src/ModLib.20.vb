@@ -265,12 +265,13 @@ Partial Module ModLib
             '            Donc leur contenu est inversé entre v1 et v2, bien que dans le fond c'est la même chose
             sErr = ActionNonQuery("JETMDB", "ALTER TABLE OBVEVIO_OBSE ADD COLUMN OBSE_MARQ_L LONG", "", True)
             ' Each Replace pattern includes the trailing comma, so it only matches when that
-            ' column is not last in the ColSeqAll list. In the select, OBSE_MARQ_L, OBSE_TEMP6 and
-            ' OBSE_TEMP5 take the positions of OBSE_ZP_ID, OBSE_SINP and OBSE_UUID.
+            ' column is not last in the ColSeqAll list. Jet appends by field name: OBSE_MARQ_L is
+            ' selected instead of OBSE_ZP_ID, and the v1 OBSE_TEMP6 and OBSE_TEMP5 are read into
+            ' OBSE_SINP and OBSE_UUID.
             sFileNameMain = ColSeqAll("OBSE")
             sFileNameMain = Replace(sFileNameMain, "OBSE_ZP_ID,", "OBSE_MARQ_L,")
-            sFileNameMain = Replace(sFileNameMain, "OBSE_SINP,", "OBSE_TEMP6,")
-            sFileNameMain = Replace(sFileNameMain, "OBSE_UUID,", "OBSE_TEMP5,")
+            sFileNameMain = Replace(sFileNameMain, "OBSE_SINP,", "OBSE_TEMP6 AS OBSE_SINP,")
+            sFileNameMain = Replace(sFileNameMain, "OBSE_UUID,", "OBSE_TEMP5 AS OBSE_UUID,")
             sErr = ActionNonQuery("JETMDB", "INSERT INTO OBVEVIO_OBSE SELECT " & sFileNameMain & " FROM [;DATABASE=" & sFileNameCopy & " ;].OBVEVIO_OBSE", "", True)
             sErr = ActionNonQuery("JETMDB", "UPDATE OBVEVIO_OBSE SET OBSE_ZP_ID = OBSE_MARQ_L", "", True)
             sErr = ActionNonQuery("JETMDB", "ALTER TABLE OBVEVIO_OBSE DROP COLUMN OBSE_MARQ_L", "", True)

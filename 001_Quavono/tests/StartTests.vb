@@ -58,19 +58,45 @@ Module StartTests
         If saved Is Nothing Then File.Delete(recent) Else File.WriteAllText(recent, saved)
     End Sub
 
+    ' J03: a base of the old major version, with its observations, sources, sites, relevés and two
+    ' users, migrated to a new v2 base that holds them all and opens for its second user.
     Public Sub TestVersion1BaseIsMigrated()
         Dim old = CopyOfExampleBase("Test_Ancienne.mdb")
         Dim migrated = Path.Combine(Path.GetDirectoryName(old), "Test_Ancienne_V2.mdb")
         File.Delete(migrated)
-        ' A base of the old major version: the copy's SYS_VERS made 1.x through the program.
+        ' The copy made a v1 base through the program: SYS_VERS 1.x, the v1 columns that the
+        ' migration reads (the outline of site 1001 as SDAT points), a user with a v1 password.
         StartToLogin(old)
-        ModLib.ActionNonQuery("JETMDB", "UPDATE SYS_VERS SET V_NOM = '1.9.0'", "", True)
+        For Each statement In {"UPDATE SYS_VERS SET V_NOM = '1.9.0'",
+                         "ALTER TABLE OBVEVIO_SRCE ADD COLUMN SRCE_TYPE_CHOI_ID LONG", "ALTER TABLE OBVEVIO_SRCE DROP COLUMN SRCE_ORGA_ID",
+                         "ALTER TABLE OBVEVIO_OBSE ADD COLUMN OBSE_TEMP5 TEXT(255)", "ALTER TABLE OBVEVIO_OBSE ADD COLUMN OBSE_TEMP6 TEXT(255)",
+                         "ALTER TABLE OBVEVIO_OBSE ADD COLUMN OBSE_MARQ_L LONG", "ALTER TABLE OBVEVIO_OBSE DROP COLUMN OBSE_UUID",
+                         "ALTER TABLE OBVEVIO_OBSE DROP COLUMN OBSE_SINP", "ALTER TABLE OBVEVIO_OBSE DROP COLUMN OBSE_ZP_ID",
+                         "UPDATE OBVEVIO_OBSE SET OBSE_TEMP5 = 'uuid-' & OBSE_ID, OBSE_TEMP4 = '7'",
+                         "ALTER TABLE OBVEVIO_SITE ADD COLUMN SITE_TEMP1 MEMO", "ALTER TABLE OBVEVIO_SDAT ADD COLUMN SDAT_POL_SEQ LONG",
+                         "ALTER TABLE OBVEVIO_SDAT ADD COLUMN SDAT_POL_LAT TEXT(255)", "ALTER TABLE OBVEVIO_SDAT ADD COLUMN SDAT_POL_LON TEXT(255)",
+                         "ALTER TABLE OBVEVIO_SDAT ADD COLUMN SDAT_POL_DUM TEXT(255)", "ALTER TABLE OBVEVIO_SDAT ADD COLUMN SDAT_POL_CAR TEXT(255)",
+                         "INSERT INTO OBVEVIO_SDAT (SDAT_SITE_ID, SDAT_CHOI_ID, SDAT_POL_SEQ, SDAT_POL_LAT, SDAT_POL_LON) VALUES (1001, 1, 1, 'XD43.61', 'XD3.87')",
+                         "INSERT INTO OBVEVIO_SDAT (SDAT_SITE_ID, SDAT_CHOI_ID, SDAT_POL_SEQ, SDAT_POL_LAT, SDAT_POL_LON) VALUES (1001, 2, 2, 'XD43.62', 'XD3.88')",
+                         "INSERT INTO OBVEVIO_SDAT (SDAT_SITE_ID, SDAT_CHOI_ID, SDAT_POL_SEQ, SDAT_POL_LAT, SDAT_POL_LON) VALUES (1001, 3, 3, 'XD43.61', 'XD3.87')"}
+            Check(ModLib.ActionNonQuery("JETMDB", statement, "", True) = "", statement)
+        Next
+        ModLib.ActionNonQueryP("JETMDB", "INSERT INTO OBVEVIO_USER (USER_ID, USER_SRCE_ID, USER_PASS, USER_AUTH_OBSE) VALUES ('marie', 1001, ?, 'EAV')", ModLib.Cypher("password", "secret"))
         Messages.Clear()
         AnswerWhenShown("MIGRATION DE LA BASE VERS LA VERSION 2", DialogResult.Yes)
         StartToLogin(old)
         Check(Messages.Any(Function(m) m.Contains("n'est pas compatible avec la version de votre logiciel")), "the migration is offered")
         Check(File.Exists(migrated) AndAlso ModStart.databasePath = migrated, "the v2 base is made and opened")
         Check(ModLib.ActionScalar("JETMDB", "SELECT V_NOM FROM SYS_VERS", "", True).StartsWith("2"), "the v2 base has the program's version")
+        For Each t In {"OBSE 5", "SRCE 5", "USER 2", "SITE 3", "RELV 2"}
+            Check(ModLib.ActionScalar("JETMDB", "SELECT COUNT(*) FROM OBVEVIO_" & t.Split(" "c)(0), "", True) = t.Split(" "c)(1), "all rows of " & t)
+        Next
+        Check(ModLib.ActionScalar("JETMDB", "SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_UUID = 'uuid-' & OBSE_ID AND OBSE_ZP_ID = 7", True) = "5", "v1 observation fields moved to their v2 columns")
+        Check(ModLib.ActionScalar("JETMDB", "SELECT SITE_POLY FROM OBVEVIO_SITE", "SITE_ID = 1001", True) Like "LATLON§O,*", "site outline rebuilt from its v1 points")
+        LogIn("marie", "secret")
+        Check(PumpUntil(Function() ModStart.fMDI IsNot Nothing AndAlso ModStart.fPASS Is Nothing, 120), "the v2 base opens for the user with her v1 password")
+        PumpUntil(Function() Not ModStart.fMDI.TimReady.Enabled, 30)
+        Check(Not Messages.Any(Function(m) m.Contains("Erreur dans")), "no error box from the migration or the start")
         CloseAll()
     End Sub
 
@@ -112,6 +138,60 @@ Module StartTests
         Check(regi.TxtMsg.Text.StartsWith("Pas de connexion internet active"), "offline, the registration waits for a connection")
         UserClick(regi.CmdCancel)
         Check(ModStart.fRegi Is Nothing AndAlso regi.IsDisposed, "FrmRegi closes")
+        CloseAll()
+    End Sub
+
+    ' J08: the master base MELVOTRO (the first partner of FrmRegi) publishes its contributor embryo
+    ' (MnuContribZip); the registration as its contributor makes the contributor base in the data
+    ' folder, which opens in contributor mode.
+    Public Sub TestServerContributorBaseFromMasterEmbryo()
+        Dim base = CopyOfExampleBase("Test_Contrib.mdb")
+        Dim target = Path.Combine(Path.GetDirectoryName(base), "BASE_CONTRIBUTEUR_POUR_MELVOTRO.mdb")
+        File.Delete(target)
+        Try
+            ServerTests.StartOnline("Test_Contrib.mdb")
+            ' The central registry knows the master and the contributor ID its embryo carries.
+            Dim confirm As String = "", err As String = ""
+            For Each info In {"MELVOTROªMª", "#MELVOTRO-XXXªCªMELVOTRO"}
+                ModStart.WSvc.BaseIDRegister(info, "test", "K" & info, "", confirm, err)
+                Check(confirm = "CREATED" OrElse confirm = "EXISTING", "registered " & info)
+            Next
+            ModLib.ActionNonQuery("JETMDB", "INSERT INTO SYS_BASE (B_ID) VALUES ('MELVOTRO')", "", True)
+            StartToMain(base)
+            Check(ModStart.baseType = "M", "the master base is identified")
+            Messages.Clear()
+            UserClick(ModStart.fMDI.MnuContribZip)
+            Check(PumpUntil(Function() Messages.Any(Function(m) m.Contains("La base contributeur embryon a été mise en place sur le serveur"))), "embryo published")
+            StartToLogin(base)
+            UserClick(ModStart.fPASS.MnuContribCreate)
+            Dim regi = ModStart.fRegi
+            regi.CboPartner.SelectedIndex = 0 : regi.TxtNom.Text = "Martin" : regi.TxtPrenom.Text = "Claire" : regi.TxtEmail.Text = "claire.martin@example.org"
+            UserClick(regi.CmdSubmit)
+            Check(regi.TxtMsg.Text = "Base contributeur créée : " & target AndAlso File.Exists(target), "the contributor base is made in the data folder")
+            UserClick(regi.CmdCancel)
+            StartToMain(target)
+            Check(ModStart.contribMode AndAlso Not ModStart.fMDI.TooSite.Visible, "the contributor base opens in contributor mode")
+        Finally
+            ServerTests.ServerDone()
+            File.Delete(target)
+        End Try
+    End Sub
+
+    Public Sub TestSiteNameDuplicateIgnoresCaseOfAccentedLetters()
+        ' "Étang Vérif" is in the base; creating "étang vérif" in SITES is refused as its duplicate.
+        StartFresh(CopyOfExampleBase("Test_Start.mdb"))
+        ModLib.ActionNonQuery("JETMDB", "INSERT INTO OBVEVIO_SITE (SITE_NOM, SITE_CATEG_CHOI_ID) VALUES ('Étang Vérif', 100161)", "", True)
+        UserClick(ModStart.fMDI.TooSite)
+        Check(PumpUntil(Function() ModStart.fSITE IsNot Nothing AndAlso ModStart.fSITE.tName IsNot Nothing, 30), "SITES opens")
+        Dim s = ModStart.fSITE
+        UserClick(s.CmdAddNew)
+        s.TxiNom.Text = "étang vérif"
+        s.CbcCateg.Text = "Sites d'étude"
+        Messages.Clear()
+        UserClick(s.CmdNext)
+        Check(Messages.Any(Function(m) m.StartsWith("ALERTE DOUBLON")) AndAlso s.flag = "ADDNEW", "refused as a duplicate")
+        Check(ModLib.ActionScalar("JETMDB", "SELECT COUNT(*) FROM OBVEVIO_SITE", "", True) = "4", "no site added")
+        s.flag = "READY"
         CloseAll()
     End Sub
 

@@ -17,7 +17,7 @@ Namespace Global.System.Data.OleDb
 
         ' Fonctions Jet rendues par leur équivalent SQLite de même forme d'appel.
         Private Shared ReadOnly Renamed As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
-            {"MID", "substr"}, {"LEN", "length"}, {"UCASE", "upper"}, {"LCASE", "lower"}}
+            {"MID", "substr"}, {"LEN", "length"}, {"LCASE", "lower"}}
 
         ' Fonctions Jet à un argument rendues par un CAST : Val lit un nombre, CStr et Format(x) un texte.
         Private Shared ReadOnly Casted As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
@@ -324,6 +324,21 @@ Namespace Global.System.Data.OleDb
             If s.StartsWith("DOUBLE") OrElse s.StartsWith("FLOAT") OrElse s.StartsWith("REAL") Then Return GetType(Double)
             If s.StartsWith("YESNO") OrElse s.StartsWith("BIT") Then Return GetType(Boolean)
             Return GetType(String)
+        End Function
+
+    End Class
+
+    ''' <summary>
+    ''' UCase de Jet, fonction SQLite UCASE : les lettres accentuées aussi passent en majuscules
+    ''' (upper() de SQLite ne change que les lettres ASCII).
+    ''' </summary>
+    <SqliteFunction(Name:="UCASE", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    Friend NotInheritable Class JetUCase
+        Inherits SqliteFunction
+
+        Public Overrides Function Invoke(args As Object()) As Object
+            If args(0) Is Nothing OrElse IsDBNull(args(0)) Then Return DBNull.Value
+            Return CStr(args(0)).ToUpperInvariant()
         End Function
 
     End Class

@@ -54,6 +54,19 @@ Namespace Global.System.Data.OleDb
                     att.ExecuteNonQuery()
                 End Using
             Next
+            ' INSERT INTO t SELECT ... sans liste de colonnes : Jet range chaque champ du SELECT
+            ' dans la colonne de t de même nom (SQLite les rangerait dans l'ordre des colonnes).
+            Dim m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(cmd.CommandText, "^\s*INSERT\s+INTO\s+([\w.\[\]]+)\s+(SELECT\s.*)$",
+                Text.RegularExpressions.RegexOptions.IgnoreCase Or Text.RegularExpressions.RegexOptions.Singleline)
+            If m.Success Then
+                Using q As SqliteCommand = Base.CreateCommand()
+                    q.CommandText = m.Groups(2).Value
+                    Using r As SqliteDataReader = q.ExecuteReader(CommandBehavior.SchemaOnly)
+                        Dim names As IEnumerable(Of String) = Enumerable.Range(0, r.FieldCount).Select(Function(i) "[" & r.GetName(i) & "]")
+                        cmd.CommandText = "INSERT INTO " & m.Groups(1).Value & " (" & String.Join(",", names) & ") " & m.Groups(2).Value
+                    End Using
+                End Using
+            End If
             Return cmd
         End Function
 
