@@ -944,7 +944,10 @@ Partial Public Class FrmOBSE
                     ' '999' and NULL both count as missing coordinates, and INVCOOR excludes the
                     ' same values when averaging.
                     coordCriter = "(OGLL_LAT = '999' OR OGLL_LON = '999' OR OGLL_LAT IS NULL OR OGLL_LON IS NULL)"
-                    fromClause = PlusJoinClause(fromClause, " LEFT JOIN TMP_OGLL ON OBVEVIO_OBSE.OBSE_ID = TMP_OGLL.OGLL_OBSE_ID ")
+                    ' Observations created or moved since the cache was filled are added to it first.
+                    If needForGeoLLRefresh Then RefreshOGLL()
+                    ' An earlier extract of the session may have joined TMP_OGLL already.
+                    If InStr(fromClause, "JOIN TMP_OGLL") = 0 Then fromClause = PlusJoinClause(fromClause, " LEFT JOIN TMP_OGLL ON OBVEVIO_OBSE.OBSE_ID = TMP_OGLL.OGLL_OBSE_ID ")
                     ' Only the recycle-bin exclusion is kept; the category filter is dropped.
                     whereClause = "(OBSE_VALIDAT_CHOI_ID <> " & recycleBinValidatID & " OR OBSE_VALIDAT_CHOI_ID IS NULL) AND "
                     whereClause = whereClause & coordCriter
@@ -966,6 +969,7 @@ Partial Public Class FrmOBSE
                         sql1 = "avg(val(OGLL_LAT)),avg(val(OGLL_LON))"
                     End If
                     coordCriter = "NOT (OGLL_LAT = '999' OR OGLL_LON = '999') AND NOT (OGLL_LAT IS NULL OR OGLL_LON IS NULL)"
+                    If needForGeoLLRefresh Then RefreshOGLL()
 
                     sql2 = " OBVEVIO_OBSE LEFT JOIN TMP_OGLL ON OBVEVIO_OBSE.OBSE_ID = TMP_OGLL.OGLL_OBSE_ID "
                     ' The averages come from every observation outside the recycle bin with usable
@@ -994,8 +998,8 @@ Partial Public Class FrmOBSE
                         whereClause = whereClause & " AND " & coordCriter & " AND " & s & " > " & EnsureDot(Math.Abs((averageLat - averageLon) * 1.2).ToString)
                     End If
                     ' The TMP_OGLL join supplies OGLL_LAT and OGLL_LON, which the clause above
-                    ' refers to, before Initialize runs the query.
-                    fromClause = PlusJoinClause(fromClause, " LEFT JOIN TMP_OGLL ON OBVEVIO_OBSE.OBSE_ID = TMP_OGLL.OGLL_OBSE_ID ")
+                    ' refers to, before Initialize runs the query (once, as for LOCABS).
+                    If InStr(fromClause, "JOIN TMP_OGLL") = 0 Then fromClause = PlusJoinClause(fromClause, " LEFT JOIN TMP_OGLL ON OBVEVIO_OBSE.OBSE_ID = TMP_OGLL.OGLL_OBSE_ID ")
                     Initialize()
                     ShowTxtMsg(Me, "Extraction des observations pour lesquelles il existe un soupçon d'inversion de coordonnées ...", False, False) '20190217
                 Case "CORRBL"

@@ -457,4 +457,27 @@ Module ObseTests
         End Try
     End Sub
 
+    ' J81: two observations of the user's own, one with latitude and longitude swapped, one located
+    ' neither itself nor by a site; after a restart (the geographic cache completed at load), INVCOOR
+    ' then LOCABS find each, and an extract with no result leaves the window usable. On a fresh copy
+    ' of the example base: a grid reference out of bounds left by the tests above stops the cache's
+    ' completion, as the program says.
+    Public Sub TestObseDataProblemCoordinates()
+        StartToMain(CopyOfExampleBase("Test_Obse.mdb"))
+        ModLib.ActionNonQueryP(ModStart.dbMain, "INSERT INTO OBVEVIO_OBSE (OBSE_ID, OBSE_TAXO_ID, OBSE_DATE, OBSE_VALIDAT_CHOI_ID, OBSE_LAT, OBSE_LON, OBSE_CAR) VALUES (9001, 212, '20240501', 100122, 'XD3.8689', 'XD43.6350', 'LATLON')")
+        ModLib.ActionNonQueryP(ModStart.dbMain, "INSERT INTO OBVEVIO_OBSE (OBSE_ID, OBSE_TAXO_ID, OBSE_DATE, OBSE_VALIDAT_CHOI_ID) VALUES (9002, 212, '20240502', 100122)")
+        StartToMain(ModStart.databasePath)
+        Dim f = Obse()
+        Dim ids = Function() String.Join(",", f.tName.Rows.Cast(Of DataRow).Select(Function(r) r("OBSE_ID")))
+        PickExtract(f, "INVCOOR")
+        Check(f.flag = "READY" AndAlso ids() = "9001", "the observation with swapped coordinates: " & ids())
+        PickExtract(f, "LOCABS")
+        Check(f.flag = "READY" AndAlso ids() = "9002", "the observation without coordinates: " & ids())
+        ModLib.ActionNonQueryP(ModStart.dbMain, "DELETE FROM OBVEVIO_OBSE WHERE OBSE_ID = 9001")
+        PickExtract(f, "INVCOOR")
+        Check(f.flag = "READY" AndAlso f.LblCount.Text = "0", "no swapped coordinates left")
+        PickExtract(f, "TOUT")
+        Check(f.flag = "READY" AndAlso f.LblCount.Text = "6", "the window usable: all observations again")
+    End Sub
+
 End Module
