@@ -272,6 +272,28 @@ INSERT INTO SYS_DESC VALUES ('CHOI', 'AN', 'TxiDetail', 'CHOI_DETAIL', 'Choix - 
 INSERT INTO SYS_DESC VALUES ('CHOI', 'AN', 'TxiFact', 'CHOI_FACT', 'Choix - facteur d''adaptation', NULL, 'x', NULL);
 INSERT INTO SYS_DESC VALUES ('CHOI', 'AN', 'TxiCach', 'CHOI_CACH', 'Choix - caché (x)', NULL, 'x', 'x');
 INSERT INTO SYS_DESC VALUES ('CHOI', 'NUM', 'TxiSeq', 'CHOI_SEQU_L', 'Choix - ordre séquentiel', NULL, 'x', NULL);
+INSERT INTO SYS_DESC VALUES ('COBS', 'AN', 'TxiBaseId', 'COBS_BASEID', 'Observ. COBS - identifiant de la base', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'NUM', 'TxiId', 'COBS_ID', 'Observ. COBS - identifiant', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'AN', 'TxiOrigId', 'COBS_ORIGID', 'Observ. COBS - origine', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'AN', 'DbuTaxo', 'COBS_TAXO_ID,TAXO_LATIN_C', 'Observ. COBS - taxon (nom latin)', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'AN', 'TxtTaxo', 'TAXO_LATIN_C', 'Observ. COBS - nom latin du taxon', NULL, NULL, NULL);
+INSERT INTO SYS_DESC VALUES ('COBS', 'AN', 'TxtVernacul', 'TAXO_VERNACUL', 'Observ. COBS - nom commun du taxon', NULL, NULL, NULL);
+INSERT INTO SYS_DESC VALUES ('COBS', 'CHOI', 'TxtTaxoCateg', 'TAXO_CATEG_CHOI_ID', 'Observ. COBS - catégorie du taxon', NULL, NULL, NULL);
+INSERT INTO SYS_DESC VALUES ('COBS', 'DATE', 'TxiDate', 'COBS_DATE', 'Observ. COBS - date', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'DATE', 'TxiDate2', 'COBS_DATE2', 'Observ. COBS - date de fin', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'AN', 'TxiObsvNom', 'COBS_OBSVNOM', 'Observ. COBS - observateurs', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'AN', 'TxiPcole', 'COBS_PCOLE', 'Observ. COBS - méthode, protocole', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'AN', 'TxiRelvNom', 'COBS_RELVNOM', 'Observ. COBS - relevé', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'VAL', 'TxiNombre', 'COBS_NOMBRE', 'Observ. COBS - nombre', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'AN', 'TxiPlace', 'COBS_PLACE', 'Observ. COBS - lieu', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'COOR', 'TxiLat', 'COBS_LAT', 'Observ. COBS - latitude', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'COOR', 'TxiLon', 'COBS_LON', 'Observ. COBS - longitude', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'AN', 'TxiEsProt', 'COBS_ESPROT', 'Observ. COBS - espace protégé', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'AN', 'TxiCommune', 'COBS_COMMUNE', 'Observ. COBS - commune', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'AN', 'TxiProcLoc', 'COBS_PROCLOC', 'Observ. COBS - procédé de localisation', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'AN', 'TxiRestrict', 'COBS_RESTRICT', 'Observ. COBS - code restrictif', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'AN', 'TxiDivDon', 'COBS_DIVDON', 'Observ. COBS - données diverses', NULL, NULL, 'x');
+INSERT INTO SYS_DESC VALUES ('COBS', 'DDAT', 'TxtLModDatH', 'COBS_LMOD_DATH', 'Observ. COBS - date de dernière mise à jour', NULL, NULL, 'x');
 -- T_FORM, T_CONTROL, T_LIST, T_CAPTION, T_TOOLTIP, T_MANDAT, T_DEFAULT, T_INVIS, T_DISABL, T_LAYOUT, T_EVENT, T_TRIGVAL, T_TRIGOBJ
 INSERT INTO SYS_TRIG VALUES ('OBSE', 'CbcMethloc', 'METHLOC', NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, '-1', NULL);
 INSERT INTO SYS_TRIG VALUES ('OBSE', 'CbcPcole', 'PCOLE_', NULL, NULL, NULL, NULL, NULL, NULL, NULL, NULL, '-1', NULL);

@@ -77,13 +77,15 @@ Module ChoiCobsDocuTests
         EnsureMain()
         ModLib.ActionNonQuery(ModStart.dbMain, "DELETE FROM OBVEVIO_COBS", "", True)
         ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_COBS (COBS_BASEID, COBS_ID, COBS_TAXO_ID, COBS_DATE, COBS_OBSVNOM, COBS_LAT, COBS_LON) " &
-                              "VALUES ('AUTREBASE', 7, 212, '2024-03-12', 'Martin Claire', 'XD43.6301', 'XD3.8912')", "", True)
+                              "VALUES ('AUTREBASE', 7, 212, '20240312', 'Martin Claire', 'XD43.6301', 'XD3.8912')", "", True)
         Dim categ = ModLib.ChoiName(CInt(Val(ModLib.ActionScalar("JETMDBTAXO", "SELECT TAXO_CATEG_CHOI_ID FROM OBVEVIO_TAXO", "TAXO_ID = 212", True))))
         Dim f = OpenCobs()
         f.CboCateg.Text = categ
         Application.DoEvents()
         Check(f.LblCount.Text = "1" AndAlso f.tName.Rows(0)("COBS_BASEID").ToString() = "AUTREBASE", "the fetched observation of category " & categ & " is listed (" & f.LblCount.Text & ")")
         Check(ModStart.gCurOrigin = "observation COBS en cours" AndAlso ModStart.gCurLat = "XD43.6301", "it becomes the current point")
+        Check(f.TxiBaseId.Text = "AUTREBASE" AndAlso f.TxiId.Text = "7" AndAlso f.TxiObsvNom.Text = "Martin Claire" AndAlso f.TxiDate.Text.StartsWith("12/03/2024") AndAlso
+              f.TxiLat.Text Like "*43?6301*" AndAlso f.TxiLon.Text Like "*3?8912*" AndAlso f.TxtTaxo.Text = "Bufo bufo", "its base, ID, observer, date, coordinates and taxon are shown: " & f.TxiDate.Text & " " & f.TxiLat.Text & " " & f.TxiLon.Text)
         f.Close()
         Check(ModStart.fCOBS Is Nothing, "COBS window closed")
     End Sub
