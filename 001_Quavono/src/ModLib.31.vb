@@ -397,9 +397,9 @@ Partial Module ModLib
         PointInside = False
         ncrossdown = 0
         ncrossup = 0
-        ' Edges run from vertex i to i+1 over indexes 0 to nV-1. The closing edge counts only if
-        ' the last vertex repeats the first.
-        For i = 0 To nV - 2
+        ' Edges run from vertex i to i+1 over indexes 1 to nV, as the callers fill them. The closing
+        ' edge counts only if the last vertex repeats the first.
+        For i = 1 To nV - 1
             ' The strict product test skips edges whose end lies exactly at ax. It also skips
             ' near-vertical edges, whose slope would blow up.
             If ((axV(i + 1) - ax) * (ax - axV(i)) > 0 And Math.Abs(axV(i + 1) - axV(i)) > 0.000001) Then

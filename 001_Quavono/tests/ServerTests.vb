@@ -473,11 +473,13 @@ Module ServerTests
             Dim sent = CInt(ModLib.ActionScalar("JETMDB", "SELECT COUNT(*) FROM OBVEVIO_OBSE WHERE OBSE_NOMBRE <> '0' AND (OBSE_VALIDAT_CHOI_ID <> " & bin & " OR OBSE_VALIDAT_CHOI_ID IS NULL)", "", True))
             Dim one = ModLib.ActionScalar("JETMDB", "SELECT MAX(OBSE_ID) FROM OBVEVIO_OBSE", "OBSE_NOMBRE <> '0' AND (OBSE_VALIDAT_CHOI_ID <> " & bin & " OR OBSE_VALIDAT_CHOI_ID IS NULL)", True)
             Dim taxon = ModLib.ActionScalar("JETMDB", "SELECT OBSE_TAXO_ID FROM OBVEVIO_OBSE", "OBSE_ID = " & one, True)
+            AnswerWhenShown("COMMUNES")
             UserClick(ModStart.fMDI.MnuAtlasUpdate)
             Check(Said("L'Atlas a été mis à jour"), "the update is told")
             Check(sent > 0 AndAlso CInt(Atlas("SELECT COUNT(*) FROM WWW_ATLS WHERE ATLS_BASEID = '" & id & "'")) = sent, "one line an observation sent")
             Check(CInt(Atlas("SELECT COUNT(*) FROM WWW_ATLS WHERE ATLS_BASEID = '" & id & "' AND ATLS_ID = " & obse)) = 0, "a count of 0 stays out")
             Check(CStr(Atlas("SELECT ATLS_TAXO_ID FROM WWW_ATLS WHERE ATLS_BASEID = '" & id & "' AND ATLS_ID = " & one)) = CStr(taxon), "the observation's taxon")
+            Check(CInt(Atlas("SELECT COUNT(*) FROM WWW_ATLS WHERE ATLS_BASEID = '" & id & "' AND ATLS_INSEE = '34172'")) > 0, "the commune found in its outline")
             Check(Not ModStart.gOKAutoExport, "the next table view is shown again")
         Finally
             ServerDone()
