@@ -105,7 +105,7 @@ Partial Public Class FrmMDI
         LocalRefUpdate()
         needForLocalRefUpdate = False
         MouseBack()
-        MsgBox("La mise à jour du référentiel local a été déclenchée : le référentiel tampon sera recalculé au prochain démarrage de Zentadex.", MsgBoxStyle.Information, "MISE A JOUR DU REFERENTIEL")
+        MsgBox("La mise à jour du référentiel local depuis le référentiel maître est terminée.", MsgBoxStyle.Information, "MISE A JOUR DU REFERENTIEL")
     End Sub
 
     Private Sub MnuGeoLL_Click(sender As Object, e As EventArgs) Handles MnuGeoLL.Click

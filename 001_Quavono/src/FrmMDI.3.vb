@@ -130,6 +130,47 @@ Partial Public Class FrmMDI
         Me.Close()
     End Sub
 
+    ''' <summary>
+    ''' Fin de session : refusée pendant la mise à jour silencieuse (sauf fermeture forcée), puis
+    ''' taxons locaux, référentiel local et paramètres Serenomad mis à jour.
+    ''' </summary>
+    Private Sub FrmMDI_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' Fermeture refusée par un module, ou Application.Exit de FrmMDI_FormClosed (session déjà close)
+        If e.Cancel Or e.CloseReason = CloseReason.ApplicationExitCall Then Exit Sub
+        If Not quitIsAllowed And Not quitIsForced And Not toBeClosed Then
+            MsgBox("Mise à jour de Zentadex en cours ... attendre quelques instants avant de fermer.", MsgBoxStyle.Information, "FERMETURE DE ZENTADEX")
+            e.Cancel = True
+            Exit Sub
+        End If
+        If Not File.Exists(appUserFolder & "CoreLocalTaxaBuffer.txt") Then GenerateLocalTaxaFile()
+        If needForLocalRefUpdate And Not LocalRefUpdateStopped Then
+            LocalRefUpdate()
+            needForLocalRefUpdate = False
+        End If
+        If OKImportDone And gSerenomadLinkID <> "" Then
+            If MsgBox("Votre base de données a changé : voulez-vous rafraîchir maintenant à destination de Serenomad vos paramètres de base et taxons locaux ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "RAFRAICHIR PARAMETRES DE BASE ET TAXONS LOCAUX") = MsgBoxResult.Yes Then SerenomadDBParams()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Les fichiers de la mise à jour silencieuse (dossiers _new9418E56D) sont mis en place par
+    ''' QuavonoMàJ2, qui attend la fin de Zentadex ; toutes les fenêtres (aide ...) sont fermées.
+    ''' </summary>
+    Private Sub FrmMDI_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        Try
+            For Each sFolder As String In {appUserFolder, dataUserFolder, Path.Combine(appUserFolder, "..", "fwt")}
+                If Directory.Exists(Path.Combine(sFolder, "_new9418E56D")) AndAlso Directory.GetFiles(Path.Combine(sFolder, "_new9418E56D")).Length > 0 Then
+                    Process.Start(appUserFolder & "QuavonoMàJ2.exe")
+                    Exit For
+                End If
+            Next
+        Catch ex As Exception
+            exMsg = ErrExplain("FrmMDI FormClosed", ex.Message, ex.StackTrace, "")
+            MsgBox("Erreur au lancement de QuavonoMàJ2 : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
+        End Try
+        If e.CloseReason <> CloseReason.ApplicationExitCall Then Application.Exit()
+    End Sub
+
 
     Private Sub FrmMDI_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         PicBook.Left = Me.Width - PicBook.Width - 40

@@ -639,12 +639,54 @@ Partial Module ModLib
     End Sub
 
     ''' <summary>
-    ''' Après mise à jour de la référence : les fichiers tampons de la référence sont supprimés
-    ''' pour être recalculés au prochain démarrage.
+    ''' Mise à jour du référentiel local (dbTaxo) depuis le référentiel maître (OBVEVIO_TAXO de la
+    ''' base myCobsConn des services Web) : les taxons qui manquent au référentiel local, ou qu'il
+    ''' tient dans une version plus ancienne (TAXO_LMOD_DATH), y sont copiés, puis les fichiers
+    ''' tampons du référentiel sont recalculés.
     ''' </summary>
     Public Sub LocalRefUpdate()
-        TryToKill(appUserFolder & "VertAllTaxo.txt")
-        TryToKill(appUserFolder & "VertAllTaxo2.txt")
+        Const sCols As String = "TAXO_ID,TAXO_ORD_C,TAXO_FAM_C,TAXO_LATIN_C,TAXO_VERNACUL,TAXO_ALTNOM,TAXO_ANCEST_C,TAXO_PARENT_ID,TAXO_SYNONYM_ID,TAXO_MNHN_ID,TAXO_CATEG_CHOI_ID,TAXO_RAN_CHOI_ID,TAXO_VALI_CHOI_ID,TAXO_SRCE_ID,TAXO_SOURCE_CODE,TAXO_GPROTECT_C_CHOI_ID,TAXO_SEQU_ID,TAXO_TEMP1,TAXO_TEMP2,TAXO_TEMP3,TAXO_TEMP4,TAXO_TEMP5,TAXO_TEMP6,TAXO_COMMENT,TAXO_MARQ_L,TAXO_CREA_DATH,TAXO_CREA_USER_ID,TAXO_LMOD_DATH,TAXO_LMOD_USER_ID"
+        Dim dt As New DataTable
+        Dim htLocal As New Dictionary(Of Integer, Date)
+        Dim lIds As New List(Of Integer)
+        Dim sDSet As String = "", sErr As String = "", sRet As String
+        Dim v() As String
+        Try
+            MouseWait()
+            MDIMsg("Mise à jour du référentiel local depuis le référentiel maître ...", "")
+            sRet = ActionMakeDataTableP(dbTaxo, dt, "SELECT TAXO_ID, TAXO_LMOD_DATH FROM OBVEVIO_TAXO")
+            For Each aRow As DataRow In dt.Rows
+                htLocal(LnN(aRow(0))) = If(IsDate(aRow(1)), CDate(aRow(1)), Date.MinValue)
+            Next
+            If sRet = "" AndAlso (Not WSvc.AnySelectQuery(myCobsConn, "SELECT TAXO_ID, TAXO_LMOD_DATH FROM OBVEVIO_TAXO", sDSet, sErr) Or sErr <> "") Then sRet = "Le référentiel maître n'a pas répondu : " & sErr
+            For Each sRow As String In Split(sDSet, Chr(165))
+                If sRow = "" Then Continue For
+                v = Split(sRow, Chr(162))
+                If Not htLocal.ContainsKey(CInt(v(0))) OrElse (IsDate(v(1)) AndAlso CDate(v(1)) > htLocal(CInt(v(0)))) Then lIds.Add(CInt(v(0)))
+            Next
+            ' Les taxons à copier, lus par lots sur le référentiel maître
+            For i As Integer = 0 To lIds.Count - 1 Step 500
+                If sRet = "" AndAlso (Not WSvc.AnySelectQuery(myCobsConn, "SELECT " & sCols & " FROM OBVEVIO_TAXO WHERE TAXO_ID IN (" & String.Join(",", lIds.GetRange(i, Math.Min(500, lIds.Count - i))) & ")", sDSet, sErr) Or sErr <> "") Then sRet = "Le référentiel maître n'a pas répondu : " & sErr
+                For Each sRow As String In Split(sDSet, Chr(165))
+                    If sRet <> "" Or sRow = "" Then Continue For
+                    v = Split(sRow, Chr(162))
+                    sRet = ActionNonQueryP(dbTaxo, "DELETE FROM OBVEVIO_TAXO WHERE TAXO_ID = ?", CInt(v(0)))
+                    If sRet = "" Then sRet = ActionNonQueryP(dbTaxo, "INSERT INTO OBVEVIO_TAXO (" & sCols & ") VALUES (" & String.Join(",", v.Select(Function(x) "?")) & ")", v)
+                Next
+            Next
+            If sRet = "" And lIds.Count > 0 Then
+                sRet = GenerateAllTaxoVertFiles()
+                If sRet = "" Then LoadAllTaxoLists()
+            End If
+            MDIMsg("", "")
+            MouseBack()
+            If sRet <> "" Then MsgBox("Erreur dans LocalRefUpdate : " & sRet, MsgBoxStyle.Exclamation, "ERREUR")
+        Catch ex As Exception
+            MouseBack()
+            exMsg = ErrExplain("ModLib LocalRefUpdate", ex.Message, ex.StackTrace, "")
+            If gDebugmode Then exMsg = exMsg & vbCrLf & "DETAILS - " & ex.StackTrace
+            MsgBox("Erreur dans LocalRefUpdate : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
+        End Try
     End Sub
 
 #End Region

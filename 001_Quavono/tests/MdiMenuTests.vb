@@ -1,4 +1,4 @@
-' J14, J18, J20–J22, J24–J27 (taxonomy caches), J39, J40, J46, J59–J64, J66: the main window's menus for
+' J10 (closing), J14, J18, J20–J22, J24–J27 (taxonomy caches), J39, J40, J46, J59–J64, J66: the main window's menus for
 ' import, data upkeep, diagnostics, base management and the clipboard tools (CCC), run from their menu
 ' items on the tests' copy of the example base (J60 on the local PostgreSQL base).
 Imports System.Reflection
@@ -181,6 +181,25 @@ Module MdiMenuTests
         Check(LastMessage().Contains("connecté à Internet"), "bird statuses refused offline")
     End Sub
 
+    ' J14 online: a taxon created on the master reference (the server call of J103) comes into the local
+    ' reference by MnuRefUpdate, and the reference buffer is recomputed with it.
+    Public Sub TestServerRefUpdateBringsMasterTaxon()
+        Dim effect As String = "", err As String = ""
+        Try
+            ServerTests.StartOnline("Test_Server.mdb")
+            ModStart.WSvc.RegisterTaxonRequest("0", "Testus maitrensis", "'Passeriformes','Testidae','Testus maitrensis',Null,Null,Null,Null,Null,Null,100106,3,103,5,'GBIF',91,Null,Null,'Testus maitrensis',Null,Null,Null,Null,Null,Null", "test", "", effect, err)
+            Check(effect = "YESCREATION:INSERTED", "taxon created on the master reference " & err)
+            UserClick(ModStart.fMDI.MnuRefUpdate)
+            Dim id = CInt(Val(ModLib.ActionScalar("JETMDBTAXO", "SELECT TAXO_ID FROM OBVEVIO_TAXO", "TAXO_LATIN_C = 'Testus maitrensis' AND TAXO_FAM_C = 'Testidae'", True)))
+            Check(id >= 3000001, "the taxon is in the local reference")
+            Check(File.Exists(ModStart.appUserFolder & "VertAllTaxo.txt") AndAlso ModStart.lAllTaxoId.Contains(id), "the reference buffer is recomputed with it")
+        Finally
+            ModStart.WSvc.MultipleNonQuery("cobs", "DELETE FROM OBVEVIO_TAXO WHERE TAXO_LATIN_C = 'Testus maitrensis'¥", err)
+            ModLib.ActionNonQuery("JETMDBTAXO", "DELETE FROM OBVEVIO_TAXO", "TAXO_LATIN_C = 'Testus maitrensis'", True)
+            ServerTests.ServerDone()
+        End Try
+    End Sub
+
     ' Rows of a table in an .mdb file, through the program's Jet stand-in.
     Private Function CountIn(mdbPath As String, table As String) As Integer
         Dim cnnType = GetType(ModStart).Assembly.GetType("System.Data.OleDb.OleDbConnection")
@@ -346,6 +365,26 @@ Module MdiMenuTests
         UserClick(ModStart.fMDI.MnuCCCDistinct)
         Check(LastMessage().Contains("Le presse-papier est vide"), "empty clipboard reported")
         Check(ModLib.Clipboard_GetText() = "", "clipboard left empty")
+    End Sub
+
+    ' J10: closing the main window is refused while the silent update runs; allowed, it writes anew the
+    ' local taxa file that the start removed, and the program ends with it (the help window too).
+    Public Sub TestClosingMainWindowEndsTheSession()
+        EnsureMain()
+        Dim main = ModStart.fMDI
+        UserClick(main.TooQuid)
+        Check(ModStart.fHELP IsNot Nothing AndAlso ModStart.fHELP.Visible, "help window open")
+        ModStart.quitIsAllowed = False
+        UserClick(main.CmdClose)
+        Check(Not main.IsDisposed AndAlso LastMessage().Contains("Mise à jour de Zentadex en cours"), "closing refused during the update")
+        ModStart.quitIsAllowed = True
+        File.Delete(ModStart.appUserFolder & "CoreLocalTaxaBuffer.txt")
+        UserClick(main.CmdClose)
+        Check(PumpUntil(Function() main.IsDisposed AndAlso Application.OpenForms.Count = 0, 30), "every window closed: the program ends")
+        Check(File.Exists(ModStart.appUserFolder & "CoreLocalTaxaBuffer.txt"), "local taxa file written anew")
+        ' Mono's Application.Exit closes the help window without its FormClosed: the runner forgets it as the ended program does.
+        ModStart.fHELP = Nothing
+        CloseProgram()
     End Sub
 
 End Module

@@ -305,6 +305,7 @@ Module ServerTests
             UserClick(ModStart.fMDI.MnuDBRef)
             Check(Said("1 taxon(s) du référentiel maître absent(s) du référentiel local"), "one taxon missing locally")
             Check(File.ReadAllText(clip).Trim() = "3000001", "its ID on the clipboard")
+            CentralDo("cobs", "DELETE FROM OBVEVIO_TAXO")
         Finally
             If clip IsNot Nothing Then File.Delete(clip)
             ServerDone()
@@ -329,7 +330,7 @@ Module ServerTests
     End Sub
 
     ' J16 then J125: a newer file published on the site is downloaded at the start into the staging
-    ' folder, which the updater QuavonoMàJ2 then applies to the installation.
+    ' folder, which the updater QuavonoMàJ2, started when the main window closes, applies to the installation.
     Public Sub TestServerSilentUpdateThenUpdater()
         Dim siteApp = Path.Combine(Site, "quavonocore", "app")
         Dim list = Path.Combine(siteApp, "filedatetimes.txt")
@@ -344,10 +345,8 @@ Module ServerTests
             Dim staged = Path.Combine(app, "_new9418E56D", "J16_nouveau.txt")
             Check(PumpUntil(Function() File.Exists(staged) AndAlso ModStart.quitIsAllowed, 60), "the new file is staged by the silent update")
             CloseProgram()
-            Dim p = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(app, "QuavonoMàJ2.exe") & """") With {.UseShellExecute = False, .WorkingDirectory = app})
-            Check(p.WaitForExit(60000) AndAlso p.ExitCode = 0, "the updater ends")
+            Check(PumpUntil(Function() Not Directory.Exists(Path.Combine(app, "_new9418E56D")), 60), "closing the main window started the updater, which removed the staging folder")
             Check(File.ReadAllText(Path.Combine(app, "J16_nouveau.txt")) = "J16", "the updater put the file in the installation")
-            Check(Not Directory.Exists(Path.Combine(app, "_new9418E56D")), "staging folder removed")
         Finally
             If saved IsNot Nothing Then File.WriteAllText(list, saved)
             File.Delete(Path.Combine(siteApp, "J16_nouveau.txt"))
@@ -671,6 +670,7 @@ Module ServerTests
             Dim row = Central("cobs", "SELECT TAXO_ID, TAXO_FAM_C FROM OBVEVIO_TAXO WHERE TAXO_LATIN_C = 'Testus essaiensis Martin, 1900'").TrimEnd("¥"c).Split("¢"c)
             Check(CLng(row(0)) >= 3000001 AndAlso row(1) = "Testidae", "the master row: " & String.Join(",", row))
             f.Close()
+            CentralDo("cobs", "DELETE FROM OBVEVIO_TAXO WHERE TAXO_LATIN_C = 'Testus essaiensis Martin, 1900'")
         Finally
             ServerDone()
         End Try

@@ -1,5 +1,5 @@
 ' J125: the updater QuavonoMàJ2 copies the files of its three staging folders into their parents,
-' leaves at once when one is missing, and waits while the main program runs.
+' leaves at once when one is missing, and waits until the main program has ended.
 Module UpdaterTests
 
     Const StagingId As String = "_new9418E56D"
@@ -53,25 +53,23 @@ Module UpdaterTests
         Check(Directory.Exists(Path.Combine(app, StagingId)), "staging folder kept")
     End Sub
 
-    Public Sub TestUpdaterDefersWhileTheMainProgramRuns()
+    Public Sub TestUpdaterWaitsForTheMainProgram()
         Dim app = Layout(AllParents)
         ' The main program's process as the start command runs it: a runtime named Quavono (here
-        ' running this runner, kept alive 30 seconds).
+        ' running this runner, kept alive 6 seconds).
         Dim fake = Path.Combine(app, "Quavono.exe")
         File.Copy(GetType(UpdaterTests).Assembly.Location, fake)
         File.Copy("/usr/bin/mono-sgen", Path.Combine(app, "Quavono"))
-        Dim main = Process.Start(New ProcessStartInfo(Path.Combine(app, "Quavono"), """" & fake & """ --sleep 30") With {.UseShellExecute = False})
+        Dim main = Process.Start(New ProcessStartInfo(Path.Combine(app, "Quavono"), """" & fake & """ --sleep 6") With {.UseShellExecute = False})
         Try
             Threading.Thread.Sleep(500)
             Check(Process.GetProcessesByName("Quavono").Length > 0, "the main program is seen running")
             Dim updater = StartMono(Path.Combine(app, "QuavonoMàJ2.exe"))
-            ' The updater reports the postponed copy in a message box: leave it a few seconds, then close it.
-            updater.WaitForExit(5000)
-            If Not updater.HasExited Then updater.Kill()
-            Check(Not File.Exists(Path.Combine(app, "new.txt")), "nothing copied while the main program runs")
-            Check(Directory.Exists(Path.Combine(app, StagingId)), "staging folder kept for the next run")
+            Check(Not updater.WaitForExit(3000) AndAlso Not File.Exists(Path.Combine(app, "new.txt")), "the updater waits, nothing copied while the main program runs")
+            Check(updater.WaitForExit(60000) AndAlso main.HasExited, "the updater ends after the main program")
+            Check(File.ReadAllText(Path.Combine(app, "new.txt")) = Path.Combine("Zentadex2Core", "app") AndAlso Not Directory.Exists(Path.Combine(app, StagingId)), "then the staged file is copied")
         Finally
-            main.Kill()
+            If Not main.HasExited Then main.Kill()
         End Try
     End Sub
 

@@ -25,8 +25,12 @@ Public Class Form1
             If procDownload.Length > 0 Then
                 ' Only the first Quavono process found is waited for, for up to 240000 ms (4
                 ' minutes). Copying then starts even if it is still running, and CopyNewFile
-                ' refuses each file.
-                procDownload(0).WaitForExit(240000)
+                ' refuses each file. Its end is polled: WaitForExit returns at once under Mono
+                ' for a process that is not a child of the updater.
+                Dim waitEnd As Date = Date.Now.AddMilliseconds(240000)
+                Do Until procDownload(0).HasExited Or Date.Now > waitEnd
+                    Threading.Thread.Sleep(500)
+                Loop
             End If
             Dim sourceFiles2 As DirectoryInfo = New DirectoryInfo(Folder2_from & "\" & serfolderid)
             Dim AllFiles2 As FileInfo() = sourceFiles2.GetFiles("*.*")
