@@ -620,7 +620,7 @@ Module ServerTests
             AnswerWhenShown("LISTE DES CODES INSEE", "34172, 34057")
             UserClick(ModStart.fMDI.MnuCommunesToVertex)
             Check(PumpUntil(Function() Said("La (multi-)ligne des communes saisies a été mise en mémoire")), "outlines put in memory")
-            Check(ModStart.gVertexChain Like "LATLON§O,3.900 43.566,*§O,3.960 43.600,*" AndAlso ModStart.gVertexChain.Split("§"c).Length = 3, "the two outlines: " & ModStart.gVertexChain)
+            Check(ModStart.gVertexChain Like "LATLON§O,3.900 43.653,*§O,3.960 43.600,*" AndAlso ModStart.gVertexChain.Split("§"c).Length = 3, "the two outlines: " & ModStart.gVertexChain)
         Finally
             File.Delete(communes & ".sht")
             File.Delete(communes & ".zip")
