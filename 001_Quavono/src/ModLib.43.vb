@@ -389,7 +389,7 @@ Partial Module ModLib
             sTmp = ActionScalar(dbMain, "SELECT COUNT(*) FROM OBVEVIO_SRCE", "SRCE_NOM = 'Anonyme'", True)
             If sTmp = "0" Then
                 sMsg = ActionNonQuery(dbMain, "DELETE FROM OBVEVIO_SRCE", "SRCE_ID = 998", True)
-                sInstit = VON("20/04/2020 18:27:00", "D", False, False)
+                sInstit = VON("2020-04-20 18:27:00", "D", False, False)
                 ' The VALUES list is positional and must match the column order of OBVEVIO_SRCE.
                 sTmp = "998,'Anonyme','','',998,'Anonyme','',Null,0,100005,Null,Null,Null,Null,Null," _
                     & "Null,Null," & sInstit & ",'OBVEVIO2482'," & sInstit & ",'OBVEVIO2482',Null,Null"
@@ -398,7 +398,7 @@ Partial Module ModLib
             sTmp = ActionScalar(dbMain, "SELECT COUNT(*) FROM OBVEVIO_SRCE", "SRCE_NOM = 'Indépendant'", True)
             If sTmp = "0" Then
                 sMsg = ActionNonQuery(dbMain, "DELETE FROM OBVEVIO_SRCE", "SRCE_ID = 999", True)
-                sInstit = VON("19/04/2020 14:17:44", "D", False, False)
+                sInstit = VON("2020-04-19 14:17:44", "D", False, False)
                 sTmp = "999,'Indépendant','','',999,'Indépendant','',Null,0,100005,Null,Null,Null,Null,Null," _
                     & "Null,Null," & sInstit & ",'OBVEVIO2482'," & sInstit & ",'OBVEVIO2482',Null,Null"
                 sMsg = ActionNonQuery(dbMain, "INSERT INTO OBVEVIO_SRCE VALUES(" & sTmp & ")", "", True)
