@@ -253,6 +253,7 @@ Partial Public Class FrmMDI
             If tempstr1 <> thisWeekOfYear Then
                 firstTimeThisWeek = True
             End If
+            StoreParameter(myUserID, "SYSWeekOfYear", thisWeekOfYear)
             firstTimeThisMonth = False
             tempstr1 = FetchParameter2(myUserID, "SYSMonthOfYear", "00")
             ' This works the same way as the week check: "00" never equals a month, and the year
@@ -260,6 +261,7 @@ Partial Public Class FrmMDI
             If tempstr1 <> Format(Month(Now), "00") Then
                 firstTimeThisMonth = True
             End If
+            StoreParameter(myUserID, "SYSMonthOfYear", Format(Month(Now), "00"))
             tempstr = FetchParameter2(myUserID, "REFUpdated", "False")
             gRefUpdated = ConvertStringToBoolean(tempstr)
             gNTaxaObse = Val(FetchParameter2("admin", "OBSEDistinctTaxa", "0"))

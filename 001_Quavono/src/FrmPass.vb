@@ -255,6 +255,7 @@ Public Class FrmPass
         Dim SysDay As String = FetchParameter(myUserId, "SYSDayOfMonth", "00")
         Dim CurDay As String = Format(DateAndTime.Day(Now), "00")
         If SysDay <> CurDay Then firstTimeToday = True
+        StoreParameter(myUserId, "SYSDayOfMonth", CurDay)
         inError = False
         DatabaseCheck(inError)
         If inError Then Exit Sub

@@ -100,6 +100,18 @@ Module StartTests
         CloseAll()
     End Sub
 
+    ' The day's and the week's tasks run at the first start of the day and of the week only.
+    Public Sub TestFirstStartOfTheDayAndWeek()
+        Dim base = CopyOfExampleBase("Test_Jour.mdb")
+        ' The day is read before the login, for the last user of this PC.
+        File.WriteAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CoreZentadexUserId.txt"), "admin")
+        StartFresh(base)
+        Check(ModStart.firstTimeToday AndAlso ModStart.firstTimeThisWeek, "the first start of the day and week")
+        StartFresh(base)
+        Check(Not ModStart.firstTimeToday AndAlso Not ModStart.firstTimeThisWeek AndAlso Not ModStart.firstTimeThisMonth, "the next start is not")
+        CloseAll()
+    End Sub
+
     Public Sub TestQuitFromLoginAndMainWindow()
         StartToLogin(CopyOfExampleBase("Test_Start.mdb"))
         UserClick(ModStart.fPASS.MnuQuit)
