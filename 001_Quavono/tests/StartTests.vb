@@ -103,8 +103,8 @@ Module StartTests
     ' The day's and the week's tasks run at the first start of the day and of the week only.
     Public Sub TestFirstStartOfTheDayAndWeek()
         Dim base = CopyOfExampleBase("Test_Jour.mdb")
-        ' The day is read before the login, for the last user of this PC.
-        File.WriteAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CoreZentadexUserId.txt"), "admin")
+        ' The day is read before the login, for the user that a new process holds until then.
+        ModStart.myUserID = "admin"
         StartFresh(base)
         Check(ModStart.firstTimeToday AndAlso ModStart.firstTimeThisWeek, "the first start of the day and week")
         StartFresh(base)
