@@ -651,7 +651,7 @@ Partial Module ModLib
     ''' tampons du référentiel sont recalculés.
     ''' </summary>
     Public Sub LocalRefUpdate()
-        Const sCols As String = "TAXO_ID,TAXO_ORD_C,TAXO_FAM_C,TAXO_LATIN_C,TAXO_VERNACUL,TAXO_ALTNOM,TAXO_ANCEST_C,TAXO_PARENT_ID,TAXO_SYNONYM_ID,TAXO_MNHN_ID,TAXO_CATEG_CHOI_ID,TAXO_RAN_CHOI_ID,TAXO_VALI_CHOI_ID,TAXO_SRCE_ID,TAXO_SOURCE_CODE,TAXO_GPROTECT_C_CHOI_ID,TAXO_SEQU_ID,TAXO_TEMP1,TAXO_TEMP2,TAXO_TEMP3,TAXO_TEMP4,TAXO_TEMP5,TAXO_TEMP6,TAXO_COMMENT,TAXO_MARQ_L,TAXO_CREA_DATH,TAXO_CREA_USER_ID,TAXO_LMOD_DATH,TAXO_LMOD_USER_ID"
+        Dim sCols As String = ColSeqAll("TAXO")
         Dim dt As New DataTable
         Dim htLocal As New Dictionary(Of Integer, Date)
         Dim lIds As New List(Of Integer)
