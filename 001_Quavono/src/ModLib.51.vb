@@ -224,10 +224,9 @@ Partial Module ModLib
             Using sw As New StreamWriter(theFile, theAppend, utf8WithoutBom)
                 Select Case dbMain
                     Case "JETMDB"
-                        Using cmd As New OleDbCommand(sSQL, If(bTaxo, odbjTaxo, odbj))
-                            Using rdr As IDataReader = cmd.ExecuteReader()
-                                theNbRec = ReaderToFile(rdr, sw, theSep, withHeader, theCopyFormat, theNull)
-                            End Using
+                        Using dajet As New OleDbDataAdapter(sSQL, If(bTaxo, odbjTaxo, odbj))
+                            Dim dt As New DataTable : dajet.Fill(dt)
+                            theNbRec = ReaderToFile(dt.CreateDataReader(), sw, theSep, withHeader, theCopyFormat, theNull)
                         End Using
                     Case "PGSQLLOC", "PGSQLWEB"
                         ReOpenNpgsql(If(bTaxo, "serenarefe", gPgSchema))
