@@ -65,6 +65,8 @@ Partial Module ModLib
             sBase = dbTaxo
             sSchema = "serenarefe"
         End If
+        ActionMakeDataTable(sBase, gdtFields, "*", sTab, "", "", 1)
+        gstrAllFields = ListOfColumns(gdtFields)
 
         MouseWait()
 
@@ -158,7 +160,7 @@ Partial Module ModLib
                 Using sr As New StreamReader(appUserFolder & gsTempFile, Encoding.UTF8)
                     Do While sr.Peek() > -1
                         sline = sr.ReadLine()
-                        fw.WriteLine(sline)
+                        fw.Write(sline & vbCrLf)
                     Loop
                 End Using
                 fw.Write(sCopyOutLine)

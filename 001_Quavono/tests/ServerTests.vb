@@ -586,6 +586,41 @@ Module ServerTests
         End Try
     End Sub
 
+    ' J59: after the creation (TOUT) of a web base's tables in the stand-in's PostgreSQL, the copy of
+    ' two tables (dump sent by SFTP, loaded by psql through SSH) leaves the base's rows there.
+    Public Sub TestServerCopyTablesToWebBase()
+        Const conn As String = "Server=127.0.0.1;Port=5434;User Id=quavono;Password=quavono;Database=pgserena;§Schema=fmdidata;SSHLogin=quavono;SSHPassword=quavono;SSHPort=2222;"
+        Try
+            StartOnline("Test_Server.mdb")
+            Dim pg As Object = Activator.CreateInstance(ModStart.odbpg.GetType(), conn.Split("§"c)(0) & "Pooling=false;")
+            pg.Open()
+            Dim cmd As Object = pg.CreateCommand()
+            cmd.CommandText = "DROP SCHEMA IF EXISTS fmdidata CASCADE"
+            cmd.ExecuteNonQuery()
+            UserClick(ModStart.fMDI.MnuPGAction)
+            ModStart.fMDI.TxtConn.Text = conn
+            ModStart.fMDI.OptAction0.Checked = True
+            ModStart.fMDI.TxtPGAction.Text = "TOUT"
+            UserClick(ModStart.fMDI.CmdPGAction)
+            Check(Said("Création terminée !"), "tables created")
+            Messages.Clear()
+            ModStart.fMDI.OptAction1.Checked = True
+            ModStart.fMDI.TxtPGAction.Text = "OBVEVIO_SITE,OBVEVIO_RELV"
+            UserClick(ModStart.fMDI.CmdPGAction)
+            Check(Said("Copie terminée !") AndAlso Not Messages.Any(Function(m) m.ToUpper().Contains("ERREUR")), "copy done without error: " & String.Join(" | ", Messages))
+            For Each t In {"SITE", "RELV"}
+                Dim dt As New DataTable
+                ModLib.ActionMakeDataTable("JETMDB", dt, t & "_ID," & t & "_NOM", "OBVEVIO_" & t, "", t & "_ID", 0)
+                cmd.CommandText = "SELECT string_agg(" & t & "_id || ':' || " & t & "_nom, ';' ORDER BY " & t & "_id) FROM fmdidata.obvevio_" & t
+                Dim web = Convert.ToString(cmd.ExecuteScalar())
+                Check(dt.Rows.Count = If(t = "SITE", 3, 2) AndAlso web = String.Join(";", dt.Rows.Cast(Of DataRow).Select(Function(r) r(0) & ":" & r(1))), t & " rows in the web base: " & web)
+            Next
+            pg.Close()
+        Finally
+            ServerDone()
+        End Try
+    End Sub
+
     ' J46: after a Yes, the bird-protection corrections that the site serves are stamped into the
     ' reference.
     Public Sub TestServerBirdStatusCorrection()
