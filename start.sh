@@ -3,6 +3,8 @@
 # Builds first when the program is not built yet.
 set -e
 cd "$(dirname "$0")"
+# The stand-in of cmd.exe (stubs/cmd), which the program starts by name.
+export PATH="$PWD/stubs/cmd:$PATH"
 prog="${1:-Quavono}"
 if [ "$prog" = "Quavono" ]; then proj=001_Quavono/src/Quavono.vbproj; else proj=002_QuavonoMJ2/src/QuavonoMJ2.vbproj; fi
 [ -f "run/Zentadex2Core/app/$prog.exe" ] || dotnet build -v q -clp:ErrorsOnly "$proj"

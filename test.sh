@@ -2,6 +2,8 @@
 # Builds both parts and the tests, then runs every test under Mono (and Xvfb where there is no display).
 set -e
 cd "$(dirname "$0")"
+# The stand-in of cmd.exe (stubs/cmd), which the program starts by name.
+export PATH="$PWD/stubs/cmd:$PATH"
 dotnet build -v q -clp:ErrorsOnly 002_QuavonoMJ2/src/QuavonoMJ2.vbproj
 dotnet build -v q -clp:ErrorsOnly 001_Quavono/src/Quavono.vbproj
 dotnet build -v q -clp:ErrorsOnly 001_Quavono/tests/QuavonoTests.vbproj

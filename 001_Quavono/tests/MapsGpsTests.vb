@@ -402,6 +402,20 @@ Module MapsGpsTests
         CloseMap()
     End Sub
 
+    ' J114's grid MGRS (converted by GeoConvert through the Windows command shell): the current point
+    ' shown as its MGRS reference, and a current point given by that reference shown back in latitude
+    ' and longitude.
+    Public Sub TestMapCoordinatesInMGRS()
+        OpenMapAt("XD43.6301", "XD3.8912")
+        Dim grid = ModStart.fGOOM.CboGrid
+        grid.SelectedIndex = Array.IndexOf(ModStart.gGrid, "MGRS")
+        Check(ModStart.fGOOM.TxtCoor.Text = "MGRS 31TEJ 71893 31176 WGS84", "MGRS reference of the point: " & ModStart.fGOOM.TxtCoor.Text)
+        ModStart.gCurLat = "" : ModStart.gCurLon = "" : ModStart.gCurCar = ModStart.fGOOM.TxtCoor.Text
+        grid.SelectedIndex = Array.IndexOf(ModStart.gGrid, "LATLON")
+        Check(ModStart.fGOOM.TxtCoor.Text Like "LATLON 43.6301* 3.8912* WGS84", "back in latitude and longitude: " & ModStart.fGOOM.TxtCoor.Text)
+        CloseMap()
+    End Sub
+
     ' J113 from SITES: its map button opens the map to the right of the window, following its sites.
     Public Sub TestMapOpensFromSites()
         EnsureMain()

@@ -441,6 +441,28 @@ Module ObseTests
         Check(Not f.TimFra0.Enabled, "its picture timer stopped")
     End Sub
 
+    ' J81: an exact copy of an observation (every field but the ID) is found with its original by
+    ' the extract of suspected duplicates (DOUBL) and by that of "true" duplicates (VDOUBL), which
+    ' sort their dumps with the Windows command SORT: both are marked.
+    Public Sub TestObseDuplicatesFoundAndMarked()
+        Dim f = Obse()
+        Dim cols = Mid(ModLib.ColSeqAll("OBSE"), Len("OBSE_ID,") + 1)
+        ModLib.ActionNonQueryP(ModStart.dbMain, "INSERT INTO OBVEVIO_OBSE (OBSE_ID," & cols & ") SELECT 9003," & cols & " FROM OBVEVIO_OBSE WHERE OBSE_ID = 1002")
+        Dim marked = Function() Scalar("SELECT MIN(M_ID) & ',' & MAX(M_ID) & ',' & COUNT(*) FROM SYS_MARQ WHERE M_TAB = 'OBSE'")
+        Try
+            For Each code In {"DOUBL", "VDOUBL"}
+                UserClick(f.CmdDeleteMarq)
+                ' The dumps and sorted files of an earlier run would stand for this run's.
+                For Each old In Directory.GetFiles(ModStart.appUserFolder, "temp$obse*") : File.Delete(old) : Next
+                PickExtract(f, code)
+                Check(marked() = "1002,9003,2", code & ": the observation and its copy marked: " & marked())
+            Next
+        Finally
+            ModLib.ActionNonQueryP(ModStart.dbMain, "DELETE FROM OBVEVIO_OBSE WHERE OBSE_ID = 9003")
+            UserClick(f.CmdDeleteMarq)
+        End Try
+    End Sub
+
     ' J80: the altitude of each observation of the extract, asked for its coordinates of the
     ' elevation service at the program's server address (the stand-in on this machine, started
     ' as ServerTests starts it), is stored in the observation.
