@@ -118,6 +118,31 @@ Module MdiMenuTests
         ModStart.fMDI.FraImport.Visible = False
     End Sub
 
+    ' J18: a Biolovision export with its INSEE column: the two birds land on the commune site of INSEE 34172
+    ' (Montpellier) rather than on the site of the title's SITE=; the birds' supergroup has the protocol list.
+    Public Sub TestImportBiolovisionWithInseeCodes()
+        EnsureMain()
+        EnsureProtocolChoice()
+        If Scalar("SELECT COUNT(*) FROM SYS_TRIG", "T_CONTROL = 'CbcPcole' AND T_TRIGVAL = 'OIS'") = "0" Then
+            ModLib.ActionNonQueryP(ModStart.dbMain, "INSERT INTO SYS_TRIG (T_FORM, T_CONTROL, T_LIST, T_TRIGVAL) VALUES ('OBSE', 'CbcPcole', 'PCOLE_', 'OIS')")
+        End If
+        Dim before = CInt(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE"))
+        Dim cols = "ID_SIGHTING,LATIN_SPECIES,DATE,TIMING,TOTAL_COUNT,COORD_LAT,COORD_LON,PLACE,MUNICIPALITY,INSEE,ALTITUDE,DETAIL,ATLAS_CODE,HIDDEN,SURNAME,NAME,COMMENT"
+        Dim lines As New List(Of String) From {"Export", "BIOLOVISION", "Export Biolovision#RELV=Oiseaux des jardins 2024#SITE=Bois de Montmaur#PCOL=Observation libre#CFID=Publique#", cols.Replace(",", vbTab), "définitions",
+            String.Join(vbTab, {"880001", "Turdus merula", "12/05/2024", "08:10", "2", "43.6112", "3.8771", "Jardin des plantes", "Montpellier", "34172", "30", "", "", "non", "Claire", "Martin", "Couple"}),
+            String.Join(vbTab, {"880002", "Erithacus rubecula", "12/05/2024", "08:25", "1", "43.6115", "3.8775", "Jardin des plantes", "Montpellier", "34172", "30", "", "", "non", "Claire", "Martin", ""})}
+        Dim txt = Path.Combine(DataFolder(), "Essai_import_biolovision.txt")
+        File.WriteAllLines(txt, lines, Encoding.UTF8)
+        AnswerYes("CONFIRMATION")
+        AnswerFileDialog(ModStart.fMDI.DiaOpen, txt)
+        UserClick(ModStart.fMDI.MnuImportData)
+        AnswerYes()
+        Check(Not ModStart.fMDI.RtfLog.Text.Contains("Sites du type 'Commune' absents"), "the commune sites are found")
+        Check(CInt(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE")) = before + 2, "the two birds landed")
+        Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_NOM IN ('BiVi_880001', 'BiVi_880002') AND OBSE_SITE_ID = 1000 AND OBSE_OBSV_ID = 1001 AND OBSE_RELV_ID = 1001") = "2", "on the commune site Montpellier, by Martin Claire")
+        ModStart.fMDI.FraImport.Visible = False
+    End Sub
+
     ' J24: the geographic tables are emptied and filled again.
     Public Sub TestGeoTablesRecomputed()
         EnsureMain()
@@ -187,7 +212,7 @@ Module MdiMenuTests
         Dim effect As String = "", err As String = ""
         Try
             ServerTests.StartOnline("Test_Server.mdb")
-            ModStart.WSvc.RegisterTaxonRequest("0", "Testus maitrensis", "'Passeriformes','Testidae','Testus maitrensis',Null,Null,Null,Null,Null,Null,100106,3,103,5,'GBIF',91,Null,Null,'Testus maitrensis',Null,Null,Null,Null,Null,Null", "test", "", effect, err)
+            ModStart.WSvc.RegisterTaxonRequest("0", "Testus maitrensis", "'Passeriformes','Testidae','Testus maitrensis',Null,Null,Null,Null,Null,Null,100190,3,103,5,'GBIF',91,Null,Null,'Testus maitrensis',Null,Null,Null,Null,Null,Null", "test", "", effect, err)
             Check(effect = "YESCREATION:INSERTED", "taxon created on the master reference " & err)
             UserClick(ModStart.fMDI.MnuRefUpdate)
             Dim id = CInt(Val(ModLib.ActionScalar("JETMDBTAXO", "SELECT TAXO_ID FROM OBVEVIO_TAXO", "TAXO_LATIN_C = 'Testus maitrensis' AND TAXO_FAM_C = 'Testidae'", True)))

@@ -188,11 +188,11 @@ Module ServerTests
         Dim original = File.ReadAllText(Path.Combine(Repo, "stubs", "server", "www", "v2", "zentadex_remotecontrol.txt"))
         ServerUp()
         Try
-            File.WriteAllText(rc, original & vbLf & "#MNQUSQL99999=UPDATE OBVEVIO_CHOI SET CHOI_COMMENT = 'correctif J15' WHERE CHOI_ID = 100191§test#")
+            File.WriteAllText(rc, original & vbLf & "#MNQUSQL99999=UPDATE OBVEVIO_CHOI SET CHOI_COMMENT = 'correctif J15' WHERE CHOI_ID = 100321§test#")
             AnswerWhenShown("CORRECTIF")
             StartOnline("Test_Server.mdb")
             Check(Said("Un correctif vous est destiné - objet : test"), "the correctif is offered")
-            Check(ModLib.ActionScalar("JETMDB", "SELECT CHOI_COMMENT FROM OBVEVIO_CHOI", "CHOI_ID = 100191", True) = "correctif J15", "the correctif ran on the base")
+            Check(ModLib.ActionScalar("JETMDB", "SELECT CHOI_COMMENT FROM OBVEVIO_CHOI", "CHOI_ID = 100321", True) = "correctif J15", "the correctif ran on the base")
         Finally
             File.WriteAllText(rc, original)
             ServerDone()
@@ -535,13 +535,13 @@ Module ServerTests
             ModStart.WSvc.BaseIDRegister(subId & "ªSª" & master, "test", "K", "", confirm, err)
             Dim cols = ModLib.ColSeqAll("CHOI").Split(","c)
             Dim dt As New DataTable
-            ModLib.ActionMakeDataTable("JETMDB", dt, String.Join(",", cols), "OBVEVIO_CHOI", "CHOI_ID = 100191", "", 0, False, True)
+            ModLib.ActionMakeDataTable("JETMDB", dt, String.Join(",", cols), "OBVEVIO_CHOI", "CHOI_ID = 100321", "", 0, False, True)
             Dim vals = cols.Select(Function(c) If(c = "CHOI_COMMENT", "posté par la subordonnée", If(TypeOf dt.Rows(0)(c) Is Date, ModLib.DnN(dt.Rows(0)(c)), ModLib.SnN(dt.Rows(0)(c))))).ToArray()
-            ModStart.WSvc.InsertIntoTransit("('" & subId & "', '" & master & "', 'CHOI', 100191, '20990101000000', " & ModLib.VON(String.Join("ª", vals), "M") & ")¥", err)
+            ModStart.WSvc.InsertIntoTransit("('" & subId & "', '" & master & "', 'CHOI', 100321, '20990101000000', " & ModLib.VON(String.Join("ª", vals), "M") & ")¥", err)
             Check(err = "", "posted in the TRANSIT")
             UserClick(ModStart.fMDI.MnuRecupPost)
             Check(Said("1 enregistrement(s) communiqué(s) récupéré(s)"), "one record recovered")
-            Check(ModLib.ActionScalar("JETMDB", "SELECT CHOI_COMMENT FROM OBVEVIO_CHOI", "CHOI_ID = 100191", True) = "posté par la subordonnée", "the base has the posted record")
+            Check(ModLib.ActionScalar("JETMDB", "SELECT CHOI_COMMENT FROM OBVEVIO_CHOI", "CHOI_ID = 100321", True) = "posté par la subordonnée", "the base has the posted record")
             Dim dset As String = ""
             ModStart.WSvc.RecoverFromTransit("SELECT COUNT(*) FROM TRANSIT WHERE TRAN_DES = '" & master & "'", dset, err)
             Check(dset = "0¥", "the TRANSIT is emptied for the base")

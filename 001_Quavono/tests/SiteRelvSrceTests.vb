@@ -56,7 +56,7 @@ Module SiteRelvSrceTests
     Public Sub TestSitesOpenFromToolbarBrowseAndMark()
         Dim s = OpenSite()
         AllCategories(s.CboCateg)
-        Check(s.tName.Rows.Count = CInt(Scalar("SELECT COUNT(*) FROM OBVEVIO_SITE", "SITE_CATEG_CHOI_ID <> 100162")), "all sites loaded")
+        Check(s.tName.Rows.Count = CInt(Scalar("SELECT COUNT(*) FROM OBVEVIO_SITE", "SITE_CATEG_CHOI_ID <> 263")), "all sites loaded")
         UserClick(s.CmdMovFirst)
         Dim first = s.currentID
         UserClick(s.CmdMovNext)
@@ -99,7 +99,7 @@ Module SiteRelvSrceTests
         s.TxiLon.Text = "3.8800"
         UserClick(s.CmdNext)
         Check(s.flag = "READY" AndAlso s.currentName = "Étang des Tests", "new site shown")
-        Check(Scalar("SELECT SITE_CATEG_CHOI_ID FROM OBVEVIO_SITE", "SITE_NOM = 'Étang des Tests'") = "100161", "site written with its category")
+        Check(Scalar("SELECT SITE_CATEG_CHOI_ID FROM OBVEVIO_SITE", "SITE_NOM = 'Étang des Tests'") = "100007", "site written with its category")
     End Sub
 
     ' J87: the coordinate converter turns the site's latitude/longitude into Lambert 93.

@@ -192,7 +192,7 @@ Module StartTests
     Public Sub TestSiteNameDuplicateIgnoresCaseOfAccentedLetters()
         ' "Étang Vérif" is in the base; creating "étang vérif" in SITES is refused as its duplicate.
         StartFresh(CopyOfExampleBase("Test_Start.mdb"))
-        ModLib.ActionNonQuery("JETMDB", "INSERT INTO OBVEVIO_SITE (SITE_NOM, SITE_CATEG_CHOI_ID) VALUES ('Étang Vérif', 100161)", "", True)
+        ModLib.ActionNonQuery("JETMDB", "INSERT INTO OBVEVIO_SITE (SITE_NOM, SITE_CATEG_CHOI_ID) VALUES ('Étang Vérif', 100007)", "", True)
         UserClick(ModStart.fMDI.TooSite)
         Check(PumpUntil(Function() ModStart.fSITE IsNot Nothing AndAlso ModStart.fSITE.tName IsNot Nothing, 30), "SITES opens")
         Dim s = ModStart.fSITE

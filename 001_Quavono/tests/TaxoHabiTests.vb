@@ -83,7 +83,7 @@ Module TaxoHabiTests
     Public Sub TestTaxoOpenAndBrowse()
         EnsureMain()
         Messages.Clear()
-        Dim f = OpenTaxo("4117", "100106")
+        Dim f = OpenTaxo("4117", "100190")
         Console.WriteLine(String.Join(vbLf, Messages))
         Console.WriteLine(f.CboCateg.Text & " " & f.LblNo.Text & "/" & f.LblCount.Text & " " & f.TxtLatin.Text & " id " & f.currentID)
         Check(f.CboCateg.Text = "Oiseaux", "the latest category is shown")
@@ -154,7 +154,7 @@ Module TaxoHabiTests
         Dim f = OpenTaxo()
         f.CboCateg.Text = "Oiseaux"
         ModLib.ActionNonQuery(ModStart.dbMain, "DELETE FROM OBVEVIO_UDAT", "UDAT_TAXO_ID IN (4001, 4117)", True)
-        ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_UDAT (UDAT_TAXO_ID, UDAT_C_LIST_ID, UDAT_CHOI_ID, UDAT_NOM) VALUES (4001, 'TAXO', 100106, 'nicheur')", "", True)
+        ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_UDAT (UDAT_TAXO_ID, UDAT_C_LIST_ID, UDAT_CHOI_ID, UDAT_NOM) VALUES (4001, 'TAXO', 100190, 'nicheur')", "", True)
         Try
             UserClick(f.CmdMovFirst)
             Check(f.currentID = 4001, "Erithacus rubecula shown")
@@ -163,7 +163,7 @@ Module TaxoHabiTests
             Check(f.currentID = 4117, "Turdus merula shown")
             AnswerYesTo("AVERTISSEMENT")
             f.CboExtract.Text = "Coller sur le taxon affiché les pseudo-champs copiés (COLLEPSCH)"
-            Check(ModLib.ActionScalar(ModStart.dbMain, "SELECT UDAT_NOM FROM OBVEVIO_UDAT", "UDAT_TAXO_ID = 4117 AND UDAT_CHOI_ID = 100106", True) = "nicheur", "the pseudo-field is pasted onto Turdus merula")
+            Check(ModLib.ActionScalar(ModStart.dbMain, "SELECT UDAT_NOM FROM OBVEVIO_UDAT", "UDAT_TAXO_ID = 4117 AND UDAT_CHOI_ID = 100190", True) = "nicheur", "the pseudo-field is pasted onto Turdus merula")
         Finally
             ModLib.ActionNonQuery(ModStart.dbMain, "DELETE FROM OBVEVIO_UDAT", "UDAT_TAXO_ID IN (4001, 4117)", True)
             f.Close()
@@ -221,7 +221,7 @@ Module TaxoHabiTests
         If ModStart.fHABI IsNot Nothing Then ModStart.fHABI.Close() : Application.DoEvents()
         If latestID <> "" Then
             ModLib.StoreParameter(ModStart.myUserID, "HABILatestID", latestID, "")
-            ModLib.StoreParameter(ModStart.myUserID, "HABILatestCategID", "100170", "")
+            ModLib.StoreParameter(ModStart.myUserID, "HABILatestCategID", "100310", "")
         End If
         UserClick(ModStart.fMDI.TooHabi)
         Check(PumpUntil(Function() ModStart.fHABI IsNot Nothing AndAlso ModStart.fHABI.Visible, 30), "FrmHABI opened")
@@ -276,7 +276,7 @@ Module TaxoHabiTests
     Public Sub TestHabiDeleteMixedHabitat()
         EnsureMain()
         ModLib.ActionNonQuery(ModStart.dbMain, "DELETE FROM OBVEVIO_HABI", "HABI_ID = 3000001", True)
-        ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_HABI (HABI_ID, HABI_CODE, HABI_NOM, HABI_CATEG_CHOI_ID) VALUES (3000001, '31.8 x 41', 'Fourrés et forêts', 100170)", "", True)
+        ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_HABI (HABI_ID, HABI_CODE, HABI_NOM, HABI_CATEG_CHOI_ID) VALUES (3000001, '31.8 x 41', 'Fourrés et forêts', 100310)", "", True)
         Dim f = OpenHabi("3000001")
         Check(f.currentID = 3000001, "the mixed habitat is shown")
         Messages.Clear()
@@ -289,7 +289,7 @@ Module TaxoHabiTests
     Public Sub TestHabiDeleteRefusedForReferenceHabitat()
         EnsureMain()
         ModLib.ActionNonQuery(ModStart.dbMain, "DELETE FROM OBVEVIO_HABI", "HABI_ID = 1001", True)
-        ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_HABI (HABI_ID, HABI_CODE, HABI_NOM, HABI_CATEG_CHOI_ID) VALUES (1001, '41', 'Forêts caducifoliées', 100170)", "", True)
+        ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_HABI (HABI_ID, HABI_CODE, HABI_NOM, HABI_CATEG_CHOI_ID) VALUES (1001, '41', 'Forêts caducifoliées', 100310)", "", True)
         Dim f = OpenHabi("1001")
         Check(f.currentID = 1001, "the reference habitat is shown")
         Messages.Clear()
@@ -304,8 +304,8 @@ Module TaxoHabiTests
     Public Sub TestHabiListAndTreeOfParents()
         EnsureMain()
         ModLib.ActionNonQuery(ModStart.dbMain, "DELETE FROM OBVEVIO_HABI", "HABI_ID IN (3000101, 3000102)", True)
-        ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_HABI (HABI_ID, HABI_CODE, HABI_NOM, HABI_CATEG_CHOI_ID, HABI_PARENT_ID) VALUES (3000101, '4', 'Forêts', 100170, 0)", "", True)
-        ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_HABI (HABI_ID, HABI_CODE, HABI_NOM, HABI_CATEG_CHOI_ID, HABI_PARENT_ID) VALUES (3000102, '41', 'Forêts caducifoliées', 100170, 3000101)", "", True)
+        ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_HABI (HABI_ID, HABI_CODE, HABI_NOM, HABI_CATEG_CHOI_ID, HABI_PARENT_ID) VALUES (3000101, '4', 'Forêts', 100310, 0)", "", True)
+        ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_HABI (HABI_ID, HABI_CODE, HABI_NOM, HABI_CATEG_CHOI_ID, HABI_PARENT_ID) VALUES (3000102, '41', 'Forêts caducifoliées', 100310, 3000101)", "", True)
         StartToMain(ModStart.databasePath)
         Dim f = OpenHabi("3000102")
         UserClick(f.CmdList)
@@ -332,7 +332,7 @@ Module TaxoHabiTests
         StartToMain(Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Zentadex2Data", "Ma_Base_PostgreSQL.pgloc")))
         Try
             Check(ModStart.dbMain = "PGSQLLOC", "PostgreSQL base opened")
-            Dim f = OpenTaxo("4001", "100106")
+            Dim f = OpenTaxo("4001", "100190")
             Check(f.TxtLatin.Text = "Erithacus rubecula", "the taxon is shown")
             Check(PumpUntil(Function() f.DboProtect.Text = "1 statut", 10), "with its protection")
             f.Close()
