@@ -592,6 +592,8 @@ Module ServerTests
         Const conn As String = "Server=127.0.0.1;Port=5434;User Id=quavono;Password=quavono;Database=pgserena;§Schema=fmdidata;SSHLogin=quavono;SSHPassword=quavono;SSHPort=2222;"
         Try
             StartOnline("Test_Server.mdb")
+            ' A new process holds odbpg closed; an earlier test's PostgreSQL base may have left it open.
+            ModStart.odbpg.Close()
             Dim pg As Object = Activator.CreateInstance(ModStart.odbpg.GetType(), conn.Split("§"c)(0) & "Pooling=false;")
             pg.Open()
             Dim cmd As Object = pg.CreateCommand()
