@@ -16,7 +16,7 @@ Module DecentralTests
 
     ' A statement or a read on the web base (values as parameters @p0, @p1...), through the
     ' program's Npgsql; unpooled, as the stand-in may have been restarted since the last one.
-    Private Function Central(sql As String, ParamArray values() As Object) As String
+    Friend Function Central(sql As String, ParamArray values() As Object) As String
         Dim pg As Object = Activator.CreateInstance(ModStart.odbpg.GetType(), WebConn & "Pooling=false;")
         pg.Open()
         Try

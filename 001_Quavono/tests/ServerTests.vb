@@ -594,11 +594,7 @@ Module ServerTests
             StartOnline("Test_Server.mdb")
             ' A new process holds odbpg closed; an earlier test's PostgreSQL base may have left it open.
             ModStart.odbpg.Close()
-            Dim pg As Object = Activator.CreateInstance(ModStart.odbpg.GetType(), conn.Split("§"c)(0) & "Pooling=false;")
-            pg.Open()
-            Dim cmd As Object = pg.CreateCommand()
-            cmd.CommandText = "DROP SCHEMA IF EXISTS fmdidata CASCADE"
-            cmd.ExecuteNonQuery()
+            DecentralTests.Central("DROP SCHEMA IF EXISTS fmdidata CASCADE")
             UserClick(ModStart.fMDI.MnuPGAction)
             ModStart.fMDI.TxtConn.Text = conn
             ModStart.fMDI.OptAction0.Checked = True
@@ -613,11 +609,9 @@ Module ServerTests
             For Each t In {"SITE", "RELV"}
                 Dim dt As New DataTable
                 ModLib.ActionMakeDataTable("JETMDB", dt, t & "_ID," & t & "_NOM", "OBVEVIO_" & t, "", t & "_ID", 0)
-                cmd.CommandText = "SELECT string_agg(" & t & "_id || ':' || " & t & "_nom, ';' ORDER BY " & t & "_id) FROM fmdidata.obvevio_" & t
-                Dim web = Convert.ToString(cmd.ExecuteScalar())
+                Dim web = DecentralTests.Central("SELECT string_agg(" & t & "_id || ':' || " & t & "_nom, ';' ORDER BY " & t & "_id) FROM fmdidata.obvevio_" & t)
                 Check(dt.Rows.Count = If(t = "SITE", 3, 2) AndAlso web = String.Join(";", dt.Rows.Cast(Of DataRow).Select(Function(r) r(0) & ":" & r(1))), t & " rows in the web base: " & web)
             Next
-            pg.Close()
         Finally
             ServerDone()
         End Try
