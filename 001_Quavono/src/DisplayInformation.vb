@@ -120,6 +120,7 @@ Public Class DisplayInformation
             Next
             SubKey.Close()
         Next
+        RegKey.Close()
         Return (MI)
 
 
