@@ -138,9 +138,9 @@ Partial Public Class FrmCHOI
                                 ' The number after "CboLD" indexes ChoiName, e.g. "CboLD42" gives
                                 ' 42.
                                 lrx = Val(Mid(ctrl.Name, 6, Len(ctrl.Name) - 5))
-                                ' Only combos whose choice name ends in "?" or "++" are refilled
-                                ' from the #LISTE= parameter.
-                                If Not (ChoiName(lrx) Like "*[?]" Or ChoiName(lrx) Like "*++") Then
+                                ' Only the saved entry's combo, when its choice name ends in "?"
+                                ' or "++", is refilled from the #LISTE= parameter.
+                                If lrx <> currentid OrElse Not (ChoiName(lrx) Like "*[?]" Or ChoiName(lrx) Like "*++") Then
                                 Else
                                     With CType(ctrl, ComboBox)
                                         .Items.Clear()
@@ -194,8 +194,8 @@ Partial Public Class FrmCHOI
                             ctrlName = ActionMakeDataTable(dbMain, dRt, "D_FORM, D_FIELD", "SYS_TRIG LEFT JOIN SYS_DESC ON SYS_TRIG.T_CONTROL = SYS_DESC.D_CONTROL",
                                                        "T_FORM = D_FORM AND T_LIST = " & SON(sql, False), "", 0, False, True)
                             NoErr = True
-                            ' If the lookup query fails, no form is checked, NoErr stays True and
-                            ' the deactivation goes ahead.
+                            ' If the lookup query fails, the error is shown and the deactivation
+                            ' is refused.
                             If ctrlName = "" Then
                                 For i = 0 To dRt.Rows.Count - 1
                                     modfname = SnN(dRt.Rows(i)("D_FORM"))
@@ -205,6 +205,8 @@ Partial Public Class FrmCHOI
                                     ' A single referencing row in any one form is enough to block.
                                     If Val(sql) > 0 Then NoErr = False
                                 Next
+                            Else
+                                MsgBox("Erreur vérification : " & ctrlName, MsgBoxStyle.Exclamation, "ERREUR") : Exit Sub
                             End If
                             If Not NoErr Then
                                 MsgBox("Désactivation impossible ! Déjà utilisé ...", MsgBoxStyle.Exclamation, "AVERTISSEMENT")
@@ -245,7 +247,7 @@ Partial Public Class FrmCHOI
                             End If
                             If ctrl.Name Like "CboLD*" Then
                                 lrx = Val(Mid(ctrl.Name, 6, Len(ctrl.Name) - 5))
-                                If Not (ChoiName(lrx) Like "*[?]" Or ChoiName(lrx) Like "*++") Then
+                                If lrx <> currentid OrElse Not (ChoiName(lrx) Like "*[?]" Or ChoiName(lrx) Like "*++") Then
                                 Else
                                     With CType(ctrl, ComboBox)
                                         .Items.Clear()
@@ -310,9 +312,8 @@ Partial Public Class FrmCHOI
                 CheckChoiAndListData = False
                 Exit Function
             End If
-            ' Checking starts at the 6th character, which is just past the prefix when it has four
-            ' characters, e.g. "ABCD_NAME" gives "NAME".
-            res = CheckCodeSpelling(Mid(modfname, 6, Len(modfname) - 5), "PSCH")
+            ' Checking starts just past the prefix and its "_", e.g. "ABCD_NAME" gives "NAME".
+            res = CheckCodeSpelling(Mid(modfname, Len(ch) + 2), "PSCH")
             If res <> "" Then MsgBox("Nom informatique non conforme, dont : " & res, MsgBoxStyle.Exclamation, "A CORRIGER") : CheckChoiAndListData = False : Exit Function
             ' The brackets make "?" literal. A label ending in "?" or "++" marks a list-type
             ' pseudo-field.

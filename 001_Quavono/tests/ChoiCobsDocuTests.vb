@@ -48,6 +48,20 @@ Module ChoiCobsDocuTests
         UserClick(f.CmdNext)
         Check(Scalar("SELECT CHOI_DETAIL FROM OBVEVIO_CHOI", "CHOI_LIST_ID = 'COMMUNE' AND CHOI_NOM = 'Nîmes'") = "Gard", "the edited choice is written")
         f.Close()
+        ' A pseudo-field of a list whose prefix has two letters: its technical name "AB_SEC" is
+        ' checked past "AB_".
+        ModLib.ActionNonQuery(ModStart.dbMain, "DELETE FROM OBVEVIO_CHOI", "CHOI_LIST_ID = 'O¤AB'", True)
+        ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_CHOI (CHOI_ID, CHOI_NOM, CHOI_LIST_ID, CHOI_ABBR) VALUES (3000201, 'Premier champ :', 'O¤AB', 'AB_PREMIER')", "", True)
+        ModLib.ActionRestoreDataTable("CHOI", ModLib.ColSeqAll("CHOI"))
+        f = OpenChoiOnList("O¤AB")
+        UserClick(f.CmdAddNew)
+        f.TxiNom.Text = "Second champ :"
+        f.TxiAbbr.Text = "AB_SEC"
+        UserClick(f.CmdNext)
+        Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_CHOI", "CHOI_LIST_ID = 'O¤AB' AND CHOI_ABBR = 'AB_SEC'") = "1", "the pseudo-field with a two-letter prefix is written")
+        f.Close()
+        ModLib.ActionNonQuery(ModStart.dbMain, "DELETE FROM OBVEVIO_CHOI", "CHOI_LIST_ID = 'O¤AB'", True)
+        ModLib.ActionRestoreDataTable("CHOI", ModLib.ColSeqAll("CHOI"))
     End Sub
 
     Public Sub TestChoiDuplicateIsRefused()
