@@ -474,7 +474,7 @@ Partial Public Class FrmCHOI
         For i = 0 To DblList.SelectedIndices.Count - 1
             iSelRec = DblList.SelectedIndices(i)
             iRec = Val(DblList.GetItemText(iSelRec, "CHOI_ID"))
-            Marq(iRec, True, True)
+            Marq(iRec, True, False)
         Next
 
     End Sub
@@ -500,13 +500,12 @@ Partial Public Class FrmCHOI
     End Sub
     '====================================================================================
     Private Sub CmdMarq_Click(sender As Object, e As EventArgs) Handles CmdMarq.Click
-        ' iMarking starts from the current count so a new mark gets the next M_SEQ. Afterwards
-        ' iMarked is marks made minus marks removed. Example: iMarked 3 plus a new mark gives 4;
-        ' iMarked 3 with a removal gives 3 - 1 = 2.
+        ' iMarking starts from the last M_SEQ in use so a new mark gets the next one. Example:
+        ' iMarked 3 plus a new mark gives 4; iMarked 3 with a removal stays 3.
         iMarking = iMarked
         iUnMarking = 0
         Marq(currentid, False, True)
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
     End Sub
     '====================================================================================
     Private Sub CmdDeleteMarq_Click(sender As Object, e As EventArgs) Handles CmdDeleteMarq.Click
@@ -523,7 +522,7 @@ Partial Public Class FrmCHOI
         iMarking = iMarked
         iUnMarking = 0
         Marq(currentid, False, True)
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
     End Sub
     '====================================================================================
     Private Sub Marq(sID As Integer, Optional silentMode As Boolean = False, Optional unmarking As Boolean = True)
