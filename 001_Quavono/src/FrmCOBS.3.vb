@@ -121,6 +121,10 @@ Partial Public Class FrmCOBS
                                     End If
                                 Loop
                             End Using
+                            If tablecritMsg = "" Then
+                                MsgBox("Aucun identifiant de taxon valide dans le presse-papiers ...", vbExclamation, "ERREUR")
+                                Exit Sub
+                            End If
                             tablecritMsg = LastCharOff(tablecritMsg)
                             whereClause = " COBS_TAXO_ID IN (" & tablecritMsg & ")"
                             para1 = PlusClause(Replace(whereClause, "*", "%"), ReceivClause)
