@@ -95,10 +95,10 @@ Partial Public Class FrmCOBS
                                    " AND " & FnSQLValDbl2(dbMain, "COBS_LON") & " > " & EnsureDot(Format(agLonmin, "0.0000000")) &
                                    " AND " & FnSQLValDbl2(dbMain, "COBS_LON") & " < " & EnsureDot(Format(agLonmax, "0.0000000"))
                         Case 2 'EXTERIEUR
-                            rule = FnSQLValDbl2(dbMain, "COBS_LAT") & " < " & EnsureDot(Format(agLatmin, "0.0000000")) &
-                                   " AND " & FnSQLValDbl2(dbMain, "COBS_LAT") & " > " & EnsureDot(Format(agLatmax, "0.0000000")) &
-                                   " AND " & FnSQLValDbl2(dbMain, "COBS_LON") & " < " & EnsureDot(Format(agLonmin, "0.0000000")) &
-                                   " AND " & FnSQLValDbl2(dbMain, "COBS_LON") & " > " & EnsureDot(Format(agLonmax, "0.0000000"))
+                            rule = "(" & FnSQLValDbl2(dbMain, "COBS_LAT") & " < " & EnsureDot(Format(agLatmin, "0.0000000")) &
+                                   " OR " & FnSQLValDbl2(dbMain, "COBS_LAT") & " > " & EnsureDot(Format(agLatmax, "0.0000000")) &
+                                   " OR " & FnSQLValDbl2(dbMain, "COBS_LON") & " < " & EnsureDot(Format(agLonmin, "0.0000000")) &
+                                   " OR " & FnSQLValDbl2(dbMain, "COBS_LON") & " > " & EnsureDot(Format(agLonmax, "0.0000000")) & ")"
                     End Select
                     ' Rows whose latitude or longitude holds 'XD999' are excluded before the
                     ' envelope rule is added.
@@ -219,10 +219,10 @@ Partial Public Class FrmCOBS
                 ' DELETE then removes exactly the rows carrying that stamp.
                 If nbrCobs = "0" Then
                     clauseTemp = FullTimeStamp(Now)
-                    msgHope = ActionNonQuery(dbMain, "UPDATE OBVEVIO_COBS LEFT JOIN SYS_MARQ AS MCOBS ON " &
+                    msgHope = ActionNonQuery(dbMain, "UPDATE SYS_MARQ AS MCOBS LEFT JOIN OBVEVIO_COBS ON " &
                                                      "OBVEVIO_COBS.COBS_BASEID = MCOBS.M_BID AND OBVEVIO_COBS.COBS_ID = MCOBS.M_ID " &
                                                      "SET MCOBS.M_NOM = " & SON(clauseTemp, False), "MCOBS.M_USR = '" & Replace(myUserID, "'", "''") &
-                                                     "' AND MCOBS.M_TAB = 'COBS' AND MCOBS.M_ID IS NULL", True)
+                                                     "' AND MCOBS.M_TAB = 'COBS' AND OBVEVIO_COBS.COBS_ID IS NULL", True)
                     msgHope = ActionNonQuery(dbMain, "DELETE FROM SYS_MARQ", "M_NOM = " & SON(clauseTemp, False), True)
                 End If
 
@@ -452,9 +452,11 @@ Partial Public Class FrmCOBS
         orderClause = orderTemp & "," & tabRad & "_BASEID," & tabRad & "_ID"
         nameField = DboName.Columns(colBefore).DataField
         ' Captures the current record before the rebuild so Initialize can reselect it.
-        currentBaseID = dvName(currentRix)("COBS_BASEID")
-        currentID = dvName(currentRix)("COBS_ID")
-        currentName = SnN(dvName(currentRix)(nameField))
+        If dvName IsNot Nothing AndAlso currentRix >= 0 AndAlso currentRix < dvName.Count Then
+            currentBaseID = dvName(currentRix)("COBS_BASEID")
+            currentID = dvName(currentRix)("COBS_ID")
+            currentName = SnN(dvName(currentRix)(nameField))
+        End If
         Initialize()
         blockedEvent = False
     End Sub
