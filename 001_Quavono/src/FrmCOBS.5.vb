@@ -97,6 +97,7 @@ Partial Public Class FrmCOBS
         Next
         If Not ok Then
             myStreamW.Close()
+            MouseBack()
             ShowTxtMsg(Me, "Erreur dans CobsTableRecup, récupération interrompue ...", False, False)
             System.Threading.Thread.Sleep(3000)
             Exit Sub
@@ -121,7 +122,7 @@ Partial Public Class FrmCOBS
                     sField = aflieldS(xF)
                     If (sField = "COBS_LAT" Or sField = "COBS_LON") And ncoordecimals > 0 Then
                         cPcDec = InStr(sValue, ".")
-                        sValue = Mid(sValue, 1, cPcDec + ncoordecimals)
+                        If cPcDec > 0 Then sValue = Mid(sValue, 1, cPcDec + ncoordecimals)
                     End If
                     sType = TypeOfColumn(sField, nLen, "System.String")
                     If sType = "S" Then sType = "S" + Format(nLen, "")
@@ -321,7 +322,7 @@ Partial Public Class FrmCOBS
         iMarking = iMarked
         iUnMarking = 0
         Marq(currentBaseID, currentID, False, True)
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
     End Sub
 
     Private Sub Marq(sBID As String, sID As Integer, Optional silentMode As Boolean = False, Optional unmarking As Boolean = True)
