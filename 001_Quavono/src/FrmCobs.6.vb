@@ -7,6 +7,7 @@ Partial Public Class FrmCOBS
   Inherits System.Windows.Forms.Form
 
   Public Property whereClause As String
+  Private taxoViewKey0 As String = ""
 
   ''' <summary>
   ''' Rebuilds dvTaxo from the reference (index 0 or none), the local list (1) or a superprotocol (2
@@ -36,6 +37,7 @@ Partial Public Class FrmCOBS
     ' Initials mode applies only when the box is checked and the display field is the Latin name.
     ' With the vernacular name, plain autocompletion is used.
     OKNetN = (ChkNetN.Checked And taxoField = "TAXO_LATIN_C")
+    sChoiTList += "|" + OKNetN.ToString
 
     Select Case nChoiTList
       Case -1, 0 'Non déterminés...
@@ -65,10 +67,10 @@ Partial Public Class FrmCOBS
           tTaxo.Rows(ri)("NN") = Mid(latin, 1, nn) + sNNt + Format(LnN(tTaxo.Rows(ri)("TAXO_VALI_CHOI_ID")), "000")
         Next ri
 
-        ' Both sides share the same prefix, so the view is rebuilt only when the category filter
+        ' The view is rebuilt only when the list, the selection mode or the category filter
         ' differs from the previous call's, or when nothing is selected in the list. Otherwise
         ' dvTaxo keeps its earlier view.
-        If sChoiTList + SQLTList <> sChoiTList + SQLTList0 Or nChoiTList = -1 Then
+        If sChoiTList + SQLTList <> taxoViewKey0 + SQLTList0 Or nChoiTList = -1 Then
           If Not OKNetN Then
             dvTaxo = New DataView(tTaxo, "", taxoField + ",TAXO_ID", DataViewRowState.CurrentRows)
             Stt.SetToolTip(CboTList, "<b>MODE DE SELECTION</b> - Autocomplétion " +
@@ -84,13 +86,14 @@ Partial Public Class FrmCOBS
           End If
         End If
         SQLTList0 = SQLTList
+        taxoViewKey0 = sChoiTList
       Case 1 'Dans le référentiel local...
         SQLTList = ""
         If CboTaxo.Text <> allCategories And CboTaxo.Text <> "" Then
           SQLTList = "TAXO_CATEG_CHOI_ID = " + CStr(ChoiID("TAXO", CboTaxo.Text))
         End If
 
-        If sChoiTList + SQLTList <> sChoiTList + SQLTList0 Then
+        If sChoiTList + SQLTList <> taxoViewKey0 + SQLTList0 Then
           If Not OKNetN Then
             dvTaxo = New DataView(tTaxoLoc, SQLTList, taxoField + ",TAXO_ID",
                                   DataViewRowState.CurrentRows)
@@ -111,6 +114,7 @@ Partial Public Class FrmCOBS
           End If
         End If
         SQLTList0 = SQLTList
+        taxoViewKey0 = sChoiTList
       Case Else 'dans un superprotocole local...
         sPcole = "ZZZ" & CboTList.Items.Item(CboTList.SelectedIndex) 'Attention, j'ai héritage de la variable globale
         rac = ""
@@ -144,7 +148,7 @@ Partial Public Class FrmCOBS
         If CboTaxo.Text <> allCategories And CboTaxo.Text <> "" Then
           SQLTList = "TAXO_CATEG_CHOI_ID = " + CStr(ChoiID("TAXO", CboTaxo.Text))
         End If
-        If sChoiTList + SQLTList <> sChoiTList + SQLTList0 Or nChoiTList = -1 Then
+        If sChoiTList + SQLTList <> taxoViewKey0 + SQLTList0 Or nChoiTList = -1 Then
           If Not OKNetN Then
             dvTaxo = New DataView(tT, SQLTList, taxoField + ",TAXO_ID", DataViewRowState.CurrentRows)
             Stt.SetToolTip(CboTList, "<b>MODE DE SELECTION</b> - Autocomplétion " +
@@ -160,6 +164,7 @@ Partial Public Class FrmCOBS
           End If
         End If
         SQLTList0 = SQLTList
+        taxoViewKey0 = sChoiTList
     End Select
 
     'avant c'était un combo... et avec deux colonnes...
@@ -374,6 +379,8 @@ Partial Public Class FrmCOBS
       exMsg = ErrExplain("FrmCOBS CmdOneTaxon", excp.Message, excp.StackTrace, "")
       If gDebugmode Then exMsg += vbCrLf & "DETAILS - " & excp.StackTrace
       MsgBox("Erreur dans CmdOneTaxon : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
+      blockedEvent = False
+      MouseBack()
     End Try
   End Sub
   ''' <summary>
