@@ -222,6 +222,7 @@ Partial Public Class FrmDOCU
             DboName.DataSource = dvName
 
             imax = dvName.Count - 1
+            maxRix = dvName.Count - 1
             vscfactor = 0
             ' Pixels of knob travel per pixel of list height. For example, bar 300, knob 20, imax
             ' 9 and dalH 16 give 280 / 144, about 1.94. With one row or none it stays 0, which
