@@ -43,7 +43,7 @@ Partial Public Class FrmDOCU
             If TimDbleClick.Enabled Then
                 ' Only the left square of the row, dalH pixels wide, where the thumbnail is drawn,
                 ' opens the document.
-                If xclick < dalH Then
+                If xclick < dalH AndAlso iclick < dv.Count Then
                     docName = SnN(dv(iclick)("DDAT_NOM"))
                     cCateg = SnN(dv(iclick)("DDAT_CATEG"))
                     If cCateg = "WWW" Then
@@ -54,9 +54,14 @@ Partial Public Class FrmDOCU
                         End If
                     Else
                         ' Every opened document of one category reuses this single temp name.
-                        File.Delete(tempFolder & "temp_fromserver." & cCateg)
+                        Try
+                            File.Delete(tempFolder & "temp_fromserver." & cCateg)
+                        Catch ex As IOException
+                            Exit Sub
+                        End Try
                         If dbMain Like "PG*" Then
                             res = ActionDownloadFile(serverHttp & "/quavonodocu/" & docName, tempFolder & "temp_fromserver." & cCateg)
+                            If res <> "" Then Exit Sub
                         Else
                             FileCopy(BackSlashed(gDocuFolder) & docName, tempFolder & "temp_fromserver." & cCateg)
                         End If
@@ -86,8 +91,8 @@ Partial Public Class FrmDOCU
                 itop0 = 0
             End If
             ' Rounds the bottom limit to a page boundary. With imax 9 (10 rows) and nlines 4 this
-            ' is 10 - 4 + (4 - 2) = 8 rows, i.e. 8 * dalH.
-            itopmax = (imax + 1 - nlines + (nlines - (imax + 1) Mod nlines)) * dalH
+            ' is 10 - 4 + (4 - 2) = 8 rows, i.e. 8 * dalH. An empty list keeps the limit at 0.
+            itopmax = Math.Max(0, imax + 1 - nlines + ((nlines - (imax + 1) Mod nlines) Mod nlines)) * dalH
             If itop > itopmax Then
                 itop = itopmax
                 itop0 = itop
@@ -101,7 +106,7 @@ Partial Public Class FrmDOCU
         If e.Button = MouseButtons.Left Then
             locup = e.Location
             ' Commits the drag distance so the next drag starts from where this one ended.
-            itop0 = itop0 - (locup.Y - locdown.Y)
+            itop0 = itop
 
             dmove = e.Location.Y - deltaY
             elapsed = MVT() - start
@@ -176,6 +181,7 @@ Partial Public Class FrmDOCU
             sRect = New Rectangle(0, 0, picW, picH)
             ' Each visible row is redrawn from a fresh copy of the template, the highlighted one
             ' for the clicked row.
+            If ima(ip) IsNot Nothing Then ima(ip).Dispose()
             ima(ip) = Nothing
             If ip = iclick Then
                 ima(ip) = imaclick.Clone
@@ -333,6 +339,13 @@ Partial Public Class FrmDOCU
             ' screen. With dalH 128, itop 200 and ip 2, Y is -56 and the row appears 56 pixels
             ' below the top.
             e.Graphics.DrawImage(ima(ip), sRect, dRect, GraphicsUnit.Pixel)
+            g.Dispose()
+            fnt.Dispose()
+            fnt2.Dispose()
+            strFormat.Dispose()
+            strFormat2.Dispose()
+            orangeBrush.Dispose()
+            yellowBrush.Dispose()
         Next
 
     End Sub
