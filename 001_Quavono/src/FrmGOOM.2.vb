@@ -226,7 +226,7 @@ Partial Public Class FrmGOOM
 
             ' prepare lastobseLegend/Web
 
-            lastobseLegend = "<tr><td><img src='/icons/" & markerKey & ".png'</td><td>" & TxtLegend.Text & "</td></tr>"
+            lastobseLegend = "<tr><td><img src='/icons/" & markerKey & ".png'></td><td>" & TxtLegend.Text & "</td></tr>"
             ' Each click appends its legend row after the earlier ones, so sets are listed in
             ' creation order.
             lastobseToWeb = sb.ToString
@@ -338,7 +338,7 @@ Partial Public Class FrmGOOM
 
             ' prepare lastobseLegend/Web
 
-            lastobseLegend = "<tr><td><img src='/icons/" & markerKey & ".png'</td><td>" & TxtLegend.Text & "</td></tr>"
+            lastobseLegend = "<tr><td><img src='/icons/" & markerKey & ".png'></td><td>" & TxtLegend.Text & "</td></tr>"
             lastobseToWeb = sb.ToString
 
             ' insert (put lastobseLegend 'in front of') obseLegend
@@ -356,6 +356,8 @@ Partial Public Class FrmGOOM
 
         Else
 
+            lastobseToWeb = ""
+            lastobseLegend = ""
             MsgBox("Il faut ouvrir OBSERVATIONS ou COBS et effectuer l'extrait voulu !", MsgBoxStyle.Exclamation, "ERREUR")
             Exit Sub
 
