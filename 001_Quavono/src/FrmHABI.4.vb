@@ -139,6 +139,7 @@ Partial Public Class FrmHABI
 
             ' Keeps the column layout set above when the combo rebinds.
             DboName.HoldFields()
+            LblCount.Text = tName.Rows.Count
             ' rowIndex stays 0 when currentID is not in the view, so a reload falls back to the
             ' first row.
             If dvName.Count > 0 Then
@@ -583,9 +584,9 @@ Partial Public Class FrmHABI
                 writePlace += 1
                 tras(writePlace) = readPlace
                 j += 1
-                ' The walk ends when a lookup fails or after the counter passes 999, which also
+                ' The walk ends when a lookup fails or when the counter reaches 999, which also
                 ' stops it if parent or synonym links form a cycle.
-                If j > 999 Then Exit Do
+                If j >= 999 Then Exit Do
             Loop
 
             With Treev
@@ -600,17 +601,17 @@ Partial Public Class FrmHABI
                     Dim ImageNo As Integer
                     readPlace = tras(j)
                     nodeText = SnN(dvIDHabi(readPlace)(nameField))
-                    If nodeText = "" Then nodeText = "[" & SnN(dvIDHabi(readPlace)("Habi_LATIN_C")) & "]"
+                    If nodeText = "" Then nodeText = "[" & SnN(dvIDHabi(readPlace)("Habi_NOM")) & "]"
                     thisTreenode = New LidorSystems.IntegralUI.Lists.TreeNode("")
                     thisTreenode.Key = Format(dvIDHabi(readPlace)("Habi_ID"), "")
-                    thisTreenode.Name = dvIDHabi(readPlace)(nameField)
+                    thisTreenode.Name = SnN(dvIDHabi(readPlace)(nameField))
                     ' The Tag keeps the rank choice ID as plain digits, not the abbreviation shown
                     ' in Text.
                     thisTreenode.Tag = Format(LnN(dvIDHabi(readPlace)("Habi_RAN_CHOI_ID")), "")
                     ImageNo = TreeImageNo(LnN(dvIDHabi(readPlace)("Habi_VALI_CHOI_ID")))
                     thisTreenode.Image = ImlAll.Images(ImageNo)
                     thisTreenode.SelectedImage = thisTreenode.Image
-                    thisTreenode.Text = "(" & ChoiAbbr(LnN(dvIDHabi(readPlace)("Habi_RAN_CHOI_ID"))) & ")" & " " & thisTreenode.Name
+                    thisTreenode.Text = "(" & ChoiAbbr(LnN(dvIDHabi(readPlace)("Habi_RAN_CHOI_ID"))) & ")" & " " & nodeText
                     If j = NN Then
                         Treev.Nodes.Add(thisTreenode)
                         prevTreenode = New LidorSystems.IntegralUI.Lists.TreeNode

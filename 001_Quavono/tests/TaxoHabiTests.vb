@@ -303,9 +303,11 @@ Module TaxoHabiTests
     ' that loads the habitats' reference.
     Public Sub TestHabiListAndTreeOfParents()
         EnsureMain()
-        ModLib.ActionNonQuery(ModStart.dbMain, "DELETE FROM OBVEVIO_HABI", "HABI_ID IN (3000101, 3000102)", True)
+        ModLib.ActionNonQuery(ModStart.dbMain, "DELETE FROM OBVEVIO_HABI", "HABI_ID IN (3000101, 3000102, 3000103)", True)
         ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_HABI (HABI_ID, HABI_CODE, HABI_NOM, HABI_CATEG_CHOI_ID, HABI_PARENT_ID) VALUES (3000101, '4', 'Forêts', 100310, 0)", "", True)
         ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_HABI (HABI_ID, HABI_CODE, HABI_NOM, HABI_CATEG_CHOI_ID, HABI_PARENT_ID) VALUES (3000102, '41', 'Forêts caducifoliées', 100310, 3000101)", "", True)
+        ' A habitat entered without a code, as the window allows.
+        ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_HABI (HABI_ID, HABI_CODE, HABI_NOM, HABI_CATEG_CHOI_ID, HABI_PARENT_ID) VALUES (3000103, Null, 'Hêtraies', 100310, 3000102)", "", True)
         StartToMain(ModStart.databasePath)
         Dim f = OpenHabi("3000102")
         UserClick(f.CmdList)
@@ -318,6 +320,15 @@ Module TaxoHabiTests
         Check(Not Messages.Any(), "no error")
         Dim key = Function(n As TreeNode) CType(n, LidorSystems.IntegralUI.Lists.TreeNode).Key
         Check(f.Treev.Nodes.Count = 1 AndAlso key(f.Treev.Nodes(0)) = "3000101" AndAlso key(f.Treev.Nodes(0).Nodes(0)) = "3000102", "the tree shows the habitat under its parent")
+        UserClick(f.CmdTreeBack)
+        ' The tree of a habitat without a code: it is drawn, the habitat shown by its name.
+        f = OpenHabi("3000103")
+        UserClick(f.CmdTree)
+        Messages.Clear()
+        UserClick(f.CmdTreeUp)
+        Check(Not Messages.Any(), "no error for a habitat without a code: " & String.Join(" ", Messages))
+        Dim leaf = If(f.Treev.Nodes.Count = 1 AndAlso f.Treev.Nodes(0).Nodes.Count = 1 AndAlso f.Treev.Nodes(0).Nodes(0).Nodes.Count = 1, f.Treev.Nodes(0).Nodes(0).Nodes(0), Nothing)
+        Check(leaf IsNot Nothing AndAlso key(leaf) = "3000103" AndAlso leaf.Text.Contains("Hêtraies"), "the habitat without a code is shown by its name under its parents")
         UserClick(f.CmdTreeBack)
         f.Close()
     End Sub
