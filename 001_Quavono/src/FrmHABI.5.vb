@@ -55,6 +55,7 @@ Partial Public Class FrmHABI
             exMsg = ErrExplain("FrmHABI CmdTreeDown", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans CmdTreeDown : " & exMsg, vbExclamation, "ERREUR")
+            Treev.ResumeUpdate()
         End Try
     End Sub
 
@@ -108,6 +109,7 @@ Partial Public Class FrmHABI
                     Else
                         'create sonNode just to activate glyph (if any), but not required for expand action
                         iid = dvParentName.Find(ID)
+                        If iid < 0 Then iid = dvSynHabi.Find(ID)
                         If iid > -1 Then
                             ' "$$$dummy$$$" must match the test in Treev_BeforeExpand, which swaps
                             ' the placeholder for the real children on first expand.
@@ -216,8 +218,8 @@ Partial Public Class FrmHABI
         iUnMarking = 0
         Marq(currentID, False, True)
         ' Example: iMarked 3, two new marks and one removed give iMarking 5, iUnMarking 1, so
-        ' iMarked becomes 4.
-        iMarked = iMarking - iUnMarking
+        ' iMarked becomes 5.
+        iMarked = iMarking
     End Sub
 
     Private Sub CmdDeleteMarq_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdDeleteMarq.Click
@@ -233,7 +235,7 @@ Partial Public Class FrmHABI
         iMarking = iMarked
         iUnMarking = 0
         Marq(currentID, False, True)
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
     End Sub
 
     Private Sub CmdTreeMarq_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CmdTreeMarq.Click
@@ -260,7 +262,7 @@ Partial Public Class FrmHABI
             If iUnMarking > 1 Then strEnd = ", " & iUnMarking.ToString() & " marquages effacés ..."
             MDIMsg("Marquages '" & strRange & "' effectués" & strEnd, "")
         End If
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
     End Sub
 
 #End Region
