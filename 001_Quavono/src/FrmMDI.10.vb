@@ -26,7 +26,7 @@ Partial Public Class FrmMDI
             '1. OBSERVATOIRE
             sSQL1 = "Mid(OBSE_CAR, 1, Instr(OBSE_CAR, ' ') - 1)"
             If dbMain = "PGSQLLOC" Or dbMain Like "PGSQLW*" Then
-                sSQL1 = "substring(OBSE_CAR from 1 for ((position(' ' in OBSE_CAR) - 1)"
+                sSQL1 = "substring(OBSE_CAR from 1 for (position(' ' in OBSE_CAR) - 1))"
             End If
             ier = ActionMakeDataTable(dbMain, dtb, "COUNT(*), trim(" & sSQL1 & ")", "RNF_OBSE", FnSQLLen(dbMain, "OBSE_CAR") & " > 10 GROUP BY trim(" & sSQL1 & ")", "COUNT(*) DESC", 0, False, True)
 
@@ -38,7 +38,7 @@ Partial Public Class FrmMDI
             '2. SITE
             sSQL1 = "Mid(SITE_CAR, 1, Instr(SITE_CAR, ' ')-1)"
             If dbMain = "PGSQLLOC" Or dbMain Like "PGSQLW*" Then
-                sSQL1 = "substring(SITE_CAR from 1 for ((position(' ' in SITE_CAR) - 1)"
+                sSQL1 = "substring(SITE_CAR from 1 for (position(' ' in SITE_CAR) - 1))"
             End If
             ier = ActionMakeDataTable(dbMain, dtb, "COUNT(*), Trim(" & sSQL1 & ")", "RNF_SITE", FnSQLLen(dbMain, "SITE_CAR") & " > 10 GROUP BY trim(" & sSQL1 & ")", "COUNT(*) DESC", 0, False, True)
             If dtb.Rows.Count > 0 Then
@@ -46,7 +46,7 @@ Partial Public Class FrmMDI
                 nlin3 = dtb.Rows.Count
             End If
 
-            gBaseDominantGrid = cod01Rel1
+            If cod01Rel1 <> "" Then gBaseDominantGrid = cod01Rel1
             If cod01Rel1 <> cod01Rel2 Then
                 If nlin3 > nlin1 Then gBaseDominantGrid = cod01Rel2
             End If
@@ -617,8 +617,8 @@ Partial Public Class FrmMDI
             Next
 
         Catch ex As Exception
-            swmaj.WriteLine(TStoday() & " - Erreur SilentRecup - " & exMsg)
             exMsg = ErrExplain("FrmMDI SilentRecup", ex.Message, ex.StackTrace, "")
+            swmaj.WriteLine(TStoday() & " - Erreur SilentRecup - " & exMsg)
             If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans SilentRecup :" & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
 
