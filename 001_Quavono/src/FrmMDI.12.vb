@@ -33,6 +33,7 @@ Partial Public Class FrmMDI
                     ' text.
                     TimScroll.Enabled = False
                 Case "WAIT"
+                    TimScroll.Enabled = False
                     LblMsg.Text = sMsg
                     LblMsg.Refresh()
                     ' Sleeps on the UI thread, so the window does not respond for 1.5 s while the
@@ -152,6 +153,7 @@ Partial Public Class FrmMDI
 
         Catch ex As Exception
 
+            MouseBack()
             exMsg = ErrExplain("FrmMDI MnuConvertSIG_Click", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans MnuConvertSIG : " & exMsg, vbExclamation, "ERREUR")
@@ -569,7 +571,7 @@ Partial Public Class FrmMDI
         End Select
 
         'Result derivant du (des) traitement(s)
-        TxtResult.Text = sResult
+        If iAction <> 3 Then TxtResult.Text = sResult
         ' At most the first 500 characters are shown, and " etc..." is appended even when the
         ' result is shorter.
         If sResult <> "" Then MsgBox(Mid(sResult, 1, 500) & " etc...", vbExclamation, "RESULTATS")
