@@ -331,8 +331,8 @@ Partial Public Class FrmMDI
 
         If baseID = "" Then Exit Sub
         ' The last three characters are prepended. For example, "ABCD" becomes "BCDABCD". A baseID
-        ' shorter than three characters makes Mid's start fall below 1, which throws.
-        sCle = Mid(baseID, Len(baseID) - 2, 3) & baseID
+        ' shorter than three characters is prepended whole.
+        sCle = Strings.Right(baseID, 3) & baseID
         sCle = ModPC1.PC1Crypt(sCle, codeP2)
 
         MsgBox("La clé privée de votre atlas est la suivante :" & vbCrLf & vbCrLf &
@@ -398,6 +398,7 @@ Partial Public Class FrmMDI
         Else
             MsgBox("Les données de l'Atlas N'ont PAS été supprimées")
         End If
+        conn.Dispose()
 
     End Sub
 
