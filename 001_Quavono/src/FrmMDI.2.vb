@@ -474,6 +474,7 @@ Partial Public Class FrmMDI
 
                 'mise à jour des champs SINP et UUID
                 Dim temp37obse As Boolean = False
+                Dim pgColsFailed As Boolean = False
                 If dbMain = "JETMDB" Then
                     Dim cat As ADOX.Catalog = New ADOX.Catalog
                     Dim catconn As New ADODB.Connection
@@ -541,14 +542,20 @@ Partial Public Class FrmMDI
                         tempstr = ActionNonQuery(dbMain, "CREATE EXTENSION IF NOT EXISTS ""uuid-ossp"" wITH SCHEMA " & gPgSchema & ";", "", True)
 
                     Catch ex As Exception
-
+                        pgColsFailed = True
+                        exMsg = ErrExplain("FrmMDI_Load PG", ex.Message, ex.StackTrace, "")
+                        If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
+                        MsgBox("ERREUR!!! " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
                     End Try
                 End If
 
-                ' The SYS_DESC rows are renamed to follow the columns for both database types.
+                ' The SYS_DESC rows are renamed to follow the columns for both database types,
+                ' unless the PostgreSQL column step failed.
                 ' Once renamed they match nothing, so repeating the updates is harmless.
-                tempstr = ActionNonQuery(dbMain, "UPDATE SYS_DESC SET D_FIELD = 'OBSE_UUID', D_DEFI = 'Observation - identifiant unique UUID'", "D_FORM = 'OBSE' AND D_FIELD = 'OBSE_TEMP5'", True)
-                tempstr = ActionNonQuery(dbMain, "UPDATE SYS_DESC SET D_FIELD = 'OBSE_SINP', D_DEFI = 'Observation - données SINP'", "D_FORM = 'OBSE' AND D_FIELD = 'OBSE_TEMP6'", True)
+                If Not pgColsFailed Then
+                    tempstr = ActionNonQuery(dbMain, "UPDATE SYS_DESC SET D_FIELD = 'OBSE_UUID', D_DEFI = 'Observation - identifiant unique UUID'", "D_FORM = 'OBSE' AND D_FIELD = 'OBSE_TEMP5'", True)
+                    tempstr = ActionNonQuery(dbMain, "UPDATE SYS_DESC SET D_FIELD = 'OBSE_SINP', D_DEFI = 'Observation - données SINP'", "D_FORM = 'OBSE' AND D_FIELD = 'OBSE_TEMP6'", True)
+                End If
 
                 ' The default observation canevas is inserted only when no 'PST' canevas row
                 ' exists, so a layout edited later is never overwritten here.
@@ -1630,10 +1637,12 @@ Partial Public Class FrmMDI
 
                 i = 0
 
+                Try
                 Do While dRead.Peek() > -1
                     i += 1
                     If i > 198 Then
                         MsgBox("Trop d'exceptions dans '" & tempstr & "'! Seules les 198 premières (maximum autorisé) ont été stockées ...", MsgBoxStyle.Exclamation, "ERREUR")
+                        i -= 1
                         Exit Do
                     End If
                     supstr = dRead.ReadLine()
@@ -1643,9 +1652,12 @@ Partial Public Class FrmMDI
                     Esp33(i) = Trim(Mid(supstr, 1, j - 1))
                     ID33(i) = Val(Trim(Mid(supstr, j + 1, Len(supstr) - j)))
                 Loop
+                Finally
                 dRead.Close()
+                End Try
 
             Else
+                i = 0
                 MsgBox("Fichier '" & tempstr & "' absent!", MsgBoxStyle.Exclamation, "ERREUR")
             End If
 
@@ -1807,9 +1819,9 @@ Partial Public Class FrmMDI
                                 xLine = ""
                             Else
                                 xNom = Trim(Mid(xLine, 2, xPos - 2))
+                                xNom = Trim(Mid(xNom, 1, 17))
+                                obseToImport.Add(xNom)
                             End If
-                            xNom = Trim(Mid(xNom, 1, 17))
-                            obseToImport.Add(xNom)
                         End If
                     Loop
                     readText.Close()
