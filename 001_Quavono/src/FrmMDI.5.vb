@@ -151,9 +151,9 @@ Partial Public Class FrmMDI 'MDI = Multiple Document Interface, donc fenêtre pa
                         iCaract1 = InStr(2, fscLigne0, vbTab)
                         ' The key is the text between the first character and the first tab after
                         ' it. For example, with a tab at position 12, characters 2 to 11 are
-                        ' taken. A data line with no such tab makes the length negative and Mid
-                        ' throws.
-                        fscLigne2 = Trim(Mid(fscLigne0, 2, iCaract1 - 2))
+                        ' taken. A data line with no such tab gets an empty key.
+                        fscLigne2 = ""
+                        If iCaract1 > 0 Then fscLigne2 = Trim(Mid(fscLigne0, 2, iCaract1 - 2))
                         ' Only the first 17 characters of the key are compared. A 20-character key
                         ' is cut to its first 17.
                         fscLigne2 = Trim(Mid(fscLigne2, 1, 17))
@@ -495,6 +495,9 @@ Partial Public Class FrmMDI 'MDI = Multiple Document Interface, donc fenêtre pa
                             Else
                                 'lire Filesdt en ligne et le réécrire avec la date de MAJ de Now
                                 fscResult = SSHDownloadFile(myVPSConn, smsg, myVPSvarwww & "/serenomad")
+                                If fscResult <> "" Then
+                                    MDIMsg("La lecture sur le serveur de " & Path.GetFileName(smsg) & " a échoué !", "")
+                                Else
                                 ' If the file has fewer than three lines, the missing ones come
                                 ' back as Nothing and are written back as empty lines.
                                 Dim sr1 As StreamReader = New StreamReader(smsg, System.Text.Encoding.UTF8)
@@ -508,6 +511,7 @@ Partial Public Class FrmMDI 'MDI = Multiple Document Interface, donc fenêtre pa
                                 sw2.WriteLine(sNow)
                                 sw2.Close()
                                 fscResult = SSHUploadFile(myVPSConn, smsg, myVPSvarwww & "/serenomad")
+                                End If
 
                             End If
 
