@@ -220,6 +220,7 @@ Partial Public Class FrmMDI
                             exMsg = ErrExplain("FrmMDI DirectImportOBSE", ex.Message, ex.StackTrace)
                             If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
                             MsgBox("Problème causé par la ligne : " & exAddNew, MsgBoxStyle.Exclamation, "ERREUR")
+                            objStreamReader.Close()
                             Exit Sub
                         End Try
                     End If
@@ -254,7 +255,7 @@ Partial Public Class FrmMDI
                 importOperation = "EDIT"
                 If InStr(OK_Obse, "E") = 0 Then
                     MsgBox("Votre profil utilisateur ne permet pas ces modifications en lot", MsgBoxStyle.Information, "NON AUTORISÉ")
-                    Exit Sub
+                    GoTo FinImport
                 End If
             End If
             For kOut = 0 To dtImp.Rows.Count - 1
@@ -438,7 +439,7 @@ Partial Public Class FrmMDI
                             ' differ beyond that in every column are reported as duplicates.
                             ' OBSE_NOM and LIGNE are excluded.
                             exCh0 = exCh0 & comma & Mid(SnN(dtCH.Rows(kOut).Item(champs)), 1, 32)
-                            comma = ""
+                            comma = "ª"
                         End If
                     Next
                     dtCH.Rows(kOut).Item("DEDUPCHAIN") = exCh0
@@ -1039,7 +1040,7 @@ Partial Public Class FrmMDI
                     TOT = ""
                     If contentType = "INTEGER" Then
                         For kOut = 0 To VC.Count - 1
-                            champs = Trim(VC.Item(kOut).Item("OBSE_" & tableCode))
+                            champs = Trim(SnN(VC.Item(kOut).Item("OBSE_" & tableCode)))
                             If champs <> "" Then VC.Item(kOut).Item("OBSE_" & tableCode & "_ID") = Val(champs)
                         Next
                         SelectOldQuery = ""
@@ -1143,7 +1144,7 @@ Partial Public Class FrmMDI
                     TOT = ""
                     If contentType = "INTEGER" Then
                         For kOut = 0 To VC.Count - 1
-                            champs = Trim(VC.Item(kOut).Item("OBSE_" & tableCode))
+                            champs = Trim(SnN(VC.Item(kOut).Item("OBSE_" & tableCode)))
                             If champs <> "" Then VC.Item(kOut).Item("OBSE_" & tableCode & "_ID") = Val(champs)
                         Next
                         SelectOldQuery = ""
@@ -1191,7 +1192,7 @@ Partial Public Class FrmMDI
                     TOT = ""
                     If contentType = "INTEGER" Then
                         For kOut = 0 To VC.Count - 1
-                            champs = Trim(VC.Item(kOut).Item("OBSE_" & tableCode))
+                            champs = Trim(SnN(VC.Item(kOut).Item("OBSE_" & tableCode)))
                             If champs <> "" Then VC.Item(kOut).Item("OBSE_" & tableCode & "_ID") = Val(champs)
                         Next
                         SelectOldQuery = ""
@@ -1361,14 +1362,13 @@ Partial Public Class FrmMDI
                                     ' WKT POINT
                                     pos = InStr(8, Choi, " ") ' space after the first coordinate
                                     ' The values are read after "POINT (", split at the next
-                                    ' space, and divided by 1000 before any range test. For
+                                    ' space, and divided by 1000 when they do not fit longitude
+                                    ' and latitude. For
                                     ' example, "POINT (652000 6862000)" gives 652 and 6862. The
                                     ' first value is below 1100 and the second lies between 6000
                                     ' and 7200, so the result is L93F with RGF93.
                                     lLatVal = Val(Mid(Choi, 8, pos - 8))
-                                    lLatVal = lLatVal / 1000
                                     lLonVal = Val(Mid(Choi, pos + 1, Len(Choi) - pos - 1))
-                                    lLonVal = lLonVal / 1000
                                     lCarString = ""
                                     If Abs(lLatVal) < 181 And Abs(lLonVal) < 91 Then
                                         ' this is LATLON format ...
@@ -1377,6 +1377,7 @@ Partial Public Class FrmMDI
                                         VC.Item(kOut).Item(champ) = ""
                                         lCarString = "LATLON"
                                     Else
+                                        lLatVal = lLatVal / 1000 : lLonVal = lLonVal / 1000
                                         If lLatVal < 1100 And (lLonVal > 6000 And lLonVal < 7200) Then lCarString = "L93F" : lGridDatum = "RGF93"
                                         If lLatVal < 1100 And (lLonVal > 2000 And lLonVal < 2999) Then lCarString = "LIIEF" : lGridDatum = "NTF"
                                         Choi = lCarString & " " & EnsureDot(Format(lLatVal, "0.0000000000")) & " " & EnsureDot(Format(lLonVal, "0.0000000000")) & " " & lGridDatum
@@ -1449,8 +1450,8 @@ Partial Public Class FrmMDI
             champs = "(OBSE_VALIDAT_CHOI_ID <> " & recycleBinValidatID & " OR OBSE_VALIDAT_CHOI_ID IS null) "
             exCh0 = ActionScalar(dbMain, "SELECT COUNT(*) FROM OBVEVIO_OBSE ", champs, True)
             OKDupSearch = True
-            ' The database-wide search runs only when OKAskme is set, the database count plus the
-            ' imported rows exceeds 10000, and the user answers Yes.
+            ' The database-wide search runs only when OKAskme is set and, when the database count
+            ' plus the imported rows exceeds 10000, the user answers Yes.
             If Not OKAskme Then
                 OKDupSearch = False
             Else
@@ -1458,7 +1459,7 @@ Partial Public Class FrmMDI
                     reponse = MsgBox("Votre base de données contient " & exCh0 & " observations, et la recherche de doublons dans toute la base peut prendre du temps. Voulez-vous l'effectuer maintenant (Oui), ou l'annuler à ce stade (Non) ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, "RECHERCHE DE DOUBLONS SUSPECTÉS")
                     If reponse = DialogResult.No Then OKDupSearch = False
                 Else
-                    OKDupSearch = False
+                    OKDupSearch = True
                 End If
             End If
             If OKDupSearch Then
@@ -1566,7 +1567,8 @@ Partial Public Class FrmMDI
             MDIMsg("")
 
             VC = dtTmp.DefaultView
-            reponse = MsgBox("Vous pouvez maintenant vérifier les dépassements éventuels de capacité de champs. Cette vérification prendra du temps, et peut ne pas être utile." & vbCrLf &
+            reponse = DialogResult.No
+            If OKAskme Then reponse = MsgBox("Vous pouvez maintenant vérifier les dépassements éventuels de capacité de champs. Cette vérification prendra du temps, et peut ne pas être utile." & vbCrLf &
                              "Voulez-vous néanmoins l'effectuer (Oui), ou l'annuler (Non) ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, "Vérification capacité des champs ?")
             If reponse = DialogResult.Yes Then
                 staticFields = Nothing
@@ -1871,7 +1873,7 @@ Partial Public Class FrmMDI
                         comma = foi
                     Next
                     nowString = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
-                    exAddNew = exAddNew & AFF(VON(nowString, "D")) & AFF(SON(myUserID)) & AFF(VON(nowString, "D")) & AFF(SON(myUserID))
+                    exAddNew = exAddNew & AFF(VON(nowString, "D")) & AFF(SON(myUserID))
                     OBSEOneDataline = ""
                     obseIdStr = LnN(VC.Item(kOut).Item("OBSE_ID"))
                     retMsg = ActionUpdate(dbMain, "OBVEVIO_OBSE", "OBSE_ID", obseIdStr, insertFields, exAddNew, "", OBSEOneDataline, True)
@@ -1905,7 +1907,14 @@ Partial Public Class FrmMDI
                             Choi = obseIdStr & "," & SON(TgrList) & "," & choiCode & "," & SON(exCh0)
                             ' delete then insert
                             retMsg = ActionNonQuery(dbMain, "DELETE FROM OBVEVIO_ODAT", "ODAT_OBSE_ID = " & obseIdStr & " AND ODAT_CHOI_ID = " & choiCode, True)
-                            If exCh0 <> "" Then retMsg = ActionNonQuery(dbMain, "INSERT INTO OBVEVIO_ODAT VALUES (" & Choi & ")", "", True)
+                            If retMsg = "" And exCh0 <> "" Then retMsg = ActionNonQuery(dbMain, "INSERT INTO OBVEVIO_ODAT VALUES (" & Choi & ")", "", True)
+                            If retMsg <> "" Then
+                                SetLog(vbCrLf & vbCrLf & "> ERREUR BLOQUANTE - ", Color.Red)
+                                SetLog("Erreur enregistrement pseudo-champ " & champ & " ligne n° " & VC.Item(kOut).Item("LIGNE").ToString & vbCrLf)
+                                SetLog(retMsg, Color.Blue)
+                                MsgBox("Cette erreur entraîne l'arrêt du processus de modification. Demander éventuellement l'avis du support. ", vbCritical, "ERREUR BLOQUANTE")
+                                GoTo FinImport
+                            End If
                         Next
                     End If
                     nDone = nDone + 1
@@ -1942,6 +1951,7 @@ Partial Public Class FrmMDI
 ' Every blocking error and every successful run ends here, and the log is saved to
 ' logFileImportPath.
 FinImport:
+            objStreamReader.Close()
             RtfLog.SaveFile(logFileImportPath)
             CmdOpenLog.Enabled = True : CmdStop.Enabled = True
             FraImport.Refresh() : ProPCent.Value = 0 : ProPCent.Visible = False
@@ -1954,6 +1964,7 @@ FinImport:
             exMsg = ErrExplain("FrmMDI DirectImportObse end", ex.Message, ex.StackTrace)
             If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans DirectImportObse : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
+            objStreamReader.Close()
         End Try
     End Sub
 

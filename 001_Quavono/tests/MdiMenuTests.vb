@@ -143,6 +143,52 @@ Module MdiMenuTests
         ModStart.fMDI.FraImport.Visible = False
     End Sub
 
+    ' J18: a WKT point in degrees (longitude then latitude) is stored as it is, not divided by 1000.
+    Public Sub TestImportWktPointInDegrees()
+        EnsureMain()
+        EnsureProtocolChoice()
+        Dim header = importHeader.Concat({"OBSE_LAT", "OBSE_LON", "OBSE_CAR"})
+        Dim cells = goodLines(0).ToArray()
+        cells(1) = "Essai WKT"
+        Dim lines As New List(Of String) From {"ZENTADEX_SHEET_IMPORT", "OBSE", "Essai WKT de MdiMenuTests", String.Join(vbTab, header), "définitions",
+            String.Join(vbTab, cells.Concat({"", "", "POINT (3.8771 43.6112)"}))}
+        Dim txt = Path.Combine(DataFolder(), "Essai_import_wkt.txt")
+        File.WriteAllLines(txt, lines, Encoding.UTF8)
+        Dim before = CInt(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_NOM = 'Essai WKT'"))
+        AnswerYes("CONFIRMATION")
+        AnswerFileDialog(ModStart.fMDI.DiaOpen, txt)
+        UserClick(ModStart.fMDI.MnuImportData)
+        AnswerYes()
+        Check(CInt(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_NOM = 'Essai WKT'")) = before + 1, "the line landed")
+        Dim lat = Scalar("SELECT MAX(OBSE_LAT) FROM OBVEVIO_OBSE", "OBSE_NOM = 'Essai WKT'")
+        Dim lon = Scalar("SELECT MAX(OBSE_LON) FROM OBVEVIO_OBSE", "OBSE_NOM = 'Essai WKT'")
+        Check(Math.Abs(Val(Mid(lat, 3)) - 43.6112) < 0.0001 AndAlso Math.Abs(Val(Mid(lon, 3)) - 3.8771) < 0.0001, "latitude and longitude stored in degrees (" & lat & ", " & lon & ")")
+        ModStart.fMDI.FraImport.Visible = False
+    End Sub
+
+    ' J18: a line whose last cell, the site, is left empty is reported in the log; the import does not
+    ' end in its error handler.
+    Public Sub TestImportWithoutTrailingSiteCell()
+        EnsureMain()
+        EnsureProtocolChoice()
+        Dim header = importHeader.Where(Function(c) c <> "OBSE_SITE_ID").Concat({"OBSE_SITE_ID"})
+        Dim full = goodLines(0).Take(4).Concat(goodLines(0).Skip(5)).ToArray()
+        full(1) = "Essai sans site"
+        Dim lines As New List(Of String) From {"ZENTADEX_SHEET_IMPORT", "OBSE", "Essai sans site de MdiMenuTests", String.Join(vbTab, header), "définitions",
+            String.Join(vbTab, full.Concat({"1001"})), String.Join(vbTab, full) & vbTab}
+        Dim txt = Path.Combine(DataFolder(), "Essai_import_sans_site.txt")
+        File.WriteAllLines(txt, lines, Encoding.UTF8)
+        Messages.Clear()
+        AnswerYes("CONFIRMATION")
+        AnswerFileDialog(ModStart.fMDI.DiaOpen, txt)
+        UserClick(ModStart.fMDI.MnuImportData)
+        AnswerYes()
+        Check(Not Messages.Any(Function(m) m.Contains("Erreur dans DirectImportObse")), "no error in the import itself")
+        Check(ModStart.fMDI.CmdOpenLog.Enabled, "the import ran to its end")
+        Check(ModStart.fMDI.RtfLog.Text.Contains("Ligne 7 > Valeur obligatoire absente pour OBSE_SITE"), "the line without a site is reported in the log")
+        ModStart.fMDI.FraImport.Visible = False
+    End Sub
+
     ' J24: the geographic tables are emptied and filled again.
     Public Sub TestGeoTablesRecomputed()
         EnsureMain()
