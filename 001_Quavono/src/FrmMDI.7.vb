@@ -141,6 +141,11 @@ Partial Public Class FrmMDI
                     s = Replace(sLine, vbTab, "")
                     If Trim(s) <> "" Then
                         row = dt.NewRow
+                        ' Trailing empty cells beyond the header columns are dropped first, as for
+                        ' the header line.
+                        For i = 1 To 999
+                            If Mid(sLine, Len(sLine), 1) = vbTab AndAlso sLine.Split(CChar(vbTab)).Length > dt.Columns.Count Then sLine = Mid(sLine, 1, Len(sLine) - 1) Else Exit For
+                        Next
                         ' A line with more cells than header columns makes this assignment throw,
                         ' and the Catch ends the process. A line with fewer cells leaves the
                         ' remaining columns empty.
@@ -176,7 +181,7 @@ Partial Public Class FrmMDI
                     sAddEdit = "EDIT"
                     If InStr(OK_Site, "E") = 0 Then
                         MsgBox("Votre profil utilisateur ne permet pas ces modifications en lot", MsgBoxStyle.Information, "NON AUTORISÉ")
-                        Exit Try
+                        GoTo FinImport
                     End If
                 End If
                 ' Every row must follow the mode of the first row; one mismatch stops the process
@@ -284,7 +289,7 @@ Partial Public Class FrmMDI
                     SetLog("Champs obligatoires absents : " & vbCrLf, Nothing, False)
                     SetLog(s, Color.Blue, False)
                     MsgBox("Cette erreur entraîne l'arrêt du processus de vérification. Corriger et recommencer.", MsgBoxStyle.Critical, "ERREUR BLOQUANTE")
-                    Exit Try
+                    GoTo FinImport
                 End If
 
                 ' Vérification de SITE_CAR et de SITE_X et SITE_Y
@@ -381,7 +386,7 @@ Partial Public Class FrmMDI
                                 s = dh.Columns(i).ColumnName
                                 If s <> "LIGNE" Then
                                     r = r & sChain & Mid(SnN(dh.Rows(k)(s)), 1, 32)
-                                    sChain = ""
+                                    sChain = vbTab
                                 End If
                             Next
                             dh.Rows(k)("DEDUPCHAIN") = r
@@ -535,14 +540,14 @@ Partial Public Class FrmMDI
                                 dv2 = New DataView(tAllTrig, "T_LIST = " & SON(sValue, False) & " ", "T_LIST", DataViewRowState.CurrentRows)
                                 If dv2.Count = 0 Then
                                     SetLog(vbCrLf & vbCrLf & "> ERREUR BLOQUANTE - ", Color.Red, False)
-                                    SetLog(vbCrLf & "Ligne n° " & dv(k)("LIGNE").ToString & " > Non pertinence du pseudo-champ " & sField, Color.Blue, False)
+                                    SetLog(vbCrLf & "Non pertinence du pseudo-champ " & sField, Color.Blue, False)
                                     MsgBox("Cette erreur entraîne l'arrêt du processus. " _
                                         & "Demander éventuellement l'avis du support. ", MsgBoxStyle.Critical, "ERREUR BLOQUANTE")
                                     GoTo FinImport
                                 End If
                             Else
                                 SetLog(vbCrLf & vbCrLf & "> ERREUR BLOQUANTE - ", Color.Red, False)
-                                SetLog("Non unicité du pseudo-champ " & sField & " " & dv(k)("LIGNE").ToString & vbCrLf, Nothing, False)
+                                SetLog("Non unicité du pseudo-champ " & sField & vbCrLf, Nothing, False)
                                 SetLog(sResult, Color.Blue, False)
                                 MsgBox("Cette erreur entraîne l'arrêt du processus. " _
                                     & "Demander éventuellement l'avis du support. ", MsgBoxStyle.Critical, "ERREUR BLOQUANTE")
@@ -646,7 +651,7 @@ Partial Public Class FrmMDI
 
                         sField = arr(i)
 
-                        If sField = "SITE_PARENT" Then
+                        If sField = "SITE_PARENT_ID" Then
 
                             sNewCols = Mid(sField, 6, 4)
 
@@ -663,8 +668,8 @@ Partial Public Class FrmMDI
                             sImportKO = ""
                             sNames = ""
                             For k = 0 To dv.Count - 1
-                                s = Trim(CStr(dv(k)("SITE_PARENT")))
-                                sNames = sNames & Trim(CStr(dv(k)("SITE_NOM"))) & foi
+                                s = Trim(SnN(dv(k)("SITE_PARENT_ID")))
+                                If IsAmong("SITE_NOM", sFields) Then sNames = sNames & Trim(SnN(dv(k)("SITE_NOM"))) & foi
                                 bFound = False
                                 r = LastCharOff(sNames)
                                 If IsAmong(s, r) Then
@@ -673,7 +678,7 @@ Partial Public Class FrmMDI
                                     kt = dv3.Find(s)
                                     If kt > -1 Then bFound = True
                                 End If
-                                If Not bFound Then
+                                If Not bFound And s <> "" Then
                                     sImportKO = sImportKO & "Ligne " & (k + 6).ToString & " > " & s & vbCrLf
                                 End If
                             Next
@@ -946,6 +951,7 @@ Partial Public Class FrmMDI
                             sPrevOrig = sOrig
                         Next
                         If r <> "" Then
+                            r = ""
                             sChain = vbCrLf
                             sPrev = ""
                             sPrevOrig = ""
@@ -1095,6 +1101,13 @@ Partial Public Class FrmMDI
                                 ' The outline and pseudo-field writes below key on sNewId, so they
                                 ' rely on this call replacing the -1.
                                 sResult = ActionInsert(dbMain, "OBVEVIO_SITE", "SITE_ID", sNewId, sInsFields, sInsValues, sInfo, True)
+                                If sResult <> "" Or CInt(Val(sNewId)) <= 0 Then
+                                    SetLog(vbCrLf & vbCrLf & "> ERREUR BLOQUANTE - ", Color.Red, False)
+                                    SetLog("Erreur lors de la création de la ligne n° " & dv(k)("LIGNE").ToString & vbCrLf, Nothing, False)
+                                    SetLog(sResult, Color.Blue, False)
+                                    MsgBox("Cette erreur entraîne l'arrêt du processus de création. Demander éventuellement l'avis du support. ", MsgBoxStyle.Critical, "ERREUR BLOQUANTE")
+                                    GoTo FinImport
+                                End If
 
                                 ' Contour ou parcours du site
                                 If dtImp.Columns("SITE_POLY") IsNot Nothing Then
@@ -1316,7 +1329,6 @@ Partial Public Class FrmMDI
             End If
 
 ' Every GoTo FinImport ends here: the log is saved and the buttons and progress bar are restored.
-' Leaving through Exit Try skips these steps.
 FinImport:
             RtfLog.SaveFile(logFileImportPath)
             CmdOpenLog.Enabled = True
@@ -1328,6 +1340,7 @@ FinImport:
             MouseBack()
 
         Catch ex As Exception
+            fileReader.Close()
             ' Any exception, including bad input that makes a DataTable call throw, ends the
             ' process here.
             exMsg = ErrExplain("FrmMDI DirectImportSite", ex.Message, ex.StackTrace, "")
