@@ -421,10 +421,9 @@ Partial Public Class FrmMDI
                         vCoreLine = 5
 
                         vSimil = SnN(dvTable(h)("Simil"))
-                        ' This retry threshold is fixed at 70, while the count shown to the user
-                        ' uses minFactor. With minFactor above 70, rows counted as not found
-                        ' between 70 and minFactor are not retried.
-                        If vSimil = "" Or Val(EnsureDot(vSimil)) < 70 Then
+                        ' This retry threshold is at least 70 and never below minFactor, so
+                        ' every row counted as not found is retried.
+                        If vSimil = "" Or Val(EnsureDot(vSimil)) < Math.Max(70, minFactor) Then
 
                             vLatinLine = SnN(dvTable(h)("MyLatin"))
 
@@ -570,7 +569,7 @@ Partial Public Class FrmMDI
             For i As Integer = 0 To dvTable.Count - 1
 
                 vRefLatin = ""
-                vSearchId = CInt(dvTable(i)("Id"))
+                vSearchId = LnN(dvTable(i)("Id"))
                 ' BinarySearch needs lAllTaxoId sorted ascending. On a miss it returns a negative
                 ' value, and IdRef, LatinRef and CD_NOM stay empty.
                 k = lAllTaxoId.BinarySearch(vSearchId)
@@ -645,6 +644,7 @@ Partial Public Class FrmMDI
 
         Catch ex As Exception
             ' Any exception skips the remaining steps and leaves outputTaxa unchanged.
+            If cnnRef IsNot Nothing Then cnnRef.Close()
             exMsg = ErrExplain("FrmMDI TaxaFinder", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg &= vbNewLine & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans TaxaFinder : " & exMsg, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "ERREUR")
