@@ -28,7 +28,7 @@ Partial Public Class FrmMDI
             Dim sOBSE_ID, sLATo, sLONo, sCARo, sLAT, sLON, sCAR, sTEMP, sOBSV_ID, sCOMMUNE_ID, sRNFCODE_CHOI_ID, sLATLONGo As String
             Dim sOBSE_PCOLE_CHOI_ID, sReplaceOrig, sReplaceMasterID, sPLACE, sCOMMENT2, sConfid, sOBSE_LMOD_DATH, sOBSE_REPL_DATH, sECHUid, sTMP As String
             Dim sSQLa, sSQLc, sSQLe, SQLi, SQLv As String
-            Dim iOBSE_COMMUNE_CHOI_ID, iOBSE_ID, iSITE_ID As Integer
+            Dim iOBSE_COMMUNE_CHOI_ID, iOBSE_ID, iSITE_ID, iBatchFirst As Integer
             Dim dOBSE_LMOD_DATH As String
 
             lastCobsUpdateThisBase = "" : sReplaceOrig = "" : sLATLONGo = "" : sSQLc = "" : sLastCobsUpdate = "" : sECHUid = "" : sMsg = ""
@@ -49,6 +49,7 @@ Partial Public Class FrmMDI
             sCriteriaAll = sCriteriaAll & sTMP
             Select Case sCobsMode
                 Case "UPDATES"
+                    bRes = True
                     If toCobsOnlyNewerUpdates = "YES" Then
                         lastCobsUpdateThisBase = "DATE_FORMAT(MAX(COBS_LMOD_DATH),'%Y-%m-%d %H:%i:%s')"
                         mSelectQuery = "SELECT " & lastCobsUpdateThisBase & " FROM WWW_COBS WHERE COBS_BASEID = " & SON(baseID, False) & " OR COBS_ORIGID = " & SON(baseID, False) & " "
@@ -157,7 +158,7 @@ Partial Public Class FrmMDI
             gEscapeKeyPressed = False
             ' Records are sent in batches of up to 1000, each as one MultipleNonQuery call.
             For iTick = 1 To 999
-                sSQLe = "" : sSQLc = ""
+                sSQLe = "" : sSQLc = "" : iBatchFirst = i
                 For k = 1 To 1000
                     sLATo = SnN(tSel.Rows.Item(i).Item("OBSE_LAT"))
                     sLONo = SnN(tSel.Rows.Item(i).Item("OBSE_LON"))
@@ -171,6 +172,7 @@ Partial Public Class FrmMDI
                     EstimLatLon(cobsBlurringSend, cobsCoorDefault, sLATo, sLONo, sCARo, sLAT, sLON, sCAR, iSITE_ID, iOBSE_COMMUNE_CHOI_ID, dCx, dCy, sLATLONGo)
                     If sLATLONGo Like "*DEFAUT*" Then
                         sTMP = Now.ToString("yyyy-MM-dd HH:mm:ss") & " - " & baseID & " L'observation " & LnN(tSel.Rows.Item(i).Item("OBSE_ID")) & " n'a pas pu être géolocalisée."
+                        LogToFileReverse(sTMP, sMessagesCobs)
                         iMinP = iMinP + 1
                     End If
                     sOBSV_ID = Mid(SnN(tSel.Rows.Item(i).Item("SRCE_COMPNOM_C")), 1, 255)
@@ -227,7 +229,7 @@ Partial Public Class FrmMDI
                     sCOMMENT2 = SON(sCOMMENT2, False) : sCOMMENT2 = OddCharOff(sCOMMENT2)
                     ' iOBSE_ID and dOBSE_LMOD_DATH hold the record most recently placed in a
                     ' batch. They are what gets logged and stored as the resume point on
-                    ' interruption or failure.
+                    ' interruption; on failure they are reset to the first record of that batch.
                     m = m + 1 : iOBSE_ID = LnN(tSel.Rows.Item(i).Item("OBSE_ID")) : dOBSE_LMOD_DATH = DnN(tSel.Rows.Item(i).Item("OBSE_LMOD_DATH"))
                     SQLi = "COBS_BASEID, COBS_ID, COBS_ORIGID, COBS_TAXO_ID, COBS_DATE, COBS_DATE2, COBS_OBSVNOM, COBS_PCOLE, " & _
                     "COBS_RELVNOM, COBS_NOMBRE, COBS_PLACE, COBS_LAT, COBS_LON, COBS_ESPROT, COBS_COMMUNE, COBS_PROCLOC, COBS_RESTRICT, COBS_DIVDON, COBS_TEMP, COBS_LMOD_DATH"
@@ -259,6 +261,7 @@ Partial Public Class FrmMDI
                 ' A failed call or any returned message stops sending. The records of that
                 ' batch are treated as not sent.
                 If Not bRes Or sECHUid <> "" Then
+                    iOBSE_ID = LnN(tSel.Rows.Item(iBatchFirst).Item("OBSE_ID")) : dOBSE_LMOD_DATH = DnN(tSel.Rows.Item(iBatchFirst).Item("OBSE_LMOD_DATH"))
                     Exit For
                 End If
                 ' Both dMinT and dMinL reduce to remaining records divided by the measured
@@ -294,7 +297,7 @@ Partial Public Class FrmMDI
                 End If
                 System.Windows.Forms.Application.DoEvents()
             Next iTick
-            StoreParameter(myUserID, "COBSuploadperminute", Format(Int(dTotal / dAdate2 * 60), ""), "")
+            If bRes And sECHUid = "" Then StoreParameter(myUserID, "COBSuploadperminute", Format(Int(dTotal / dAdate2 * 60), ""), "")
             Me.ProPCent.Visible = False
             If bRes And sECHUid = "" Then
                 ' After a full upload, later runs send only records newer than the
