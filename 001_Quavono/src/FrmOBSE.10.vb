@@ -142,6 +142,8 @@ Partial Public Class FrmOBSE
         blockedEvent = True
         If fTAXO Is Nothing Then
             MsgBox("Il faut d'abord ouvrir le module TAXONS et sélectionner le taxon à importer ...", MsgBoxStyle.Exclamation, "AVERTISSEMENT")
+            blockedEvent = False
+            MouseBack()
         Else
             CboTaxo.Text = ChoiName(fTAXO.currentCategID)
             selectedTaxoName = fTAXO.currentName
@@ -157,6 +159,8 @@ Partial Public Class FrmOBSE
         blockedEvent = True
         If fRELV Is Nothing Then
             MsgBox("Il faut d'abord ouvrir le module RELEVÉS et sélectionner le relevé à importer ...", MsgBoxStyle.Exclamation, "AVERTISSEMENT")
+            blockedEvent = False
+            MouseBack()
         Else
             selectedRelvName = fRELV.currentName
             selectedRelvID = fRELV.currentID
@@ -171,6 +175,8 @@ Partial Public Class FrmOBSE
         blockedEvent = True
         If fSITE Is Nothing Then
             MsgBox("Il faut d'abord ouvrir le module SITES et sélectionner le site à importer ...", MsgBoxStyle.Exclamation, "AVERTISSEMENT")
+            blockedEvent = False
+            MouseBack()
         Else
             CboSite.Text = ChoiName(fSITE.currentCategID)
             selectedSiteName = fSITE.currentName
@@ -192,6 +198,8 @@ Partial Public Class FrmOBSE
         blockedEvent = True
         If fHABI Is Nothing Then
             MsgBox("Il faut d'abord ouvrir le module HABITATS / SYNTAXONS  et sélectionner l'élément à importer ...", MsgBoxStyle.Exclamation, "AVERTISSEMENT")
+            blockedEvent = False
+            MouseBack()
         Else
             CboHabi.Text = ChoiName(fHABI.currentCategID)
             selectedHabiName = fHABI.currentName
@@ -207,6 +215,8 @@ Partial Public Class FrmOBSE
         blockedEvent = True
         If fSRCE Is Nothing Then
             MsgBox("Il faut d'abord ouvrir le module SOURCES et sélectionner l'élément à importer ...", MsgBoxStyle.Exclamation, "AVERTISSEMENT")
+            blockedEvent = False
+            MouseBack()
         Else
             selectedObsvName = fSRCE.currentName
             selectedObsvID = fSRCE.currentID
@@ -221,6 +231,8 @@ Partial Public Class FrmOBSE
         blockedEvent = True
         If fSRCE Is Nothing Then
             MsgBox("Il faut d'abord ouvrir le module SOURCES et sélectionner l'élément à importer ...", MsgBoxStyle.Exclamation, "AVERTISSEMENT")
+            blockedEvent = False
+            MouseBack()
         Else
             selectedDetmName = fSRCE.currentName
             selectedDetmID = fSRCE.currentID

@@ -112,6 +112,12 @@ Module ObseTests
         Dim before = CInt(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE"))
         UserClick(f.CmdAddNew)
         Check(f.flag = "ADDNEW" AndAlso f.DbuTaxo.Visible, "creation mode, input lists shown")
+        ' The taxon import asked for before TAXONS is opened is refused with the program's word,
+        ' and the entry goes on.
+        If ModStart.fTAXO IsNot Nothing Then ModStart.fTAXO.Close() : Application.DoEvents()
+        Messages.Clear()
+        UserClick(f.CmdFromTaxo)
+        Check(PumpUntil(Function() Messages.Any(Function(m) m.Contains("ouvrir le module TAXONS")), 5), "import refused: TAXONS not open")
         PickRow(f.DbuTaxo, "Vulpes vulpes")
         f.DbuTaxo.Focus() : Application.DoEvents()
         f.TxiNombre.Focus() : Application.DoEvents()
