@@ -100,10 +100,9 @@ Partial Public Class FrmOBSE
                 Dim a4 As String() = Split(choiItems, "#")
                 kro = Array.IndexOf(a4, "REPET")
                 If kro > -1 Then ' La valeur "REPET" a ete trouvee dans le tableau de elements
-                    ' Drops the REPET item and closes the gap it leaves: "A#REPET#B" becomes
-                    ' "A##B", then "A#B".
-                    choiItems = Replace(choiItems, "REPET", "")
-                    choiItems = Replace(choiItems, "##", "#")
+                    ' Drops the REPET item and joins the remaining items: "A#REPET#B" becomes
+                    ' "A#B".
+                    choiItems = String.Join("#", a4.Where(Function(s) s <> "REPET"))
                 End If
                 ' Mise à jour dans CHOI :
                 reason = ModLib.ActionNonQuery(ModStart.dbMain, _
@@ -143,7 +142,7 @@ Partial Public Class FrmOBSE
                 ' matches CalDate.Top = 6.
                 .Width = CalDate.Width + 12
                 .Height = CalDate.Height + 12
-                CalDate.Height = 6
+                CalDate.Left = 6
                 CalDate.Top = 6
                 gEnteredDate = gLastDateAdded
                 ' Today is the default selection; it is replaced by the last added date only when
@@ -260,6 +259,7 @@ Partial Public Class FrmOBSE
                 Code = ConvertLatLonCar("LATLON", gCurLat, gCurLon, gCurCar, dmin, dmax, lat)
                 ' Le point pointé ne semble pas se trouver dans la commune : vérification par le contour de la commune :
                 beginning = ActionScalar("JETMDBTAXO", "SELECT POLY_CHAIN FROM OBVEVIO_POLY", "POLY_CODE = '" & Replace(beginning, "'", "''") & "'", True)
+                If beginning = "" Then Exit Sub ' Pas de contour disponible pour cette commune
                 ' The contour is stored as "x,y;x,y;…"; the last character is dropped before
                 ' splitting, so a trailing separator does not yield an empty vertex.
                 beginning = LastCharOff(beginning)
@@ -555,6 +555,8 @@ Partial Public Class FrmOBSE
             exMsg = ErrExplain("FrmOBSE CmdOneTaxon", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg = exMsg & vbNewLine & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans CmdOneTaxon : " & exMsg, vbExclamation, "ERREUR")
+            blockedEvent = False
+            MouseBack()
         End Try
 
     End Sub
