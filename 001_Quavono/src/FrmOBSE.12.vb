@@ -311,6 +311,8 @@ Partial Public Class FrmOBSE
             MouseBack()
 
         Catch ex As Exception
+            blockedEvent = False
+            MouseBack()
             exMsg = ErrExplain("FrmOBSE WaypointLoad", ex.Message, ex.StackTrace)
             If gDebugmode Then exMsg = exMsg & vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans WaypointLoad : " & exMsg,
@@ -372,15 +374,15 @@ Partial Public Class FrmOBSE
             If Not waypointTime = "" Then
                 Try
                     ' A "Z" time is converted to local time by DateTime.Parse, so TxiTime shows
-                    ' local time, not UTC. If parsing fails, TxiDate and TxiTime keep the previous
-                    ' waypoint's values.
+                    ' local time, not UTC. If parsing fails, TxiDate and TxiTime are cleared.
                     dateValue = DateTime.Parse(waypointTime)
                     ' In custom formats "/" and ":" are replaced by the current culture's
                     ' separators.
                     TxiDate.Text = dateValue.ToString("dd/MM/yyyy")
                     TxiTime.Text = dateValue.ToString("HH:mm:ss")
                 Catch ex As Exception
-
+                    TxiDate.Text = ""
+                    TxiTime.Text = ""
                 End Try
             End If
         End If
@@ -485,8 +487,8 @@ Partial Public Class FrmOBSE
                 longitude = EnsureDot(Mid(sCar, 1, A1 - 1))
                 latitude = EnsureDot(Mid(sCar, A1 + 1, 255))
                 If RadToLLFld.Checked Then
-                    TxiLat.Text = DisplayedCoor(longitude, "T", gLatLonFormat)
-                    TxiLon.Text = DisplayedCoor(latitude, "G", gLatLonFormat)
+                    TxiLat.Text = DisplayedCoor("XD" + longitude, "T", gLatLonFormat)
+                    TxiLon.Text = DisplayedCoor("XD" + latitude, "G", gLatLonFormat)
                 End If
                 If RadToCarFld.Checked Then
                     sCar = carGrid

@@ -220,6 +220,24 @@ Module ObseTests
         f.CboCar.SelectedIndex = Array.IndexOf(ModStart.gGrid, "L93F") - 1
         UserClick(f.CmdOKConvert)
         Check(f.TxiCar.Text Like "L93F *", "Lambert 93 grid reference computed: " & f.TxiCar.Text)
+        ' A position typed in the fields, copied to the clipboard (the file presse-papier.txt stands
+        ' for it), then taken back from it into the emptied fields, is shown as it was.
+        Dim clip = Path.Combine(ModStart.dataUserFolder, "presse-papier.txt")
+        File.WriteAllText(clip, "")
+        Dim lat = f.TxiLat.Text, lon = f.TxiLon.Text
+        Try
+            f.TxiLat.Text = "+43,6112" : f.TxiLon.Text = "+3,8771"
+            f.RadToLLClip.Checked = True
+            UserClick(f.CmdOKConvert)
+            f.TxiLat.Text = "" : f.TxiLon.Text = ""
+            f.RadFromLLClip.Checked = True
+            f.RadToLLFld.Checked = True
+            UserClick(f.CmdOKConvert)
+            Check(f.TxiLat.Text Like "+43[.,]6112*" AndAlso f.TxiLon.Text Like "+3[.,]8771*", "position taken back from the clipboard: " & f.TxiLat.Text & " " & f.TxiLon.Text)
+        Finally
+            f.TxiLat.Text = lat : f.TxiLon.Text = lon
+            File.Delete(clip)
+        End Try
         UserClick(f.CmdCancelConvert)
         UserClick(f.CmdNext)
         Check(Scalar("SELECT OBSE_CAR FROM OBVEVIO_OBSE WHERE OBSE_ID = ?", id) Like "L93F *", "grid reference stored")
