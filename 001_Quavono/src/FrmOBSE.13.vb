@@ -537,6 +537,9 @@ Partial Public Class FrmOBSE
             Next
             newCanvas = sTotName
         Catch ex As Exception
+            exMsg = ErrExplain("FrmOBSE CanvasCapture", ex.Message, ex.StackTrace, "")
+            If gDebugmode Then exMsg = exMsg & vbCrLf & "DETAILS - " & ex.StackTrace
+            MsgBox("Erreur dans CanvasCapture : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
         End Try
     End Sub
     Private Function NearestValue(iVar As Integer, i0 As Integer, i1 As Integer, i2 As Integer, i3 As Integer) As Integer
