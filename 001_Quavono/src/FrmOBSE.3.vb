@@ -16,7 +16,7 @@ Partial Public Class FrmOBSE
         MouseWait()
 
         ' Handlers check blockedEvent, so they stay quiet while the lists below are filled and
-        ' restored; it is cleared only at the end of the Try block.
+        ' restored; it is cleared at the end of the Try block, or in the Catch block on error.
         blockedEvent = True  'protection
 
         ChkDirectLoc.Checked = False
@@ -442,6 +442,8 @@ Partial Public Class FrmOBSE
             MouseBack()
 
         Catch exp2 As Exception
+            blockedEvent = False
+            MouseBack()
             exMsg = ErrExplain("FrmOBSE OBSELoad", exp2.Message, exp2.StackTrace, "")
             ' The stack trace is appended only in debug mode.
             If gDebugmode = True Then
@@ -483,6 +485,7 @@ Partial Public Class FrmOBSE
         If quitIsAllowed = False Then
             MessageBox.Show("Le module ne peut pas être fermé à ce stade!", "AVERTISSEMENT", MessageBoxButtons.OK)
             e.Cancel = True
+            Exit Sub
         End If
 
         If flag = "EDIT" Or flag = "ADDNEW" Then
