@@ -123,9 +123,9 @@ Partial Public Class FrmOBSE
                     ' the format drops leftover milliseconds: 14:35:20.5 becomes 00:00:00. Only
                     ' records this user changed after that time are selected.
                     Dim curDateTime As DateTime = DateTime.Now
-                    curDateTime = curDateTime.AddHours(-DateTime.Now.Hour)
-                    curDateTime = curDateTime.AddMinutes(-DateTime.Now.Minute)
-                    curDateTime = curDateTime.AddSeconds(-DateTime.Now.Second)
+                    curDateTime = curDateTime.AddHours(-curDateTime.Hour)
+                    curDateTime = curDateTime.AddMinutes(-curDateTime.Minute)
+                    curDateTime = curDateTime.AddSeconds(-curDateTime.Second)
                     n = Format(curDateTime, "yyyy-MM-dd HH:mm:ss")
                     whereClause = PlusClause(whereClause, tabRad & "_LMOD_USER_ID = " & SON(myUserID, False) & " AND " & tabRad & "_LMOD_DATH > " & VON(n, "D", False, False))
                     extractClause = ""
@@ -979,8 +979,8 @@ Partial Public Class FrmOBSE
                     sql3 = sql3 & coordCriter
 
                     s = ActionMakeDataTable(dbMain, tableov, sql1, sql2, sql3, "", 0, False, True) '20190217 version 'avg' au préalable
-                    averageLat = CDbl(tableov(0)(0))
-                    averageLon = CDbl(tableov(0)(1))
+                    averageLat = CDbl(tableov.Rows(0)(0))
+                    averageLon = CDbl(tableov.Rows(0)(1))
                     distance = Math.Abs(averageLat - averageLon) '20160506
 
                     tableov = New DataTable '20190910
