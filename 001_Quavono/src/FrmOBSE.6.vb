@@ -261,7 +261,7 @@ Partial Public Class FrmOBSE
                         gCurCar = sCar
                         gCurAddress = ""
                         gCurOrigin = "Site en cours"
-                        gCurSiteID = currentID
+                        gCurSiteID = currentSiteID
                         sSql = "Le site devient le point en cours ..."
                     End If
                 End If
@@ -611,6 +611,8 @@ Partial Public Class FrmOBSE
             Call MouseBack()
 
         Catch ex As Exception
+            blockedEvent = False
+            Call MouseBack()
             exMsg = ErrExplain("FrmOBSE CmdBack", ex.Message, ex.StackTrace, "")
             If gDebugmode Then
                 exMsg = exMsg & vbCrLf & "DETAILS - " & ex.StackTrace
