@@ -312,10 +312,10 @@ Partial Public Class FrmOBSE
         iMarking = iMarked
         ' The count restarts from iMarked. Marq raises iMarking for a new mark or iUnMarking for a
         ' removed one. For example, with iMarked = 3, marking gives M_SEQ 4 and iMarked 4, while
-        ' unmarking gives iMarked 3 - 1 = 2.
+        ' unmarking leaves iMarked 3, the last sequence number in use.
         iUnMarking = 0
         Marq(currentID, False, True)
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
     End Sub
 
     Private Sub CmdDeleteMarq_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdDeleteMarq.Click
@@ -344,7 +344,7 @@ Partial Public Class FrmOBSE
         iMarking = iMarked
         iUnMarking = 0
         Marq(currentID, False, True)
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
     End Sub
 
     Private Sub Marq(ByVal sID As Integer, Optional ByVal silentMode As Boolean = False, Optional ByVal unmarking As Boolean = True)
@@ -631,7 +631,8 @@ Partial Public Class FrmOBSE
 
         Dim sampleText As String
 
-        ' Unlike TxiDate_KeyPress, this has no Try, and it runs in every mode.
+        ' Unlike TxiDate_KeyPress, this runs in every mode.
+        Try
         sampleText = Mid(TxiTime.Text, 1, TxiTime.SelectionStart)
 
         ' Same Space-to-separator rule as for dates, using timeSeparator.
@@ -646,6 +647,9 @@ Partial Public Class FrmOBSE
                 End If
             End If
         End If
+        Catch ex As Exception
+            'Ne pas traiter l'erreur : cherche a depasser le selectionstart <> erreur
+        End Try
     End Sub
 
     Private Sub TxiTime_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxiTime.Leave
