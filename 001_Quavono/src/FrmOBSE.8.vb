@@ -601,7 +601,7 @@ Partial Public Class FrmOBSE
             .FooterStyle.BackColor = Color.FromArgb(41, 190, 82)
             .FetchRowStyles = True
             .DropDownWidth = ReScale(350)
-            .EditorBackColor = niceOrange
+            If filtre = "" Then .EditorBackColor = niceOrange
         End With
 
         Dim clg As C1.Win.C1List.C1DisplayColumnCollection = DbuRelv.Splits(0).DisplayColumns
