@@ -244,7 +244,7 @@ Partial Public Class FrmOBSE
 
             ' Nearest first, with ties broken by name.
             dvSite.Sort = "DIST,SITE_NOM" 'tri sur la colonne SannoM
-            SQLSList0 = SQLsite
+            SQLSList0 = ""
             '******** fin liste des sites par pertinence
         End If 'chx
         ' Reset after every rebuild, so each new relevance list needs a fresh map click.
@@ -576,12 +576,14 @@ Partial Public Class FrmOBSE
         End Select
         'Si on a cliqué sur le footer et si un élément est sélectionné
 
-        If selectedTaxoRix = -1 Then Exit Sub 'cas où on click sur un pied sans avoir sélectionné un taxo -> bug
+        If selectedTaxoRix = -1 Then blockedEvent = False : MouseBack() : Exit Sub 'cas où on click sur un pied sans avoir sélectionné un taxo -> bug
 
         ' The ID and name are read before TaxoInitialize rebuilds the view, while selectedTaxoRix
         ' still indexes the old row order.
-        selectedTaxoID = dvTaxo.Item(selectedTaxoRix)("TAXO_ID")
-        selectedTaxoName = SnN(dvTaxo.Item(selectedTaxoRix)(taxoField))
+        If dvTaxo.Count > selectedTaxoRix Then
+            selectedTaxoID = dvTaxo.Item(selectedTaxoRix)("TAXO_ID")
+            selectedTaxoName = SnN(dvTaxo.Item(selectedTaxoRix)(taxoField))
+        End If
         TaxoInitialize()
 
         If flag = "EXTRACT" And icol = 2 Then MsgBox("Vous venez de sélectionner le nom vernaculaire (clic sur pied de colonne) - dans ce cas l'autocomplétion de la liste ne fonctionnera pas et un espace avant le critère 'nom latin' est nécessaire.", MsgBoxStyle.Information, "AVERTISSEMENT")
@@ -608,8 +610,10 @@ Partial Public Class FrmOBSE
         End Select
         ' Reads the current habitat before HabiInitialize replaces dvHabi, so the same habitat can
         ' be found again by HABI_ID.
-        selectedHabiID = dvHabi.Item(selectedHabiRix)("HABI_ID")
-        selectedHabiName = SnN(dvHabi.Item(selectedHabiRix)(habiField))
+        If selectedHabiRix > -1 And dvHabi.Count > selectedHabiRix Then
+            selectedHabiID = dvHabi.Item(selectedHabiRix)("HABI_ID")
+            selectedHabiName = SnN(dvHabi.Item(selectedHabiRix)(habiField))
+        End If
         HabiInitialize()
         blockedEvent = False
         MouseBack()
