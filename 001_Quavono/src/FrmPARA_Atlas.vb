@@ -19,7 +19,7 @@ Partial Public Class FrmPARA
                     Dim gMessage As String
                     Dim sql As String
 
-                    Dim AtlasConnection As New MySqlConnection
+                    Using AtlasConnection As New MySqlConnection
                     AtlasConnection.ConnectionString = myAtlasConn
                     AtlasConnection.Open()
 
@@ -28,6 +28,7 @@ Partial Public Class FrmPARA
                     cmd0.Parameters.AddWithValue("@baseid", baseID)
 
                     Result = SnN(cmd0.ExecuteScalar())
+                    End Using
 
                     ' An empty result means no WWW_PARA row exists for this base, so gOKAtlas
                     ' stays "False" until the parameters are entered and saved.
