@@ -155,7 +155,7 @@ Partial Public Class FrmRELV
             If InStr(gPscaClause, "RDAT_", CompareMethod.Binary) > 0 Then
                 fromSQL = PlusJoinClause(fromSQL, "INNER JOIN OBVEVIO_RDAT ON OBVEVIO_RELV.RELV_ID = OBVEVIO_RDAT.RDAT_RELV_ID")
                 whereSQL = PlusClause(whereSQL, gPscaClause)
-                errstring = ActionMakeDataTable(dbMain, tempdat, "SITE_ID", fromSQL, whereSQL, "", 0, False, True)
+                errstring = ActionMakeDataTable(dbMain, tempdat, "RELV_ID", fromSQL, whereSQL, "", 0, False, True)
                 tempView = New DataView(tempdat, "", "RELV_ID", DataViewRowState.CurrentRows)
                 sPrevu = 0
                 kntl = 1
@@ -396,6 +396,7 @@ Partial Public Class FrmRELV
                         CmdEdit.Enabled = False
                     End If
                 End If
+                If SnN(CurrentDataRow.Item("RELV_REPL_ORIG")) <> "" Then CmdEdit.Enabled = False
             End If
 
             If fTTMP IsNot Nothing And gTTMPRad = tabRad Then fTTMP.TTMPReposition()
