@@ -24,6 +24,8 @@ Partial Public Class FrmRELV
             blockedEvent = False
             MouseBack()
         Catch ex As Exception
+            blockedEvent = False
+            MouseBack()
             exMsg = ErrExplain("FrmRELV CmdBack", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans CmdBack : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
@@ -179,6 +181,7 @@ Partial Public Class FrmRELV
             iID = Val(DblList.GetItemText(iBid, "RELV_ID"))
             Marq(iID, True, True)
         Next ix
+        iMarked = iMarking
     End Sub
 
     Private Sub CmdListBack_Click(sender As System.Object, e As System.EventArgs) Handles CmdListBack.Click
@@ -191,12 +194,12 @@ Partial Public Class FrmRELV
 
     Private Sub CmdMarq_Click(sender As System.Object, e As System.EventArgs) Handles CmdMarq.Click
         ' The counters start from iMarked so sequence numbers carry on from earlier marks, and
-        ' afterwards iMarked holds marks added minus marks removed. With iMarked 4, an unmarked
+        ' afterwards iMarked holds the last sequence number in use. With iMarked 4, an unmarked
         ' record gives iMarking 5 and iMarked 5, while a marked record gives iUnMarking 1 and
-        ' iMarked 3.
+        ' iMarked 4.
         iMarking = iMarked : iUnMarking = 0
         Marq(currentID)
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
     End Sub
     Private Sub CmdDeleteMarq_Click(sender As System.Object, e As System.EventArgs) Handles CmdDeleteMarq.Click
         MarqDelete(myUserID, tabRad)
@@ -209,7 +212,7 @@ Partial Public Class FrmRELV
     Private Sub DboName_DoubleClick(sender As Object, e As EventArgs) Handles DboName.DoubleClick
         iMarking = iMarked : iUnMarking = 0
         Marq(currentID)
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
     End Sub
 
     ''' <summary>
@@ -291,6 +294,8 @@ Partial Public Class FrmRELV
             blockedEvent = False
             MouseBack()
         Catch ex As Exception
+            blockedEvent = False
+            MouseBack()
             exMsg = ErrExplain("FrmRELV CmdAddNew", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans CmdAddNew : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
@@ -310,6 +315,8 @@ Partial Public Class FrmRELV
             blockedEvent = False
             MouseBack()
         Catch ex As Exception
+            blockedEvent = False
+            MouseBack()
             exMsg = ErrExplain("FrmRELV CmdEdit", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans CmdEdit : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
