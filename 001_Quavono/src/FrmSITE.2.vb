@@ -196,9 +196,9 @@ Partial Public Class FrmSITE
                     ' This moves back to midnight today, keeping only today's edits: at 14:35:20
                     ' it gives 00:00:00 of the same day. The format drops milliseconds.
                     Dim dtnow As Date = Date.Now
-                    dtnow = dtnow.AddHours(-Date.Now.Hour) ' ramène à minuit
-                    dtnow = dtnow.AddMinutes(-Date.Now.Minute)
-                    dtnow = dtnow.AddSeconds(-Date.Now.Second)
+                    dtnow = dtnow.AddHours(-dtnow.Hour) ' ramène à minuit
+                    dtnow = dtnow.AddMinutes(-dtnow.Minute)
+                    dtnow = dtnow.AddSeconds(-dtnow.Second)
                     dateS = Format(dtnow, "yyyy-MM-dd HH:mm:ss")
 
                     whereClause = PlusClause(whereClause,
@@ -312,6 +312,10 @@ Partial Public Class FrmSITE
                         where0 = PlusClause(whereClause, extractClause)
                         where0 = PlusClause(where0, "DDAT_TABRAD = 'SITE'")
                         msg1 = ActionMakeDataTable(dbMain, dtht, "DISTINCT SITE_ID", "OBVEVIO_DDAT LEFT JOIN OBVEVIO_SITE ON OBVEVIO_DDAT.DDAT_TAB_ID = OBVEVIO_SITE.SITE_ID", where0, "", 0, False, True)
+                        If msg1 <> "" Then
+                            MsgBox(msg1, MsgBoxStyle.Exclamation, "ERREUR")
+                            Exit Select
+                        End If
 
                         ' The primary keys let Merge join the two sets on SITE_ID without
                         ' duplicates.
@@ -324,6 +328,10 @@ Partial Public Class FrmSITE
                         ' site are dropped.
                         where0 = PlusClause(where0, "DDAT_TABRAD = 'HABI' AND NOT SITE_ID IS NULL")
                         msg1 = ActionMakeDataTable(dbMain, dtplus2, "DISTINCT SITE_ID", "OBVEVIO_DDAT LEFT JOIN OBVEVIO_SITE ON OBVEVIO_DDAT.DDAT_TAB_ID = OBVEVIO_SITE.SITE_HABI_ID", where0, "", 0, False, True)
+                        If msg1 <> "" Then
+                            MsgBox(msg1, MsgBoxStyle.Exclamation, "ERREUR")
+                            Exit Select
+                        End If
 
                         dtplus2.PrimaryKey = {dtplus2.Columns("SITE_ID")}
 
@@ -373,8 +381,6 @@ Partial Public Class FrmSITE
 
                         dvParentName = New DataView(tAllSite, "", "SITE_PARENT_ID", DataViewRowState.CurrentRows)
 
-                        MarqDelete(myUserID, tabRad)
-
                         Dim rar As String
                         rar = "Sites avec leurs descendants pour tous les sites extraits (Oui) ou seulement pour le site affiché (Non) ?"
 
@@ -382,7 +388,13 @@ Partial Public Class FrmSITE
                         Dim answer As DialogResult = MsgBox(rar, MsgBoxStyle.Question +
                                                                  MsgBoxStyle.YesNoCancel, "SITES AVEC DESCENDANTS")
 
-                        ' Yes covers every loaded site. No and Cancel both cover only the current
+                        If answer = DialogResult.Cancel Then
+                            Exit Select
+                        End If
+
+                        MarqDelete(myUserID, tabRad)
+
+                        ' Yes covers every loaded site. No covers only the current
                         ' site.
                         If answer = DialogResult.Yes Then
 
