@@ -128,6 +128,9 @@ Partial Public Class FrmSITE
         Dim sIdList As Int32
         Dim sIds As Int32
         '
+        iMarking = iMarked
+        iUnMarking = 0
+        '
         For sL = 0 To DblList.SelectedIndices.Count - 1
             '
             sIdList = DblList.SelectedIndices.Item(sL)
@@ -135,6 +138,8 @@ Partial Public Class FrmSITE
             Marq(sIds, True)
             '
         Next
+        '
+        iMarked = iMarking
         '
     End Sub
     '
@@ -365,8 +370,8 @@ Partial Public Class FrmSITE
                     oNode.Key = Format(dvIDSite(iRow).Item("SITE_ID"), "")
                     ' Treev_AfterSelect looks up Name and Key together in dvName, so Name must
                     ' hold the exact nameField value.
-                    oNode.Name = CStr(dvIDSite(iRow).Item(nameField))
-                    oNode.Text = oNode.Name
+                    oNode.Name = SnN(dvIDSite(iRow).Item(nameField))
+                    oNode.Text = a
                     '
                     If i = j Then
                         '
@@ -432,6 +437,7 @@ Partial Public Class FrmSITE
                 '
                 .SuspendUpdate()
                 '
+                Try
                 'Start from the top.
                 .Nodes.Clear()
                 iRow = dvIDSite.Find(currentTreeID)
@@ -459,8 +465,10 @@ Partial Public Class FrmSITE
                     '
                 End If
                 '
+                Finally
                 .ResumeUpdate()
                 .UpdateLayout()
+                End Try
                 .Show()
                 '
 
@@ -502,7 +510,7 @@ Partial Public Class FrmSITE
             '
             If theRow.Length > 0 Then
                 '
-                ReDim ar(theRow.Length)
+                ReDim ar(theRow.Length - 1)
                 '
                 For j = 0 To theRow.Length - 1
                     '
@@ -702,7 +710,7 @@ Partial Public Class FrmSITE
         iMarking = iMarked
         iUnMarking = 0
         Marq(currentID)
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
         '
     End Sub
     '
@@ -723,7 +731,7 @@ Partial Public Class FrmSITE
         iMarking = iMarked
         iUnMarking = 0
         Marq(currentID)
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
         '
     End Sub
     '
@@ -779,7 +787,7 @@ Partial Public Class FrmSITE
             '
         End If
         '
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
         '
     End Sub
     '
