@@ -60,6 +60,8 @@ Partial Public Class FrmSITE
             MouseBack()
 
         Catch ex As Exception
+            blockedEvent = False
+            MouseBack()
             exMsg = ErrExplain("FrmSITE CmdAddNew", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg += vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans CmdAddNew : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
@@ -141,11 +143,15 @@ Partial Public Class FrmSITE
         MouseWait()
         blockedEvent = True
         i = DbuParent.SelectedIndex
-        ' With no selection, row 0 is used. The view is sorted on SITE_NOM, so the blank row added
-        ' in ParentInitialize comes first whenever the category filter keeps it.
-        If i = -1 Then i = 0
-        selectedParentID = LnN(dvParent(i)("SITE_ID"))
-        selectedParentName = SnN(dvParent(i)("SITE_NOM"))
+        ' With no selection, the parent is set as for the blank row added in ParentInitialize,
+        ' whether or not the category filter keeps that row.
+        If i = -1 Then
+            selectedParentID = LnN(DBNull.Value)
+            selectedParentName = ""
+        Else
+            selectedParentID = LnN(dvParent(i)("SITE_ID"))
+            selectedParentName = SnN(dvParent(i)("SITE_NOM"))
+        End If
         blockedEvent = False
         MouseBack()
     End Sub
@@ -181,8 +187,10 @@ Partial Public Class FrmSITE
         habiField = DbuHabi.Columns(i).DataField
         ' Capture the selected habitat before HabiInitialize replaces dvHabi, so the same HABI_ID
         ' is reselected in the new sort order.
-        selectedHabiID = CInt(dvHabi(selectedHabiRix)("HABI_ID"))
-        selectedHabiName = SnN(dvHabi(selectedHabiRix)(habiField))
+        If selectedHabiRix > -1 AndAlso selectedHabiRix < dvHabi.Count Then
+            selectedHabiID = CInt(dvHabi(selectedHabiRix)("HABI_ID"))
+            selectedHabiName = SnN(dvHabi(selectedHabiRix)(habiField))
+        End If
         HabiInitialize()
     End Sub
 
@@ -499,6 +507,8 @@ Partial Public Class FrmSITE
             MouseBack()
 
         Catch ex As Exception
+            blockedEvent = False
+            MouseBack()
             exMsg = ErrExplain("FrmSITE WaypointLoad", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg += vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans WaypointLoad : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
