@@ -74,6 +74,7 @@ Partial Public Class FrmSITE
                         ' Editable style lets Text hold the joined list rather than one item.
                         .DropDownStyle = ComboBoxStyle.DropDown
                         AddHandler .TextUpdate, AddressOf ComboTextBefore
+                        AddHandler .Enter, AddressOf ComboEnterBefore
                         AddHandler .SelectedIndexChanged, AddressOf ComboMultiClick
                     End With
 
@@ -87,6 +88,11 @@ Partial Public Class FrmSITE
     Sub ComboTextBefore(sender As Object, e As EventArgs)
         Dim a As ComboBox = sender
         textBefore = a.Text
+    End Sub
+
+    Private Sub ComboEnterBefore(sender As Object, e As EventArgs)
+        Dim a As ComboBox = sender
+        textBefore = If(a.Text = "", "_", a.Text)
     End Sub
 
     Sub ComboMultiClick(sender As Object, e As EventArgs)
