@@ -229,8 +229,7 @@ Partial Public Class FrmSRCE
         If Not quitIsAllowed Then
             MessageBox.Show("Le module ne peut pas être fermé à ce stade!", "AVERTISSEMENT", MessageBoxButtons.OK)
             e.Cancel = True
-        End If
-        If flag = "EDIT" Or flag = "ADDNEW" Then
+        ElseIf flag = "EDIT" Or flag = "ADDNEW" Then
             myMsg = "Attention: fermer ce module maintenant va vous faire perdre la saisie effectuée depuis que vous êtes passé en mode création/modification. Voulez-vous réellement renoncer à votre saisie?"
             answer = MessageBox.Show(myMsg, "AVERTISSEMENT", MessageBoxButtons.YesNo, Icon, MessageBoxDefaultButton.Button2)
             If answer = DialogResult.Yes Then
@@ -544,9 +543,9 @@ Partial Public Class FrmSRCE
                 ' Subtracting the current hour, minute and second gives today's midnight, so MJOUR
                 ' keeps rows this user changed since 00:00. For example, 14:37:52 becomes 00:00:00
                 ' on the same day. Milliseconds are left in, but the format below drops them.
-                horodate = horodate.AddHours(-Date.Now.Hour)
-                horodate = horodate.AddMinutes(-Date.Now.Minute)
-                horodate = horodate.AddSeconds(-Date.Now.Second)
+                horodate = horodate.AddHours(-horodate.Hour)
+                horodate = horodate.AddMinutes(-horodate.Minute)
+                horodate = horodate.AddSeconds(-horodate.Second)
                 Dim myDate = Format(horodate, "yyyy-MM-dd HH:mm:ss")
 
                 ' Both conditions apply, so only this user's own changes show up, not those of
@@ -623,7 +622,7 @@ Partial Public Class FrmSRCE
 
                     Dim dSLink As New DataTable
 
-                    Dim linkWhere As String = "RNF_DDAT LEFT JOIN RNF_HABI ON RNF_DDAT.DDAT_TAB_ID = RNF_SRCE.SRCE_ID"
+                    Dim linkWhere As String = "RNF_DDAT LEFT JOIN RNF_SRCE ON RNF_DDAT.DDAT_TAB_ID = RNF_SRCE.SRCE_ID"
                     Dim filterWhere As String = PlusClause(whereClause, extractClause)
                     filterWhere = PlusClause(filterWhere, "DDAT_TABRAD = 'SRCE'")
                     Dim ReturnMsg = ActionMakeDataTable(dbMain,
@@ -632,6 +631,10 @@ Partial Public Class FrmSRCE
                                               linkWhere,
                                               filterWhere,
                                               "", 0, False, True)
+                    If ReturnMsg <> "" Then
+                        MsgBox(ReturnMsg, MsgBoxStyle.Exclamation, "ERREUR")
+                        Exit Select
+                    End If
 
                     Dim sb = New StringBuilder
 
