@@ -6,6 +6,8 @@ Imports System.Drawing
 Partial Public Class FrmSRCE
     Inherits System.Windows.Forms.Form
 
+    Private Declare Function DestroyIconHandle Lib "user32" Alias "DestroyIcon" (hIcon As IntPtr) As Boolean
+
     ''' <summary>
     ''' Toggles this user's mark for one ID in SYS_MARQ: inserts it when absent, otherwise deletes
     ''' it unless unmarking is False.
@@ -265,9 +267,16 @@ Partial Public Class FrmSRCE
 
                 ' obitmap must already be allocated, because DrawToBitmap needs a target bitmap.
                 TxtAllF.DrawToBitmap(obitmap, New Rectangle(200, 0, 500, 20))
-                bitmapCursor = New Cursor(obitmap.GetHicon())
+                Dim hIco As IntPtr = obitmap.GetHicon()
+                If bitmapCursor IsNot Nothing Then bitmapCursor.Dispose()
+                bitmapCursor = New Cursor(hIco)
 
                 LstSrces.DoDragDrop(LstSrces.Rows(fromIndex), DragDropEffects.Move)
+                Try
+                    DestroyIconHandle(hIco)
+                Catch ' user32 absent (Mono)
+                End Try
+                dragRect = Rectangle.Empty
 
             End If
 
@@ -308,9 +317,16 @@ Partial Public Class FrmSRCE
             If dragRect <> Rectangle.Empty AndAlso Not dragRect.Contains(e.X, e.Y) Then
 
                 TxtAllF.DrawToBitmap(obitmap, New Rectangle(200, 0, 500, 20))
-                bitmapCursor = New Cursor(obitmap.GetHicon())
+                Dim hIco As IntPtr = obitmap.GetHicon()
+                If bitmapCursor IsNot Nothing Then bitmapCursor.Dispose()
+                bitmapCursor = New Cursor(hIco)
 
                 LstTeam.DoDragDrop(LstTeam.Rows(fromIndex), DragDropEffects.Move)
+                Try
+                    DestroyIconHandle(hIco)
+                Catch ' user32 absent (Mono)
+                End Try
+                dragRect = Rectangle.Empty
 
             End If
 
@@ -482,6 +498,7 @@ Partial Public Class FrmSRCE
                         ' Each call adds the handlers again, so a combo handled twice would fire
                         ' them twice.
                         AddHandler .TextUpdate, AddressOf ComboTextBefore
+                        AddHandler .Enter, AddressOf ComboEnterBefore
                         AddHandler .SelectedIndexChanged, AddressOf ComboMultiClick
                     End With
                 End If
@@ -495,6 +512,11 @@ Partial Public Class FrmSRCE
         combo = CType(sender, ComboBox)
         textBefore = combo.Text
 
+    End Sub
+
+    Private Sub ComboEnterBefore(sender As Object, e As EventArgs)
+        Dim combo As ComboBox = CType(sender, ComboBox)
+        textBefore = If(combo.Text = "", "_", combo.Text)
     End Sub
     Public Sub ComboMultiClick(sender As Object, e As EventArgs)
         Dim combo As ComboBox
@@ -529,9 +551,9 @@ Partial Public Class FrmSRCE
         Dim cellValue As String
         Dim searchValue As String = UCase(TxtSearch.Text)
 
-        ' The search resumes one row after the last hit. A miss sets rowIndex0 to -1, so the next
+        ' The search resumes at the last hit. A miss sets rowIndex0 to -1, so the next
         ' search starts at row 0.
-        rowIndex0 = rowIndex0 + 1
+        If (rowIndex0 < 0) Then rowIndex0 = 0
         If (rowIndex0 > LstSrces.RowCount - 1) Then rowIndex0 = 0
 
         Dim foundRow As Boolean = False
