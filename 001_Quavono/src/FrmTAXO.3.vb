@@ -162,6 +162,10 @@ Partial Public Class FrmTAXO
                         whe = PlusClause(whereClause, extractClause)
                         whe = PlusClause(whe, "DDAT_TABRAD = 'TAXO'")
                         txt = ActionMakeDataTable(dbMain, tx, "DDAT_TAB_ID", repository, whe, "", 0, False, True)
+                        If txt <> "" Then
+                            MsgBox(txt, MsgBoxStyle.Exclamation, "ERREUR")
+                            Exit Select
+                        End If
                         Dim txs As New System.Text.StringBuilder
                         j = 0
                         etapeID = ""
@@ -458,10 +462,11 @@ Partial Public Class FrmTAXO
                     End If
                     ans = MsgBox("Attention: vous allez remplacer TOUS les pseudo-champs du taxon affiché par uniquement ceux du taxon sélectionné précédemment via COPIEPSCH (" + taxoPsch + "). Confirmez-vous l'opération ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "AVERTISSEMENT")
                     If ans = Windows.Forms.DialogResult.Yes Then
+                        eW = ActionNonQuery(dbMain, "DELETE FROM RNF_UDAT", "UDAT_TAXO_ID = " & currentID, True)
                         For k = 0 To tPsch.Rows.Count - 1
                             ' Each copied row first deletes the row with the same choice ID on the
                             ' displayed taxon. Pseudo-fields whose choice ID is absent from the
-                            ' copy are not touched.
+                            ' copy were already removed before the loop.
                             cX = Format(LnN(tPsch.Rows(k).Item("UDAT_CHOI_ID")))
                             eW = ActionNonQuery(dbMain, "DELETE FROM RNF_UDAT", "UDAT_TAXO_ID = " & currentID & " AND UDAT_CHOI_ID = " & cX, True)
                             ' The INSERT has no column list, so the values must follow the

@@ -155,6 +155,7 @@ Module TaxoHabiTests
         f.CboCateg.Text = "Oiseaux"
         ModLib.ActionNonQuery(ModStart.dbMain, "DELETE FROM OBVEVIO_UDAT", "UDAT_TAXO_ID IN (4001, 4117)", True)
         ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_UDAT (UDAT_TAXO_ID, UDAT_C_LIST_ID, UDAT_CHOI_ID, UDAT_NOM) VALUES (4001, 'TAXO', 100190, 'nicheur')", "", True)
+        ModLib.ActionNonQuery(ModStart.dbMain, "INSERT INTO OBVEVIO_UDAT (UDAT_TAXO_ID, UDAT_C_LIST_ID, UDAT_CHOI_ID, UDAT_NOM) VALUES (4117, 'TAXO', 100191, 'migrateur')", "", True)
         Try
             UserClick(f.CmdMovFirst)
             Check(f.currentID = 4001, "Erithacus rubecula shown")
@@ -164,6 +165,7 @@ Module TaxoHabiTests
             AnswerYesTo("AVERTISSEMENT")
             f.CboExtract.Text = "Coller sur le taxon affiché les pseudo-champs copiés (COLLEPSCH)"
             Check(ModLib.ActionScalar(ModStart.dbMain, "SELECT UDAT_NOM FROM OBVEVIO_UDAT", "UDAT_TAXO_ID = 4117 AND UDAT_CHOI_ID = 100190", True) = "nicheur", "the pseudo-field is pasted onto Turdus merula")
+            Check(ModLib.ActionScalar(ModStart.dbMain, "SELECT COUNT(*) FROM OBVEVIO_UDAT", "UDAT_TAXO_ID = 4117 AND UDAT_CHOI_ID = 100191", True) = "0", "its own other pseudo-field is replaced by the paste")
         Finally
             ModLib.ActionNonQuery(ModStart.dbMain, "DELETE FROM OBVEVIO_UDAT", "UDAT_TAXO_ID IN (4001, 4117)", True)
             f.Close()
