@@ -239,6 +239,7 @@ Partial Public Class FrmTAXO
                                     ' chargement des catégories de taxons
                                     slib = "CHOI_LIST_ID = 'TAXO' AND NOT (CHOI_ID = 251 OR CHOI_NOM LIKE 'Z%') AND (CHOI_CACH IS NULL OR CHOI_CACH NOT IN ('x' , 'i')) "
                                     xVal = ActionMakeDataTable(dbMain, myDt, "CHOI_NOM", "OBVEVIO_CHOI", slib, "CHOI_NOM", 0, False, True)
+                                    CboCategGni.Items.Clear()
                                     For l = 0 To myDt.Rows.Count - 1
                                         CboCategGni.Items.Add(myDt.Rows(l)("CHOI_NOM"))
                                     Next
