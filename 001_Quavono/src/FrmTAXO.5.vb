@@ -278,6 +278,7 @@ Partial Public Class FrmTAXO
             Else
                 'si le datanameset est vide, ce sera le cas si le subset de remplacement est vide
                 LblNo.Text = "0"
+                LblCount.Text = "0"
                 DboName.Text = ""
                 DatNameReposition(0)
 
@@ -468,7 +469,7 @@ Partial Public Class FrmTAXO
             CmdAddNew.Enabled = False
             ' Editing requires "E" in OK_Taxo and at least one loaded record. A base type of "D"
             ' turns both buttons off.
-            If InStr(OK_Taxo, "E") = 0 Or nrecords = 0 Then CmdEdit.Enabled = False
+            If InStr(OK_Taxo, "E") = 0 Or nrecords = 0 Or (UCase(gOKTaxoExtend) = "TRUE" And Not synonymID = 0) Then CmdEdit.Enabled = False
 
             'apparait après décision refusée par TTMP next
             If baseType = "D" Then
