@@ -152,11 +152,13 @@ Partial Public Class FrmTAXO
                                     ' current one, that taxon's name is appended as "(via …)".
                                     If v6 <> iTaxo.ToString Then
                                         Dim idy As Integer
-                                        ' v6 has to be present in lAllTaxoId. A negative index
-                                        ' throws, and the Catch below then ends the whole fill.
+                                        ' When v6 is not present in lAllTaxoId, no via name is
+                                        ' appended.
                                         idy = lAllTaxoId.BinarySearch(CInt(Val(v6)))
-                                        v7 = lAllTaxoLatin(idy)
-                                        sVia = " (via " & SmartTruncate(v7, 24) & ")"
+                                        If idy > -1 Then
+                                            v7 = lAllTaxoLatin(idy)
+                                            sVia = " (via " & SmartTruncate(v7, 24) & ")"
+                                        End If
                                     End If
                                     '
                                     v1 = v2 & " " & v3 & " : " & SmartTruncate(v1, 124) & sVia
@@ -227,6 +229,8 @@ Partial Public Class FrmTAXO
             blockedEvent = False
             MouseBack()
         Catch ex As Exception
+            blockedEvent = False
+            MouseBack()
             exMsg = ErrExplain("FrmTAXO CmdBack", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg += vbCrLf + "DETAILS - " + ex.StackTrace
             MsgBox("Erreur dans CmdBack : " + exMsg, MsgBoxStyle.Exclamation, "ERREUR")
