@@ -15,6 +15,7 @@ Partial Public Class FrmTAXO
             Dim immage As Integer
             With Treev
                 .SuspendUpdate()
+                Try
                 .Nodes.Clear()
                 ' If the ID is missing, BinarySearch returns a negative number and the next lookup
                 ' throws. That is caught below and shown as a message box.
@@ -52,8 +53,10 @@ Partial Public Class FrmTAXO
                     TreeObjX.Nodes.Add(dummyN)
                     TreeObjX.Expand()
                 End If
+                Finally
                 .ResumeUpdate()
                 .UpdateLayout()
+                End Try
                 .Show()
             End With
         Catch ex As Exception
@@ -297,7 +300,7 @@ Partial Public Class FrmTAXO
         iMarking = iMarked
         iUnMarking = 0
         Marq(currentID)
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
     End Sub
     Private Sub CmdDeleteMarq_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) _
     Handles CmdDeleteMarq.Click
@@ -312,7 +315,7 @@ Partial Public Class FrmTAXO
         iMarking = iMarked
         iUnMarking = 0
         Marq(currentID)
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
     End Sub
     Private Sub CmdTreeMarq_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) _
     Handles CmdTreeMarq.Click
@@ -342,7 +345,7 @@ Partial Public Class FrmTAXO
             End If
             MDIMsg("Marquages '" & tx1 & "' effectués" & tx2, "")
         End If
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
         blockedEvent = False
         MouseBack()
     End Sub
@@ -515,6 +518,7 @@ Partial Public Class FrmTAXO
                     Dim cbo As ComboBox = DirectCast(D, ComboBox)
                     cbo.DropDownStyle = ComboBoxStyle.DropDown
                     AddHandler cbo.TextUpdate, AddressOf ComboTextBefore
+                    AddHandler cbo.Enter, AddressOf ComboEnterBefore
                     AddHandler cbo.SelectedIndexChanged, AddressOf ComboMultiClick
                 End If
             End If
@@ -523,6 +527,10 @@ Partial Public Class FrmTAXO
     Sub ComboTextBefore(ByVal sender As Object, ByVal e As EventArgs)
         Dim myComboBox As ComboBox = DirectCast(sender, ComboBox)
         textBefore = myComboBox.Text
+    End Sub
+    Private Sub ComboEnterBefore(ByVal sender As Object, ByVal e As EventArgs)
+        Dim myComboBox As ComboBox = DirectCast(sender, ComboBox)
+        textBefore = If(myComboBox.Text = "", "_", myComboBox.Text)
     End Sub
     ''' <summary>
     ''' textBefore collects picks as "_A_B_". Starting from "_", picking A then B gives "_A_B_", and
