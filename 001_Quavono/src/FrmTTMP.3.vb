@@ -127,9 +127,11 @@ Partial Public Class FrmTTMP
                         v = SnN(tLD2.Rows(i)("CHOI_ABBR"))      'CHOI_ABBR
                         x = tLD2.Rows(i)("CHOI_NOM")            'CHOI_NOM
                         x = htLIST(SnN(tLD2.Rows(i)("CHOI_LIST_ID"))) & " - " & x
-                        wLDTSeq = wLDTSeq & by & v
-                        by = ","
-                        htColInfo.Add(v, x)
+                        If Not IsAmong(v, wLDTSeq) Then
+                            wLDTSeq = wLDTSeq & by & v
+                            by = ","
+                            htColInfo.Add(v, x)
+                        End If
                     Next
                 End If
             End If
@@ -152,6 +154,7 @@ Partial Public Class FrmTTMP
                         v = SnN(tLD2.Rows(i)("CHOI_ABBR"))      'CHOI_ABBR
                         x = tLD2.Rows(i)("CHOI_NOM")            'CHOI_NOM
                         y = htLIST(SnN(tLD2.Rows(i)("CHOI_LIST_ID")))
+                        If IsAmong("PROP-" & v, wLDTSeq) Or IsAmong("OBSV-" & v, wLDTSeq) Then Continue For
                         If tabRad = "RELV" Then
                             ' The four-letter prefix followed by "-" is what later code tests with
                             ' Mid(dx, 5, 1) = "-". PROP, OBSV and DETM must stay exactly four
@@ -674,8 +677,10 @@ Partial Public Class FrmTTMP
                                 End If
                             Next
                         End If
-                        nPages = nPages + 1
-                        vIDEndPage(nPages) = LnN(kv.Rows(kv.Rows.Count - 1).Item(0)).ToString
+                        If nPages = 0 Or kv.Rows.Count Mod nperpage <> 0 Then
+                            nPages = nPages + 1
+                            vIDEndPage(nPages) = LnN(kv.Rows(kv.Rows.Count - 1).Item(0)).ToString
+                        End If
 
                         ' Pages are ID ranges, so the query must be ordered by ID for each page to
                         ' hold a contiguous block.
@@ -836,7 +841,7 @@ Partial Public Class FrmTTMP
 
             cro = 0
             crow = 0
-            If tabRad = "OBSE" Then
+            If tabRad = "OBSE" And dv3.Count > 0 Then
                 ' Lowest and highest ID of this page. With dv3 sorted by ID, these bound the OBSE
                 ' data queries in the coded-list pass.
                 cro = dv3(0)("ID")
@@ -985,7 +990,7 @@ Partial Public Class FrmTTMP
                                     If v <> "" Then
                                         ' Cuts the name at the last "(".
                                         pos = InStrRev(v, "(")
-                                        dv(a)("SITE_COMMUNE_SEULE") = Trim(Mid(v, 1, pos - 1))
+                                        If pos > 0 Then dv(a)("SITE_COMMUNE_SEULE") = Trim(Mid(v, 1, pos - 1))
                                     End If
                                 Next
 
@@ -1138,28 +1143,31 @@ Partial Public Class FrmTTMP
                                     If File.Exists(appUserFolder & "temp$pairs_out.txt") Then Exit For
                                 Next
                                 srd = New StreamReader(appUserFolder & "temp$pairs_out.txt", Encoding.GetEncoding("iso-8859-1"))
-                                For a = 0 To dv.Count - 1
-                                    vLat = Val(SnN(dv(a)("OGLL_LAT")))
-                                    vLon = Val(SnN(dv(a)("OGLL_LON")))
-                                    x = ""
-                                    ' Rows outside ±900 were not written to the input file. The
-                                    ' same test here skips them, so each line read belongs to the
-                                    ' right row. Both loops must keep the same filter and the same
-                                    ' row order.
-                                    If Math.Abs(vLat) < 900 And Math.Abs(vLon) < 900 Then
-                                        v = srd.ReadLine()
-                                        pa = Split(v, " ")
-                                        If dx = "OGL93F_X" Then
-                                            ' Rounds half away from zero to whole units of the
-                                            ' target system.
-                                            x = Format(Math.Round(Val(pa(0)), 0, MidpointRounding.AwayFromZero), "")
-                                        Else
-                                            x = Format(Math.Round(Val(pa(1)), 0, MidpointRounding.AwayFromZero), "")
+                                Try
+                                    For a = 0 To dv.Count - 1
+                                        vLat = Val(SnN(dv(a)("OGLL_LAT")))
+                                        vLon = Val(SnN(dv(a)("OGLL_LON")))
+                                        x = ""
+                                        ' Rows outside ±900 were not written to the input file. The
+                                        ' same test here skips them, so each line read belongs to the
+                                        ' right row. Both loops must keep the same filter and the same
+                                        ' row order.
+                                        If Math.Abs(vLat) < 900 And Math.Abs(vLon) < 900 Then
+                                            v = srd.ReadLine()
+                                            pa = Split(v, " ")
+                                            If dx = "OGL93F_X" Then
+                                                ' Rounds half away from zero to whole units of the
+                                                ' target system.
+                                                x = Format(Math.Round(Val(pa(0)), 0, MidpointRounding.AwayFromZero), "")
+                                            Else
+                                                x = Format(Math.Round(Val(pa(1)), 0, MidpointRounding.AwayFromZero), "")
+                                            End If
                                         End If
-                                    End If
-                                    dv(a)(dx) = x
-                                Next
-                                srd.Close()
+                                        dv(a)(dx) = x
+                                    Next
+                                Finally
+                                    srd.Close()
+                                End Try
 
                             Case "OBSE_MGRS1", "OBSE_MGRS2"
                                 swr = New StreamWriter(appUserFolder & "temp$649227.txt", False, Encoding.GetEncoding("iso-8859-1"))
@@ -1682,6 +1690,7 @@ Partial Public Class FrmTTMP
                                 For c = 0 To dv3.Count - 1
                                     tb = SnN(dv3(c)(dx))
                                     If tb <> "" Then
+                                        x = tb
                                         For j = 0 To td.Length - 1
                                             pos = InStr(td(j), "|")
                                             If pos = 0 Then
@@ -1694,12 +1703,13 @@ Partial Public Class FrmTTMP
                                                 Exit For
                                             End If
                                         Next
+                                        If j = td.Length Then tc = tb
                                         If IsAmong(dx, wTTMPSeq) Then dv3(c)(dx) = x
                                         If IsAmong(dx & "/C", wTTMPSeq) Then dv3(c)(dx & "/C") = tc
                                         If td(0) Like "*|*|*" Then
                                             If IsAmong(dx & "/G", wTTMPSeq) Then
                                                 tn = Split(x, "|")
-                                                dv3(c)(dx & "/G") = tn(2)
+                                                If tn.Length > 2 Then dv3(c)(dx & "/G") = tn(2)
                                             End If
                                         End If
                                     End If
@@ -1951,9 +1961,12 @@ Partial Public Class FrmTTMP
             Next
 
             Array.Sort(ycol)
+            For a = LstAllF.Rows.Count - 1 To ycol.Length Step -1
+                LstAllF.Rows.RemoveAt(a)
+            Next
             For a = 0 To ycol.Length - 1 'ALL
-                ' Rows are only added, so LstAllF keeps its size across rebuilds once large
-                ' enough.
+                ' Rows are added as needed and surplus rows are removed above, so LstAllF
+                ' matches ycol.
                 If LstAllF.Rows.Count < ycol.Length Then LstAllF.Rows.Add()
                 v = ycol(a)
                 If v Like "ΔEE *" Then v = Mid(v, 6, Len(v) - 5)
