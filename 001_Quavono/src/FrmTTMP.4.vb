@@ -54,6 +54,7 @@ Partial Public Class FrmTTMP
         LblHelp2.Visible = True
         LblLinCol.Visible = True
         DgvTTMP.Visible = True
+        If nperpage > 0 Then CboPages.Visible = True
     End Sub
     Private Function ColForDEEFillCol(ByVal sVar As String) As String
         Dim w As String = ""
