@@ -14,6 +14,8 @@ Partial Public Class FrmTTMP
 
     ' MY variables
 
+    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
+
 
     ''' <summary>
     ''' Saves the current query context, column layout and the user's bookmarked IDs to a text file
@@ -142,7 +144,7 @@ Partial Public Class FrmTTMP
                     ' cancelling the prompt still produces a file with an empty comment line.
                     ' ISO-8859-1 keeps accented characters as single bytes, and whatever reads the
                     ' file back must use the same encoding.
-                    Dim myStream As StreamWriter = New StreamWriter(.FileName, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
+                    Using myStream As StreamWriter = New StreamWriter(.FileName, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
                     mComs = InputBox("Description ou commentaire facultatif")
                     With myStream
                         ' The lines are read back by position: the "SQL2" marker comes first, and
@@ -161,6 +163,7 @@ Partial Public Class FrmTTMP
                         .WriteLine(wID)                        'Liste des identifiants 'bookmarqués'
                         .Close()
                     End With
+                    End Using
                 End If
             End With
         Catch ex As Exception
@@ -194,6 +197,7 @@ Partial Public Class FrmTTMP
                 blockedEvent = False
 
             Catch ex As Exception
+                blockedEvent = False
                 exMsg = ErrExplain("FrmTTMP Tmu1", ex.Message, ex.StackTrace, "")
                 MsgBox("Erreur dans Tmu1 : " & ex.Message, MsgBoxStyle.Exclamation, "ERREUR")
             End Try
@@ -214,6 +218,7 @@ Partial Public Class FrmTTMP
         Else
             ' Only the cells currently selected are copied, and then the clipboard text is read
             ' back and rewritten.
+            If DgvTTMP.GetClipboardContent Is Nothing Then Exit Sub
             Clipboard.SetDataObject(DgvTTMP.GetClipboardContent)
 
             Dim mstr As String
@@ -278,7 +283,7 @@ Partial Public Class FrmTTMP
             dRow = mDgv.SelectedRows(0) 'Toujours la première ligne puisque pas de multiselect
             If dRow Is Nothing = False Then
                 'Positionnement de l'index de travail
-                mIndex = dRow.Index
+                mIndex = -1
 
                 'Mémorisation de l'ordre de tri
                 Select Case tabRad
@@ -436,6 +441,7 @@ Partial Public Class FrmTTMP
 
                     Case "COBS"
                         If fCOBS Is Nothing = False Then
+                            mIndex = dRow.Index
                             ' With wTTMPSort empty no lookup is made and mIndex keeps the grid row
                             ' index.
                             If wTTMPSort <> "" Then
@@ -590,11 +596,18 @@ Partial Public Class FrmTTMP
                 ' créer une bitmap contenant le texte de la ligne
                 TxtAllF.DrawToBitmap(obitmap, New Rectangle(200, 0, 500, 20))
                 ' This cursor is what GiveFeedback shows for the rest of the drag.
-                bitmapCursor = New Cursor(obitmap.GetHicon)
+                Dim hIcon As IntPtr = obitmap.GetHicon
+                bitmapCursor = New Cursor(hIcon)
 
                 ' DoDragDrop returns only when the drop ends or is cancelled, and the data carried
                 ' is the row object itself, offered as Move only.
                 LstAllF.DoDragDrop(LstAllF.Rows(fromIndex), DragDropEffects.Move)
+                bitmapCursor.Dispose()
+                Try
+                    DestroyIcon(hIcon)
+                Catch ' user32 absent (Mono)
+                End Try
+                dragRect = Rectangle.Empty
             End If
         End If
     End Sub
@@ -647,9 +660,16 @@ Partial Public Class FrmTTMP
 
                 ' créer une bitmap contenant le texte de la ligne
                 TxtAllF.DrawToBitmap(obitmap, New Rectangle(200, 0, 500, 20))
-                bitmapCursor = New Cursor(obitmap.GetHicon)
+                Dim hIcon As IntPtr = obitmap.GetHicon
+                bitmapCursor = New Cursor(hIcon)
 
                 LstMyF.DoDragDrop(LstMyF.Rows(fromIndex), DragDropEffects.Move)
+                bitmapCursor.Dispose()
+                Try
+                    DestroyIcon(hIcon)
+                Catch ' user32 absent (Mono)
+                End Try
+                dragRect = Rectangle.Empty
             End If
         End If
     End Sub
