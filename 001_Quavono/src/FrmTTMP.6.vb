@@ -302,7 +302,7 @@ Partial Public Class FrmTTMP
         v2 = ""
         For i = 0 To tttmp2.Columns.Count - 1
             x = tttmp2.Columns(i).ColumnName
-            If x <> "OBSE_DATE" And x <> "HABI_CATEG_CHOI" And x <> "HABI_CODE" Then
+            If x <> "OBSE_DATE" And x <> "HABI_CATEG_CHOI_ID" And x <> "HABI_CODE" Then
                 ' Display columns are renamed to the OBSE ID columns they stand for.
                 If x = "TAXO_LATIN_C" Then x = "OBSE_TAXO_ID"
                 If x = "RELV_NOM" Then x = "OBSE_RELV_ID"
@@ -415,10 +415,8 @@ L1:
         End If
         wTxt = UCase(TxtSearch.Text)
 
-        If rowIndex0 + 1 > LstAllF.RowCount - 1 Then
+        If rowIndex0 < 0 Or rowIndex0 > LstAllF.RowCount - 1 Then
             rowIndex0 = 0
-        Else
-            rowIndex0 = rowIndex0 + 1
         End If
 
         tt = False
@@ -452,7 +450,9 @@ L1:
             Dim MyText As String = fMDI.ProPCent.Value & "%"
             ' The text is centred as half the width minus half the text width: a 200-pixel bar and
             ' 30-pixel text start at 85.
-            g.DrawString(MyText, New Font(Me.Font.Name, 10, FontStyle.Regular), New SolidBrush(Color.White), New PointF(If(Location = ProgressBarTextLocation.Left, 5, fMDI.ProPCent.Width / 2 - (g.MeasureString(fMDI.ProPCent.Value, New Font(Me.Font.Name, 10, FontStyle.Regular)).Width / 2.0)), fMDI.ProPCent.Height / 2 - (g.MeasureString(fMDI.ProPCent.Value, New Font(Me.Font.Name, 10, FontStyle.Regular)).Height / 2.0))) ' Determine the location of the start of the text string to draw. This will center the text string.
+            Using f As New Font(Me.Font.Name, 10, FontStyle.Regular), b As New SolidBrush(Color.White)
+                g.DrawString(MyText, f, b, New PointF(If(Location = ProgressBarTextLocation.Left, 5, fMDI.ProPCent.Width / 2 - (g.MeasureString(fMDI.ProPCent.Value, f).Width / 2.0)), fMDI.ProPCent.Height / 2 - (g.MeasureString(fMDI.ProPCent.Value, f).Height / 2.0))) ' Determine the location of the start of the text string to draw. This will center the text string.
+            End Using
         End Using
     End Sub
 
