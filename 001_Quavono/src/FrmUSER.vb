@@ -74,8 +74,7 @@ Public Class FrmUSER
         If quitIsAllowed = False Then
             MessageBox.Show("Le module ne peut pas être fermé à ce stade!", "AVERTISSEMENT", MessageBoxButtons.OK)
             e.Cancel = True
-        End If
-        If flag = "EDIT" Or flag = "ADDNEW" Then
+        ElseIf flag = "EDIT" Or flag = "ADDNEW" Then
             sMess = "Attention: fermer ce module maintenant va vous faire perdre la saisie effectuée depuis que vous êtes passé en mode création/modification. Voulez-vous réellement renoncer à votre saisie?"
             intRetour = MessageBox.Show(sMess, "AVERTISSEMENT", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2)
             If intRetour = vbYes Then
@@ -436,6 +435,7 @@ Public Class FrmUSER
                                 Exit Sub
                             End If
                             MsgBox("Les changements apportés ne deviendront effectifs qu'après le redémarrage de Zentadex...", MsgBoxStyle.Exclamation, "AVERTISSEMENT")
+                            currentID = Trim(TxiID.Text)
                             DBHasChanged()
                             Call Initialize()
                     End Select
@@ -446,6 +446,8 @@ Public Class FrmUSER
         Catch ex As Exception
             exMsg = ErrExplain("FrmUSER CmdNext", ex.Message, ex.StackTrace, "")
             MsgBox("Erreur dans CmdNext : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
+            blockedEvent = False
+            Call MouseBack()
         End Try
     End Sub
 
