@@ -255,11 +255,11 @@ Partial Module ModLib
 
         Select Case dbSys
             Case "JETMDB"
-                ' Len is taken on the expression text, not on the column value. For "OBSE_LAT"
-                ' this emits mid(OBSE_LAT,3,6).
-                sRes = "val(mid(" & sLatLonXX & ",3," & Len(sLatLonXX) - 2 & "))"
+                ' The value is read from its third character to its end. For "OBSE_LAT"
+                ' this emits mid(OBSE_LAT,3).
+                sRes = "val(mid(" & sLatLonXX & ",3))"
             Case "PGSQLLOC", "PGSQLLOCTAXO", "PGSQLWEB", "PGSQLWEBTAXO"
-                sRes = "cast(substring(" & sLatLonXX & " from " & 3 & " for " & Len(sLatLonXX) - 2 & ") AS DOUBLE PRECISION)"
+                sRes = "cast(substring(" & sLatLonXX & " from " & 3 & ") AS DOUBLE PRECISION)"
             Case "MYSQLWEB"
                 sRes = "$$$ERREUR$$$"
 
@@ -321,7 +321,7 @@ Partial Module ModLib
 
         ' The key is cut to 192 characters, so two rows that differ only after that point produce
         ' the same key.
-        Select Case dbMain
+        Select Case dbSys
             Case "JETMDB"
                 ' Mid(OBSE_LAT, 3, 10) and Mid(OBSE_LON, 3, 10) skip the first two characters of
                 ' each coordinate before comparing it.
