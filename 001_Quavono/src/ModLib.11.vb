@@ -169,7 +169,7 @@ Partial Module ModLib
         IsSuffix = False
         myText = Trim(sVar)
         If myText = "" Then Exit Function
-        myPos = InStr(myText, sCode)
+        myPos = InStrRev(myText, sCode)
         If myPos = Len(myText) - Len(sCode) + 1 Then IsSuffix = True
     End Function
 
@@ -359,6 +359,8 @@ Partial Module ModLib
             exMsg = ErrExplain("ModLib Shell_Execute", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg += vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans Shell_Execute : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
+        Finally
+            myProcess.Dispose()
         End Try
 
     End Sub
