@@ -131,7 +131,7 @@ Partial Module ModLib
             If nBoxes > 0 Then
 
                 If tForm = "TAXO" Then
-                    msgWhereList = ActionMakeDataTable(dbMarq, aTable, "M_TAB", "SYS_MARQ ",
+                    ActionMakeDataTable(dbMarq, aTable, "M_TAB", "SYS_MARQ ",
                                                        "M_USR = '" & safeUserID & "' ", "", 0, False, True)
                     ' Rows(0) is read only inside nBoxes > 0. Its M_TAB decides the taxon join
                     ' column further down.
@@ -450,6 +450,7 @@ Partial Module ModLib
         If Not quitIsAllowed Then
             MessageBox.Show("Le module ne peut pas être fermé à ce stade!", "AVERTISSEMENT", MessageBoxButtons.OK)
             ModuleCloseCancelled = True
+            Exit Function
         End If
         If theFlag = "EDIT" Or theFlag = "ADDNEW" Then
             ' Non est le bouton par défaut : Entrée garde la saisie
