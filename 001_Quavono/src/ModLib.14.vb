@@ -268,7 +268,13 @@ Partial Module ModLib
                                 sCritere = "Libellé du site"
                             End If
                         End If
-                        If nKindOfProcess = "CHOI" Then sSQL = ChoiName(CInt(Val(sSQL))) 'Recuperer le libellé du choix à partir du n° de choix
+                        If nKindOfProcess = "CHOI" And srefer = sTablField Then 'Recuperer le libellé du choix à partir du n° de choix
+                            If Mid(sSQL, 1, 2) = "<>" Then
+                                sSQL = "<>" + ChoiName(CInt(Val(Mid(sSQL, 3))))
+                            Else
+                                sSQL = ChoiName(CInt(Val(sSQL)))
+                            End If
+                        End If
                         CriterList = CriterList + "<br>" + sCritere + " == " + sSQL
                     End If
                 End If
