@@ -500,7 +500,7 @@ NoMore:
                         If Trim(sStart) <> "" And InStr(sStart, "#E") = 0 Then sDatStored2 = StoredDateString(sStart, sFormat)
                     End If
                     ' A single date stores the same value as both bounds.
-                    If sStart = "NONE" Then
+                    If sStart = "NONE" And InStr(sOutPut, "#E") = 0 Then
                         sDatStored1 = StoredDateString(sOutPut, sFormat)
                         sDatStored2 = sDatStored1
                     End If
