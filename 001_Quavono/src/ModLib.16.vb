@@ -450,6 +450,8 @@ Partial Module ModLib
         Dim aGraphics As Graphics
         aGraphics = Graphics.FromImage(new_Bm)
         aGraphics.DrawImage(old_Bm, 0, 0, new_Bm.Width, new_Bm.Height)
+        aGraphics.Dispose()
+        old_Bm.Dispose()
         theImage = new_Bm
     End Sub
 
@@ -606,7 +608,7 @@ Partial Module ModLib
             If .Left > SnX(200) Then ' this is not a Text field, label or combo
                 theHeight = 0
             End If
-            If theName Like "Tx*" And Not theName = "TxiComment" And theHeight < SnX(24) Then
+            If theName Like "Tx*" And Not theName = "TxiComment" And .Height < SnX(24) Then
                 .Height = SnX(20)
             End If
             If theLeftInit = -1 Then    '   Try to get it from tag since -1 means zeroize
