@@ -72,7 +72,9 @@ Partial Module ModLib
                 ctlArr = Split(box, ",")
                 For ic = 0 To ctlArr.Length - 1
                     s = Trim(ctlArr(ic))
+                    ctl = theFra0.Controls.Item(s)
                     theFra0.Controls.RemoveByKey(s)
+                    If ctl IsNot Nothing Then ctl.Dispose()
                 Next
             End If
 
@@ -247,7 +249,7 @@ Partial Module ModLib
             If catSens = "" Then BackToDefaultCanvas(formRad, defaulString, True) : GoTo Fou1
 
 
-            If Mid(catSens, Len(catSens) - 1, 2) = "<br>" Then catSens = Mid(catSens, 1, Len(catSens) - 2)
+            If catSens.EndsWith("<br>") Then catSens = Mid(catSens, 1, Len(catSens) - 4)
 
 
             pageNo = 0
@@ -601,13 +603,13 @@ fouKipa:
                 ' When exactly one of the pair is visible (True converts to 1), the second moves
                 ' to the first's Left. Both widths then span from there to the second's right edge
                 ' (its Left plus its tag 5 width). For example, Lefts 100 and 250 with tag 5 = 80
-                ' give width scaled(230). Otherwise both go back to their tag 5 widths. In this
+                ' give width 150 + scaled(80). Otherwise both go back to their tag 5 widths. In this
                 ' single-line If, every statement between Then and Else is conditional.
-                If Convert.ToInt32(cEau.Visible) + Convert.ToInt32(cEauDir.Visible) = 1 Then incr = cEau.Left : pos = cEauDir.Left - incr + TagGet(cEauDir, 5) : cEauDir.Left = incr : cEau.Width = scaled(pos) : cEauDir.Width = scaled(pos) Else cEau.Width = scaled(TagGet(cEau, 5)) : cEauDir.Width = scaled(TagGet(cEauDir, 5))
-                If Convert.ToInt32(cVen.Visible) + Convert.ToInt32(cVenDir.Visible) = 1 Then incr = cVen.Left : pos = cVenDir.Left - incr + TagGet(cVenDir, 5) : cVenDir.Left = incr : cVen.Width = scaled(pos) : cVenDir.Width = scaled(pos) Else cVen.Width = scaled(TagGet(cVen, 5)) : cVenDir.Width = scaled(TagGet(cVenDir, 5))
-                If Convert.ToInt32(cConta.Visible) + Convert.ToInt32(cConta2.Visible) = 1 Then incr = cConta.Left : pos = cConta2.Left - incr + TagGet(cConta2, 5) : cConta2.Left = incr : cConta.Width = scaled(pos) : cConta2.Width = scaled(pos) Else cConta.Width = scaled(TagGet(cConta, 5)) : cConta2.Width = scaled(TagGet(cConta2, 5))
+                If Convert.ToInt32(cEau.Visible) + Convert.ToInt32(cEauDir.Visible) = 1 Then incr = cEau.Left : pos = cEauDir.Left - incr + scaled(TagGet(cEauDir, 5)) : cEauDir.Left = incr : cEau.Width = pos : cEauDir.Width = pos Else cEau.Width = scaled(TagGet(cEau, 5)) : cEauDir.Width = scaled(TagGet(cEauDir, 5))
+                If Convert.ToInt32(cVen.Visible) + Convert.ToInt32(cVenDir.Visible) = 1 Then incr = cVen.Left : pos = cVenDir.Left - incr + scaled(TagGet(cVenDir, 5)) : cVenDir.Left = incr : cVen.Width = pos : cVenDir.Width = pos Else cVen.Width = scaled(TagGet(cVen, 5)) : cVenDir.Width = scaled(TagGet(cVenDir, 5))
+                If Convert.ToInt32(cConta.Visible) + Convert.ToInt32(cConta2.Visible) = 1 Then incr = cConta.Left : pos = cConta2.Left - incr + scaled(TagGet(cConta2, 5)) : cConta2.Left = incr : cConta.Width = pos : cConta2.Width = pos Else cConta.Width = scaled(TagGet(cConta, 5)) : cConta2.Width = scaled(TagGet(cConta2, 5))
 
-                If Convert.ToInt32(cDerO.Visible) + Convert.ToInt32(cDerI.Visible) = 1 Then incr = cDerO.Left : pos = cDerI.Left - incr + TagGet(cDerI, 5) : cDerI.Left = incr : cDerO.Width = scaled(pos) : cDerI.Width = scaled(pos) Else cDerO.Width = scaled(TagGet(cDerO, 5)) : cDerI.Width = scaled(TagGet(cDerI, 5))
+                If Convert.ToInt32(cDerO.Visible) + Convert.ToInt32(cDerI.Visible) = 1 Then incr = cDerO.Left : pos = cDerI.Left - incr + scaled(TagGet(cDerI, 5)) : cDerI.Left = incr : cDerO.Width = pos : cDerI.Width = pos Else cDerO.Width = scaled(TagGet(cDerO, 5)) : cDerI.Width = scaled(TagGet(cDerI, 5))
 
 
             End If
