@@ -20,10 +20,10 @@ Partial Module ModLib
         Dim cat As New ADOX.Catalog
         Dim cn As New ADODB.Connection
         cn.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & dbPath & ";Jet OLEDB:Engine Type=5;")
+        Try
         cat.ActiveConnection = cn
         ' Each flag is reset before its check, so it stays False when the column is not
-        ' auto-incrementing. There is no Try here, so a missing table or column throws to the
-        ' caller.
+        ' auto-incrementing. A missing table or column throws to the caller.
         gOBSEAutoIncrement = False
         If CBool(cat.Tables("RNF_OBSE").Columns("OBSE_ID").Properties("Autoincrement").Value) Then gOBSEAutoIncrement = True
         gRELVAutoIncrement = False
@@ -34,7 +34,9 @@ Partial Module ModLib
         If CBool(cat.Tables("RNF_SRCE").Columns("SRCE_ID").Properties("Autoincrement").Value) Then gSRCEAutoIncrement = True
         gCHOIAutoIncrement = False
         If CBool(cat.Tables("RNF_CHOI").Columns("CHOI_ID").Properties("Autoincrement").Value) Then gCHOIAutoIncrement = True
-        cn.Close() : cn = Nothing
+        Finally
+            cn.Close() : cn = Nothing
+        End Try
         cat = Nothing
     End Sub
 
@@ -110,13 +112,14 @@ Partial Module ModLib
                     MessageBox.Show("Erreur dans ModifyDatabase : " & sMode)
             End Select
 
-            cn.Close()
-            cat.ActiveConnection = Nothing
 
         Catch ex As Exception
             exMsg = ErrExplain("ModLib MDBRename", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans MDBRename : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
+        Finally
+            cn.Close()
+            cat.ActiveConnection = Nothing
         End Try
     End Sub
 
