@@ -24,7 +24,7 @@ Partial Module ModLib
         Dim iColor As Integer = CInt(Val(sVar))
         ' Red comes from a floating-point division floored by Int. Inputs above 16777215 give red
         ' over 255, which FromArgb rejects with an exception.
-        iBleu = Int(iColor Mod 256) : iVert = Int(iColor Mod (256 * 256) / 256) : iRouge = Int(iColor / (256 * 256))
+        iBleu = Int(iColor Mod 256) : iVert = Int((iColor Mod (256 * 256)) / 256) : iRouge = Int(iColor / (256 * 256))
         ColorMifToNetInt = Color.FromArgb(iRouge, iVert, iBleu).ToArgb
     End Function
 
