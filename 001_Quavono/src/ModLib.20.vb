@@ -198,7 +198,7 @@ Partial Module ModLib
 
                     sLATLON &= sAND & sPOL_OBSE_ID
                     sAND = ","
-                    If j = 0 Then
+                    If j = 0 Or (sTemp = "" And j < objView.Count - 1) Then
                         sTemp = sPOL_OBSE_ID
                     Else
                         ' A part is closed when the point carries a name, is the last point, or
@@ -493,7 +493,7 @@ Partial Module ModLib
             ' mode, for example "ZZZLEPIDO".
             sModes = New String() {"LEPIDO", "LIMIC", "STOC", "ROZO"}
             Dim nMode As Integer
-            For nMode = 0 To 2
+            For nMode = 0 To UBound(sModes)
                 sBaseName = sModes(nMode)
                 sSQL_SELECT = "0"
                 ' If no FORMUL choice exists, the count stays "0" and the delete branch runs.
@@ -747,6 +747,7 @@ Partial Module ModLib
         Catch ex As Exception
             ' Any exception stops the migration at that step. The copy and the partially filled v2
             ' file stay on disk, and the original base is unchanged.
+            ModStart.odbk.Close()
             ModStart.exMsg = ErrExplain("ModLib MDBMigrate", ex.Message, ex.StackTrace, "")
             If ModStart.gDebugmode Then ModStart.exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans MDBMigrate : " & ModStart.exMsg, MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "ERREUR")

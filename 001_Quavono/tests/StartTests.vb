@@ -78,7 +78,10 @@ Module StartTests
                          "ALTER TABLE OBVEVIO_SDAT ADD COLUMN SDAT_POL_DUM TEXT(255)", "ALTER TABLE OBVEVIO_SDAT ADD COLUMN SDAT_POL_CAR TEXT(255)",
                          "INSERT INTO OBVEVIO_SDAT (SDAT_SITE_ID, SDAT_CHOI_ID, SDAT_POL_SEQ, SDAT_POL_LAT, SDAT_POL_LON) VALUES (1001, 1, 1, 'XD43.61', 'XD3.87')",
                          "INSERT INTO OBVEVIO_SDAT (SDAT_SITE_ID, SDAT_CHOI_ID, SDAT_POL_SEQ, SDAT_POL_LAT, SDAT_POL_LON) VALUES (1001, 2, 2, 'XD43.62', 'XD3.88')",
-                         "INSERT INTO OBVEVIO_SDAT (SDAT_SITE_ID, SDAT_CHOI_ID, SDAT_POL_SEQ, SDAT_POL_LAT, SDAT_POL_LON) VALUES (1001, 3, 3, 'XD43.61', 'XD3.87')"}
+                         "INSERT INTO OBVEVIO_SDAT (SDAT_SITE_ID, SDAT_CHOI_ID, SDAT_POL_SEQ, SDAT_POL_LAT, SDAT_POL_LON) VALUES (1001, 3, 3, 'XD43.61', 'XD3.87')",
+                         "INSERT INTO OBVEVIO_SDAT (SDAT_SITE_ID, SDAT_CHOI_ID, SDAT_POL_SEQ, SDAT_POL_LAT, SDAT_POL_LON) VALUES (1001, 4, 4, 'XD43.63', 'XD3.89')",
+                         "INSERT INTO OBVEVIO_SDAT (SDAT_SITE_ID, SDAT_CHOI_ID, SDAT_POL_SEQ, SDAT_POL_LAT, SDAT_POL_LON) VALUES (1001, 5, 5, 'XD43.64', 'XD3.9')",
+                         "INSERT INTO OBVEVIO_SDAT (SDAT_SITE_ID, SDAT_CHOI_ID, SDAT_POL_SEQ, SDAT_POL_LAT, SDAT_POL_LON) VALUES (1001, 6, 6, 'XD43.63', 'XD3.89')"}
             Check(ModLib.ActionNonQuery("JETMDB", statement, "", True) = "", statement)
         Next
         ModLib.ActionNonQueryP("JETMDB", "INSERT INTO OBVEVIO_USER (USER_ID, USER_SRCE_ID, USER_PASS, USER_AUTH_OBSE) VALUES ('marie', 1001, ?, 'EAV')", ModLib.Cypher("password", "secret"))
@@ -92,7 +95,8 @@ Module StartTests
             Check(ModLib.ActionScalar("JETMDB", "SELECT COUNT(*) FROM OBVEVIO_" & t.Split(" "c)(0), "", True) = t.Split(" "c)(1), "all rows of " & t)
         Next
         Check(ModLib.ActionScalar("JETMDB", "SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_UUID = 'uuid-' & OBSE_ID AND OBSE_ZP_ID = 7", True) = "5", "v1 observation fields moved to their v2 columns")
-        Check(ModLib.ActionScalar("JETMDB", "SELECT SITE_POLY FROM OBVEVIO_SITE", "SITE_ID = 1001", True) Like "LATLON§O,*", "site outline rebuilt from its v1 points")
+        Dim outline = ModLib.ActionScalar("JETMDB", "SELECT SITE_POLY FROM OBVEVIO_SITE", "SITE_ID = 1001", True)
+        Check(outline Like "LATLON§O,*§O,*" AndAlso Not outline Like "*§L,*", "site outline rebuilt from its v1 points, both rings closed: " & outline)
         LogIn("marie", "secret")
         Check(PumpUntil(Function() ModStart.fMDI IsNot Nothing AndAlso ModStart.fPASS Is Nothing, 120), "the v2 base opens for the user with her v1 password")
         PumpUntil(Function() Not ModStart.fMDI.TimReady.Enabled, 30)
