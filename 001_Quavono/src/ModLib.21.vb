@@ -417,16 +417,17 @@ Partial Module ModLib
                     Dim file = TryCast(asyncobj, SftpDownloadAsyncResult)
 
                     While asyncobj.IsCompleted = False
-                        Dim intTempNr As Integer = CInt(file.DownloadedBytes / intTailleDouceur * 100)
+                        Dim intTempNr As Integer = If(intTailleDouceur > 0, CInt(file.DownloadedBytes / intTailleDouceur * 100), 100)
                         Application.DoEvents()
                     End While
 
                     client.EndDownloadFile(asyncobj)
 
-                    Dim file1 As New FileStream(sPath, FileMode.Create, FileAccess.Write)
-                    memStream.WriteTo(file1)
+                    Using file1 As New FileStream(sPath, FileMode.Create, FileAccess.Write)
+                        memStream.WriteTo(file1)
 
-                    file1.Close()
+                        file1.Close()
+                    End Using
                     memStream.Close()
                 End Using
                 client.Disconnect()
@@ -619,8 +620,8 @@ Partial Module ModLib
         Try
             sRet = ""
             ' Names without the gSerenomadLinkID prefix are ignored and the function returns "".
-            ' Errors from DeleteFile are swallowed below, so "" is also returned when the delete
-            ' did not happen.
+            ' A file already gone from the server counts as deleted. Other errors from DeleteFile are
+            ' passed on to the Catch below, which returns an error text.
             If sFileName Like gSerenomadLinkID & "-*" Then
                 ' No leading "/" is added here, unlike the other SFTP paths in this region.
                 spath = sServerFolder & "/" & sFileName
@@ -636,7 +637,7 @@ Partial Module ModLib
                     Try
                         client.DeleteFile(spath)
                         client.Disconnect()
-                    Catch ex As Exception
+                    Catch ex As SftpPathNotFoundException
 
                     End Try
                 End Using
