@@ -222,7 +222,8 @@ Partial Module ModLib
                             End If
 
                             If clcli > clsrv Then
-
+                                falseIX = False
+                                falseIY = True
                             End If
 
                             If clcli < clsrv Then  ' cette ligne existe dans le serveur et pas dans le client
@@ -320,6 +321,16 @@ Partial Module ModLib
                                     sRowVal = RowValues(dbMain, "", gPgSchema, sTab, tTabRad, 0)
 
                                     sOut = ActionNonQuery(ModStart.dbMain, "INSERT INTO " & sTab & " VALUES (" & sRowVal & ");", "", True)
+                                    If sOut <> "" Then
+                                        ActionSyncTable = "Erreur : " & SecureStr(sOut)
+                                        tTabLoc.Clear()
+                                        tTabLoc.Dispose()
+                                        tTabLoc = Nothing
+                                        tTabSer.Clear()
+                                        tTabSer.Dispose()
+                                        tTabSer = Nothing
+                                        Exit Function
+                                    End If
                                     kont = kont + 1
 
                                     If sColsLoc <> "" Then
@@ -347,6 +358,16 @@ Partial Module ModLib
                                             For idr = 0 To tTabDel.Rows.Count - 1
                                                 sRowVal = RowValues(ModStart.dbMain, "", "", sTabDel, tTabDel, idr)
                                                 sOut = ActionNonQuery(ModStart.dbMain, "INSERT INTO " & sTabDel & " VALUES (" & sRowVal & ");", "", True)
+                                                If sOut <> "" Then
+                                                    ActionSyncTable = "Erreur : " & SecureStr(sOut)
+                                                    tTabLoc.Clear()
+                                                    tTabLoc.Dispose()
+                                                    tTabLoc = Nothing
+                                                    tTabSer.Clear()
+                                                    tTabSer.Dispose()
+                                                    tTabSer = Nothing
+                                                    Exit Function
+                                                End If
                                             Next
                                         End If
 
@@ -512,12 +533,22 @@ Partial Module ModLib
                                                 sSql = "set standard_conforming_strings = on; set schema '" & ModStart.gPgSchema & "';" & sSql
 
                                                 sOut = ActionSyncQ("NONQUERY", sSql, "", Nothing, "")
+                                                If sOut <> "" Then
+                                                    ActionSyncTable = "Erreur : " & SecureStr(sOut)
+                                                    tTabLoc.Clear()
+                                                    tTabLoc.Dispose()
+                                                    tTabLoc = Nothing
+                                                    tTabSer.Clear()
+                                                    tTabSer.Dispose()
+                                                    tTabSer = Nothing
+                                                    Exit Function
+                                                End If
 
                                             Next
 
-                                            ' Only the result of the last insert in the loop is
-                                            ' tested. The local sTabDel rows are deleted unless
-                                            ' that result contains "!!!ERROR".
+                                            ' Every insert in the loop is tested. The local
+                                            ' sTabDel rows are deleted unless the last result
+                                            ' contains "!!!ERROR".
                                             If sOut Like "*!!!ERROR*" = False Then
                                                 ' supprime l'entrée fais chez le client 
                                                 sOut = ActionNonQuery(ModStart.dbMain, "DELETE FROM " & sTabDel, sIdrTrackerSer & " = " & sIdr, True)
@@ -654,6 +685,8 @@ Partial Module ModLib
         ' end.
         dbMain = dbSys ' pour calculer la valeur sql avec le bon format de date 
 
+        Try
+
         sSep = ""
 
         For i As Integer = 0 To tTabRad.Columns.Count - 1
@@ -693,7 +726,9 @@ Partial Module ModLib
 
         Next
 
-        dbMain = wrdb
+        Finally
+            dbMain = wrdb
+        End Try
 
     End Function
 
