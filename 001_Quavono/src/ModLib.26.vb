@@ -20,14 +20,14 @@ Partial Module ModLib
 		Dim OKAutoInc As Boolean = False
 		Dim ArrBoo(199) As Boolean, DepartChoisi As String
 		Dim sbb As StringBuilder
-		Dim swA As StreamWriter
+		Dim swA As StreamWriter = Nothing
 		Dim dbSys0 As String
+		Dim fTR As StreamReader = Nothing, fTR1 As StreamReader = Nothing, fTW As StreamWriter = Nothing
+		Dim sFolder As String = Nothing, sFile As String, f00 As String = Nothing
 
 		dbSys0 = dbSys
 		Try
 			If dbSys0 Like "PG*" Then ReOpenNpgsql(gPgSchema)
-			Dim fTR As StreamReader, fTR1 As StreamReader, fTW As StreamWriter
-			Dim sFolder As String, sFile As String, f00 As String
 
 			sFolder = Path.GetDirectoryName(sPath)
 			sFile = Path.GetFileName(sPath)
@@ -107,6 +107,8 @@ Partial Module ModLib
 					GoTo FINImportTables
 				End If
 				If sListTables = "" Or (sListTables <> "" And IsAmong(sTable, sListTables)) Then
+					OKChangeSQLtype = False
+					xch6 = ""
 					If xArr.Length > 1 Then
 						sOption = xArr(1)
 
@@ -260,6 +262,7 @@ Partial Module ModLib
 								' pas de trigger
 							End If
 							OKAutoInc = AutoIncrement(dbSys, sTable)
+							Dim ColSkip As Integer = -1
 							If xch6 = "-1" Then
 								If OKAutoInc = False Then
 									AvValMaxInt = ActionScalar(dbSys, "SELECT MAX(" & ColIdPK & ") FROM " & sTable, "", False)
@@ -272,7 +275,7 @@ Partial Module ModLib
 									End If
 									xArrVal(ColPosit) = AvValMaxInt
 								Else
-									xArr(ColPosit) = ""
+									ColSkip = ColPosit
 								End If
 							End If
 
@@ -282,7 +285,7 @@ Partial Module ModLib
 							nnr = ""
 							sVal = ""
 							For g = 0 To kg - 1
-								If xArr(g) <> "" Then
+								If xArr(g) <> "" AndAlso g <> ColSkip Then
 									xEnreg = xEnreg & ch6 & VON(xArrVal(g), Arr4(g), ArrBoo(g), TaxoExact)
 									sVal = sVal & ch6 & xArr(g)
 									ch6 = ","
@@ -365,6 +368,12 @@ Partial Module ModLib
 		Catch ex As Exception
 			exMsg = ErrExplain("ModLib ImportTables", ex.Message, ex.StackTrace, "")
 			sErr = ex.Message
+		Finally
+			If fTR1 IsNot Nothing Then fTR1.Dispose()
+			If fTR IsNot Nothing Then fTR.Dispose()
+			If fTW IsNot Nothing Then fTW.Dispose()
+			If swA IsNot Nothing Then swA.Dispose()
+			If f00 <> "" AndAlso fTW IsNot Nothing AndAlso File.Exists(BackSlashed(sFolder) & f00) Then TryToKill(BackSlashed(sFolder) & f00)
 		End Try
 FINImportTables:
 		ImportTables = sErr
