@@ -29,7 +29,7 @@ Partial Module ModLib
             ' The date format makes "date time" split on one space. The "%+.7f" format gives
             ' signed decimal degrees, so the position splits on ",". Altitude comes as a number
             ' followed by units, so the number is what comes before the first "m".
-            Dim sKit As String = " -make -model -datetimeoriginal -d ""%d/%m/%Y %H:%M:%S"" -gpsposition -c ""%+.7f"" -gpsaltitude "
+            Dim sKit As String = " -f -make -model -datetimeoriginal -d ""%d/%m/%Y %H:%M:%S"" -gpsposition -c ""%+.7f"" -gpsaltitude "
             Dim sPath2 = """" & sPath & """"
             cmd.StartInfo.Arguments = sPath2 & sKit
             cmd.StartInfo.UseShellExecute = False
@@ -43,7 +43,7 @@ Partial Module ModLib
             Dim sExifOut As String = cmd.StandardOutput.ReadToEnd()
             cmd.WaitForExit(60000)
             File.WriteAllText(sOut, sExifOut, System.Text.Encoding.GetEncoding("iso-8859-1"))
-            Dim rd As New StreamReader(sOut, System.Text.Encoding.GetEncoding("iso-8859-1"))
+            Using rd As New StreamReader(sOut, System.Text.Encoding.GetEncoding("iso-8859-1"))
             Dim nbl As Integer
             Dim tbl(5) As String
             Dim sL As String
@@ -53,7 +53,7 @@ Partial Module ModLib
             Next
             nbl = 0
             ' Lines are matched to make, model, date, position and altitude purely by their order.
-            ' Missing lines leave "".
+            ' Absent tags are printed as "-" and leave "".
             Do
                 sL = rd.ReadLine
                 If sL IsNot Nothing Then
@@ -61,6 +61,7 @@ Partial Module ModLib
                     ' colons inside times stay in the value.
                     pos = InStr(sL, ":")
                     tbl(nbl) = Trim(Mid(sL, (pos + 1), 255))
+                    If tbl(nbl) = "-" Then tbl(nbl) = ""
                 End If
                 nbl = nbl + 1
             Loop While nbl <= 4
@@ -79,9 +80,12 @@ Partial Module ModLib
                 Dim ar() As String = Split(tbl(4), "m")
                 sAlt = Trim(ar(0))
             End If
-            rd.Close()
+            End Using
         Catch ex As Exception
-            cmd.Kill()
+            Try
+                cmd.Kill()
+            Catch
+            End Try
             exMsg = ErrExplain("ModLib ExifToolReader", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
             ExifToolReader = "Erreur dans ExifToolReader : " & exMsg
@@ -248,11 +252,13 @@ Partial Module ModLib
                         savEstimY0 = lengLon / lengLng
                         areaLng = 0
                     End If
+                    If ls_nature = "L" Then areaLng = 0
                 Else
                     lengLng = 0
                     areaLng = 0
-                    savEstimX0 = x(0)
-                    savEstimY0 = y(0)
+                    If j = 1 Then savEstimX = x(0) : savEstimY = y(0)
+                    savEstimX0 = x(0) - savEstimX
+                    savEstimY0 = y(0) - savEstimY
                 End If
                 totArea += areaLng
                 totLen += lengLng
@@ -337,10 +343,11 @@ Partial Module ModLib
                 If listType(v) = "O" Then listPoints = "<gml:outerBoundaryIs><gml:LinearRing>" & listPoints & "</gml:LinearRing></gml:outerBoundaryIs>"
                 If listType(v) = "H" Then listPoints = "<gml:innerBoundaryIs><gml:LinearRing>" & listPoints & "</gml:LinearRing></gml:innerBoundaryIs>"
                 ' A run of consecutive "L" parts shares one MultiLineString. Any run of non-"L"
-                ' parts shares one MultiPolygon holding a single Polygon.
+                ' parts shares one MultiPolygon holding one Polygon per outer ring.
                 If listType(v) = "L" And listType(v - 1) <> "L" Then listPoints = "<gml:MultiLineString srsName=""EPSG:4326"">" & listPoints
                 If listType(v) = "L" And listType(v + 1) <> "L" Then listPoints = listPoints & "</gml:MultiLineString>"
                 If listType(v) <> "L" And (listType(v - 1) = "L" Or listType(v - 1) = "") Then listPoints = "<gml:MultiPolygon srsName=""EPSG:4326""><gml:polygonMember><gml:Polygon>" & listPoints
+                If listType(v) = "O" And (listType(v - 1) = "O" Or listType(v - 1) = "H") Then listPoints = "</gml:Polygon></gml:polygonMember><gml:polygonMember><gml:Polygon>" & listPoints
                 If listType(v) <> "L" And (listType(v + 1) = "L" Or listType(v + 1) = "") Then listPoints = listPoints & "</gml:Polygon></gml:polygonMember></gml:MultiPolygon>"
                 oneGeom = oneGeom & listPoints
             Next v
@@ -459,7 +466,7 @@ Partial Module ModLib
                                 terminator = ""
                                 If tagpos > 8 Then terminator = Mid(outgroup, tagpos - 8, 8)
                                 enter5 = "§O,"
-                                If terminator Like ":in" Then enter5 = "§H,"
+                                If terminator Like "*:in*" Then enter5 = "§H,"
                                 If enter5 <> "" Then
                                     coordlist = TagParsing(ringpart, CoordListTag("0", sVersSIG), CoordListTag("1", sVersSIG), 1, p2, False, 0)
                                     'supprimer tout ce qui est avant ">" si v3

@@ -308,6 +308,15 @@ Module MapsGpsTests
             Dim info = p.StandardOutput.ReadToEnd()
             Check(info.Contains("(2.3 45.3,2.32 45.31)"), "line read back by ogrinfo: " & info)
         End Using
+        ' Two outer rings in memory are saved as two polygons, both read back.
+        ModStart.gVertexChain = "LATLON§O,2.3 45.3,2.32 45.3,2.32 45.32,2.3 45.3§O,2.4 45.3,2.42 45.3,2.42 45.32,2.4 45.3"
+        AnswerFileDialog(Path.Combine(folder, "y.geojson"))
+        UserClick(ModStart.fMDI.MnuVertexToGjson)
+        psi.Arguments = "-al """ & Path.Combine(folder, "y.geojson") & """"
+        Using p = Process.Start(psi)
+            Dim info = p.StandardOutput.ReadToEnd()
+            Check(info.Contains("((2.3 45.3,") AndAlso info.Contains("((2.4 45.3,"), "both polygons read back by ogrinfo: " & info)
+        End Using
     End Sub
 
     ' J70: the GPS (serial port stand-in fed with NMEA sentences) gives the current point.
