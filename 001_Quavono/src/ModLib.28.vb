@@ -217,6 +217,7 @@ Partial Module ModLib
             ' The converter names the file written with the upper-case extension: it takes the
             ' name given where the two differ.
             msg = GDALConvertSIGToSIG(gmlFileName, "GML", extension)
+            MultiVertexToSIG = msg
             Dim sigWritten As String = PathRadical(sigPath) & "." & extension
             If File.Exists(sigWritten) And Not File.Exists(sigPath) Then File.Move(sigWritten, sigPath)
 
@@ -421,6 +422,15 @@ Partial Module ModLib
                 End If
 
             End While
+            lonlats = sbf.ToString()
+            If lonlats <> "" Then
+                lonlats = Mid(lonlats, 1, Len(lonlats) - 1)
+                sbp.Append("§")
+                sbp.Append("L")
+                sbp.Append(",")
+                sbp.Append(lonlats)
+                sbf.Clear()
+            End If
             sr.Close()
             ppoly = sbp.ToString()
             ' A bare header means no point fell in the box, and "" is returned.
