@@ -280,6 +280,7 @@ Partial Module ModLib
                 If sFormat = "GML" Then
                     File.Delete(PathRadical(sigPath) & ".GML")
                     File.Move(PathRadical(sigPath) & "_1.GML", PathRadical(sigPath) & ".GML")
+                    My.Computer.FileSystem.WriteAllText(PathRadical(sigPath) & ".PRJ2", "LATLON", False, System.Text.Encoding.UTF8)
                 End If
             Else
                 FileCopy(PathRadical(sigPath) & "_detect.GML", PathRadical(sigPath) & ".GML")
@@ -543,7 +544,7 @@ Partial Module ModLib
                                             End If
                                         Next i
                                     Next k
-                                    sVertexChain = "LATLON" & sb.ToString()
+                                    If sb.Length > 0 Then sVertexChain = "LATLON" & sb.ToString() Else sVertexChain = ""
                                 Else
                                     'recherche de la valeur dans le fichier temporaire
                                     AttributeName = Trim(sSearch)
@@ -684,6 +685,7 @@ Partial Module ModLib
 
         Catch ex As Exception
             ' Any exception inside the Try returns a message instead of propagating.
+            If sigReader IsNot Nothing Then sigReader.Close()
             exMsg = ModLib.ErrExplain("ModLib SIGToText", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg = exMsg & vbNewLine & "DETAILS - " & ex.StackTrace
             SIGToText = "Erreur dans SIGToText : " & exMsg
