@@ -133,7 +133,7 @@ Partial Module ModLib
         Dim c As Integer
         Try
             If slatlon = "" Then Exit Sub
-            c = InStr(slatlon, ",")
+            c = InStr(Trim(slatlon), ",")
             ' With no comma, Mid gets a length of -1 and throws, so gCurLat and gCurLon keep their
             ' old values. "45.5,6.2" gives "TD45.5" and "GD6.2".
             gCurLat = "TD" & EnsureDot(Mid(Trim(slatlon), 1, c - 1))
@@ -427,9 +427,13 @@ Partial Module ModLib
             If szError = "" Then
                 ByRefAltitude = ""
                 szError = MapConvert(xCar, sGrid, xGrid, yGrid, szDatum, FROMorTO, xLat, xLon, ByRefAltitude)
-                ' Latitude and longitude are returned with an "XD" prefix and ten decimals.
-                sLat = "XD" & EnsureDot(Format(xLat, "0.0000000000"))
-                sLon = "XD" & EnsureDot(Format(xLon, "0.0000000000"))
+                If szError = "" Then
+                    ' Latitude and longitude are returned with an "XD" prefix and ten decimals.
+                    sLat = "XD" & EnsureDot(Format(xLat, "0.0000000000"))
+                    sLon = "XD" & EnsureDot(Format(xLon, "0.0000000000"))
+                Else
+                    MsgBox(szError, MsgBoxStyle.Exclamation, "ERREUR")
+                End If
             Else
                 MsgBox(szError, MsgBoxStyle.Exclamation, "ERREUR")
             End If
