@@ -156,9 +156,10 @@ Partial Module ModLib
                     ' "TO" reads xGrid/yGrid and fills latDeg/lonDeg. "FROM" does the reverse.
                     Case "TO"
                         If Mid(sCode, 1, 3) = "UTM" Then
-                            ' The UTM zone number is the first two characters of sZone, so "31T"
-                            ' gives 31. A non-numeric prefix makes CInt throw.
+                            ' The UTM zone number is the leading one or two digits of sZone, so "31T"
+                            ' gives 31 and "5T" gives 5. A non-numeric prefix makes CInt throw.
                             phrCmd = Mid(sZone, 1, 2)
+                            If Len(phrCmd) = 2 AndAlso Not Char.IsDigit(phrCmd, 1) Then phrCmd = Mid(phrCmd, 1, 1)
                             fromLocation = New ConversApi.Location(xGrid, yGrid, CInt(phrCmd), "\"c, sCode, ConversApi.Units.Grad)
                         Else
                             fromLocation = New ConversApi.Location(xGrid, yGrid, sCode, ConversApi.Units.Grad)
@@ -199,12 +200,14 @@ Partial Module ModLib
                         ' so values of 100000 or more break the fixed layout.
                         phrCmd = sZone & Format(xGrid, "00000") & Format(yGrid, "00000")
                         My.Computer.FileSystem.WriteAllText(appUserFolder & "temp$649227.txt", phrCmd, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
-                        phrCmd = appUserFolder & "temp$649227.txt --output-file " & appUserFolder & "temp$649228.txt"
+                        phrCmd = """" & appUserFolder & "temp$649227.txt"" --output-file """ & appUserFolder & "temp$649228.txt"""
                         callProcess.StartInfo.Arguments = "/c C:\Zentadex2Core\app\Geoconvert.exe -g --input-file " & phrCmd
                         callProcess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
+                        File.Delete(appUserFolder & "temp$649228.txt")
                         callProcess.Start()
-                        ' The tool is not waited on. Its output file is read after a fixed 500 ms
-                        ' pause, so Geoconvert must have written the file by then.
+                        ' The tool is waited on before its output file is read, after a further
+                        ' 500 ms pause.
+                        callProcess.WaitForExit()
                         Thread.Sleep(500)
                         phrRep = File.ReadAllText(appUserFolder & "temp$649228.txt", System.Text.Encoding.GetEncoding("iso-8859-1")) ' latdeg, londeg
                         phrRep = Replace(phrRep, "  ", " ")
@@ -219,10 +222,12 @@ Partial Module ModLib
                         ' input needs a dot.
                         phrCmd = Replace(latDeg.ToString & " " & lonDeg.ToString, ",", ".")
                         My.Computer.FileSystem.WriteAllText(BackSlashed(appUserFolder) & "temp$649227.txt", phrCmd, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
-                        phrCmd = BackSlashed(appUserFolder) & "temp$649227.txt --output-file " & BackSlashed(appUserFolder) & "temp$649228.txt"
+                        phrCmd = """" & BackSlashed(appUserFolder) & "temp$649227.txt"" --output-file """ & BackSlashed(appUserFolder) & "temp$649228.txt"""
                         callProcess.StartInfo.Arguments = "/c C:\Zentadex2Core\app\Geoconvert.exe -m --input-file " & phrCmd
                         callProcess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
+                        File.Delete(BackSlashed(appUserFolder) & "temp$649228.txt")
                         callProcess.Start()
+                        callProcess.WaitForExit()
                         Thread.Sleep(500)
                         phrRep = File.ReadAllText(BackSlashed(appUserFolder) & "temp$649228.txt", System.Text.Encoding.GetEncoding("iso-8859-1")) ' mgrs corr
                         ' The reply is parsed at fixed positions: a 5-character zone, then 5
@@ -246,6 +251,8 @@ Partial Module ModLib
             exMsg = ErrExplain("ModLib MapConvert", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
             MapConvert = "Erreur dans MapConvert : " & exMsg
+        Finally
+            callProcess.Dispose()
         End Try
 
     End Function
@@ -400,9 +407,9 @@ Partial Module ModLib
         ' Edges run from vertex i to i+1 over indexes 1 to nV, as the callers fill them. The closing
         ' edge counts only if the last vertex repeats the first.
         For i = 1 To nV - 1
-            ' The strict product test skips edges whose end lies exactly at ax. It also skips
-            ' near-vertical edges, whose slope would blow up.
-            If ((axV(i + 1) - ax) * (ax - axV(i)) > 0 And Math.Abs(axV(i + 1) - axV(i)) > 0.000001) Then
+            ' An edge counts when ax lies in the half-open range from its lower to its upper x, so a
+            ' vertex at ax is counted once. Near-vertical edges, whose slope would blow up, are skipped.
+            If (((axV(i) <= ax And ax < axV(i + 1)) Or (axV(i + 1) <= ax And ax < axV(i))) And Math.Abs(axV(i + 1) - axV(i)) > 0.000001) Then
                 ' ax betweeen vertex i and i+1 but not vertical side
                 ay0 = (ayV(i + 1) - ayV(i)) / (axV(i + 1) - axV(i)) * (ax - axV(i)) + ayV(i)
                 If ay0 < ay Then ncrossdown = ncrossdown + 1 ' side is below ay
@@ -513,6 +520,10 @@ Partial Module ModLib
 
         Pfmax = sd.Length - 1
         For Pf = 1 To Pfmax
+            minDX = 100000000
+            minDY = 100000000
+            maxDX = -100000000
+            maxDY = -100000000
 
             ' get an nsector sector
             Dim sv() As String = Split(sd(Pf), ",")
@@ -536,8 +547,7 @@ Partial Module ModLib
                 nXY = nXY + 1
                 gxV(nXY) = dx
                 gyV(nXY) = dy
-                ' The min/max values are not reset per sector, so the box spans every sector read
-                ' up to this one. Earlier sectors therefore affect this sector's epsilon.
+                ' The min/max values are reset per sector, so the box spans this sector only.
                 If dx < minDX Then minDX = dx
                 If dy < minDY Then minDY = dy
                 If dx > maxDX Then maxDX = dx
@@ -582,9 +592,9 @@ Partial Module ModLib
                         If gMrk(p) = 1 Then phase += 1
                     Next p
                     phase = phase
-                    ' The loop stops once fewer than 30 points are kept, or after 20 passes,
+                    ' The loop stops once nlimit points or fewer are kept, or after 20 passes,
                     ' whichever comes first.
-                    If phase < 30 Then
+                    If phase <= nlimit Then
                         Exit Do
                     End If
                     iter = iter + 1
@@ -607,8 +617,8 @@ Partial Module ModLib
                     ' use a dot.
                     sNewSector = sNewSector & "," & EnsureDot(Format(xV2(p), "0.0000000000")) & " " & EnsureDot(Format(yV2(p), "0.0000000000"))
                 Next p
-                ' The first kept point is appended again so the ring stays closed.
-                sNewSector = sNewSector & "," & EnsureDot(Format(xV2(1), "0.0000000000")) & " " & EnsureDot(Format(yV2(1), "0.0000000000"))
+                ' The first kept point is appended again when the last one differs, so the ring stays closed.
+                If xV2(P1) <> xV2(1) Or yV2(P1) <> yV2(1) Then sNewSector = sNewSector & "," & EnsureDot(Format(xV2(1), "0.0000000000")) & " " & EnsureDot(Format(yV2(1), "0.0000000000"))
                 sd(Pf) = sNewSector      ' n sector is now updated
 
             End If
