@@ -26,7 +26,7 @@ Partial Module ModLib
 
       ' sfile is overwritten; it receives one line per matched file, the full path, a tab, then
       ' that file's line count.
-      Dim writer As New System.IO.StreamWriter(sfile, False, Encoding.UTF8)
+      Using writer As New System.IO.StreamWriter(sfile, False, Encoding.UTF8)
 
       Dim ChaineDefaut As String
       Dim p As Integer
@@ -52,7 +52,7 @@ Partial Module ModLib
          For Each B In tabExt
             For Each FuU In TheDi.GetFiles(B)
                ListFichier.Add(FuU.FullName)
-               Dim reader As New StreamReader(FuU.FullName, Encoding.UTF8)
+               Using reader As New StreamReader(FuU.FullName, Encoding.UTF8)
 
                ' p is reused as the per-file line counter; the running total for all files goes to
                ' NbrLigne, which is returned.
@@ -64,6 +64,7 @@ Partial Module ModLib
                writer.WriteLine(FuU.FullName + vbTab + Format(p, ""))
 
                reader.Close()
+               End Using
             Next FuU
          Next
       Next XX
@@ -71,6 +72,7 @@ Partial Module ModLib
       writer.Close()
 
       Return NbrLigne
+      End Using
 
 
    End Function
@@ -206,7 +208,7 @@ Partial Module ModLib
       Try
          taXNor = "C:\DATA___MANAGEMENT\_INPN\TAXREF18\"
          V = "Provider = Microsoft.Jet.OLEDB.4.0; Data Source = " & taXNor & "TAXREF18a.mdb;Persist Security Info=False"
-         Dim OleConX As New OleDbConnection(V)
+         Using OleConX As New OleDbConnection(V)
          OleConX.Open()
 
          MouseWait()
@@ -234,6 +236,7 @@ Partial Module ModLib
             End Using
          Next LiNum
          OleConX.Close()
+         End Using
 
       Catch ex As Exception
          MsgBox(ex.Message)
@@ -286,7 +289,7 @@ Partial Module ModLib
                BAKlatNom.Add(taXNor)
                If I Mod 1000 = 0 Then
                   ' The bar assumes about 770000 rows: 385000 rows read gives 50.
-                  fMDI.ProPCent.Value = (I * 100) / 770000
+                  fMDI.ProPCent.Value = Math.Min(100, (I * 100) / 770000)
                   fMDI.ProPCent.Refresh()
                End If
             End While
