@@ -139,6 +139,8 @@ Partial Module ModLib
 
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            connexion.Close()
         End Try
 
     End Sub
@@ -217,6 +219,7 @@ Partial Module ModLib
         myWriter.Close()
 
         mySReader = New System.IO.StreamReader("C:\temp\qqq.txt", System.Text.Encoding.GetEncoding("iso-8859-1"))
+        mySReader.Close()
         msg = SortTextFile("C:\temp\qqq.txt", "C:\temp\qqq2.txt", True)
 
         mySReader2 = New System.IO.StreamReader("C:\temp\qqq2.txt", System.Text.Encoding.GetEncoding("iso-8859-1"))
