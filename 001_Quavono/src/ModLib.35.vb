@@ -22,7 +22,7 @@ Partial Module ModLib
             sOut = "$" & Format(LnN(ListOfTaxa.Rows(i).Item("TAXO_ID")), "0000000") & "$" & Format(LnN(ListOfTaxa.Rows(i).Item("TAXO_CATEG_CHOI_ID")), "0000000")
             sOut &= foi & Trigrams(SnN(ListOfTaxa.Rows(i).Item("TAXO_LATIN_C"))) & foi
             ' Construction de la paire TAXO_VERNACUL TAXO_ID en prenant les trigrammes de TAXO_VERNACUL'
-            VernOut = "$" & Format(SnN(ListOfTaxa.Rows(i).Item("TAXO_ID")), "0000000") & "$" & Format(SnN(ListOfTaxa.Rows(i).Item("TAXO_CATEG_CHOI_ID")), "0000000")
+            VernOut = "$" & Format(LnN(ListOfTaxa.Rows(i).Item("TAXO_ID")), "0000000") & "$" & Format(LnN(ListOfTaxa.Rows(i).Item("TAXO_CATEG_CHOI_ID")), "0000000")
             VernOut &= foi & Trigrams(SnN(ListOfTaxa.Rows(i).Item("TAXO_VERNACUL"))) & foi
             ofs.WriteLine(sOut)
             ofs2.WriteLine(VernOut)
@@ -123,11 +123,19 @@ Partial Module ModLib
                                    vbYesNo + vbQuestion + vbDefaultButton2, "CORRECTIF")
                     If Reponse = DialogResult.Yes Then
                         err = ActionNonQuery(dbMain, ZentadexWebPage, "", True)
-                        MsgBox("Correctif effectué", vbInformation, "INFO")
+                        If err = "" Then
+                            MsgBox("Correctif effectué", vbInformation, "INFO")
+                        Else
+                            MsgBox(err, MsgBoxStyle.Exclamation, "ERREUR")
+                        End If
                     End If
                 Else
                     err = ActionNonQuery(dbMain, ZentadexWebPage, "", True)
-                    MsgBox("Correctif effectué", vbInformation, "INFO")
+                    If err = "" Then
+                        MsgBox("Correctif effectué", vbInformation, "INFO")
+                    Else
+                        MsgBox(err, MsgBoxStyle.Exclamation, "ERREUR")
+                    End If
                 End If
             End If
         Catch ex As Exception
@@ -182,6 +190,7 @@ Partial Module ModLib
 
     Function FilenameIsOK(ByVal fileName As String) As Boolean
         '// Extract just the filename and extension from the path'
+        Try
         Dim fileNameOnly As String = Path.GetFileName(fileName)
         Dim pathWithoutFilename As String = Path.GetDirectoryName(fileName)
         Dim invalidChars As IEnumerable(Of Char) = Nothing
@@ -197,6 +206,9 @@ Partial Module ModLib
         End If
         '// No reserved, invalid characters were found'
         Return True
+        Catch
+            Return False
+        End Try
     End Function
 
     Public Function SuperPcoleGroupLibel(ByRef sPcole As String, ByRef sGroup As String) As String
@@ -228,7 +240,7 @@ Partial Module ModLib
                     cLabel = "un reptile"
             End Select
         Else
-            cLabel = "le superprotocole" & SuperPcoleGroupLibel
+            cLabel = "le superprotocole " & SuperPcoleGroupLibel
         End If
         SuperPcoleGroupLibel = cLabel
     End Function
@@ -246,9 +258,10 @@ Partial Module ModLib
         Dim tcdnom As String
         Dim gErr As String
         Dim ofs, cBaseSql As String
+        Dim ofsPgSys As StreamWriter = Nothing
         Try
             inMarqPgfile = BackSlashed(appUserFolder) & "sys_marq.txt"
-            Dim ofsPgSys As New StreamWriter(inMarqPgfile, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
+            ofsPgSys = New StreamWriter(inMarqPgfile, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
             'Cette procé efface à fond SYS_MARQ pour l'utilisateur concerné sur marquage patrimoine ou fiches. Pas pour le menu Revoir ses Marquages'
             cLine = ""
             cBaseSql = dbMain
@@ -293,7 +306,10 @@ Partial Module ModLib
             End If
             ofsPgSys.Close()
         Catch ex As Exception
-            MsgBox("Problème pour : " & cLine, MsgBoxStyle.Exclamation, "ERREUR")
+            If ofsPgSys IsNot Nothing Then ofsPgSys.Close()
+            exMsg = ErrExplain("ModLib MarqAllFast", ex.Message, ex.StackTrace, "")
+            If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
+            MsgBox("Problème pour : " & cLine & vbCrLf & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
         End Try
     End Sub
 
@@ -431,6 +447,7 @@ Partial Module ModLib
             ofs = Nothing
             Return ""
         Catch ex As Exception
+            If ofs IsNot Nothing Then ofs.Close()
             exMsg = ErrExplain("ModLib CopyDgvToFile", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
             Return "Erreur dans CopyDgvToFile : " & exMsg
