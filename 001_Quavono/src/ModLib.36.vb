@@ -191,7 +191,7 @@ Partial Module ModLib
     End Function
     ''' <summary>
     ''' Marks observations that share the same composite key as suspected duplicates in SYS_MARQ for
-    ''' the current user. Returns "" on success and "ERREUR" on an exception.
+    ''' the current user. Returns "" on success and "ERREUR" on an exception or a failed bulk load.
     ''' </summary>
     Public Function DetectSuspectDuplicates(ByVal sFromClause As String, ByVal sWhereClause As String) As String
         Dim iFound, iKept As Integer
@@ -254,8 +254,8 @@ Partial Module ModLib
                     Dim sFields() As String = Split(sLine, "ª")
                     sObseId = Val(sFields(0)).ToString
                     Select Case dbMain
-                        Case "JETMDB"
-                            ' Jet gets one INSERT per row. PGSQLWEB rows go to an ISO-8859-1 file
+                        Case "JETMDB", "PGSQLLOC"
+                            ' Jet and local PostgreSQL get one INSERT per row. PGSQLWEB rows go to an ISO-8859-1 file
                             ' that is bulk-loaded by COPY after the loop.
                             sTmp = SON(myUserID, False) & ACF(SON("OBSE", False)) & ACF(SON("><", False)) & ACF(sObseId) & ACF("0") & ACF(SON(sFields(1), False))
                             sRes = ActionNonQuery(dbMain, "INSERT INTO SYS_MARQ VALUES (" & sTmp & ")", "", True)
@@ -268,7 +268,7 @@ Partial Module ModLib
                 If dbMain = "PGSQLWEB" Then
                     sTmp = My.Computer.FileSystem.ReadAllText(databasePath, Encoding.UTF8)
                     sRes = ServiceInsertByCopy(sTmp, gPgSchema & ".sys_marq", sMarqFile, "")
-                    If sRes <> "" Then exMsg = ErrExplain("ModLib ImportTables", "ERREUR ServiceInsertByCopy - " & sRes, "Notrace", "")
+                    If sRes <> "" Then exMsg = ErrExplain("ModLib DetectSuspectDuplicates", "ERREUR ServiceInsertByCopy - " & sRes, "Notrace", "") : DetectSuspectDuplicates = "ERREUR"
                 End If
                 MDIMsg("Extraction des doublons suspectés", "")
                 fOBSE.Initialize()
