@@ -113,23 +113,19 @@ Partial Module ModLib
                                     If sOBSE_ID_ini2 = sOBSE_ID Then
                                         sChpSup = sChpSup & "ù" & ArrOdats(0)
                                     End If
+                                    If sOBSE_ID_ini2 <= sOBSE_ID Then sChpSup0 = ""
                                 End If
                             End If
 
                             ' Balayer le fichier ODATBYID dans la seclusion pour l'obse actele
                             iForcéeSortie = 1
-                            Do
+                            Do While sChpSup0 = "" And iForcéeSortie2 <> 1 And iForcéeSortie <= 3000000
                                 sLine1 = istrm1.ReadLine()
                                 ' Peek = -1 right after a read means the last attribute line was
-                                ' just consumed. All four streams are then closed and
-                                ' iForcéeSortie2 is set to 0, which the outer loop checks after
-                                ' its write.
+                                ' just consumed. iForcéeSortie2 is then set to 1, so no further
+                                ' line is read for the remaining records.
                                 If istrm1.Peek() = -1 Then
-                                    istrm0.Close()
-                                    istrm1.Close()
-                                    ostrm1.Close()
-                                    ostrm1Q.Close()
-                                    iForcéeSortie2 = 0
+                                    iForcéeSortie2 = 1
                                 End If
 
                                 If InStr(sLine1, "ª") <> 0 Then ' Lire un odat
@@ -147,7 +143,7 @@ Partial Module ModLib
                                     End If
                                 End If
                                 iForcéeSortie += 1
-                            Loop While iForcéeSortie <= 3000000
+                            Loop
                             ' Writes "values ù attr1 ù attr2 ª id", the same key-then-id shape as
                             ' the first dump, so the second Deduplicate can regroup on values plus
                             ' attributes. Attributes arrive in odat_choi_id order, so records with
@@ -159,8 +155,14 @@ Partial Module ModLib
                         istrm0.Close()
                         istrm1.Close()
                         ostrm1.Close()
+                        ostrm1Q.Close()
                     Catch ex As Exception
                         exMsg = ErrExplain("ModLib DetectTrueDuplicates 1", ex.Message, ex.StackTrace, "")
+                        istrm0.Close()
+                        istrm1.Close()
+                        ostrm1.Close()
+                        ostrm1Q.Close()
+                        Return "ERREUR"
                     End Try
                 Else
                     Try
@@ -175,6 +177,7 @@ Partial Module ModLib
                         istrm0.Close()
                         istrm1.Close()
                         ostrm1.Close()
+                        ostrm1Q.Close()
 
                     Catch ex As Exception
                         exMsg = ErrExplain("ModLib DetectTrueDuplicates 2", ex.Message, ex.StackTrace, "")
@@ -208,12 +211,12 @@ Partial Module ModLib
                     sOBSEID2 = Val(ArrOdats(0)).ToString
                     ' Marquage dans la table sys_marq
                     Select Case dbMain
-                        Case "JETMDB"
+                        Case "JETMDB", "PGSQLLOC"
                             sWhereClause2 = SON(myUserID, False) & ACF(SON("OBSE", False)) & ACF(SON("><", False)) & ACF(sOBSEID2) & ACF("0") & ACF(SON(ArrOdats(1), False))
                             sResult = ActionNonQuery(dbMain, "INSERT INTO SYS_MARQ VALUES (" & sWhereClause2 & ")", "", True)
                         ' Rows are collected in sys_marq2.txt and loaded in one
                         ' ServiceInsertByCopy call at 191, instead of one INSERT per record as
-                        ' with Jet.
+                        ' with Jet and local PostgreSQL.
                         Case "PGSQLWEB"
                             ostrm3.WriteLine(myUserID & ATF("OBSE") & ATF("><") & ATF(sOBSEID2) & ATF("0") & ATF(ArrOdats(1)))
                     End Select
@@ -338,7 +341,7 @@ Partial Module ModLib
 
         Try
 
-            Dim ostrm As New StreamWriter(appUserFolder & sFile, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
+            Using ostrm As New StreamWriter(appUserFolder & sFile, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
 
             Select Case dbMain
 
@@ -376,7 +379,7 @@ Partial Module ModLib
 
                         Using oOleDbCommand As OleDbCommand = New OleDbCommand(sSQL, oConnix)
 
-                            Dim oOleDbReader As OleDbDataReader = oOleDbCommand.ExecuteReader()
+                            Using oOleDbReader As OleDbDataReader = oOleDbCommand.ExecuteReader()
 
                             If oOleDbReader.HasRows Then
 
@@ -440,6 +443,7 @@ Partial Module ModLib
 
                             End If
                             oOleDbReader.Close()
+                            End Using
 
                         End Using
 
@@ -471,7 +475,7 @@ Partial Module ModLib
 
                     Using oOleDbCommand As Npgsql.NpgsqlCommand = New Npgsql.NpgsqlCommand(sSQL, odbpg)
 
-                        Dim oOleDbReader As Npgsql.NpgsqlDataReader = oOleDbCommand.ExecuteReader(CommandBehavior.Default)
+                        Using oOleDbReader As Npgsql.NpgsqlDataReader = oOleDbCommand.ExecuteReader(CommandBehavior.Default)
 
                         If oOleDbReader.HasRows Then
 
@@ -530,12 +534,14 @@ Partial Module ModLib
 
                         End If
                         oOleDbReader.Close()
+                        End Using
 
                     End Using
 
             End Select
 
             ostrm.Close()
+            End Using
 
         Catch ex As Exception
 
@@ -561,9 +567,9 @@ Partial Module ModLib
             cmd.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
 
             cmd.Start()
-            ' Waits at most 120000 ms (2 minutes). The return value does not reflect SORT's exit
+            ' Waits until SORT ends. The return value does not reflect SORT's exit
             ' code.
-            cmd.WaitForExit(120000)
+            cmd.WaitForExit()
 
         Catch ex As Exception
 

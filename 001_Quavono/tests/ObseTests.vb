@@ -481,7 +481,14 @@ Module ObseTests
                 PickExtract(f, code)
                 Check(marked() = "1002,9003,2", code & ": the observation and its copy marked: " & marked())
             Next
+            ' Both also carry the same pseudo-field: the "true" duplicates are found with it.
+            ModLib.ActionNonQueryP(ModStart.dbMain, "INSERT INTO OBVEVIO_ODAT (ODAT_OBSE_ID, ODAT_C_LIST_ID, ODAT_CHOI_ID, ODAT_NOM) SELECT OBSE_ID, 'O¤DIVERS', 1, 'x' FROM OBVEVIO_OBSE WHERE OBSE_ID IN (1002, 9003)")
+            UserClick(f.CmdDeleteMarq)
+            For Each old In Directory.GetFiles(ModStart.appUserFolder, "temp$obse*") : File.Delete(old) : Next
+            PickExtract(f, "VDOUBL")
+            Check(marked() = "1002,9003,2", "VDOUBL with a pseudo-field: the observation and its copy marked: " & marked())
         Finally
+            ModLib.ActionNonQueryP(ModStart.dbMain, "DELETE FROM OBVEVIO_ODAT WHERE ODAT_OBSE_ID IN (1002, 9003)")
             ModLib.ActionNonQueryP(ModStart.dbMain, "DELETE FROM OBVEVIO_OBSE WHERE OBSE_ID = 9003")
             UserClick(f.CmdDeleteMarq)
         End Try
