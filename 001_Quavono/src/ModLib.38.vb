@@ -161,7 +161,7 @@ Partial Module ModLib
                                 '---      ainsi que l'info d'erreur à récupérer et les X et Y des obs avant calculs, valeurs de retour gardées pour permettre recalcul a chaque cycle.
                                 sr = DecodeGrid(oCar, Zone, LettreZone, X25, Y25, Ext25)
 
-                                ' Exit Function leaves with the empty string set at the start.
+                                ' The error is returned to the caller after restoring the cursor.
                                 ' Rows already inserted for earlier batches stay in TMP_OGLL.
                                 If sr <> "" Then
                                     MsgBox("Erreur - RefreshOGLL interrompu : " & sr & vbCrLf &
@@ -169,7 +169,8 @@ Partial Module ModLib
                                            MsgBoxStyle.Exclamation, "ERREUR")
                                     fMDI.ProPCent.Visible = False
                                     fMDI.ProPCent.Refresh()
-                                    Exit Function
+                                    MouseBack()
+                                    Return "Erreur dans RefreshOGLL : " & sr
                                 End If
 
                                 '--- Test si LIIEF (prise en charge spécifique avant la boucle de conversion en paires)
@@ -215,7 +216,7 @@ Partial Module ModLib
                         '-------------------------------------------------------------------------------------
 
                         oLat = BackSlashed(appUserFolder) & "temp$pairs_in.txt"
-                        Dim sw2 As StreamWriter = New StreamWriter(oLat, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
+                        Using sw2 As StreamWriter = New StreamWriter(oLat, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
                         oLon = BackSlashed(appUserFolder) & "temp$pairs_out.txt"
 
                         '--- Traitement du site
@@ -232,25 +233,27 @@ Partial Module ModLib
                             fMDI.ProPCent.Value = L / (7 * (NbLignes + 1)) * 100
                             fMDI.ProPCent.Refresh()
                         Next
-                        sw2.Close()
+                        End Using
 
                         ' A non-zero length converts to True. With no LIIEF row the file is empty
                         ' and GDAL is not called.
                         If File.ReadAllText(oLat).Length Then
                             '--- Recalcul cumulé (GDAL en mode CLI via STA)
                             sr = GDALConvertCoorPairs(gGridEPSG(3), gGridEPSG(0))
+                            If sr <> "" Then Throw New Exception(sr)
 
                             ' Output lines are matched to rows only by position: the nth line
                             ' belongs to the nth LIIEF row of this batch. The output file must
                             ' therefore hold one line per input line, in the same order, and the
                             ' view must not be re-sorted between passes.
-                            Dim sr2 As StreamReader = New StreamReader(oLon, System.Text.Encoding.GetEncoding("iso-8859-1"))
+                            Using sr2 As StreamReader = New StreamReader(oLon, System.Text.Encoding.GetEncoding("iso-8859-1"))
                             '--- On applique les résultats de YYYrecCAL90 (GDALTransfo)
                             '---------------------------------------------------------
                             For R = 0 To NbLignes - 1
                                 Zone = SnN(myView1(R)("SCAR"))
                                 If Zone = "LIIEF" Then
                                     SQL = sr2.ReadLine
+                                    If SQL Is Nothing Then Throw New Exception("Conversion GDAL incomplète : lignes manquantes dans " & oLon)
                                     ' First2of3 splits the transformed line so the first field
                                     ' goes to OLON and the second to OLAT. The two-character "XD"
                                     ' prefix is what the final pass strips with Mid(…, 3).
@@ -265,7 +268,7 @@ Partial Module ModLib
                                 fMDI.ProPCent.Value = L / (7 * (NbLignes + 1)) * 100
                                 fMDI.ProPCent.Refresh()
                             Next
-                            sr2.Close()
+                            End Using
                         Else
                             ' Keeps L in step with the seven-pass total when no GDAL pass runs for
                             ' this zone.
@@ -273,7 +276,7 @@ Partial Module ModLib
                         End If
 
                         oLat = BackSlashed(appUserFolder) & "temp$pairs_in.txt"
-                        sw2 = New StreamWriter(oLat, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
+                        Using sw2 As StreamWriter = New StreamWriter(oLat, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
                         oLon = BackSlashed(appUserFolder) & "temp$pairs_out.txt"
 
                         IndLIIEF = 0
@@ -288,18 +291,20 @@ Partial Module ModLib
                             fMDI.ProPCent.Value = L / (7 * (NbLignes + 1)) * 100
                             fMDI.ProPCent.Refresh()
                         Next
-                        sw2.Close()
+                        End Using
                         '--- Recalcul cumulé (GDAL en mode CLI via STA)
 
                         If File.ReadAllText(oLat).Length Then
                             sr = GDALConvertCoorPairs(gGridEPSG(6), gGridEPSG(0))
-                            Dim sr3 As StreamReader = New StreamReader(oLon, System.Text.Encoding.GetEncoding("iso-8859-1"))
+                            If sr <> "" Then Throw New Exception(sr)
+                            Using sr3 As StreamReader = New StreamReader(oLon, System.Text.Encoding.GetEncoding("iso-8859-1"))
                             '--- On applique les résultats de YYYrecCAL90 (GDALTransfo)
                             '---------------------------------------------------------
                             For R = 0 To NbLignes - 1
                                 Zone = SnN(myView1(R)("SCAR"))
                                 If Zone = "L93F" Then
                                     SQL = sr3.ReadLine
+                                    If SQL Is Nothing Then Throw New Exception("Conversion GDAL incomplète : lignes manquantes dans " & oLon)
                                     First2of3(SQL, oLat, oLon)
                                     myView1(R)("OLON") = "XD" & oLat
                                     myView1(R)("OLAT") = "XD" & oLon
@@ -309,7 +314,7 @@ Partial Module ModLib
                                 fMDI.ProPCent.Value = L / (7 * (NbLignes + 1)) * 100
                                 fMDI.ProPCent.Refresh()
                             Next
-                            sr3.Close()
+                            End Using
                         Else
                             L = L + NbLignes
                         End If
