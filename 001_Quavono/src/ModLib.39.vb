@@ -160,10 +160,12 @@ Partial Module ModLib
 
                                 strResu = DecodeGrid(strOrigin, strX, strY, dblStart, dblOffSet, strClip)
 
-                                ' The function result is still empty at this point, so the message
-                                ' box is the only report of the DecodeGrid error.
+                                ' The DecodeGrid error is shown in a message box and also returned
+                                ' as the function result.
                                 If strResu <> "" Then
                                     MsgBox("Erreur - RefreshSGLL interrompu : " & strResu & vbCrLf & "A signaler au support - corriger au plus tôt !", MsgBoxStyle.Exclamation, "ERREUR")
+                                    RefreshSGLL = "Erreur - RefreshSGLL interrompu : " & strResu
+                                    MouseBack()
                                     With fMDI.ProPCent
                                         .Visible = False
                                         .Refresh()
@@ -252,14 +254,16 @@ Partial Module ModLib
 
                         ' The output file is read one line per LIIEF row, in the same row order
                         ' used to write the input, so GDAL must return exactly one line per input
-                        ' pair and in order. strResu is not checked.
+                        ' pair and in order. A GDAL error or a missing line ends the run.
                         strResu = GDALConvertCoorPairs(gGridEPSG(3), gGridEPSG(0))
-                        Dim sCpsGisement As StreamReader = New StreamReader(strResFile, System.Text.Encoding.GetEncoding("iso-8859-1"))
+                        If strResu <> "" Then Throw New Exception("GDALConvertCoorPairs - " & strResu)
+                        Using sCpsGisement As StreamReader = New StreamReader(strResFile, System.Text.Encoding.GetEncoding("iso-8859-1"))
 
                         For i = 0 To iTot - 1
                             strOrigin = SnN(dvViewSITE.Item(i)("SCAR"))
                             If strOrigin = "LIIEF" Then
                                 strI = sCpsGisement.ReadLine()
+                                If strI Is Nothing Then Throw New Exception("Sortie GDAL incomplète : " & strResFile)
                                 ' The first field goes to OLON and the second to OLAT. The "XD"
                                 ' prefix is stripped again when the rows are written.
                                 First2of3(strI, strX, strY)
@@ -277,7 +281,7 @@ Partial Module ModLib
                             End With
 
                         Next
-                        sCpsGisement.Close()
+                        End Using
                     Else
                         ' When a GDAL pass is skipped, the counter still advances by iTot so the
                         ' later percentages stay on the same scale.
@@ -311,12 +315,14 @@ Partial Module ModLib
                     If File.ReadAllText(strReq).Length Then
 
                         strResu = GDALConvertCoorPairs(gGridEPSG(6), gGridEPSG(0))
-                        Dim sCpsGeneral As StreamReader = New StreamReader(strResFile, System.Text.Encoding.GetEncoding("iso-8859-1"))
+                        If strResu <> "" Then Throw New Exception("GDALConvertCoorPairs - " & strResu)
+                        Using sCpsGeneral As StreamReader = New StreamReader(strResFile, System.Text.Encoding.GetEncoding("iso-8859-1"))
 
                         For i = 0 To iTot - 1
                             strOrigin = SnN(dvViewSITE.Item(i)("SCAR"))
                             If strOrigin = "L93F" Then
                                 strI = sCpsGeneral.ReadLine()   '  compléter site originals lat/lon
+                                If strI Is Nothing Then Throw New Exception("Sortie GDAL incomplète : " & strResFile)
                                 First2of3(strI, strX, strY)
                                 dvViewSITE.Item(i)("OLON") = "XD" & strX
                                 dvViewSITE.Item(i)("OLAT") = "XD" & strY
@@ -330,7 +336,7 @@ Partial Module ModLib
                             End With
 
                         Next
-                        sCpsGeneral.Close()
+                        End Using
                     Else
                         iTotSITE += iTot
                     End If
@@ -438,6 +444,7 @@ Partial Module ModLib
                 strResu = ServiceInsertByCopy(myVPSConn, gPgSchema & ".tmp_sgll", BackSlashed(appUserFolder) & "tmp_sgll.txt", "") ' 20221121
 
                 If strResu <> "" Then exMsg = ErrExplain("ModLib RefreshSGLL", "ERREUR ServiceInsertByCopy - " & strResu, "Notrace", "")
+                If strResu <> "" Then RefreshSGLL = "Erreur dans RefreshSGLL : " & exMsg
 
             End If
 
@@ -525,6 +532,7 @@ FinRefreshSGLL:
                     strReq = FilPhyH.ReadLine 'TABRAD
                     If strReq <> theTabRad Then
                         strStat = "Ne correspond pas au module ! "
+                        FilPhyH.Close()
                         GoTo FinOpenRecordedQuery
                     End If
 
@@ -636,6 +644,7 @@ FinRefreshSGLL:
                 Else
 
                     strStat = "Ceci n'est pas une requête enregistrée ! "
+                    FilPhyH.Close()
                     GoTo FinOpenRecordedQuery
                 End If
 
@@ -654,6 +663,8 @@ FinRefreshSGLL:
             exMsg = ErrExplain("ModLib OpenRecordedQuery", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg = exMsg & vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans OpenRecordedQuery : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
+            strStat = "Erreur dans OpenRecordedQuery : " & exMsg
+            If FilPhyH IsNot Nothing Then FilPhyH.Close()
 
         End Try
 
