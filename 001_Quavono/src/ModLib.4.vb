@@ -42,7 +42,7 @@ Partial Module ModLib
     ''' Walks from ID up through SITE_PARENT_ID links and returns the chain of SITE_ID values
     ''' visited. Any exception shows a message and returns "".
     ''' </summary>
-    Public Function TreeAscend(ID As Integer, iopt As Integer, CommuneChain As String) As String
+    Public Function TreeAscend(ID As Integer, iopt As Integer, ByRef CommuneChain As String) As String
         '---------------------------------------------------------
         'Ascendance dans la "table d'arbre" TREE de SITE 
         'Entrée : ID = valeur de départ   iopt=0 : chaine ascendante
@@ -102,6 +102,7 @@ Partial Module ModLib
                 idx = dview.Find(ID)
                 If idx = -1 Then
                     MsgBox(ID & " : ID inconnu...", MsgBoxStyle.Critical, "ERREUR")
+                    Exit Function
                 End If
                 If LvL = 1 Then
                     If ObvevioStart = 100572 Then
@@ -654,7 +655,7 @@ Partial Module ModLib
         ' For example, removing "B" from "A,B,C" gives "A,C". Of two adjacent copies of the value,
         ' only one is removed, because Replace matches do not overlap.
         sLongList = Replace(sLongList, sSeparator & sVar & sSeparator, sSeparator)
-        RemoveFromSeq = Mid(sLongList, 2, Len(sLongList) - 2)
+        RemoveFromSeq = Mid(sLongList, 2, Math.Max(Len(sLongList) - 2, 0))
     End Function
 
     Public Function OddCharOff(ByVal sVar As String) As String
