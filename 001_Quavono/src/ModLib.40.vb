@@ -153,6 +153,7 @@ Partial Module ModLib
             iLim = InStr(iLim + 1, sIn, vbTab)
         Next j
         jLim = InStr(iLim + 1, sIn, vbTab)
+        If jLim = 0 Then jLim = Len(sIn) + 1
         i = InStr(iLim + 1, sIn, vbCrLf)
         ' If the line ends before the next tab, the cell ends at the CRLF.
         If i > 0 And i < jLim Then jLim = i
@@ -313,15 +314,19 @@ Partial Module ModLib
                     While rdr.Read
                         iLoop += 1
                         iCurr = rdr.Item(0)
+                        If iLoop = 1 Then
+                            iBegin = iCurr
+                            iPrev = iCurr
+                        End If
                         ' A jump of more than 1 from the previous ID closes the current run as
                         ' "begin>prev,". This only works because the query sorts by OBSE_ID.
-                        If iCurr > iPrev + 1 Or iLoop = iNumObse Then
+                        If iCurr > iPrev + 1 Then
                             sObseList.Append(Format(iBegin, "") & ">" & Format(iPrev, "") & ",")
                             iBegin = iCurr
-                            ' The row count from the first query is how the loop knows it is on
-                            ' the last row, so the final run is written without a trailing comma.
-                            If iLoop = iNumObse Then sObseList.Append(Format(iBegin, "") & ">" & Format(iCurr, ""))
                         End If
+                        ' The row count from the first query is how the loop knows it is on
+                        ' the last row, so the final run is written without a trailing comma.
+                        If iLoop = iNumObse Then sObseList.Append(Format(iBegin, "") & ">" & Format(iCurr, ""))
                         iPrev = iCurr
                     End While
                 End Using
