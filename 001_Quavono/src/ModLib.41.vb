@@ -96,7 +96,7 @@ Partial Module ModLib
                         ' The prefix and suffix make Split give exactly 8 columns: "",
                         ' "Ps-champs", CHOI_ID, CHOI_NOM, CHOI_ABBR, CHOI_LIST_ID, "", "z". A tab
                         ' or § inside any value would shift the columns.
-                        db = "§Ps-champs§" & tblx(l)(0) & "§§z"
+                        db = "§Ps-champs§" & tblx.Rows(l)(0) & "§§z"
                         db = Replace(db, "§", Chr(9))
                         cb = Split(db, Chr(9))
                         cb(0) = "" : cb(7) = "z"
@@ -114,6 +114,7 @@ GT_NextRecord:
 
             ' relire le _dataconfig0.txt modifié (et gonflé)
             Dim read2 = New IO.StreamReader(appUserFolder & "temp$_dataconfig0.txt", System.Text.Encoding.UTF8) : ir = 0 : eo = ""
+            Try
             While read2.Peek() > -1
                 db = read2.ReadLine()
                 If ir = 0 Then tr = db : by2 = Split(db, Chr(9))
@@ -122,7 +123,10 @@ GT_NextRecord:
                 ' columns. The outer Catch then turns that into the returned error.
                 If ir > 0 Then v = sr(2) : eo = eo & v & "," : tbnomChamp.Add(v, sr(1)) : tbactionID.Add(v, sr(3) & Chr(9) & sr(4) & Chr(9) & sr(5))
                 ir = ir + 1
-            End While : read2.Close()
+            End While
+            Finally
+                read2.Close()
+            End Try
             eo = LastCharOff(eo)
 
             ' lire le tableau de configuration s'il existe
@@ -172,8 +176,8 @@ GT_NextRecord:
                 swt2.WriteLine(tr)
                 For ix = 1 To a - 1
                     v = Trim(xs(ix, 2).Text) : If v = "" Then Exit For
-                    If tbnomChamp.ContainsKey(v) Then nomCh = tbnomChamp.Item(v) Else MsgBox("ERREUR Action " & v)
-                    If tbactionID.ContainsKey(v) Then actCh = tbactionID.Item(v) Else MsgBox("ERREUR Other " & v)
+                    If tbnomChamp.ContainsKey(v) Then nomCh = tbnomChamp.Item(v) Else MsgBox("ERREUR Action " & v) : Continue For
+                    If tbactionID.ContainsKey(v) Then actCh = tbactionID.Item(v) Else MsgBox("ERREUR Other " & v) : Continue For
                     ' Only sheet columns 0 (x flag) and 7 (indicators) are kept from the user's
                     ' sheet. Name and action columns come from the database rows, and column 6 is
                     ' always left empty.
@@ -250,6 +254,7 @@ GT_NextRecord:
                 xlb2.Save(fn)
             Catch ex As Exception
                 MsgBox("Fermez le fichier de configuration s'il est resté ouvert et recommencez !", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "ERREUR")
+                er = "Fermez le fichier de configuration s'il est resté ouvert et recommencez !"
                 GoTo GT_Exit
             End Try
 
