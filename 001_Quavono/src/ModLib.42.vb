@@ -225,7 +225,7 @@ Partial Module ModLib
                             ' Builds the same eight columns as the field lines: empty,
                             ' "Ps-champs", id, name, abbreviation, list id, empty, "z". A § inside
                             ' a name or abbreviation would shift the columns.
-                            s = "§Ps-champs§" & Dt10(j)(0) & "§§z"
+                            s = "§Ps-champs§" & Dt10.Rows(j)(0) & "§§z"
                             s = Replace(s, "§", vbTab)
                             MeAas = Split(s, vbTab)
                             MeAas(0) = ""
@@ -316,6 +316,8 @@ Partial Module ModLib
                    MsgBoxStyle.Information, "INFO")
 
         Catch ex As Exception
+            If sw IsNot Nothing Then sw.Close()
+            If sr IsNot Nothing Then sr.Close()
             exMsg = ErrExplain("ModLib MakeDataConfigFile", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg = exMsg & vbCrLf & "DETAILS - " & ex.StackTrace
             Return "Erreur dans MakeDataConfigFile : " & exMsg
@@ -365,6 +367,12 @@ Partial Module ModLib
                         End If
                         Measpl = s.Split(Chr(170))
                         SID = CInt(Val(Measpl(0)))
+                        ' Cached lines whose id is behind the database are skipped.
+                        Do While SID < tid And f1.Peek > -1
+                            s = f1.ReadLine
+                            Measpl = s.Split(Chr(170))
+                            SID = CInt(Val(Measpl(0)))
+                        Loop
                         If SID = tid Then
                             ordFam = Measpl(1)
                             synid = Measpl(2)
@@ -415,6 +423,7 @@ Partial Module ModLib
                     Rds.Close()
                 End Using
                 f2.Close()
+                f1.Close()
 
                 FileCopy(appUserFolder & "VertAllTaxoNew.txt", appUserFolder & "VertAllTaxo.txt")
                 TryToKill(appUserFolder & "VertAllTaxoNew.txt")
