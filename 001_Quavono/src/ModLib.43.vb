@@ -137,6 +137,7 @@ Partial Module ModLib
                 ' example, PROT "LRN" with NOM "VU x" gives "LRN(VU)".
                 If sProt Like "LR*" And Len(sNom) > 2 Then
                     iBasProt = InStr(sNom, " ")
+                    If iBasProt = 0 Then iBasProt = Len(sNom) + 1
                     sTmp = sProt & "(" & Mid(sNom, 1, iBasProt - 1) & ")"
                 End If
                 ' The "§id" suffix keeps the taxon that holds each status once statuses are
@@ -574,6 +575,9 @@ Partial Module ModLib
             exMsg = ErrExplain("ModLib MakeAllSrceFiles", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg = exMsg & vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans MakeAllSrceFiles : " & exMsg, MsgBoxStyle.Exclamation, "ERREUR")
+        Finally
+            swId.Close()
+            swCompNom.Close()
         End Try
     End Sub
 
