@@ -67,8 +67,8 @@ Partial Module ModLib
             ' The appended space gives a value at the very end of the string a terminator for the
             ' scans below.
             Dim sSinput As String = sVar & " "
-            Dim iU1 As Integer = InStr(sSinput, "user=") + 5
-            Dim iP1 As Integer = InStr(sSinput, "password=") + 9
+            Dim iU1 As Integer = InStr(1, sSinput, "user=", CompareMethod.Text) + 5
+            Dim iP1 As Integer = InStr(1, sSinput, "password=", CompareMethod.Text) + 9
             Dim iU As Integer
             Dim iP As Integer
             Dim sChar As String
@@ -81,6 +81,9 @@ Partial Module ModLib
                 sChar = Mid(sSinput, iP, 1)
                 If sChar = " " Then iP = iP - iP1 : Exit For
             Next
+            ' A key that is absent leaves its value span empty.
+            If iU1 = 5 Then iU = 0
+            If iP1 = 9 Then iP = 0
             Dim sSoutput As String
             sSoutput = ""
             ' Characters inside either value span are dropped; all others are copied unchanged.
@@ -249,6 +252,8 @@ Partial Module ModLib
             ConvertCSVtoTAB = ""
             Exit Function
         Catch ex As Exception
+            SR.Close()
+            SW.Close()
             exMsg = ErrExplain("ModLib ConvertCSVtoTAB", ex.Message, ex.StackTrace, "")
             MsgBox("MaxValueInFile " & ex.Message & " " & ex.StackTrace)
             Return "!!!ERROR"
@@ -335,6 +340,7 @@ Partial Module ModLib
             fMDI.ProPCent.Refresh()
             Return sMaxval
         Catch ex As Exception
+            SR.Close()
             exMsg = ErrExplain("ModLib MaxValueInFile", ex.Message, ex.StackTrace, "")
             MsgBox("MaxValueInFile " & ex.Message & " " & ex.StackTrace)
             Return "!!!ERROR"
@@ -366,6 +372,7 @@ Partial Module ModLib
             exMsg = ErrExplain("ModLib ExecuteSQLOnMDB", ex.Message, ex.StackTrace, "")
             MsgBox(sMySQL & "--------" & ex.Message & " " & ex.StackTrace)
         End Try
+        SRsql.Close()
     End Sub
 
     Public Sub TileDlatDlon(akm As Double)
@@ -453,12 +460,14 @@ Partial Module ModLib
                             ' capturing.
                             Thread.Sleep(2000)
                             ' A 256x256 area starting at the middle of the view is captured.
+                            stamb.Dispose()
                             stamb = fGOOM.WebMap.WebView.Capture(New Rectangle(nw / 2, nh / 2, 256, 256))
 
                             ' The original tile is deleted first, then replaced by the capture
                             ' under the same name.
                             File.Delete(jtile)
                             stamb.Save(jtile, ImageFormat.Jpeg)
+                            stamb.Dispose()
                             fGOOM.TxtCoor.Focus()
                         End If
                     Next
