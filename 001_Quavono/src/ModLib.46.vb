@@ -52,7 +52,7 @@ Partial Module ModLib
             If sc = "0" Then
                 sSQL = "SELECT COUNT(*) FROM BASEIDS WHERE BIDS_ID = '" & bParent & "' "
                 sc = gPgService.PgScalarQuery(PgSConn("z_orbital") & rgi & sSQL & rgi)
-                If sc = "0" Then
+                If bParent <> "" And sc = "0" Then
                     sc = "La base parent n'existe pas !"
                     MsgBox(sc, vbExclamation + vbOKOnly, "ERREUR")
                     Return sc
@@ -248,7 +248,7 @@ Partial Module ModLib
 
             'Check whether the taxon already exists
             sSQL = "SELECT TAXO_ID, TAXO_CREA_DATH, TAXO_CREA_USER_ID FROM OBVEVIO_TAXO " _
-                & "WHERE TAXO_ID = " & sTaxoID & " "
+                & "WHERE TAXO_ID = " & If(sTaxoID = "", "0", sTaxoID) & " "
             x = PgSAnySelectQuery("z_tmaster", sSQL, "DSET")
 
             If x = "" Then
@@ -272,6 +272,7 @@ Partial Module ModLib
                     sc = sTaxoID & "," & sTaxoChain & ",'" & sDNoeud & "','" & Replace(TaxoUser, "'", "''") & "','" & sDNoeud & "','" & Replace(TaxoUser, "'", "''") & "'"
                     sSQL = "INSERT INTO OBVEVIO_TAXO VALUES (" & sc & ") "
                     sc = gPgService.PgMultipleNonQuery(PgSConn("z_tmaster") & rgi & sSQL & rgi)
+                    If sc Like "*!!!ERROR*" Then Return "!!!!!! Erreur PgService : " & sc
                     Effect = "YESCREATION:INSERTED"
 
                 End If
@@ -327,7 +328,7 @@ Partial Module ModLib
 
         Dim dbFilePath As String = "Driver={Microsoft Text Driver (*.txt; *.csv)};Dbq=c:\temp\;Extensions=asc,csv,tab,txt;Persist Security Info=False"
 
-        Dim cnn As New System.Data.Odbc.OdbcConnection(dbFilePath)
+        Using cnn As New System.Data.Odbc.OdbcConnection(dbFilePath)
         Dim community As New DataTable
 
         cnn.Open()
@@ -335,6 +336,7 @@ Partial Module ModLib
         Dim sql3 As String = "select OBSE_LMOD_DATH from amphibiens.txt"
         Using oda As New System.Data.Odbc.OdbcDataAdapter(sql3, cnn)
             oda.Fill(community)
+        End Using
         End Using
 
     End Sub
@@ -355,7 +357,7 @@ Partial Module ModLib
                 Dim sx As String = UCase(e.FileName)
 
                 If sx Like "*SHEET1.XML" Or sx Like "*SHAREDSTRINGS*.XML" Then
-                    MsgBox(sx) '  1 ---- xl/worksheets/sheet1.xml
+                    If gDebugmode Then MsgBox(sx) '  1 ---- xl/worksheets/sheet1.xml
 
                     e.Extract(extractDirectory, Ionic.Zip.ExtractExistingFileAction.OverwriteSilently)
 
@@ -423,7 +425,7 @@ Partial Module ModLib
             iCount = 0
             t = TagParsing(x, "<t>", "</t>", i, iPos, False, iCount)
 
-            If t <> "" Then
+            If InStr(x, "<si") > 0 Then
                 list1.Add(s & vbTab & t)
                 k += 1
             End If
@@ -443,15 +445,19 @@ Partial Module ModLib
             x &= listresult(k) & vbCrLf
         Next
 
-        Clipboard.SetText(x)
+        If gDebugmode Then Clipboard.SetText(x)
 
+        If listresult.Count = 0 Then
+            IO.File.WriteAllText(sTabPath, "", System.Text.Encoding.UTF8)
+            Return ""
+        End If
         x = listresult(listresult.Count - 1)
         i = InStr(x, vbTab)
         x = Mid(x, 1, i - 1)
         i = InStr(x, ":")
         Dim jj As Integer = Val(Mid(x, 1, i - 1)) '---> Lignes
         Dim ii As Integer = Val(Mid(x, i + 1, Len(x) - i)) '---> Colonnes
-        MsgBox(jj & "----" & ii)
+        If gDebugmode Then MsgBox(jj & "----" & ii)
 
         Dim sb As New StringBuilder
 
@@ -496,7 +502,9 @@ Partial Module ModLib
 
         IO.File.WriteAllText(sTabPath, sx1, System.Text.Encoding.UTF8)
 
-        MsgBox(GetCellValue(7, 0, listresult))
+        If gDebugmode Then MsgBox(GetCellValue(7, 0, listresult))
+
+        Return ""
 
     End Function
 
@@ -506,7 +514,7 @@ Partial Module ModLib
         Dim j As Integer = jj + 1
         Dim k As Integer, t As Integer
         Dim y As String, sx1 As String, sx2 As String
-        Dim Pointer As String = Format(i, "0000000") & ":" & Format(j, "00000")
+        Dim Pointer As String = Format(j, "0000000") & ":" & Format(i, "00000")
         Dim sx3 As String = ""
 
         t = 0
