@@ -89,12 +89,14 @@ Partial Module ModLib
             sA = "" : sB = "" : sRowV = ""
             For i = 1 To 999999
                 If doA Then
+                    If iA = listOfv.Count - 1 Then Exit For
                     iA += 1
                     sRowV = listOfv.Item(iA)
                     x = InStr(sRowV, vbTab)
                     sA = Mid(sRowV, 1, x - 1)
                 End If
                 If doB Then
+                    If iB = listOfvt.Count - 1 Then Exit For
                     iB += 1
                     sRowV = listOfvt.Item(iB)
                     x = InStr(sRowV, vbTab)
@@ -154,7 +156,7 @@ Partial Module ModLib
                 If qresult = DialogResult.Yes Then
                     sOu = GetWebData(serverHttp & "/util2/NHPcorrect20240107.txt", "")
                     My.Computer.FileSystem.WriteAllText(appUserFolder & "NHPcorrect.txt", sOu, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
-                    Dim oSR As New StreamReader(appUserFolder & "NHPcorrect.txt", System.Text.Encoding.GetEncoding("iso-8859-1"))
+                    Using oSR As New StreamReader(appUserFolder & "NHPcorrect.txt", System.Text.Encoding.GetEncoding("iso-8859-1"))
                     Do While (oSR.Peek() > -1)
                         sOu = oSR.ReadLine
                         If Trim(sOu) <> "" Then
@@ -181,11 +183,12 @@ Partial Module ModLib
                         End If
                     Loop
                     oSR.Close()
+                    End Using
 
                     ' This runs after all updates so it sees the changed names.
                     GenerateAllTaxoVertFiles()
+                    MsgBox("Correctif oiseaux nicheurs / hivernants / de passage (local) mis en place", MsgBoxStyle.Information, "INFO")
                 End If
-                MsgBox("Correctif oiseaux nicheurs / hivernants / de passage (local) mis en place", MsgBoxStyle.Information, "INFO")
             Else
                 MsgBox("Correctif local déjà en place", MsgBoxStyle.Information, "INFO")
             End If
@@ -226,7 +229,7 @@ Partial Module ModLib
                     ' Ids and their UUIDs go to a file first. The UPDATEs run in a second pass
                     ' after the reader is closed, so no UPDATE runs on the connection while the
                     ' reader is open.
-                    Dim oSW As New StreamWriter(appUserFolder & "temp$uuid.txt", False, System.Text.Encoding.GetEncoding("iso-8859-1"))
+                    Using oSW As New StreamWriter(appUserFolder & "temp$uuid.txt", False, System.Text.Encoding.GetEncoding("iso-8859-1"))
                     sA = "Select * FROM OBVEVIO_OBSE WHERE OBSE_UUID Is NULL Or OBSE_UUID = '' ORDER BY OBSE_ID"
 
                     Using oCmdC As New System.Data.OleDb.OleDbCommand("SELECT COUNT(*) FROM OBVEVIO_OBSE WHERE OBSE_UUID IS NULL OR OBSE_UUID = ''", odbj)
@@ -264,7 +267,8 @@ Partial Module ModLib
                             DirectCast(oCmd, IDisposable).Dispose()
                         End If
                     End Try
-                    Dim oSR As New StreamReader(appUserFolder & "temp$uuid.txt", System.Text.Encoding.GetEncoding("iso-8859-1"))
+                    End Using
+                    Using oSR As New StreamReader(appUserFolder & "temp$uuid.txt", System.Text.Encoding.GetEncoding("iso-8859-1"))
                     Do While (oSR.Peek() > -1)
                         sB = Trim(oSR.ReadLine)
                         x = InStr(sB, ",")
@@ -288,6 +292,7 @@ Partial Module ModLib
                     fMDI.ProPCent.Visible = False
                     fMDI.ProPCent.Refresh()
                     oSR.Close()
+                    End Using
                     Application.DoEvents()
                     MDIMsg("Mise à jour des UUID terminée", "")
                 Case "PGSQLLOC", "PGSQLWEB"
@@ -337,7 +342,7 @@ Partial Module ModLib
             Dim sw As New Stopwatch
             sw.Start()
 
-            Dim oSW As New StreamWriter(appUserFolder & "temp$uuid.txt", False, System.Text.Encoding.GetEncoding("iso-8859-1"))
+            Using oSW As New StreamWriter(appUserFolder & "temp$uuid.txt", False, System.Text.Encoding.GetEncoding("iso-8859-1"))
 
             Select Case dbMain
                 Case "JETMDB"
@@ -535,6 +540,12 @@ Partial Module ModLib
                             ' them back with real UUIDs, so if the COPY below reports an error
                             ' those rows exist only in tempobse_uuid2.txt on the server.
                             sB = ActionNonQuery(dbMain, "DELETE FROM OBVEVIO_OBSE", "OBSE_UUID = 'zzzUUIDzzz'", True)
+                            If sB <> "" Then
+                                sA = "Suppression temporaire UUID incorrecte" & vbCrLf & sB
+                                MsgBox(sA, MsgBoxStyle.Exclamation, "ERREUR")
+                                sOU = "ERREUR!!! " & sA
+                                GoTo FilledUUIDError
+                            End If
                             fname = sVPSFolder & "/util/tempobse_uuid2.txt"
                             ' This COPY reads a file on the server, so the path must be readable
                             ' by the postgres account the command runs as. Single quotes are
@@ -573,6 +584,7 @@ Partial Module ModLib
                     End If
 
             End Select
+            End Using
             sw.Stop()
             MessageBox.Show(sw.Elapsed.TotalMilliseconds.ToString())
 
