@@ -34,6 +34,7 @@ Partial Module ModLib
 		DecodeSSHConnection(myVPSConn, sshw, sshd, sshu, sshp, sshport, ssherr)
 		Dim dbinput = New System.IO.StreamReader("C:\temp\crondump.txt", System.Text.Encoding.UTF8)
 		Dim dboutput = New System.IO.StreamWriter("C:\temp\pgobscounter.txt", False, System.Text.Encoding.UTF8)
+		Try
 		totcount = 0
 		Do While dbinput.Peek > - 1
 			ssbonnecommande = True
@@ -98,9 +99,11 @@ Partial Module ModLib
 				End If
 			End If
 		Loop
-		dbinput.Close()
 		dboutput.WriteLine("TOTAL" + vbTab + vbTab + totcount.ToString)
+		Finally
+		dbinput.Close()
 		dboutput.close()
+		End Try
 
 		MsgBox(totcount, MsgBoxStyle.Information, "TOTAL")
 	End Sub
@@ -162,6 +165,9 @@ Partial Module ModLib
 			resizedbmp.dispose
 		Catch ex As Exception
 			ReduceJpegTo500k = "$$$ERROR$$$"
+		Finally
+			If bmp IsNot Nothing Then bmp.Dispose()
+			If resizedbmp IsNot Nothing Then resizedbmp.Dispose()
 		End Try
 	End Function
 
@@ -234,9 +240,9 @@ Partial Module ModLib
 			i1 = InStr(slatin, " ")
 			' The trailing space lets the second InStr find an end when the name has only two
 			' words. The result is genus and species only.
-			slatin &= " "
-			i1 = InStr(i1 + 1, slatin, " ")
-			doc = TrimAllSpaces(Mid(slatin, 1, i1 - 1))
+			Dim slat As String = slatin & " "
+			i1 = InStr(i1 + 1, slat, " ")
+			doc = TrimAllSpaces(Mid(slat, 1, i1 - 1))
 			stg = Uri.EscapeDataString(TrimAllSpaces(doc))
 			doc = serverHttp & "/biosearch.htm?q=" & stg
 			doc = "<div id=goom title=§Photos ex recherche Google§ align=§right§ onclick = §window.location='" + doc + "';§style=§width:500px;cursor:pointer;color:white;font-size:14px;font-family:'verdana';font-weight:bold;text-align:center;§ onmouseover = §this.style.backgroundColor= '#993333';§ onmouseout=§this.style.backgroundColor='#CDAE8C';§ >(cliquer ici pour des photos issues d'une recherche Google)</div><br>"
@@ -327,7 +333,9 @@ Partial Module ModLib
 				End If
 			End If
 		Catch ex As Exception
-		
+			dochtm = ""
+			exMsg = ErrExplain("ModLib GetWebDocs", ex.Message, ex.StackTrace, "")
+			MDIMsg(exMsg, "")
 		End Try
 
 	End Sub
@@ -412,7 +420,7 @@ Partial Module ModLib
 
 		' A missing file throws. Any failure from urlmon returns "unknown/unknown" instead.
 		If Not System.IO.File.Exists(filename) Then Throw New System.IO.FileNotFoundException(filename & " Not found")
-		Dim n As UInt32
+		Dim n As IntPtr
 		Dim ret As String
 		Dim filebytes(255) As Byte
 		Using r As System.IO.FileStream = New System.IO.FileStream(filename, System.IO.FileMode.Open, System.IO.FileAccess.Read)
@@ -426,7 +434,7 @@ Partial Module ModLib
 		Try
 			' The buffer is always 256 bytes. A shorter file leaves zeros after its content.
 			FindMimeFromData(Nothing, Nothing, filebytes, 256, Nothing, 0, n, 0)
-			Dim ptr As New System.IntPtr(n)
+			Dim ptr As System.IntPtr = n
 			ret = System.Runtime.InteropServices.Marshal.PtrToStringUni(ptr)
 			' urlmon allocates the returned string with CoTaskMem, so the caller frees it after
 			' copying.
@@ -528,7 +536,7 @@ Partial Module ModLib
 		If Len(s1) < 5 Then Exit Function
 		ipos = InStr(s1, "EPSG:")
 		If ipos > 0 Then
-			sEPSG = Mid(s1, ipos, 4)
+			sEPSG = Regex.Match(Mid(s1, ipos + 5), "^\d+").Value
 			' Only the first 20 grid entries are searched. sGrid stays "" when nothing matches.
 			For i1 = 0 To 19
 				If gGridEPSG(i1) = sEPSG Then
