@@ -19,6 +19,7 @@ Partial Module ModLib
         Dim myLAT As Double
         Dim myORIXY As Integer
 
+        Try
         While exSR.Peek() > -1
 
             myL = exSR.ReadLine
@@ -45,8 +46,10 @@ Partial Module ModLib
 
         End While
 
+        Finally
         exSR.Close()
         exSW.Close()
+        End Try
 
     End Sub
 
@@ -87,8 +90,8 @@ Partial Module ModLib
                 myLF = InStr(myLD, ResponseMsg, "elevation") + 13
                 myLD = InStr(myLF, ResponseMsg, ",")
                 Dim myValue As Double = Math.Round(Val(Mid(ResponseMsg, myLF, myLD - myLF)))
-                ' Format "#" writes a rounded elevation of 0 as an empty string.
-                myResult &= Format(myValue, "#") & ","
+                ' Format "0" writes a rounded elevation of 0 as 0.
+                myResult &= Format(myValue, "0") & ","
 
             Next
 
@@ -203,6 +206,8 @@ Partial Module ModLib
         Catch ex As Exception
             exMsg = ErrExplain("ModLib AtlasUpdate", ex.Message, ex.StackTrace, "")
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "ERREUR")
+        Finally
+            mySQLconn.Dispose()
         End Try
 
         MouseBack()
@@ -250,6 +255,8 @@ Partial Module ModLib
 
         Catch EX As Exception
             exMsg = ErrExplain("ModLib ListObseIDs", EX.Message, EX.StackTrace, "")
+        Finally
+            exSW.Close()
         End Try
 
     End Sub
@@ -323,6 +330,8 @@ Partial Module ModLib
 
         Catch ex As Exception
             exMsg = ErrExplain("ModLib ListObseIDs", ex.Message, ex.StackTrace, "")
+        Finally
+            exSW.Close()
         End Try
 
     End Sub
