@@ -26,7 +26,7 @@ Partial Module ModLib
 		saOther = Split(Mid$(sOtherUserID, iPosOther + 1, Len(sOtherUserID) - iPosOther), "#")
 		For iMy = 0 To saMy.Length - 1
 			For iOther = 0 To saOther.Length - 1
-				If saOther(iOther) = saMy(iMy) Then Colleague = True : Exit Function
+				If saMy(iMy) <> "" AndAlso saOther(iOther) = saMy(iMy) Then Colleague = True : Exit Function
 			Next
 		Next
 	End Function
