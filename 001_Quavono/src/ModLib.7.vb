@@ -55,6 +55,7 @@ Partial Module ModLib
                         zDayEnd = ""
                         zStartDateF = ""
                         zEndDateF = ""
+                        pStartTime = ""
                         zStartDate = Trim(SnN(dv(p)("OBSE_DATE")))
 
                         ' The date field may hold a second part after the first space, such as a
@@ -344,7 +345,7 @@ Partial Module ModLib
                         writer.Close()
                     End If
 
-                    Dim reader As New StreamReader(appUserFolder & "temp$pairs_out.txt", System.Text.Encoding.GetEncoding("iso-8859-1"))
+                    Using reader As New StreamReader(appUserFolder & "temp$pairs_out.txt", System.Text.Encoding.GetEncoding("iso-8859-1"))
                     For p = 0 To dv.Count - 1
 
                         valSiteID = LnN(dv(p)("OBSE_ZP_ID"))
@@ -490,7 +491,7 @@ Partial Module ModLib
                         End If
 
                     Next
-                    reader.Close()
+                    End Using
                     filledcols = filledcols & "natureObjetGeo,geometrie,nomLieu,altitudeMoyenne,codeEN,typeEN,typeInfoGeoEN,codeCommune,nomCommune,typeInfoGeoCommune,codeDepartement,"
 
                 Case "codeHabitat", "codeHabRef", "refHabitat"
