@@ -244,6 +244,7 @@ Partial Module ModLib
             ' A hemisphere is recognised only as the very last character; S and W make the value
             ' negative, and so does a minus on the degrees.
             If latAbsDec < 0 _
+                    Or InStr(Mid(Displayed, 1, posDeg), "-") > 0 _
                     Or b1 = "S" _
                     Or b1 = "W" Then
                 latAbs = -latAbs

@@ -100,6 +100,14 @@ Module SiteRelvSrceTests
         UserClick(s.CmdNext)
         Check(s.flag = "READY" AndAlso s.currentName = "Étang des Tests", "new site shown")
         Check(Scalar("SELECT SITE_CATEG_CHOI_ID FROM OBVEVIO_SITE", "SITE_NOM = 'Étang des Tests'") = "100007", "site written with its category")
+        ' A longitude of minus half a degree, signed and without its hemisphere letter, keeps its sign.
+        UserClick(s.CmdAddNew)
+        s.TxiNom.Text = "Mare des Tests"
+        s.CbcCateg.Text = "Sites d'étude"
+        s.TxiLat.Text = "43.6200"
+        s.TxiLon.Text = "-0°30'"
+        UserClick(s.CmdNext)
+        Check(Scalar("SELECT SITE_LON FROM OBVEVIO_SITE", "SITE_NOM = 'Mare des Tests'") = "XM-0.5000000000", "longitude stored west of Greenwich: " & Scalar("SELECT SITE_LON FROM OBVEVIO_SITE", "SITE_NOM = 'Mare des Tests'"))
     End Sub
 
     ' J87: the coordinate converter turns the site's latitude/longitude into Lambert 93.
