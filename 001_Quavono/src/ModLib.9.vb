@@ -263,6 +263,7 @@ Partial Module ModLib
         ' Any code other than "HTML" or "JS" returns the text unchanged.
         Select Case sCode
             Case "HTML"
+                EnsureOKForCode = Replace(EnsureOKForCode, "&", "&amp;")
                 EnsureOKForCode = Replace(EnsureOKForCode, "à", "&agrave;")
                 EnsureOKForCode = Replace(EnsureOKForCode, "â", "&acirc;")
                 EnsureOKForCode = Replace(EnsureOKForCode, "ä", "&auml;")
@@ -278,7 +279,6 @@ Partial Module ModLib
                 EnsureOKForCode = Replace(EnsureOKForCode, "ù", "&ugrave;")
                 EnsureOKForCode = Replace(EnsureOKForCode, "û", "&ucirc;")
                 EnsureOKForCode = Replace(EnsureOKForCode, "ü", "&uuml;")
-                EnsureOKForCode = Replace(EnsureOKForCode, "&", "&amp;")
             Case "JS"
                 ' These are octal escapes for Latin-1 code points. For example, octal 351 = 3*64 +
                 ' 5*8 + 1 = 233, which is é.
