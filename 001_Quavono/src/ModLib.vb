@@ -131,6 +131,7 @@ Partial Module ModLib
             iPos = 0
             For i1 = 0 To listv.Count - 1
                 var = listv(i1)
+                If iPos > listvt.Count - 1 Then listmissing.Add(var)
                 For i2 = iPos To listvt.Count - 1
                     vart = listvt(i2)
                     If vart = var Then
@@ -164,6 +165,7 @@ Partial Module ModLib
             iPos = 0
             For i1 = 0 To listv.Count - 1
                 var = listv(i1)
+                If iPos > listvt.Count - 1 Then listmissing.Add(var)
                 For i2 = iPos To listvt.Count - 1
                     vart = listvt(i2)
                     If vart = var Then
@@ -193,6 +195,7 @@ Partial Module ModLib
         Dim iup1 As Integer = -1, iup2 As Integer = -1
         Dim var, vart, varL As String
         Dim bUp1 As Boolean = True, bUp2 As Boolean = True
+        Dim bEnd1 As Boolean = False, bEnd2 As Boolean = False
         var = "" : vart = "" : varL = ""
         Try
             For i1 = 1 To 999999
@@ -201,13 +204,22 @@ Partial Module ModLib
                     ' The index is clamped to the last element, so a lookup never goes past the
                     ' end. An empty list throws here instead, and the message is returned and
                     ' shown.
-                    If iup1 > listOfv.Count - 1 Then iup1 = listOfv.Count - 1
+                    If iup1 > listOfv.Count - 1 Then iup1 = listOfv.Count - 1 : bEnd1 = True
                     var = listOfv(iup1)
                 End If
                 If bUp2 Then
                     iup2 = iup2 + 1
-                    If iup2 > listOfvt.Count - 1 Then iup2 = listOfvt.Count - 1
+                    If iup2 > listOfvt.Count - 1 Then iup2 = listOfvt.Count - 1 : bEnd2 = True
                     vart = listOfvt(iup2)
+                End If
+                If bEnd1 Or bEnd2 Then
+                    ' Once one list is used up, every remaining entry of the other is unmatched.
+                    If bEnd1 And bEnd2 Then Exit For
+                    If bEnd2 And joinMode = "IN1NOT2" Then listResult.Add(var)
+                    If bEnd1 And joinMode = "IN2NOT1" Then listResult.Add(vart)
+                    bUp1 = bEnd2
+                    bUp2 = bEnd1
+                    Continue For
                 End If
                 If var = vart Then
                     If joinMode = "IN1AND2" Then
@@ -230,8 +242,8 @@ Partial Module ModLib
                     bUp1 = True
                     bUp2 = False
                 End If
-                ' The walk ends as soon as either index reaches its last element.
-                If iup2 = listOfvt.Count - 1 Or iup1 = listOfv.Count - 1 Then
+                ' The walk ends once both lists have been used up.
+                If bEnd1 And bEnd2 Then
                     Exit For
                 End If
             Next
@@ -253,12 +265,13 @@ Partial Module ModLib
         Dim iPoint As Integer
         Dim var, vart, varL, varCobs As String
         Dim bUp1 As Boolean = True, bUp2 As Boolean = True
+        Dim bEnd1 As Boolean = False, bEnd2 As Boolean = False
         var = "" : vart = "" : varL = ""
         Try
             For i1 = 1 To 999999
                 If bUp1 Then
                     iup1 = iup1 + 1
-                    If iup1 > listOfv.Count - 1 Then iup1 = listOfv.Count - 1
+                    If iup1 > listOfv.Count - 1 Then iup1 = listOfv.Count - 1 : bEnd1 = True
                     varL = listOfv(iup1)
                     iPoint = InStr(varL, ".")
                     ' An entry with no "." gives iPoint 0, and Mid with length -1 throws. The
@@ -267,8 +280,16 @@ Partial Module ModLib
                 End If
                 If bUp2 Then
                     iup2 = iup2 + 1
-                    If iup2 > listOfvt.Count - 1 Then iup2 = listOfvt.Count - 1
+                    If iup2 > listOfvt.Count - 1 Then iup2 = listOfvt.Count - 1 : bEnd2 = True
                     vart = listOfvt(iup2)
+                End If
+                If bEnd1 Or bEnd2 Then
+                    If bEnd1 And bEnd2 Then Exit For
+                    If bEnd2 And joinMode = "IN1NOT2" Then listResult.Add(varL)
+                    If bEnd1 And joinMode = "IN2NOT1" Then listResult.Add(vart)
+                    bUp1 = bEnd2
+                    bUp2 = bEnd1
+                    Continue For
                 End If
                 If var = vart Then
                     If joinMode = "IN1AND2" Then
@@ -291,7 +312,7 @@ Partial Module ModLib
                     bUp1 = True
                     bUp2 = False
                 End If
-                If iup2 = listOfvt.Count - 1 Or iup1 = listOfv.Count - 1 Then
+                If bEnd1 And bEnd2 Then
                     Exit For
                 End If
             Next
@@ -463,7 +484,7 @@ Partial Module ModLib
         '
         Dim sb As StringBuilder = New StringBuilder()
         sVar = "Provider = Microsoft.Jet.OLEDB.4.0; Data Source =C:\Zentadex2Data\PPZentadex.mdb;Persist Security Info=False;Jet OLEDB:Database Password =YOUR_DATABASE_PASSWORD"
-        Dim dbCon As OleDbConnection = New OleDbConnection(sVar)
+        Using dbCon As OleDbConnection = New OleDbConnection(sVar)
         dbCon.Open()
         Dim cmd As OleDbCommand = New OleDbCommand("SELECT TAXO_ID FROM OBVEVIO_TAXO ORDER BY TAXO_ID",
                                                dbCon)
@@ -503,6 +524,7 @@ Partial Module ModLib
                     End If
                 End While
             End Using
+        End Using
         End Using
         MsgBox(greater)
         File.WriteAllText("C:\temp\troutrou.txt", sb.ToString())
