@@ -165,11 +165,11 @@ Partial Module ModLib
                 ' Etape 2 - ON REMPLIT SYS_MARQ AVEC LE VECTEUR
                 Dim sbf As New StringBuilder 'utilisé pour remplir sys_marq dans le cas pg uniquement
                 Dim utf8WOBOM As New UTF8Encoding(False)
-                ' Jet falls through to one INSERT per line. The web PostgreSQL values jump to the
-                ' COPY load. Any other value fills nothing, but the join and WHERE below are still
-                ' added.
+                ' Jet and local PostgreSQL fall through to one INSERT per line. The web PostgreSQL
+                ' values jump to the COPY load. Any other value fills nothing, but the join and
+                ' WHERE below are still added.
                 Select Case dbMain
-                    Case "JETMDB", "JETMDBTAXO"
+                    Case "JETMDB", "JETMDBTAXO", "PGSQLLOC", "PGSQLLOCTAXO"
 
                     Case "PGSQLWEB", "PGSQLWEBTAXO"
                         GoTo setPG
@@ -221,6 +221,7 @@ setPG:
                             cmdpg.ExecuteNonQuery()
                         Catch ex As Exception
                             MsgBox("ERREUR BLOQUANTE : " & ex.Message, vbExclamation, "ERREUR")
+                            ActionMakeDataTable = "ERREUR BLOQUANTE : " & ex.Message
                             Exit Function
                         End Try
                     End Using
