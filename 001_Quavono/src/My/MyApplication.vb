@@ -22,6 +22,8 @@ Namespace My
             If response = DialogResult.No Then
                 ' Ends the process with exit code 0 despite the error.
                 Environment.Exit(0)
+            Else
+                e.ExitApplication = False
             End If
         End Sub
     End Class
