@@ -352,6 +352,7 @@ Partial Public Class FrmSRCE
                         CmdEdit.Enabled = False
                     End If
                 End If
+                If SnN(thisRow("SRCE_REPL_ORIG")) <> "" Then CmdEdit.Enabled = False
             End If
 
             ' The table view is refreshed only when it shows this module.
@@ -468,11 +469,11 @@ Partial Public Class FrmSRCE
 
     Private Sub CmdMarq_Click(sender As Object, e As EventArgs) Handles CmdMarq.Click
 
-        ' iMarking starts from the current total. The net marked count is taken as iMarking minus
-        ' iUnMarking after Marq.
+        ' iMarking starts from the last sequence number in use, which iMarked takes back after
+        ' Marq.
         iMarking = iMarked
         iUnMarking = 0 : Marq(currentID, False, True)
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
     End Sub
 
     Private Sub CmdDeleteMarq_Click(sender As Object, e As EventArgs) Handles CmdDeleteMarq.Click
@@ -486,7 +487,7 @@ Partial Public Class FrmSRCE
     Private Sub DboName_DoubleClick(sender As Object, e As EventArgs) Handles DboName.DoubleClick
         iMarking = iMarked
         iUnMarking = 0 : Marq(currentID, False, True)
-        iMarked = iMarking - iUnMarking
+        iMarked = iMarking
 
     End Sub
 End Class
