@@ -49,15 +49,15 @@ Public Class Form1
             For Each theFile2 As FileInfo In AllFiles3
                 fileName = theFile2.Name
                 fileNameTo = fileName
-                CopyNewFile(Folder3_from & "\" & serfolderid & "\" & fileName, Folder3_from & "\" & fileNameTo)
                 If Not OKCopyFiles Then Exit For
+                CopyNewFile(Folder3_from & "\" & serfolderid & "\" & fileName, Folder3_from & "\" & fileNameTo)
             Next
             Dim sourceFiles4 As DirectoryInfo = New DirectoryInfo(Folder4_from & "\" & serfolderid)
             Dim AllFiles4 As FileInfo() = sourceFiles4.GetFiles("*.*")
             For Each theFile4 As FileInfo In AllFiles4
                 fileName = theFile4.Name
-                CopyNewFile(Folder4_from & "\" & serfolderid & "\" & fileName, Folder4_from & "\" & fileName)
                 If Not OKCopyFiles Then Exit For
+                CopyNewFile(Folder4_from & "\" & serfolderid & "\" & fileName, Folder4_from & "\" & fileName)
             Next
             Dim sMulti As String
             If OKCopyFiles Then
@@ -78,6 +78,7 @@ Public Class Form1
             ' fileName holds the last file handled, so the message names the file in progress when
             ' the error occurred.
             MsgBox("Erreur ZentadexMàJ2 - " & fileName & " " & ex.Message)
+            BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
         End Try
     End Sub
 
