@@ -441,6 +441,7 @@ Partial Public Class FrmSITE
                         CmdEdit.Enabled = False
                     End If
                 End If
+                If SnN(dr("SITE_REPL_ORIG")) <> "" Then CmdEdit.Enabled = False
             End If
 
             ' The setting is compared to "TRUE" without regard to case.
