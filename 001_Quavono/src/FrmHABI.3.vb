@@ -151,13 +151,14 @@ Partial Public Class FrmHABI
     Private Sub FrmHABI_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim exMsg As String
 
-        ' quitIsAllowed can cancel the close. In EDIT or ADDNEW mode, however, the user's answer
-        ' below sets e.Cancel last and decides the outcome.
+        ' A close that quitIsAllowed refuses ends here. In EDIT or ADDNEW mode, the user's answer
+        ' below decides the outcome.
         e.Cancel = False
 
         If quitIsAllowed = False Then
             MessageBox.Show("Le module ne peut pas être fermé à ce stade!", "AVERTISSEMENT", MessageBoxButtons.OK)
             e.Cancel = True
+            Exit Sub
         End If
 
         Select Case flag
