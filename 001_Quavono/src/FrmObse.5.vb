@@ -255,7 +255,7 @@ Partial Public Class FrmOBSE
                                     ' those bytes as part of the first field.
                                     fileEncoding = New UTF8Encoding(False)
                                     Select Case dbMain
-                                        Case "JETMDB", "JETMDBTAXO"
+                                        Case "JETMDB", "JETMDBTAXO", "PGSQLLOC", "PGSQLLOCTAXO"
                                             'Old style : SQL builder update from started SQLSyndesc update in SYS_MARQ table
                                             '''''''''''''''''''''''''''''''''''''''''''''''''
                                             For i = 0 To lIDs.Count - 1
