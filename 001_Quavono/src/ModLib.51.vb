@@ -465,8 +465,8 @@ Partial Module ModLib
 
     ''' <summary>
     ''' Mode de contribution Serenomad ("CONTRIB" ou "") de l'utilisateur d'un linkID
-    ''' "base-utilisateur" : contributeur dans une base contributeur ouverte en mode contributeur
-    ''' (J08), ou quand le registre des identifiants connaît l'utilisateur comme base contributeur
+    ''' "base-utilisateur" : contributeur dans une base contributeur ouverte en mode contributeur,
+    ''' ou quand le registre des identifiants connaît l'utilisateur comme base contributeur
     ''' rattachée à la base ouverte (ContribRoot : sa base maîtresse est baseID).
     ''' </summary>
     Public Function FContribMode(ByVal theLinkID As String) As String

@@ -1,4 +1,4 @@
-' J104–J109: choice lists (FrmCHOI), the COBS window offline and its access key (FrmCOBS), documents
+' Choice lists (FrmCHOI), the COBS window offline and its access key (FrmCOBS), documents
 ' (FrmDOCU), each opened from the main window's toolbar on the tests' copy of the example base.
 Imports System.Windows.Forms
 Imports Quavono

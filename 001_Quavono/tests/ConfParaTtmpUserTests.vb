@@ -1,6 +1,6 @@
-' J17, J27, J48, J52 (FrmPARA), J110–J112 (FrmCONF), J119–J123 (FrmTTMP, FrmExpo), J124 (FrmUSER):
-' preferences, parameters, base parameters, quality dashboard; configuration, superprotocol
-' assistant, configuration file; table view, columns, export, import template; users.
+' Preferences, parameters, base parameters, quality dashboard (FrmPARA); configuration,
+' superprotocol assistant, configuration file (FrmCONF); table view, columns, export, import
+' template (FrmTTMP, FrmExpo); users (FrmUSER).
 Imports System.Windows.Forms
 Imports Quavono
 
@@ -10,7 +10,7 @@ Module ConfParaTtmpUserTests
         Return ModLib.ActionScalar(ModStart.dbMain, sql, where, True)
     End Function
 
-    ' J17: the preferences are saved (SYS_PARA) and put in service.
+    ' The preferences are saved (SYS_PARA) and put in service.
     Public Sub TestPreferencesAreSavedAndReadBack()
         EnsureMain()
         UserClick(ModStart.fMDI.MnuPrefer)
@@ -41,7 +41,7 @@ Module ConfParaTtmpUserTests
         Check(PumpUntil(Function() ModStart.fPARA Is Nothing, 10), "closed without saving")
     End Sub
 
-    ' J27: the table-view columns of the user are reset.
+    ' The table-view columns of the user are reset.
     Public Sub TestTableViewColumnsAreReset()
         EnsureMain()
         ModLib.StoreParameter(ModStart.myUserID, "SRCETTMPSeq", "SRCE_ID,SRCE_NOM", "")
@@ -51,7 +51,7 @@ Module ConfParaTtmpUserTests
         Check(ModLib.FetchParameter(ModStart.myUserID, "ALLOKObseOpen", "") = "True", "other parameters kept")
     End Sub
 
-    ' J48: the base parameters are shown.
+    ' The base parameters are shown.
     Public Sub TestBaseParametersAreShown()
         EnsureMain()
         UserClick(ModStart.fMDI.MnuSysBase)
@@ -62,7 +62,7 @@ Module ConfParaTtmpUserTests
         Check(PumpUntil(Function() ModStart.fPARA Is Nothing, 10), "closed")
     End Sub
 
-    ' J48: base parameters changed and saved on the example base, anonymous (no key to give), then
+    ' Base parameters changed and saved on the example base, anonymous (no key to give), then
     ' read back from SYS_BASE and SYS_PARA and shown again.
     Public Sub TestBaseParametersAreSaved()
         EnsureMain()
@@ -79,8 +79,8 @@ Module ConfParaTtmpUserTests
         UserClick(ModStart.fPARA.CmdCancelParams)
     End Sub
 
-    ' J48 on a base with an identifier (given online by the program, MnuSetBaseID): a pasted key
-    ' that is not the one of the registry is refused; the key of the base's .cfg is taken.
+    ' The base parameters on a base with an identifier (given online by the program, MnuSetBaseID): a
+    ' pasted key that is not the one of the registry is refused; the key of the base's .cfg is taken.
     Public Sub TestBaseParametersNeedTheBaseKey()
         Try
             Dim base = ServerTests.StartOnline("Test_Key.mdb")
@@ -106,7 +106,7 @@ Module ConfParaTtmpUserTests
         End Try
     End Sub
 
-    ' J52: the quality indicators of the example base (every observation has coordinates).
+    ' The quality indicators of the example base (every observation has coordinates).
     Public Sub TestQualityDashboardIsComputed()
         EnsureMain()
         UserClick(ModStart.fMDI.MnuDashboard)
@@ -119,7 +119,7 @@ Module ConfParaTtmpUserTests
         Check(PumpUntil(Function() ModStart.fPARA Is Nothing, 10), "closed")
     End Sub
 
-    ' J52 on the local PostgreSQL base: the same indicators from its observations.
+    ' The quality dashboard on the local PostgreSQL base: the same indicators from its observations.
     Public Sub TestQualityDashboardOnPostgreSQLBase()
         StartToMain(Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Zentadex2Data", "Ma_Base_PostgreSQL.pgloc")))
         Try
@@ -143,7 +143,7 @@ Module ConfParaTtmpUserTests
         Return ModStart.fCONF
     End Function
 
-    ' J110: a field trigger is edited and written to SYS_TRIG.
+    ' A field trigger is edited and written to SYS_TRIG.
     Public Sub TestConfTriggerIsEdited()
         Dim conf = OpenConf()
         conf.TabForm.SelectedIndex = 0
@@ -178,7 +178,7 @@ Module ConfParaTtmpUserTests
         Check(conf.TxiCase.ReadOnly, "entry given up")
     End Sub
 
-    ' J111: a superprotocol is created with its lists and triggers, then gets a list of its own.
+    ' A superprotocol is created with its lists and triggers, then gets a list of its own.
     Public Sub TestSuperprotocolIsCreated()
         Dim conf = OpenConf()
         conf.TabForm.SelectedIndex = 2
@@ -230,7 +230,7 @@ Module ConfParaTtmpUserTests
         t.Start()
     End Sub
 
-    ' J112: a configuration is exported to a file and imported back.
+    ' A configuration is exported to a file and imported back.
     Public Sub TestConfigurationFileExportImport()
         Dim conf = OpenConf()
         Dim file = Path.Combine(ModStart.dataUserFolder, "Quavono_Conf_Test.txt")
@@ -263,7 +263,7 @@ Module ConfParaTtmpUserTests
         Return ModStart.fTTMP
     End Function
 
-    ' J119: the current extract of the module as a table.
+    ' The current extract of the module as a table.
     Public Sub TestTableViewShowsTheExtract()
         Dim ttmp = OpenTableView()
         Check(ModStart.fTAXO.tName.Rows.Count = 2 And ttmp.DgvTTMP.Rows.Count = 2, "one line a bird of the extract")
@@ -272,7 +272,7 @@ Module ConfParaTtmpUserTests
         ttmp.Close()
     End Sub
 
-    ' J120: the columns are chosen, and kept for the next table view.
+    ' The columns are chosen, and kept for the next table view.
     Public Sub TestTableViewColumnsAreChosen()
         Dim ttmp = OpenTableView()
         UserClick(ttmp.TooSelect)
@@ -291,7 +291,7 @@ Module ConfParaTtmpUserTests
         ttmp.Close()
     End Sub
 
-    ' J122: the whole extract exported to a file (AutoExport mode: no file dialog).
+    ' The whole extract exported to a file (AutoExport mode: no file dialog).
     Public Sub TestTableViewIsExported()
         EnsureMain()
         Dim file = ModStart.dataUserFolder & "autoexport.txt"
@@ -314,7 +314,7 @@ Module ConfParaTtmpUserTests
         End Try
     End Sub
 
-    ' J123: the import template, from the main window's menu, needs the observations' table view.
+    ' The import template, from the main window's menu, needs the observations' table view.
     Public Sub TestImportTemplateNeedsObservationsTableView()
         Dim ttmp = OpenTableView()
         Messages.Clear()
@@ -323,7 +323,7 @@ Module ConfParaTtmpUserTests
         ttmp.Close()
     End Sub
 
-    ' J123: the import template built from the observations' table view, from the main window's
+    ' The import template built from the observations' table view, from the main window's
     ' menu, lands on the clipboard; the user's view is put back.
     Public Sub TestImportTemplateToClipboard()
         Dim obse = ObseTests.Obse()
@@ -346,7 +346,7 @@ Module ConfParaTtmpUserTests
         ttmp.Close()
     End Sub
 
-    ' J124: the users module from the main window, on the logged-in user.
+    ' The users module from the main window, on the logged-in user.
     Public Sub TestUsersModuleOpens()
         EnsureMain()
         UserClick(ModStart.fMDI.MnuUser)

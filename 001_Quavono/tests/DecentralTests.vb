@@ -1,9 +1,9 @@
-' Decentralised bases (J58, J57) through the stand-in of the maker's servers (stubs/server): a web
+' Decentralised bases through the stand-in of the maker's servers (stubs/server): a web
 ' base (.pgweb) in the stand-in's PostgreSQL (schema decentral of pgserena, made as the program's
 ' MDBToPGCreateTables makes a base), the decentralised Access base that the program makes from it
 ' (pg_dump through SSH, SFTP download), and the two kept in step from the menus. Making the base
 ' ends the program (its End statement), so that job runs in a second test process, which the test
-' starts on itself. Then a master base and its subordinates (J55), kept in step through the TRANSIT (J51).
+' starts on itself. Then a master base and its subordinates, kept in step through the TRANSIT.
 Imports Mono.Data.Sqlite
 Imports Quavono
 
@@ -49,8 +49,9 @@ Module DecentralTests
         Return pgweb
     End Function
 
-    ' J58 in a second test process (the web base opened, logged in, its menu clicked), which the
-    ' job ends. Returns the decentralised base made; output gets what that process wrote.
+    ' Making the decentralised base, in a second test process (the web base opened, logged in, its
+    ' menu clicked), which the job ends. Returns the decentralised base made; output gets what that
+    ' process wrote.
     Private Function MakeDecentralised(pgweb As String, ByRef output As String) As String
         For Each f In Directory.GetFiles(DataFolder, "Test_Decentral-decentralisee_*.mdb")
             File.Delete(f)
@@ -83,7 +84,7 @@ Module DecentralTests
         Return ModLib.ActionScalar("JETMDB", sql, where, True)
     End Function
 
-    ' J58: from the web base's menu, a decentralised Access base with the web base's rows and one
+    ' From the web base's menu, a decentralised Access base with the web base's rows and one
     ' SYS_BASE row of type D that names the web base and holds its connection.
     Public Sub TestDecentralCreateFromWebBase()
         Dim child = Environment.GetEnvironmentVariable(ChildVar)
@@ -108,7 +109,7 @@ Module DecentralTests
         End Try
     End Sub
 
-    ' J58's rule: only a web base is made decentralised; on an Access base the job is refused and
+    ' The rule: only a web base is made decentralised; on an Access base the job is refused and
     ' the program goes on.
     Public Sub TestDecentralCreateRefusedOnAccessBase()
         EnsureMain()
@@ -118,7 +119,7 @@ Module DecentralTests
         Check(ModStart.fMDI IsNot Nothing AndAlso ModStart.fMDI.Visible, "the program goes on")
     End Sub
 
-    ' J57: a change made on the web base is recovered when the decentralised base starts; then a
+    ' A change made on the web base is recovered when the decentralised base starts; then a
     ' change on each side and a relevé new in the decentralised base are published and recovered
     ' from the menus, and read back on both sides.
     Public Sub TestDecentralSyncWithWebBase()
@@ -158,7 +159,7 @@ Module DecentralTests
         Return made
     End Function
 
-    ' J55 with "?" twice: the subordinates get <master>-001 and -002, each with its .cfg key. When the
+    ' Made with "?" twice, the subordinates get <master>-001 and -002, each with its .cfg key. When the
     ' ID proposed is already taken, the job stops after saying so and makes no base.
     Public Sub TestReplicSubordinatesNumbered()
         Try
@@ -182,10 +183,10 @@ Module DecentralTests
         End Try
     End Sub
 
-    ' J51 at the start of each base: the master's sites, published, update the subordinate's rows
-    ' that carry their origin; an observation of the subordinate with the number of one of the
-    ' master's reaches the master as a record of its own with its origin, the master's stays, and
-    ' J43 finds nothing missing.
+    ' The replication at the start of each base: the master's sites, published, update the
+    ' subordinate's rows that carry their origin; an observation of the subordinate with the number
+    ' of one of the master's reaches the master as a record of its own with its origin, the master's
+    ' stays, and the search for missing observations finds nothing.
     Public Sub TestReplicSubordinateRecordKeepsOrigin()
         Try
             Dim base = ServerTests.StartOnline("Test_Repl.mdb")
@@ -208,13 +209,13 @@ Module DecentralTests
             ServerTests.CentralDo("cobs", "INSERT INTO WWW_COBS (COBS_BASEID, COBS_ID) VALUES ('" & subId & "', 1000)")
             UserClick(ModStart.fMDI.MnuMissingDataSlave)
             UserClick(ModStart.fPARA.CmdMissing)
-            Check(ModStart.fPARA.LblMissingResults.Text.StartsWith("0 observation(s) de " & subId), "J43: " & ModStart.fPARA.LblMissingResults.Text)
+            Check(ModStart.fPARA.LblMissingResults.Text.StartsWith("0 observation(s) de " & subId), ModStart.fPARA.LblMissingResults.Text)
         Finally
             ServerTests.ServerDone()
         End Try
     End Sub
 
-    ' J51 from the base identifiers' menu: an observation posted by a subordinate is recovered as a
+    ' From the base identifiers' menu: an observation posted by a subordinate is recovered as a
     ' record of its own, with its origin.
     Public Sub TestReplicRecoveryFromIdentifiersMenu()
         Try

@@ -1,5 +1,5 @@
-' J113–J118 (map window FrmGOOM), J67 (CARTES, FrmCART), J68–J69 (line in memory), J70 (GPS),
-' J71 (SIG conversion); the map asked for with no coordinates. The map is drawn by the EO web view
+' The map window FrmGOOM, CARTES (FrmCART), the line in memory, the GPS, the SIG conversion; the map
+' asked for with no coordinates. The map is drawn by the EO web view
 ' stand-in, which keeps the page address; the page's content is the chain the window builds
 ' (chainToWeb: "TOWEB#zoom#type#colour#thickness#legend#lon lat" then its records #OB, #SQ, #ML...).
 Imports System.Reflection
@@ -62,7 +62,7 @@ Module MapsGpsTests
         Return folder
     End Function
 
-    ' J113: the map opens from the menu on the current point.
+    ' The map opens from the menu on the current point.
     Public Sub TestMapOpensOnCurrentPoint()
         OpenMapAt("XD43.6301", "XD3.8912")
         Check(ModStart.fGOOM.WebMap.WebView.Url = ModStart.serverHttp & "/v2/zentadex_goom_ign.htm", "map page given to the web view")
@@ -85,7 +85,7 @@ Module MapsGpsTests
         CloseMap()
     End Sub
 
-    ' J114: a click on the map (not followed by a second click) makes the clicked point current.
+    ' A click on the map (not followed by a second click) makes the clicked point current.
     Public Sub TestMapClickCapturesPoint()
         OpenMapAt("XD43.6301", "XD3.8912")
         Dim map = ModStart.fGOOM.WebMap
@@ -100,7 +100,7 @@ Module MapsGpsTests
         CloseMap()
     End Sub
 
-    ' J116: the line in memory shown on the map with the line colour and thickness.
+    ' The line in memory shown on the map with the line colour and thickness.
     Public Sub TestLineInMemoryOnMap()
         OpenMapAt("XD43.6301", "XD3.8912")
         ModStart.gVertexChain = "LATLON§L,3.8700 43.6100,3.8900 43.6300"
@@ -110,7 +110,7 @@ Module MapsGpsTests
         CloseMap()
     End Sub
 
-    ' J117: the map image saved in the data folder.
+    ' The map image saved in the data folder.
     Public Sub TestSaveMapImage()
         OpenMapAt("XD43.6301", "XD3.8912")
         Dim file = Path.Combine(ModStart.dataUserFolder, "Test_Carte.png")
@@ -125,7 +125,7 @@ Module MapsGpsTests
         CloseMap()
     End Sub
 
-    ' J118: publishing needs the base's identifier.
+    ' Publishing needs the base's identifier.
     Public Sub TestPublishNeedsBaseID()
         OpenMapAt("XD43.6301", "XD3.8912")
         Dim id = ModStart.baseID
@@ -154,7 +154,7 @@ Module MapsGpsTests
         Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(repo, "stubs", "server", "server-start.sh") & """ " & arg) With {.UseShellExecute = False}).WaitForExit(300000)
     End Sub
 
-    ' J118: online, on a base with a registered identifier, the map is published ("Publier") as a
+    ' Online, on a base with a registered identifier, the map is published ("Publier") as a
     ' page of the server's site (/carto/), listed and read over HTTP, then deleted. No browser opens
     ' the page on this machine: the program says so after the upload.
     Public Sub TestMapPublishedThenDeleted()
@@ -193,7 +193,7 @@ Module MapsGpsTests
         End Try
     End Sub
 
-    ' J67: the CARTES module opens from the menu and is forgotten when closed.
+    ' The CARTES module opens from the menu and is forgotten when closed.
     Public Sub TestMapsClassicOpens()
         EnsureMain()
         UserClick(ModStart.fMDI.MnuMapsClassic)
@@ -212,7 +212,7 @@ Module MapsGpsTests
         Return file
     End Function
 
-    ' J68: a GIS file's line put in memory (and shown on the open map).
+    ' A GIS file's line put in memory (and shown on the open map).
     Public Sub TestSIGFileToLineInMemory()
         OpenMapAt("XD43.6301", "XD3.8912")
         ModStart.gVertexChain = ""
@@ -223,7 +223,7 @@ Module MapsGpsTests
         CloseMap()
     End Sub
 
-    ' J69: the line in memory saved as a Shapefile (through GDAL's ogr2ogr).
+    ' The line in memory saved as a Shapefile (through GDAL's ogr2ogr).
     Public Sub TestLineInMemorySavedAsShapefile()
         EnsureMain()
         Dim file = Path.Combine(MapFolder(), "Ligne.shp")
@@ -233,7 +233,7 @@ Module MapsGpsTests
         Check(IO.File.Exists(file) AndAlso IO.File.Exists(Path.ChangeExtension(file, ".dbf")), "Shapefile made")
     End Sub
 
-    ' J71: a Shapefile converted to a .poly file beside it.
+    ' A Shapefile converted to a .poly file beside it.
     Public Sub TestConvertSIGShapefileToPoly()
         EnsureMain()
         Dim folder = MapFolder()
@@ -251,7 +251,7 @@ Module MapsGpsTests
         UserClick(ModStart.fMDI.CmdCancelSIG)
     End Sub
 
-    ' J116: a GIS file shown on the map (lines and their centroids).
+    ' A GIS file shown on the map (lines and their centroids).
     Public Sub TestSIGFileOnMap()
         OpenMapAt("XD43.6301", "XD3.8912")
         AnswerFileDialog(GeoJsonFile())
@@ -271,7 +271,7 @@ Module MapsGpsTests
         Return Path.ChangeExtension(file, ext)
     End Function
 
-    ' J68: the two lines of a GeoJSON file and of a Shapefile put in memory as they are written.
+    ' The two lines of a GeoJSON file and of a Shapefile put in memory as they are written.
     Public Sub TestSIGLinesToLineInMemory()
         EnsureMain()
         For Each item In {(".geojson", ModStart.fMDI.MnuGjsonToVertex), (".shp", ModStart.fMDI.MnuShpToVertex)}
@@ -283,7 +283,7 @@ Module MapsGpsTests
         Next
     End Sub
 
-    ' J116: a GIS file's lines on the map, with their centroid among them.
+    ' A GIS file's lines on the map, with their centroid among them.
     Public Sub TestSIGLinesCentroidOnMap()
         OpenMapAt("XD45.31", "XD2.33")
         AnswerFileDialog(TwoLinesFile(".geojson"))
@@ -295,7 +295,7 @@ Module MapsGpsTests
         CloseMap()
     End Sub
 
-    ' J69: the line in memory saved as x.geojson is found under that name and read back by GDAL.
+    ' The line in memory saved as x.geojson is found under that name and read back by GDAL.
     Public Sub TestLineInMemorySavedAsGeoJson()
         EnsureMain()
         Dim folder = MapFolder()
@@ -319,7 +319,7 @@ Module MapsGpsTests
         End Using
     End Sub
 
-    ' J70: the GPS (serial port stand-in fed with NMEA sentences) gives the current point.
+    ' The GPS (serial port stand-in fed with NMEA sentences) gives the current point.
     Public Sub TestGpsPositionBecomesCurrentPoint()
         EnsureMain()
         Dim script = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "stubs", "gps", "gps-start.sh"))
@@ -378,7 +378,7 @@ Module MapsGpsTests
         CloseMap()
     End Sub
 
-    ' J115: the current extract of OBSERVATIONS on the map, as markers (superposed observations
+    ' The current extract of OBSERVATIONS on the map, as markers (superposed observations
     ' grouped), then grouped by 1 km grid square; "Effacer tout" clears them.
     Public Sub TestMapExtractWithGridSquares()
         OpenMapAt("XD43.6301", "XD3.8912")
@@ -398,7 +398,7 @@ Module MapsGpsTests
         CloseMap()
     End Sub
 
-    ' J115, option 2: "Ajouter les points de l'extrait" (markers and legend without choice) adds
+    ' Option 2: "Ajouter les points de l'extrait" (markers and legend without choice) adds
     ' the current extract of OBSERVATIONS to the map.
     Public Sub TestMapExtractOption2()
         OpenMapAt("XD43.6301", "XD3.8912")
@@ -411,7 +411,7 @@ Module MapsGpsTests
         CloseMap()
     End Sub
 
-    ' J114's grid MGRS (converted by GeoConvert through the Windows command shell): the current point
+    ' The grid MGRS (converted by GeoConvert through the Windows command shell): the current point
     ' shown as its MGRS reference, and a current point given by that reference shown back in latitude
     ' and longitude.
     Public Sub TestMapCoordinatesInMGRS()
@@ -425,7 +425,7 @@ Module MapsGpsTests
         CloseMap()
     End Sub
 
-    ' J113 from SITES: its map button opens the map to the right of the window, following its sites.
+    ' The map from SITES: its map button opens the map to the right of the window, following its sites.
     Public Sub TestMapOpensFromSites()
         EnsureMain()
         ModStart.ConnectionIsActive = True

@@ -1,6 +1,6 @@
-' J10 (closing), J14, J18, J20–J22, J24–J27 (taxonomy caches), J39, J40, J46, J59–J64, J66: the main window's menus for
-' import, data upkeep, diagnostics, base management and the clipboard tools (CCC), run from their menu
-' items on the tests' copy of the example base (J60 on the local PostgreSQL base).
+' The main window's menus for import, data upkeep (taxonomy caches among them), diagnostics, base
+' management and the clipboard tools (CCC), run from their menu items on the tests' copy of the
+' example base (the PostgreSQL backup on the local PostgreSQL base); the closing of the main window.
 Imports System.Reflection
 Imports System.Text
 Imports System.Windows.Forms
@@ -81,7 +81,7 @@ Module MdiMenuTests
         Return l
     End Function
 
-    ' J18: a text file with three good lines and one unknown taxon: the import stops, its log names the
+    ' A text file with three good lines and one unknown taxon: the import stops, its log names the
     ' bad line and nothing is written; the same good lines from a workbook (.xlsx) then land.
     Public Sub TestImportObservationsFromTextAndWorkbook()
         EnsureMain()
@@ -118,7 +118,7 @@ Module MdiMenuTests
         ModStart.fMDI.FraImport.Visible = False
     End Sub
 
-    ' J18: a Biolovision export with its INSEE column: the two birds land on the commune site of INSEE 34172
+    ' A Biolovision export with its INSEE column: the two birds land on the commune site of INSEE 34172
     ' (Montpellier) rather than on the site of the title's SITE=; the birds' supergroup has the protocol list.
     Public Sub TestImportBiolovisionWithInseeCodes()
         EnsureMain()
@@ -143,7 +143,7 @@ Module MdiMenuTests
         ModStart.fMDI.FraImport.Visible = False
     End Sub
 
-    ' J18: a WKT point in degrees (longitude then latitude) is stored as it is, not divided by 1000.
+    ' A WKT point in degrees (longitude then latitude) is stored as it is, not divided by 1000.
     Public Sub TestImportWktPointInDegrees()
         EnsureMain()
         EnsureProtocolChoice()
@@ -166,7 +166,7 @@ Module MdiMenuTests
         ModStart.fMDI.FraImport.Visible = False
     End Sub
 
-    ' J18: a line whose last cell, the site, is left empty is reported in the log; the import does not
+    ' A line whose last cell, the site, is left empty is reported in the log; the import does not
     ' end in its error handler.
     Public Sub TestImportWithoutTrailingSiteCell()
         EnsureMain()
@@ -189,7 +189,7 @@ Module MdiMenuTests
         ModStart.fMDI.FraImport.Visible = False
     End Sub
 
-    ' J24: the geographic tables are emptied and filled again.
+    ' The geographic tables are emptied and filled again.
     Public Sub TestGeoTablesRecomputed()
         EnsureMain()
         ModLib.ActionNonQuery("JETMDB", "UPDATE TMP_OGLL SET OGLL_LAT = NULL", "", True)
@@ -200,7 +200,7 @@ Module MdiMenuTests
         Check(Scalar("SELECT COUNT(*) FROM TMP_SGLL") = Scalar("SELECT COUNT(*) FROM OBVEVIO_SITE"), "one row per site")
     End Sub
 
-    ' J25: the site tree (ascending chain, the site first) and the relevés' extreme dates.
+    ' The site tree (ascending chain, the site first) and the relevés' extreme dates.
     Public Sub TestSiteTreeAndRelevéDatesRecomputed()
         EnsureMain()
         ModLib.ActionNonQuery("JETMDB", "UPDATE OBVEVIO_SITE SET SITE_ASCEND_C = ''", "SITE_ID = 1001", True)
@@ -212,7 +212,7 @@ Module MdiMenuTests
         Check(Scalar("SELECT RELV_2DATE_C FROM OBVEVIO_RELV", "RELV_ID = 1000") = Scalar("SELECT MAX(OBSE_DATE) FROM OBVEVIO_OBSE", "OBSE_RELV_ID = 1000"), "last date of relevé 1000")
     End Sub
 
-    ' J26: the taxonomy caches: normalised Latin names, local taxa, reference buffer, protection lists.
+    ' The taxonomy caches: normalised Latin names, local taxa, reference buffer, protection lists.
     Public Sub TestTaxonomyCachesRecomputed()
         EnsureMain()
         Dim app = ModStart.appUserFolder
@@ -240,7 +240,8 @@ Module MdiMenuTests
         Next
     End Sub
 
-    ' J14 and J46 rest on the maker's server: offline, the program says so and changes nothing.
+    ' The reference update and the bird statuses rest on the maker's server: offline, the program
+    ' says so and changes nothing.
     Public Sub TestReferenceUpdatesNeedTheServer()
         EnsureMain()
         Check(Not ModStart.ConnectionIsActive, "the program runs offline")
@@ -252,8 +253,9 @@ Module MdiMenuTests
         Check(LastMessage().Contains("connecté à Internet"), "bird statuses refused offline")
     End Sub
 
-    ' J14 online: a taxon created on the master reference (the server call of J103) comes into the local
-    ' reference by MnuRefUpdate, and the reference buffer is recomputed with it.
+    ' The reference update online: a taxon created on the master reference (the server call of the
+    ' new-taxon request) comes into the local reference by MnuRefUpdate, and the reference buffer is
+    ' recomputed with it.
     Public Sub TestServerRefUpdateBringsMasterTaxon()
         Dim effect As String = "", err As String = ""
         Try
@@ -282,7 +284,7 @@ Module MdiMenuTests
         cnn.Close()
     End Function
 
-    ' J39: the compressed diagnostic copies, full and without the observations.
+    ' The compressed diagnostic copies, full and without the observations.
     Public Sub TestDiagnosticCopies()
         EnsureMain()
         Dim zip = Path.Combine(DataFolder(), "Test_Jobs_diagnostic_sans_obs_" & Now.ToString("yyyyMMdd") & ".zip")
@@ -297,7 +299,7 @@ Module MdiMenuTests
         Check(File.Exists(Path.Combine(DataFolder(), "Test_Jobs_diagnostic_" & Now.ToString("yyyyMMdd") & ".zip")), "full copy zipped")
     End Sub
 
-    ' J40: orphan records and observations whose taxon is not in the reference, listed to the clipboard.
+    ' Orphan records and observations whose taxon is not in the reference, listed to the clipboard.
     Public Sub TestOrphansAndBadTaxaListed()
         EnsureMain()
         ModLib.ActionNonQuery("JETMDB", "INSERT INTO OBVEVIO_ODAT (ODAT_OBSE_ID, ODAT_C_LIST_ID, ODAT_CHOI_ID, ODAT_NOM) VALUES (999999, 'O¤DIVERS', 1, 'x')", "", True)
@@ -311,7 +313,7 @@ Module MdiMenuTests
         ModLib.ActionNonQuery("JETMDB", "UPDATE OBVEVIO_OBSE SET OBSE_TAXO_ID = 351", "OBSE_ID = 1001", True)
     End Sub
 
-    ' J59: the migration panel creates the PostgreSQL tables in a new schema of the local server.
+    ' The migration panel creates the PostgreSQL tables in a new schema of the local server.
     Public Sub TestMigrationCreatesPostgreSQLTables()
         EnsureMain()
         Dim conn = File.ReadAllText(Path.Combine(DataFolder(), "Ma_Base_PostgreSQL.pgloc")).Trim().Replace("Schema=serenabase;", "Schema=j8_migration;")
@@ -343,7 +345,7 @@ Module MdiMenuTests
         ModStart.fMDI.FraPGAction.Visible = False
     End Sub
 
-    ' J60: the backup of the PostgreSQL base to .gz, a plain dump the conversion to .mdb (J61) reads.
+    ' The backup of the PostgreSQL base to .gz, a plain dump the conversion to .mdb reads.
     Public Sub TestPostgreSQLBackup()
         StartToMain(Path.Combine(DataFolder(), "Ma_Base_PostgreSQL.pgloc"))
         Dim gz = Path.Combine(DataFolder(), "Sauvegarde_test_j8.gz")
@@ -357,7 +359,7 @@ Module MdiMenuTests
         CloseProgram()
     End Sub
 
-    ' J62, J63: site outline colours; the reference COPY file is for PostgreSQL bases only.
+    ' Site outline colours; the reference COPY file is for PostgreSQL bases only.
     Public Sub TestSiteColoursAndReferenceFile()
         EnsureMain()
         ModLib.ActionNonQuery("JETMDB", "UPDATE OBVEVIO_SITE SET SITE_POLY = 'LATLON43.6 3.8;43.7 3.9', SITE_COULEUR = NULL", "SITE_ID IN (1001, 1002)", True)
@@ -369,7 +371,7 @@ Module MdiMenuTests
         Check(LastMessage().Contains("seulement aux bases de données PostgreSQL"), "refused on an Access base")
     End Sub
 
-    ' J64: compacting the open base keeps its content and the base stays open.
+    ' Compacting the open base keeps its content and the base stays open.
     Public Sub TestCompactDatabase()
         EnsureMain()
         Dim n = Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE")
@@ -378,7 +380,7 @@ Module MdiMenuTests
         Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE") = n, "same observations, base reopened")
     End Sub
 
-    ' J66: every observation gets its UUID (the base needs an identifier).
+    ' Every observation gets its UUID (the base needs an identifier).
     Public Sub TestPopulateUUID()
         EnsureMain()
         ModStart.baseID = "TESTJ8"
@@ -398,7 +400,7 @@ Module MdiMenuTests
         Return ModLib.Clipboard_GetText()
     End Function
 
-    ' J20: reshaping a table copied to the clipboard.
+    ' Reshaping a table copied to the clipboard.
     Public Sub TestClipboardReshaping()
         EnsureMain()
         Dim m = ModStart.fMDI
@@ -409,7 +411,7 @@ Module MdiMenuTests
         Check(RunCCC(m.MnuCCCDistinct, "a" & vbCrLf & "b" & vbCrLf & "a") = "a" & vbCrLf & "b", "distinct values")
     End Sub
 
-    ' J21: a pivot table from (row, column, value) lines in a memorised frame; numbers of a cell add up.
+    ' A pivot table from (row, column, value) lines in a memorised frame; numbers of a cell add up.
     Public Sub TestClipboardPivot()
         EnsureMain()
         Dim m = ModStart.fMDI
@@ -418,7 +420,7 @@ Module MdiMenuTests
         Check(result = "Taxon" & vbTab & "2023" & vbTab & "2024" & vbCrLf & "Bufo bufo" & vbTab & vbTab & "5" & vbCrLf & "Rana temporaria" & vbTab & "1" & vbTab, "frame filled")
     End Sub
 
-    ' J22: the translator, direct and inverse, from a memorised correspondence table.
+    ' The translator, direct and inverse, from a memorised correspondence table.
     Public Sub TestClipboardTranslator()
         EnsureMain()
         Dim m = ModStart.fMDI
@@ -438,7 +440,7 @@ Module MdiMenuTests
         Check(ModLib.Clipboard_GetText() = "", "clipboard left empty")
     End Sub
 
-    ' J10: closing the main window is refused while the silent update runs; allowed, it writes anew the
+    ' Closing the main window is refused while the silent update runs; allowed, it writes anew the
     ' local taxa file that the start removed, and the program ends with it (the help window too).
     Public Sub TestClosingMainWindowEndsTheSession()
         EnsureMain()

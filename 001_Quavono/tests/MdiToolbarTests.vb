@@ -1,4 +1,4 @@
-' J09, J13, J19, J45, J72 and the main window's own controls: the observations window and the field
+' The main window's toolbar and its own controls: the observations window and the field
 ' entry opened from the toolbar, the help at the topic of the open module, the help loaded with the
 ' workspace, the book of the field entry (tap and hold), the external command, the workstation ID,
 ' the action options of FraPGAction, the web documents panel, the blinking of a control, the memory

@@ -1,4 +1,4 @@
-' J73–J84: the observations window FrmOBSE, opened from the main window on the module's own copy
+' The observations window FrmOBSE, opened from the main window on the module's own copy
 ' of the example base: browse, extract, create, edit, geolocate, altitudes, validate, count, layout.
 Imports System.Reflection
 Imports System.Windows.Forms
@@ -106,7 +106,7 @@ Module ObseTests
         Check(f.TxtID.Text = first, "back to the first observation")
     End Sub
 
-    ' J75: creation of an observation; the taxon chosen gives its common name when the list is left.
+    ' Creation of an observation; the taxon chosen gives its common name when the list is left.
     Public Sub TestObseCreateObservation()
         Dim f = Obse()
         Dim before = CInt(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE"))
@@ -158,7 +158,7 @@ Module ObseTests
         End Try
     End Sub
 
-    ' J76: edit and save the observation shown, then send it to the recycle bin.
+    ' Edit and save the observation shown, then send it to the recycle bin.
     Public Sub TestObseEditSaveAndRecycle()
         Dim f = Obse()
         UserClick(f.CmdMovFirst)
@@ -189,7 +189,7 @@ Module ObseTests
         Check(CInt(f.LblCount.Text) = count, "taken out of the recycle bin")
     End Sub
 
-    ' J74 (and the marks of J73): extract by criteria, then the marked observations.
+    ' Extract by criteria, then the marked observations.
     Public Sub TestObseExtractByCriteriaAndMarks()
         Dim f = Obse()
         PickExtract(f, "TOUT")
@@ -207,7 +207,7 @@ Module ObseTests
         Check(f.LblCount.Text = all, "marks cleared, all observations again")
     End Sub
 
-    ' J77: coordinates of the observation converted to the Lambert 93 grid in the edit fields, saved.
+    ' Coordinates of the observation converted to the Lambert 93 grid in the edit fields, saved.
     Public Sub TestObseGeolocationConversion()
         Dim f = Obse()
         UserClick(f.CmdMovFirst)
@@ -243,7 +243,7 @@ Module ObseTests
         Check(Scalar("SELECT OBSE_CAR FROM OBVEVIO_OBSE WHERE OBSE_ID = ?", id) Like "L93F *", "grid reference stored")
     End Sub
 
-    ' J79: a new observation (not validated) extracted by criteria, then validated in a batch under
+    ' A new observation (not validated) extracted by criteria, then validated in a batch under
     ' the user's name.
     Public Sub TestObseBatchValidation()
         Dim f = Obse()
@@ -264,7 +264,7 @@ Module ObseTests
         PickExtract(f, "TOUT")
     End Sub
 
-    ' J81: an observation whose taxon is missing from the reference is found by its extract mode.
+    ' An observation whose taxon is missing from the reference is found by its extract mode.
     Public Sub TestObseDataProblemTaxonMissing()
         Dim f = Obse()
         PickExtract(f, "TOUT")
@@ -280,7 +280,7 @@ Module ObseTests
         Check(f.flag = "READY" AndAlso CInt(f.LblCount.Text) >= 5, "back to all observations")
     End Sub
 
-    ' J75's duplicate check: a new observation repeating the one shown is refused (the program's
+    ' The duplicate check at creation: a new observation repeating the one shown is refused (the program's
     ' question answered by its default, No).
     Public Sub TestObseRepeatedObservationIsRefused()
         Dim f = Obse()
@@ -296,7 +296,7 @@ Module ObseTests
         Check(f.flag = "READY", "creation abandoned")
     End Sub
 
-    ' J82: the species count of the base goes to the clipboard (the file presse-papier.txt stands for
+    ' The species count of the base goes to the clipboard (the file presse-papier.txt stands for
     ' it when present).
     Public Sub TestObseSpeciesCount()
         Dim f = Obse()
@@ -314,7 +314,7 @@ Module ObseTests
         End Try
     End Sub
 
-    ' J83: the web lookup of the taxon opens the search page of the program's server, which the
+    ' The web lookup of the taxon opens the search page of the program's server, which the
     ' settings place on this machine. Without a browser here, the program reports the failure and
     ' its error notice (tempd6789.txt) names the page asked for.
     Public Sub TestObseBioSearchOnLocalServer()
@@ -355,7 +355,7 @@ Module ObseTests
         End Try
     End Sub
 
-    ' J84: the administrator inserts a blank line above the count strip of the form and saves the
+    ' The administrator inserts a blank line above the count strip of the form and saves the
     ' layout (canvas) of the taxon's supergroup; the form is laid out again from it.
     Public Sub TestObseLayoutEditing()
         Dim f = Obse()
@@ -381,7 +381,7 @@ Module ObseTests
         Check(f.TxiNombre.Top = top, "default canvas back")
     End Sub
 
-    ' J78: the EXIF data of a photo (camera, date, position, altitude) fill the fields of a new
+    ' The EXIF data of a photo (camera, date, position, altitude) fill the fields of a new
     ' observation, and the photo is registered as its document.
     Public Sub TestObseExifToFields()
         Dim f = Obse()
@@ -437,8 +437,8 @@ Module ObseTests
         Check(f.flag = "READY", "creation abandoned")
     End Sub
 
-    ' J84's way back: a strip taken off the layout is hidden, and cancelling gives back the form as
-    ' it was, nothing stored.
+    ' The way back from layout editing: a strip taken off the layout is hidden, and cancelling gives
+    ' back the form as it was, nothing stored.
     Public Sub TestObseLayoutEditingCancelled()
         Dim f = Obse()
         UserClick(f.CmdMovFirst)
@@ -465,7 +465,7 @@ Module ObseTests
         Check(Not f.TimFra0.Enabled, "its picture timer stopped")
     End Sub
 
-    ' J81: an exact copy of an observation (every field but the ID) is found with its original by
+    ' An exact copy of an observation (every field but the ID) is found with its original by
     ' the extract of suspected duplicates (DOUBL) and by that of "true" duplicates (VDOUBL), which
     ' sort their dumps with the Windows command SORT: both are marked.
     Public Sub TestObseDuplicatesFoundAndMarked()
@@ -494,7 +494,7 @@ Module ObseTests
         End Try
     End Sub
 
-    ' J80: the altitude of each observation of the extract, asked for its coordinates of the
+    ' The altitude of each observation of the extract, asked for its coordinates of the
     ' elevation service at the program's server address (the stand-in on this machine, started
     ' as ServerTests starts it), is stored in the observation.
     Public Sub TestObseAltitudesOfTheExtract()
@@ -510,7 +510,7 @@ Module ObseTests
         End Try
     End Sub
 
-    ' J81: two observations of the user's own, one with latitude and longitude swapped, one located
+    ' Two observations of the user's own, one with latitude and longitude swapped, one located
     ' neither itself nor by a site; after a restart (the geographic cache completed at load), INVCOOR
     ' then LOCABS find each, and an extract with no result leaves the window usable. On a fresh copy
     ' of the example base: a grid reference out of bounds left by the tests above stops the cache's

@@ -1,4 +1,4 @@
-' J28–J34: the main window's menus for the mobile field-entry package Serenomad, on the tests' copy of
+' The main window's menus for the mobile field-entry package Serenomad, on the tests' copy of
 ' the example base. The mobile app's files are put where it leaves them: on the VPS of the server
 ' stand-in (stubs/server, SFTP on 127.0.0.1:2222, reached with the program's own VPS settings),
 ' started when it does not answer; the program sends its package there and fetches them from there
@@ -136,14 +136,14 @@ Module SerenomadTests
         File.WriteAllLines(filePath, l, Encoding.UTF8)
     End Sub
 
-    ' J28: the link ID "<base>-<user>" is shown.
+    ' The link ID "<base>-<user>" is shown.
     Public Sub TestSerenomadLinkIDShown()
         EnsureSerenomadMain()
         UserClick(ModStart.fMDI.MnuSerenomadLinkID)
         Check(LastMessage().Contains(ModStart.gSerenomadLinkID) AndAlso ModStart.gSerenomadLinkID.EndsWith("-admin"), "link ID shown")
     End Sub
 
-    ' J31: the user's import file and photos left on the VPS: its new observations land once, its
+    ' The user's import file and photos left on the VPS: its new observations land once, its
     ' photos (not another user's) come into DataPhoto and are deleted on the VPS.
     Public Sub TestSerenomadImportObservationsAndPhotos()
         Try
@@ -176,7 +176,7 @@ Module SerenomadTests
         End Try
     End Sub
 
-    ' J31 at load: online, on a base with an identifier, the import of the user's file left on the VPS
+    ' At load: online, on a base with an identifier, the import of the user's file left on the VPS
     ' is proposed as the main window opens; answered Oui, its observation lands.
     Public Sub TestSerenomadImportProposedAtLoad()
         Try
@@ -208,7 +208,7 @@ Module SerenomadTests
     End Sub
 
     ' The harmless mistake: import folders with no file. The user's import says there is nothing to
-    ' import; J34, the administrator's bulk import, empties its folder and says the same.
+    ' import; the administrator's bulk import empties its folder and says the same.
     Public Sub TestSerenomadImportFolderWithoutFile()
         Try
             ServerTests.ServerUp()
@@ -231,7 +231,7 @@ Module SerenomadTests
         End Try
     End Sub
 
-    ' J29: the mobile app's package sent to the VPS: the configuration workbook, and the base
+    ' The mobile app's package sent to the VPS: the configuration workbook, and the base
     ' parameters, a SQLite base of the choices, lists, sites and sources, zipped.
     Public Sub TestSerenomadPackageSent()
         Try
@@ -254,7 +254,7 @@ Module SerenomadTests
         End Try
     End Sub
 
-    ' J30: the data configuration workbook, one line a field then one a choice of the lists.
+    ' The data configuration workbook, one line a field then one a choice of the lists.
     Public Sub TestSerenomadDataConfigWorkbook()
         EnsureSerenomadMain()
         Dim xls = Path.Combine(SerenomadFolder(), ModStart.gSerenomadLinkID & "-Serenomad_DataConfig.xls")
@@ -266,7 +266,7 @@ Module SerenomadTests
         Check(book.Sheets(0)(0, 2).Text = "DatId" AndAlso book.Sheets(0)(4, 2).Text = "Date", "header and fields")
     End Sub
 
-    ' J32, J33: the user's field data and photos fetched from the VPS without import, then a
+    ' The user's field data and photos fetched from the VPS without import, then a
     ' fetched file chosen by the user imported.
     Public Sub TestSerenomadRecoverAndImportRecovered()
         Try
@@ -294,7 +294,7 @@ Module SerenomadTests
         End Try
     End Sub
 
-    ' J34: the administrator's imports of the observations users left on the VPS, those of the users
+    ' The administrator's imports of the observations users left on the VPS, those of the users
     ' without contribution mode, then those of the contributors (u18, whom the registry knows as a
     ' contributor base of this base), each followed by the new base parameters sent to the users
     ' whose observations were imported. The main window is opened online, where the registry answers.

@@ -1,8 +1,7 @@
 ' Jobs through the stand-in of the maker's servers (stubs/server): the online start and its service
-' test, remote control (J15), reference update (J14), silent update (J16), Atlas (J35–J38), service
-' and download test (J44), bird statuses (J46), communes outlines (J68), COBS (J65, J42), base
-' identity (J47, J49, J50, with an ID already taken refused), reference against the master (J41),
-' replication (J51, J53), subordinate and contributor bases (J55, J56). A test starts the stand-in
+' test, remote control, reference update, silent update, Atlas, service and download test, bird
+' statuses, communes outlines, COBS, base identity (with an ID already taken refused), reference
+' against the master, replication, subordinate and contributor bases. A test starts the stand-in
 ' when it does not answer (and stops it at its end), then starts the program on its own copy of the
 ' example base, so that it goes online.
 Imports System.Reflection
@@ -182,25 +181,25 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J15: a correctif posted on the site for this licence is run on the base after a Yes.
+    ' A correctif posted on the site for this licence is run on the base after a Yes.
     Public Sub TestServerRemoteControlCorrectif()
         Dim rc = Path.Combine(Site, "v2", "zentadex_remotecontrol.txt")
         Dim original = File.ReadAllText(Path.Combine(Repo, "stubs", "server", "www", "v2", "zentadex_remotecontrol.txt"))
         ServerUp()
         Try
-            File.WriteAllText(rc, original & vbLf & "#MNQUSQL99999=UPDATE OBVEVIO_CHOI SET CHOI_COMMENT = 'correctif J15' WHERE CHOI_ID = 100321§test#")
+            File.WriteAllText(rc, original & vbLf & "#MNQUSQL99999=UPDATE OBVEVIO_CHOI SET CHOI_COMMENT = 'correctif distant' WHERE CHOI_ID = 100321§test#")
             AnswerWhenShown("CORRECTIF")
             StartOnline("Test_Server.mdb")
             Check(Said("Un correctif vous est destiné - objet : test"), "the correctif is offered")
-            Check(ModLib.ActionScalar("JETMDB", "SELECT CHOI_COMMENT FROM OBVEVIO_CHOI", "CHOI_ID = 100321", True) = "correctif J15", "the correctif ran on the base")
+            Check(ModLib.ActionScalar("JETMDB", "SELECT CHOI_COMMENT FROM OBVEVIO_CHOI", "CHOI_ID = 100321", True) = "correctif distant", "the correctif ran on the base")
         Finally
             File.WriteAllText(rc, original)
             ServerDone()
         End Try
     End Sub
 
-    ' J47 with the harmless mistake: an ID already taken is refused; a free one is registered with
-    ' its key and the base is then recognised online (J49 on both).
+    ' Setting the base's ID with the harmless mistake: an ID already taken is refused; a free one is
+    ' registered with its key and the base is then recognised online (the availability check on both).
     Public Sub TestServerSetBaseIDRefusesTakenID()
         Try
             Dim base = StartOnline("Test_Server.mdb")
@@ -209,7 +208,7 @@ Module ServerTests
             ModStart.WSvc.BaseIDRegister(taken & "ªIª", "test", "K", "", confirm, err)
             AnswerWhenShown("DISPONIBILITÉ D'UN IDENTIFIANT", taken)
             UserClick(ModStart.fMDI.MnuBaseIDAvailability)
-            Check(PumpUntil(Function() Said("'" & taken & "' N'EST PAS disponible")), "J49 says taken")
+            Check(PumpUntil(Function() Said("'" & taken & "' N'EST PAS disponible")), "the availability check says taken")
             AnswerWhenShown("IDENTIFIANT DE LA BASE", taken)
             UserClick(ModStart.fMDI.MnuSetBaseID)
             Check(PumpUntil(Function() Said("'" & taken & "' est déjà pris")), "taken ID refused")
@@ -217,12 +216,12 @@ Module ServerTests
             Dim id = NewID("LIB")
             AnswerWhenShown("DISPONIBILITÉ D'UN IDENTIFIANT", id)
             UserClick(ModStart.fMDI.MnuBaseIDAvailability)
-            Check(PumpUntil(Function() Said("'" & id & "' est disponible")), "J49 says available")
+            Check(PumpUntil(Function() Said("'" & id & "' est disponible")), "the availability check says available")
             AnswerWhenShown("IDENTIFIANT DE LA BASE", id)
             UserClick(ModStart.fMDI.MnuSetBaseID)
             Check(PumpUntil(Function() Said("L'identifiant " & id & " a été attribué")), "ID given")
             UserClick(ModStart.fMDI.MnuSerenomadLinkID)
-            Check(Said(id & "-admin"), "J28: the Serenomad link ID of the new identifier")
+            Check(Said(id & "-admin"), "the Serenomad link ID of the new identifier")
             Check(ModLib.ActionScalar("JETMDB", "SELECT B_ID FROM SYS_BASE", "", True) = id, "SYS_BASE holds the ID")
             Dim row = Central("orbital", "SELECT BIDS_TYPE, BIDS_KEY FROM BASEIDS WHERE BIDS_ID = '" & id & "'").Split("¢"c)
             Check(row(0) = "I" AndAlso File.ReadAllText(Path.ChangeExtension(base, "cfg")).Contains("<" & row(1).TrimEnd("¥"c) & ">"), "registered as I with the key of the .cfg")
@@ -233,7 +232,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J50: a new ID registered with its key (given on the clipboard); registering it again is refused.
+    ' A new ID registered with its key (given on the clipboard); registering it again is refused.
     Public Sub TestServerRegisterNewBaseID()
         Dim clip As String = Nothing
         Try
@@ -255,7 +254,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J65: the observations whose IDs are on the clipboard are sent to the COBS under the base's ID.
+    ' The observations whose IDs are on the clipboard are sent to the COBS under the base's ID.
     Public Sub TestServerSendToCobs()
         Dim clip As String = Nothing
         Try
@@ -275,7 +274,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J65, the transfer of changes: on a base whose COBS communication is active, the start sends
+    ' The transfer of changes: on a base whose COBS communication is active, the start sends
     ' the base's observations to the COBS, and at the next start an observation changed since then.
     Public Sub TestServerCobsUpdatesAtStart()
         Try
@@ -295,7 +294,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J42: the base's observations that the COBS lacks are counted and their IDs put on the clipboard.
+    ' The base's observations that the COBS lacks are counted and their IDs put on the clipboard.
     Public Sub TestServerMissingCobsObservations()
         Dim clip As String = Nothing
         Try
@@ -316,7 +315,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J41: a taxon of the master reference that the local reference lacks is found.
+    ' A taxon of the master reference that the local reference lacks is found.
     Public Sub TestServerReferenceAgainstMaster()
         Dim clip As String = Nothing
         Try
@@ -335,7 +334,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J44: the PgService answers from its PostgreSQL base (a sheet on the clipboard) and a file is
+    ' The PgService answers from its PostgreSQL base (a sheet on the clipboard) and a file is
     ' downloaded from the site.
     Public Sub TestServerServiceAndDownloadTest()
         Dim clip As String = Nothing
@@ -352,7 +351,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J16 then J125: a newer file published on the site is downloaded at the start into the staging
+    ' The silent update: a newer file published on the site is downloaded at the start into the staging
     ' folder, which the updater QuavonoMàJ2, started when the main window closes, applies to the installation.
     Public Sub TestServerSilentUpdateThenUpdater()
         Dim siteApp = Path.Combine(Site, "quavonocore", "app")
@@ -362,18 +361,18 @@ Module ServerTests
         ServerUp()
         Try
             saved = File.ReadAllText(list)
-            File.WriteAllText(Path.Combine(siteApp, "J16_nouveau.txt"), "J16")
-            File.AppendAllText(list, "J16_nouveau.txt" & vbTab & " " & Date.Now.ToString("yyyy-MM-dd HH:mm:ss") & vbLf)
+            File.WriteAllText(Path.Combine(siteApp, "fichier_nouveau.txt"), "nouveau")
+            File.AppendAllText(list, "fichier_nouveau.txt" & vbTab & " " & Date.Now.ToString("yyyy-MM-dd HH:mm:ss") & vbLf)
             StartOnline("Test_Server.mdb")
-            Dim staged = Path.Combine(app, "_new9418E56D", "J16_nouveau.txt")
+            Dim staged = Path.Combine(app, "_new9418E56D", "fichier_nouveau.txt")
             Check(PumpUntil(Function() File.Exists(staged) AndAlso ModStart.quitIsAllowed, 60), "the new file is staged by the silent update")
             CloseProgram()
             Check(PumpUntil(Function() Not Directory.Exists(Path.Combine(app, "_new9418E56D")), 60), "closing the main window started the updater, which removed the staging folder")
-            Check(File.ReadAllText(Path.Combine(app, "J16_nouveau.txt")) = "J16", "the updater put the file in the installation")
+            Check(File.ReadAllText(Path.Combine(app, "fichier_nouveau.txt")) = "nouveau", "the updater put the file in the installation")
         Finally
             If saved IsNot Nothing Then File.WriteAllText(list, saved)
-            File.Delete(Path.Combine(siteApp, "J16_nouveau.txt"))
-            File.Delete(Path.Combine(app, "J16_nouveau.txt"))
+            File.Delete(Path.Combine(siteApp, "fichier_nouveau.txt"))
+            File.Delete(Path.Combine(app, "fichier_nouveau.txt"))
             ServerDone()
         End Try
     End Sub
@@ -391,7 +390,7 @@ Module ServerTests
         End Try
     End Function
 
-    ' J35, J36: with parameters stored for the base in the Atlas, ticking the Atlas box activates
+    ' With parameters stored for the base in the Atlas, ticking the Atlas box activates
     ' it and shows its menus; the URL and key are given.
     Public Sub TestServerAtlasActivationAndKey()
         Try
@@ -411,7 +410,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J35: a new Atlas is activated once its parameters are saved in the Atlas; it stays active at
+    ' A new Atlas is activated once its parameters are saved in the Atlas; it stays active at
     ' the next start.
     Public Sub TestServerAtlasParametersSaved()
         Try
@@ -434,7 +433,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J37, its sending part: the file the table view "ATLAS" exports (a header, then lines of 18
+    ' The Atlas update's sending part: the file the table view "ATLAS" exports (a header, then lines of 18
     ' values in WWW_ATLS's order, tab-separated, \N for none) goes to the Atlas; a line already
     ' published is replaced, not doubled.
     Public Sub TestServerAtlasUpdateSendsExportFile()
@@ -459,7 +458,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J37 from its menu: the observations of the base (none with a count of 0, none in the
+    ' The Atlas update from its menu: the observations of the base (none with a count of 0, none in the
     ' recycle bin) reach the Atlas, one line each, its columns from the table view "ATLAS".
     Public Sub TestServerAtlasUpdateFromMenu()
         Try
@@ -485,7 +484,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J38: the base's data are deleted from the Atlas after a Yes, other bases' data stay.
+    ' The base's data are deleted from the Atlas after a Yes, other bases' data stay.
     Public Sub TestServerAtlasDataDelete()
         Try
             Dim base = StartOnline("Test_Server.mdb")
@@ -502,7 +501,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J53: a master base publishes its choice lists to its subordinate bases through the TRANSIT.
+    ' A master base publishes its choice lists to its subordinate bases through the TRANSIT.
     Public Sub TestServerPublishSystemTables()
         Try
             Dim base = StartOnline("Test_Server.mdb")
@@ -523,7 +522,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J51: data posted to a master base by its subordinate are recovered on demand, and the TRANSIT
+    ' Data posted to a master base by its subordinate are recovered on demand, and the TRANSIT
     ' is emptied.
     Public Sub TestServerRecoverPostedData()
         Try
@@ -550,7 +549,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J55: a master base makes an empty subordinate base with the next free ID, registered with its key.
+    ' A master base makes an empty subordinate base with the next free ID, registered with its key.
     Public Sub TestServerEmptySubordinateBase()
         Dim made As String = Nothing
         Try
@@ -572,7 +571,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J56: a master base publishes its contributor embryo base on the VPS (SFTP).
+    ' A master base publishes its contributor embryo base on the VPS (SFTP).
     Public Sub TestServerContributorEmbryoOnVPS()
         Try
             Dim base = StartOnline("Test_Server.mdb")
@@ -586,7 +585,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J59: after the creation (TOUT) of a web base's tables in the stand-in's PostgreSQL, the copy of
+    ' After the creation (TOUT) of a web base's tables in the stand-in's PostgreSQL, the copy of
     ' two tables (dump sent by SFTP, loaded by psql through SSH) leaves the base's rows there.
     Public Sub TestServerCopyTablesToWebBase()
         Const conn As String = "Server=127.0.0.1;Port=5434;User Id=quavono;Password=quavono;Database=pgserena;§Schema=fmdidata;SSHLogin=quavono;SSHPassword=quavono;SSHPort=2222;"
@@ -617,7 +616,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J46: after a Yes, the bird-protection corrections that the site serves are stamped into the
+    ' After a Yes, the bird-protection corrections that the site serves are stamped into the
     ' reference.
     Public Sub TestServerBirdStatusCorrection()
         Dim ref = Path.Combine(Repo, "run", "Zentadex2Data", "PPZentadex.mdb")
@@ -638,7 +637,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J68: after a Yes the communes file is downloaded from the site, then the outlines of the two
+    ' After a Yes the communes file is downloaded from the site, then the outlines of the two
     ' communes whose INSEE codes are given are put in memory.
     Public Sub TestServerCommunesToVertex()
         Dim communes = Path.Combine(Repo, "run", "Zentadex2Data", "serdat_communes_osm20170111")
@@ -659,11 +658,11 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J14: a local reference older than TAXREF 18 is replaced at the start by the one downloaded from
+    ' A local reference older than TAXREF 18 is replaced at the start by the one downloaded from
     ' the site, then the program closes itself (End). The start runs in a child process (this same
-    ' test with QUAVONO_J14 set), which the program ends.
+    ' test with QUAVONO_REFERENCE_UPDATE set), which the program ends.
     Public Sub TestServerReferenceUpdateAtStart()
-        If Environment.GetEnvironmentVariable("QUAVONO_J14") = "1" Then
+        If Environment.GetEnvironmentVariable("QUAVONO_REFERENCE_UPDATE") = "1" Then
             AnswerWhenShown("NOUVEAU REFERENTIEL TAXREF 18")
             StartToMain(CopyOfExampleBase("Test_Server.mdb"))
             Exit Sub
@@ -680,7 +679,7 @@ Module ServerTests
             CloseProgram()
             File.Delete(old)
             Dim psi As New ProcessStartInfo("mono", """" & GetType(ServerTests).Assembly.Location & """ TestServerReferenceUpdateAtStart") With {.UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory}
-            psi.EnvironmentVariables("QUAVONO_J14") = "1"
+            psi.EnvironmentVariables("QUAVONO_REFERENCE_UPDATE") = "1"
             psi.EnvironmentVariables("MONO_IOMAP") = "all"
             Dim child = Process.Start(psi)
             Dim output = child.StandardOutput.ReadToEnd()
@@ -698,7 +697,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J43: observations a subordinate base sent to the COBS but not to its master are listed.
+    ' Observations a subordinate base sent to the COBS but not to its master are listed.
     Public Sub TestServerDataMissingFromSubordinate()
         Try
             Dim base = StartOnline("Test_Server.mdb")
@@ -722,7 +721,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J106: criteria then fetch from the COBS: the central observations land in the local COBS table.
+    ' Criteria then fetch from the COBS: the central observations land in the local COBS table.
     Public Sub TestServerCobsFetch()
         Try
             StartOnline("Test_Server.mdb")
@@ -742,7 +741,7 @@ Module ServerTests
         End Try
     End Sub
 
-    ' J103: a taxon absent from the reference, found by the GBIF name service, is created on the
+    ' A taxon absent from the reference, found by the GBIF name service, is created on the
     ' master reference.
     Public Sub TestServerNewTaxonRequest()
         Try

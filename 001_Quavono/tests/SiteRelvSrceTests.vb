@@ -1,4 +1,4 @@
-' J85–J94: the windows SITES, RELEVÉS and SOURCES, opened by their buttons of the main window's
+' The windows SITES, RELEVÉS and SOURCES, opened by their buttons of the main window's
 ' toolbar on the example base; a coordinate out of its grid's bounds refused by the converter.
 Imports System.Reflection
 Imports System.Windows.Forms
@@ -52,7 +52,7 @@ Module SiteRelvSrceTests
         Application.DoEvents()
     End Sub
 
-    ' J85: SITES from its toolbar button, browsed and a site marked then unmarked.
+    ' SITES from its toolbar button, browsed and a site marked then unmarked.
     Public Sub TestSitesOpenFromToolbarBrowseAndMark()
         Dim s = OpenSite()
         AllCategories(s.CboCateg)
@@ -74,7 +74,7 @@ Module SiteRelvSrceTests
         Check(PumpUntil(Function() ModStart.fSITE Is Nothing, 10), "SITES closed")
     End Sub
 
-    ' J86: sites extracted by a name criterion confirmed with the green arrow.
+    ' Sites extracted by a name criterion confirmed with the green arrow.
     Public Sub TestSitesExtractedByCriteria()
         Dim s = OpenSite()
         AllCategories(s.CboCateg)
@@ -88,7 +88,7 @@ Module SiteRelvSrceTests
         Check(s.tName.Rows.Count = all, "all sites again")
     End Sub
 
-    ' J87: a site created with its coordinates, written and read back.
+    ' A site created with its coordinates, written and read back.
     Public Sub TestSiteCreatedAndReadBack()
         Dim s = OpenSite()
         UserClick(s.CmdAddNew)
@@ -110,7 +110,7 @@ Module SiteRelvSrceTests
         Check(Scalar("SELECT SITE_LON FROM OBVEVIO_SITE", "SITE_NOM = 'Mare des Tests'") = "XM-0.5000000000", "longitude stored west of Greenwich: " & Scalar("SELECT SITE_LON FROM OBVEVIO_SITE", "SITE_NOM = 'Mare des Tests'"))
     End Sub
 
-    ' J87: the coordinate converter turns the site's latitude/longitude into Lambert 93.
+    ' The coordinate converter turns the site's latitude/longitude into Lambert 93.
     Public Sub TestSiteCoordinatesConvertedToLambert93()
         Dim s = OpenSite()
         UserClick(s.CmdEdit)
@@ -142,7 +142,7 @@ Module SiteRelvSrceTests
         CloseWindow(s, "flag")
     End Sub
 
-    ' J88: RELEVÉS from its toolbar button; the last relevé shows its observation count.
+    ' RELEVÉS from its toolbar button; the last relevé shows its observation count.
     Public Sub TestRelvOpenFromToolbarAndBrowse()
         Dim r = OpenRelv()
         AllCategories(r.CboCateg)
@@ -157,7 +157,7 @@ Module SiteRelvSrceTests
         Check(PumpUntil(Function() ModStart.fRELV Is Nothing, 10), "RELEVÉS closed")
     End Sub
 
-    ' J89: relevés extracted by a name criterion.
+    ' Relevés extracted by a name criterion.
     Public Sub TestRelvExtractedByCriteria()
         Dim r = OpenRelv()
         ChooseExtract(r.CboExtract, "CRIT")
@@ -167,7 +167,7 @@ Module SiteRelvSrceTests
         ChooseExtract(r.CboExtract, "TOUT")
     End Sub
 
-    ' J90: a relevé created with its owner taken from the source shown in SOURCES.
+    ' A relevé created with its owner taken from the source shown in SOURCES.
     Public Sub TestRelvCreatedWithOwnerFromSources()
         Dim src = OpenSrce()
         UserClick(src.CmdMovLast)
@@ -182,7 +182,7 @@ Module SiteRelvSrceTests
         Check(r.currentName = "Suivi des mares 2025" AndAlso r.TxtProp.Text = src.currentName, "new relevé shown with its owner")
     End Sub
 
-    ' J90: a second relevé of the same name is refused as a duplicate.
+    ' A second relevé of the same name is refused as a duplicate.
     Public Sub TestRelvDuplicateNameRefused()
         Dim r = OpenRelv()
         UserClick(r.CmdAddNew)
@@ -196,7 +196,7 @@ Module SiteRelvSrceTests
         CloseWindow(r, "flag")
     End Sub
 
-    ' J91: SOURCES from its toolbar button, browsed and a source marked then unmarked.
+    ' SOURCES from its toolbar button, browsed and a source marked then unmarked.
     Public Sub TestSrceOpenFromToolbarBrowseAndMark()
         Dim s = OpenSrce()
         UserClick(s.CmdMovFirst)
@@ -209,7 +209,7 @@ Module SiteRelvSrceTests
         Check(Scalar("SELECT COUNT(*) FROM SYS_MARQ", "M_TAB = 'SRCE'") = "0", "marks erased")
     End Sub
 
-    ' J92: sources extracted by a name criterion.
+    ' Sources extracted by a name criterion.
     Public Sub TestSrceExtractedByCriteria()
         Dim s = OpenSrce()
         ChooseExtract(s.CboExtract, "CRIT")
@@ -219,7 +219,7 @@ Module SiteRelvSrceTests
         ChooseExtract(s.CboExtract, "TOUT")
     End Sub
 
-    ' J93: a source modified and saved.
+    ' A source modified and saved.
     Public Sub TestSrceEditedAndSaved()
         Dim s = OpenSrce()
         Dim rows = s.tName.DefaultView
@@ -234,7 +234,7 @@ Module SiteRelvSrceTests
         Check(Scalar("SELECT SRCE_EMAIL FROM OBVEVIO_SRCE", "SRCE_ID = 1001") = "c.martin@example.org", "e-mail saved")
     End Sub
 
-    ' J94: a team needs two names, then is kept as the list of their IDs.
+    ' A team needs two names, then is kept as the list of their IDs.
     Public Sub TestSrceTeamNeedsTwoNames()
         Dim s = OpenSrce()
         UserClick(s.CmdAddNew)
@@ -257,7 +257,7 @@ Module SiteRelvSrceTests
         CloseWindow(s, "flag")
     End Sub
 
-    ' J93/J94: a source and a team created are shown by their names, in SOURCES and in the
+    ' A source and a team created are shown by their names, in SOURCES and in the
     ' observer lists of OBSERVATIONS.
     Public Sub TestSrceCreatedShownByNameInObserverLists()
         Dim s = OpenSrce()
@@ -286,7 +286,7 @@ Module SiteRelvSrceTests
         Answering("AVERTISSEMENT", "Oui", Sub() UserClick(o.CmdBack))
     End Sub
 
-    ' J91/J92 on the local PostgreSQL base: SOURCES opens, a source is marked and extracted alone.
+    ' On the local PostgreSQL base: SOURCES opens, a source is marked and extracted alone.
     Public Sub TestSrceOpenOnPostgreSQLBase()
         StartToMain(Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "Zentadex2Data", "Ma_Base_PostgreSQL.pgloc")))
         UserClick(ModStart.fMDI.TooSrce)

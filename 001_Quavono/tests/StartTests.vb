@@ -1,6 +1,6 @@
-' J01–J04, J10, J13: from the start to the main window, on an Access base and on a local PostgreSQL base
+' From the start to the main window, on an Access base and on a local PostgreSQL base
 ' (opened by "Ouvrir une autre base"); the login refusal, the unknown base, the v1 → v2 migration offer,
-' quitting; the login window's other jobs J07, J08, J11, J12.
+' quitting; the login window's other jobs.
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports Quavono
@@ -58,7 +58,7 @@ Module StartTests
         If saved Is Nothing Then File.Delete(recent) Else File.WriteAllText(recent, saved)
     End Sub
 
-    ' J03: a base of the old major version, with its observations, sources, sites, relevés and two
+    ' A base of the old major version, with its observations, sources, sites, relevés and two
     ' users, migrated to a new v2 base that holds them all and opens for its second user.
     Public Sub TestVersion1BaseIsMigrated()
         Dim old = CopyOfExampleBase("Test_Ancienne.mdb")
@@ -157,7 +157,7 @@ Module StartTests
         CloseAll()
     End Sub
 
-    ' J08: the master base MELVOTRO (the first partner of FrmRegi) publishes its contributor embryo
+    ' The master base MELVOTRO (the first partner of FrmRegi) publishes its contributor embryo
     ' (MnuContribZip); the registration as its contributor makes the contributor base in the data
     ' folder, which opens in contributor mode.
     Public Sub TestServerContributorBaseFromMasterEmbryo()

@@ -1,4 +1,4 @@
-' J23, J95–J103: the taxon finder (FrmMDI menus, FrmTAX2), the taxa window FrmTAXO and the habitats
+' The taxon finder (FrmMDI menus, FrmTAX2), the taxa window FrmTAXO and the habitats
 ' window FrmHABI, on the example base.
 Imports System.Reflection
 Imports System.Windows.Forms
@@ -301,7 +301,7 @@ Module TaxoHabiTests
         f.Close()
     End Sub
 
-    ' J95: the list of the habitats by name; the tree of a habitat up to its parent, after a start
+    ' The list of the habitats by name; the tree of a habitat up to its parent, after a start
     ' that loads the habitats' reference.
     Public Sub TestHabiListAndTreeOfParents()
         EnsureMain()

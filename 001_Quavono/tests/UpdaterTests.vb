@@ -1,4 +1,4 @@
-' J125: the updater QuavonoMàJ2 copies the files of its three staging folders into their parents,
+' The updater QuavonoMàJ2 copies the files of its three staging folders into their parents,
 ' leaves at once when one is missing, and waits until the main program has ended.
 Module UpdaterTests
 
