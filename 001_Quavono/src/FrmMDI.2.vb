@@ -1638,22 +1638,22 @@ Partial Public Class FrmMDI
                 i = 0
 
                 Try
-                Do While dRead.Peek() > -1
-                    i += 1
-                    If i > 198 Then
-                        MsgBox("Trop d'exceptions dans '" & tempstr & "'! Seules les 198 premières (maximum autorisé) ont été stockées ...", MsgBoxStyle.Exclamation, "ERREUR")
-                        i -= 1
-                        Exit Do
-                    End If
-                    supstr = dRead.ReadLine()
-                    j = InStr(supstr, ",")
-                    ' Every line must contain a comma. With none, j is 0, Mid gets a length of -1
-                    ' and throws, and that ends the load in the outer handler.
-                    Esp33(i) = Trim(Mid(supstr, 1, j - 1))
-                    ID33(i) = Val(Trim(Mid(supstr, j + 1, Len(supstr) - j)))
-                Loop
+                    Do While dRead.Peek() > -1
+                        i += 1
+                        If i > 198 Then
+                            MsgBox("Trop d'exceptions dans '" & tempstr & "'! Seules les 198 premières (maximum autorisé) ont été stockées ...", MsgBoxStyle.Exclamation, "ERREUR")
+                            i -= 1
+                            Exit Do
+                        End If
+                        supstr = dRead.ReadLine()
+                        j = InStr(supstr, ",")
+                        ' Every line must contain a comma. With none, j is 0, Mid gets a length of -1
+                        ' and throws, and that ends the load in the outer handler.
+                        Esp33(i) = Trim(Mid(supstr, 1, j - 1))
+                        ID33(i) = Val(Trim(Mid(supstr, j + 1, Len(supstr) - j)))
+                    Loop
                 Finally
-                dRead.Close()
+                    dRead.Close()
                 End Try
 
             Else

@@ -498,19 +498,19 @@ Partial Public Class FrmMDI 'MDI = Multiple Document Interface, donc fenêtre pa
                                 If fscResult <> "" Then
                                     MDIMsg("La lecture sur le serveur de " & Path.GetFileName(smsg) & " a échoué !", "")
                                 Else
-                                ' If the file has fewer than three lines, the missing ones come
-                                ' back as Nothing and are written back as empty lines.
-                                Dim sr1 As StreamReader = New StreamReader(smsg, System.Text.Encoding.UTF8)
-                                smsg0 = sr1.ReadLine()
-                                smsg1 = sr1.ReadLine()
-                                smsg2 = sr1.ReadLine()
-                                sr1.Close()
-                                Dim sw2 As StreamWriter = New StreamWriter(smsg, False, utf8WithoutBom)
-                                sw2.WriteLine(smsg0)
-                                sw2.WriteLine(smsg1)
-                                sw2.WriteLine(sNow)
-                                sw2.Close()
-                                fscResult = SSHUploadFile(myVPSConn, smsg, myVPSvarwww & "/serenomad")
+                                    ' If the file has fewer than three lines, the missing ones come
+                                    ' back as Nothing and are written back as empty lines.
+                                    Dim sr1 As StreamReader = New StreamReader(smsg, System.Text.Encoding.UTF8)
+                                    smsg0 = sr1.ReadLine()
+                                    smsg1 = sr1.ReadLine()
+                                    smsg2 = sr1.ReadLine()
+                                    sr1.Close()
+                                    Dim sw2 As StreamWriter = New StreamWriter(smsg, False, utf8WithoutBom)
+                                    sw2.WriteLine(smsg0)
+                                    sw2.WriteLine(smsg1)
+                                    sw2.WriteLine(sNow)
+                                    sw2.Close()
+                                    fscResult = SSHUploadFile(myVPSConn, smsg, myVPSvarwww & "/serenomad")
                                 End If
 
                             End If

@@ -633,20 +633,20 @@ Partial Public Class FrmOBSE
 
         ' Unlike TxiDate_KeyPress, this runs in every mode.
         Try
-        sampleText = Mid(TxiTime.Text, 1, TxiTime.SelectionStart)
+            sampleText = Mid(TxiTime.Text, 1, TxiTime.SelectionStart)
 
-        ' Same Space-to-separator rule as for dates, using timeSeparator.
-        If e.KeyChar = Chr(32) Then        'Si touche espace alors avancer
-            If Microsoft.VisualBasic.Mid(sampleText, Len(sampleText), 1) = timeSeparator Then
-                TxiTime.Text = LastCharOff(sampleText) & " "
-                e.KeyChar = Chr(0)                  'si dernier char est - alors on supprime et on ajoute à la première place dispo
-                TxiTime.SelectionStart = Len(sampleText)
-            Else
-                If InStr(LastCharOff(sampleText), " ") = 0 Then           'Si i = 0 alors pas de separateur encore present
-                    e.KeyChar = timeSeparator
+            ' Same Space-to-separator rule as for dates, using timeSeparator.
+            If e.KeyChar = Chr(32) Then        'Si touche espace alors avancer
+                If Microsoft.VisualBasic.Mid(sampleText, Len(sampleText), 1) = timeSeparator Then
+                    TxiTime.Text = LastCharOff(sampleText) & " "
+                    e.KeyChar = Chr(0)                  'si dernier char est - alors on supprime et on ajoute à la première place dispo
+                    TxiTime.SelectionStart = Len(sampleText)
+                Else
+                    If InStr(LastCharOff(sampleText), " ") = 0 Then           'Si i = 0 alors pas de separateur encore present
+                        e.KeyChar = timeSeparator
+                    End If
                 End If
             End If
-        End If
         Catch ex As Exception
             'Ne pas traiter l'erreur : cherche a depasser le selectionstart <> erreur
         End Try

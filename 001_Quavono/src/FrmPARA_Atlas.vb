@@ -20,14 +20,14 @@ Partial Public Class FrmPARA
                     Dim sql As String
 
                     Using AtlasConnection As New MySqlConnection
-                    AtlasConnection.ConnectionString = myAtlasConn
-                    AtlasConnection.Open()
+                        AtlasConnection.ConnectionString = myAtlasConn
+                        AtlasConnection.Open()
 
-                    sql = "SELECT PARA_BASEID FROM WWW_PARA WHERE PARA_BASEID = @baseid ;"
-                    Dim cmd0 As New MySqlCommand(sql, AtlasConnection)
-                    cmd0.Parameters.AddWithValue("@baseid", baseID)
+                        sql = "SELECT PARA_BASEID FROM WWW_PARA WHERE PARA_BASEID = @baseid ;"
+                        Dim cmd0 As New MySqlCommand(sql, AtlasConnection)
+                        cmd0.Parameters.AddWithValue("@baseid", baseID)
 
-                    Result = SnN(cmd0.ExecuteScalar())
+                        Result = SnN(cmd0.ExecuteScalar())
                     End Using
 
                     ' An empty result means no WWW_PARA row exists for this base, so gOKAtlas

@@ -438,36 +438,36 @@ Partial Public Class FrmSITE
                 .SuspendUpdate()
                 '
                 Try
-                'Start from the top.
-                .Nodes.Clear()
-                iRow = dvIDSite.Find(currentTreeID)
-                a = SnN(dvIDSite(iRow).Item(nameField))
-                oPrimaryNode = New LidorSystems.IntegralUI.Lists.TreeNode("")
-                oPrimaryNode.Key = Format(dvIDSite(iRow).Item("SITE_ID"), "")
-                oPrimaryNode.Name = a
-                oPrimaryNode.Tag = ChoiName(LnN(dvIDSite(iRow).Item("SITE_CATEG_CHOI_ID")))
-                j = 0
-                oPrimaryNode.Text = a
-                .Nodes.Add(oPrimaryNode)
-                '
-                If OKrecursive Then
+                    'Start from the top.
+                    .Nodes.Clear()
+                    iRow = dvIDSite.Find(currentTreeID)
+                    a = SnN(dvIDSite(iRow).Item(nameField))
+                    oPrimaryNode = New LidorSystems.IntegralUI.Lists.TreeNode("")
+                    oPrimaryNode.Key = Format(dvIDSite(iRow).Item("SITE_ID"), "")
+                    oPrimaryNode.Name = a
+                    oPrimaryNode.Tag = ChoiName(LnN(dvIDSite(iRow).Item("SITE_CATEG_CHOI_ID")))
+                    j = 0
+                    oPrimaryNode.Text = a
+                    .Nodes.Add(oPrimaryNode)
                     '
-                    Treewalk(currentTreeID, oPrimaryNode, True)
+                    If OKrecursive Then
+                        '
+                        Treewalk(currentTreeID, oPrimaryNode, True)
+                        '
+                    Else
+                        '
+                        oDummyNode = New LidorSystems.IntegralUI.Lists.TreeNode()
+                        oDummyNode.Name = "$$$dummy$$$"
+                        oDummyNode.Text = "$$$dummy$$$"
+                        oPrimaryNode.Nodes.Add(oDummyNode)
+                        '
+                        oPrimaryNode.Expand()
+                        '
+                    End If
                     '
-                Else
-                    '
-                    oDummyNode = New LidorSystems.IntegralUI.Lists.TreeNode()
-                    oDummyNode.Name = "$$$dummy$$$"
-                    oDummyNode.Text = "$$$dummy$$$"
-                    oPrimaryNode.Nodes.Add(oDummyNode)
-                    '
-                    oPrimaryNode.Expand()
-                    '
-                End If
-                '
                 Finally
-                .ResumeUpdate()
-                .UpdateLayout()
+                    .ResumeUpdate()
+                    .UpdateLayout()
                 End Try
                 .Show()
                 '

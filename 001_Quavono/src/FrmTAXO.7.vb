@@ -16,46 +16,46 @@ Partial Public Class FrmTAXO
             With Treev
                 .SuspendUpdate()
                 Try
-                .Nodes.Clear()
-                ' If the ID is missing, BinarySearch returns a negative number and the next lookup
-                ' throws. That is caught below and shown as a message box.
-                Dim w As Integer = lAllTaxoId.BinarySearch(currentTreeID)
-                Dim criN As String
-                If nameField = "TAXO_VERNACUL" Then
-                    criN = lAllTaxoVernacul(w)
-                Else
-                    criN = lAllTaxoLatin(w)
-                End If
-                Dim TreeObjX As New TreeNode("")
-                With TreeObjX
-                    ' Key holds the ID as text and Tag holds the rank as text. Other handlers read
-                    ' them back with Val, so both must stay plain numbers.
-                    .Key = Format(lAllTaxoId(w))
-                    .Name = criN
-                    .Tag = Format(lAllTaxoRan(w))
-                    immage = TreeImageNo(lAllTaxoVali(w))
-                    .Image = ImlAll.Images.Item(immage)
-                    .SelectedImage = .Image
-                    .Text = "(" & ChoiAbbr(lAllTaxoRan(w)) & ") " & .Name
-                End With
-                .Nodes.Add(TreeObjX)
-                If OKrecursive Then
-                    Treewalk(currentTreeID, TreeObjX, True)
-                Else
-                    ' The placeholder child gives the root an expander without loading its
-                    ' subtree. Treev_BeforeExpand swaps it for the real children on first
-                    ' expansion.
-                    Dim dummyN As New TreeNode
-                    With dummyN
-                        .Name = "$$$dummy$$$"
-                        .Text = "$$$dummy$$$"
+                    .Nodes.Clear()
+                    ' If the ID is missing, BinarySearch returns a negative number and the next lookup
+                    ' throws. That is caught below and shown as a message box.
+                    Dim w As Integer = lAllTaxoId.BinarySearch(currentTreeID)
+                    Dim criN As String
+                    If nameField = "TAXO_VERNACUL" Then
+                        criN = lAllTaxoVernacul(w)
+                    Else
+                        criN = lAllTaxoLatin(w)
+                    End If
+                    Dim TreeObjX As New TreeNode("")
+                    With TreeObjX
+                        ' Key holds the ID as text and Tag holds the rank as text. Other handlers read
+                        ' them back with Val, so both must stay plain numbers.
+                        .Key = Format(lAllTaxoId(w))
+                        .Name = criN
+                        .Tag = Format(lAllTaxoRan(w))
+                        immage = TreeImageNo(lAllTaxoVali(w))
+                        .Image = ImlAll.Images.Item(immage)
+                        .SelectedImage = .Image
+                        .Text = "(" & ChoiAbbr(lAllTaxoRan(w)) & ") " & .Name
                     End With
-                    TreeObjX.Nodes.Add(dummyN)
-                    TreeObjX.Expand()
-                End If
+                    .Nodes.Add(TreeObjX)
+                    If OKrecursive Then
+                        Treewalk(currentTreeID, TreeObjX, True)
+                    Else
+                        ' The placeholder child gives the root an expander without loading its
+                        ' subtree. Treev_BeforeExpand swaps it for the real children on first
+                        ' expansion.
+                        Dim dummyN As New TreeNode
+                        With dummyN
+                            .Name = "$$$dummy$$$"
+                            .Text = "$$$dummy$$$"
+                        End With
+                        TreeObjX.Nodes.Add(dummyN)
+                        TreeObjX.Expand()
+                    End If
                 Finally
-                .ResumeUpdate()
-                .UpdateLayout()
+                    .ResumeUpdate()
+                    .UpdateLayout()
                 End Try
                 .Show()
             End With

@@ -145,24 +145,24 @@ Partial Public Class FrmTTMP
                     ' ISO-8859-1 keeps accented characters as single bytes, and whatever reads the
                     ' file back must use the same encoding.
                     Using myStream As StreamWriter = New StreamWriter(.FileName, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
-                    mComs = InputBox("Description ou commentaire facultatif")
-                    With myStream
-                        ' The lines are read back by position: the "SQL2" marker comes first, and
-                        ' the blank lines keep the fields after them at fixed line numbers.
-                        .WriteLine("SQL2")                     'Identification de la version de sauvegarde
-                        .WriteLine(tabRad)                     'Table
-                        .WriteLine(mComs)                      'Commentaire
-                        .WriteLine(wCriteria)                       'critères WHERE
-                        .WriteLine("")                         '
-                        .WriteLine("")                         '
-                        .WriteLine(wWhere)                     'critères WHERE
-                        .WriteLine("")                         '
-                        .WriteLine(wTTMPSeq)                   'Ordre des champs - Spécifique TTMP
-                        .WriteLine(wTTMPSort)                  'Colonnes rangées (issu de wOrdre) - Spécifique TTMP
-                        .WriteLine(wTTMPWidths)                'Largeur des colonnes - Spécifique TTMP. Attention ce paramètre doit TOUJOURS être positionné dernier car il est nécessairement conditionnel vu que sa valeur pourrait contenir certains caractères réservés (vbcr, ...)
-                        .WriteLine(wID)                        'Liste des identifiants 'bookmarqués'
-                        .Close()
-                    End With
+                        mComs = InputBox("Description ou commentaire facultatif")
+                        With myStream
+                            ' The lines are read back by position: the "SQL2" marker comes first, and
+                            ' the blank lines keep the fields after them at fixed line numbers.
+                            .WriteLine("SQL2")                     'Identification de la version de sauvegarde
+                            .WriteLine(tabRad)                     'Table
+                            .WriteLine(mComs)                      'Commentaire
+                            .WriteLine(wCriteria)                       'critères WHERE
+                            .WriteLine("")                         '
+                            .WriteLine("")                         '
+                            .WriteLine(wWhere)                     'critères WHERE
+                            .WriteLine("")                         '
+                            .WriteLine(wTTMPSeq)                   'Ordre des champs - Spécifique TTMP
+                            .WriteLine(wTTMPSort)                  'Colonnes rangées (issu de wOrdre) - Spécifique TTMP
+                            .WriteLine(wTTMPWidths)                'Largeur des colonnes - Spécifique TTMP. Attention ce paramètre doit TOUJOURS être positionné dernier car il est nécessairement conditionnel vu que sa valeur pourrait contenir certains caractères réservés (vbcr, ...)
+                            .WriteLine(wID)                        'Liste des identifiants 'bookmarqués'
+                            .Close()
+                        End With
                     End Using
                 End If
             End With

@@ -21,19 +21,19 @@ Partial Module ModLib
         Dim cn As New ADODB.Connection
         cn.Open("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & dbPath & ";Jet OLEDB:Engine Type=5;")
         Try
-        cat.ActiveConnection = cn
-        ' Each flag is reset before its check, so it stays False when the column is not
-        ' auto-incrementing. A missing table or column throws to the caller.
-        gOBSEAutoIncrement = False
-        If CBool(cat.Tables("RNF_OBSE").Columns("OBSE_ID").Properties("Autoincrement").Value) Then gOBSEAutoIncrement = True
-        gRELVAutoIncrement = False
-        If CBool(cat.Tables("RNF_RELV").Columns("RELV_ID").Properties("Autoincrement").Value) Then gRELVAutoIncrement = True
-        gSITEAutoIncrement = False
-        If CBool(cat.Tables("RNF_SITE").Columns("SITE_ID").Properties("Autoincrement").Value) Then gSITEAutoIncrement = True
-        gSRCEAutoIncrement = False
-        If CBool(cat.Tables("RNF_SRCE").Columns("SRCE_ID").Properties("Autoincrement").Value) Then gSRCEAutoIncrement = True
-        gCHOIAutoIncrement = False
-        If CBool(cat.Tables("RNF_CHOI").Columns("CHOI_ID").Properties("Autoincrement").Value) Then gCHOIAutoIncrement = True
+            cat.ActiveConnection = cn
+            ' Each flag is reset before its check, so it stays False when the column is not
+            ' auto-incrementing. A missing table or column throws to the caller.
+            gOBSEAutoIncrement = False
+            If CBool(cat.Tables("RNF_OBSE").Columns("OBSE_ID").Properties("Autoincrement").Value) Then gOBSEAutoIncrement = True
+            gRELVAutoIncrement = False
+            If CBool(cat.Tables("RNF_RELV").Columns("RELV_ID").Properties("Autoincrement").Value) Then gRELVAutoIncrement = True
+            gSITEAutoIncrement = False
+            If CBool(cat.Tables("RNF_SITE").Columns("SITE_ID").Properties("Autoincrement").Value) Then gSITEAutoIncrement = True
+            gSRCEAutoIncrement = False
+            If CBool(cat.Tables("RNF_SRCE").Columns("SRCE_ID").Properties("Autoincrement").Value) Then gSRCEAutoIncrement = True
+            gCHOIAutoIncrement = False
+            If CBool(cat.Tables("RNF_CHOI").Columns("CHOI_ID").Properties("Autoincrement").Value) Then gCHOIAutoIncrement = True
         Finally
             cn.Close() : cn = Nothing
         End Try

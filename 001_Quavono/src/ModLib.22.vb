@@ -687,44 +687,44 @@ Partial Module ModLib
 
         Try
 
-        sSep = ""
+            sSep = ""
 
-        For i As Integer = 0 To tTabRad.Columns.Count - 1
+            For i As Integer = 0 To tTabRad.Columns.Count - 1
 
-            bNeverNull = False
-            sCol = tTabRad.Columns(i).ColumnName
-            sType = TypeOfColumn(sCol, 50, "System.String")
+                bNeverNull = False
+                sCol = tTabRad.Columns(i).ColumnName
+                sType = TypeOfColumn(sCol, 50, "System.String")
 
-            ' Columns listed in gListOfNeverNulls are flagged so VON treats them as never null.
-            If IsAmong(UCase(sCol), gListOfNeverNulls) Then
-                bNeverNull = True
-            End If
+                ' Columns listed in gListOfNeverNulls are flagged so VON treats them as never null.
+                If IsAmong(UCase(sCol), gListOfNeverNulls) Then
+                    bNeverNull = True
+                End If
 
-            ' si i = 0 et que le mode est AUTO, et que c'est une table avec séquence 
+                ' si i = 0 et que le mode est AUTO, et que c'est une table avec séquence 
 
-            If i = 0 And mode = "AUTO" And dbSys Like "PGSQL*" And IsAmong(UCase(sTab), "RNF_OBSE,RNF_RELV,RNF_SITE,RNF_SRCE,RNF_CHOI") Then
+                If i = 0 And mode = "AUTO" And dbSys Like "PGSQL*" And IsAmong(UCase(sTab), "RNF_OBSE,RNF_RELV,RNF_SITE,RNF_SRCE,RNF_CHOI") Then
 
-                ' on mets le nextval 
-                RowValues = FnSQLNextVal(Replace(sTab, "RNF_", "OBVEVIO_"), schema)
+                    ' on mets le nextval 
+                    RowValues = FnSQLNextVal(Replace(sTab, "RNF_", "OBVEVIO_"), schema)
 
-            Else
+                Else
 
-                bSipe = False
+                    bSipe = False
 
-                ' cas ./. de la table SYS_TRIG
-                ' il n'y a pas de colonne INSERT_SQL_DESC 
-                If sTab = "SYS_TRIG" Then bSipe = True
+                    ' cas ./. de la table SYS_TRIG
+                    ' il n'y a pas de colonne INSERT_SQL_DESC 
+                    If sTab = "SYS_TRIG" Then bSipe = True
 
-                ' VON formats the value using the column type and the two flags.
-                RowValues = RowValues & sSep & VON(tTabRad.Rows(rowIndex).Item(sCol), sType, bNeverNull, bSipe)
+                    ' VON formats the value using the column type and the two flags.
+                    RowValues = RowValues & sSep & VON(tTabRad.Rows(rowIndex).Item(sCol), sType, bNeverNull, bSipe)
 
-            End If
+                End If
 
-            ' The separator is set after the first column, so "a,b,c" has no leading comma, even
-            ' when the first value is the next-value call.
-            sSep = ","
+                ' The separator is set after the first column, so "a,b,c" has no leading comma, even
+                ' when the first value is the next-value call.
+                sSep = ","
 
-        Next
+            Next
 
         Finally
             dbMain = wrdb

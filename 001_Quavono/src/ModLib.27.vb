@@ -44,42 +44,42 @@ Partial Module ModLib
             cmd.WaitForExit(60000)
             File.WriteAllText(sOut, sExifOut, System.Text.Encoding.GetEncoding("iso-8859-1"))
             Using rd As New StreamReader(sOut, System.Text.Encoding.GetEncoding("iso-8859-1"))
-            Dim nbl As Integer
-            Dim tbl(5) As String
-            Dim sL As String
-            Dim pos As Integer
-            For nbl = 0 To 4
-                tbl(nbl) = ""
-            Next
-            nbl = 0
-            ' Lines are matched to make, model, date, position and altitude purely by their order.
-            ' Absent tags are printed as "-" and leave "".
-            Do
-                sL = rd.ReadLine
-                If sL IsNot Nothing Then
-                    ' Each line is "Tag name : value". Only the first colon separates them, so the
-                    ' colons inside times stay in the value.
-                    pos = InStr(sL, ":")
-                    tbl(nbl) = Trim(Mid(sL, (pos + 1), 255))
-                    If tbl(nbl) = "-" Then tbl(nbl) = ""
+                Dim nbl As Integer
+                Dim tbl(5) As String
+                Dim sL As String
+                Dim pos As Integer
+                For nbl = 0 To 4
+                    tbl(nbl) = ""
+                Next
+                nbl = 0
+                ' Lines are matched to make, model, date, position and altitude purely by their order.
+                ' Absent tags are printed as "-" and leave "".
+                Do
+                    sL = rd.ReadLine
+                    If sL IsNot Nothing Then
+                        ' Each line is "Tag name : value". Only the first colon separates them, so the
+                        ' colons inside times stay in the value.
+                        pos = InStr(sL, ":")
+                        tbl(nbl) = Trim(Mid(sL, (pos + 1), 255))
+                        If tbl(nbl) = "-" Then tbl(nbl) = ""
+                    End If
+                    nbl = nbl + 1
+                Loop While nbl <= 4
+                sCamera = Trim(tbl(0) & " " & tbl(1))
+                If tbl(2) <> "" Then
+                    Dim stbl() As String = Split(tbl(2), " ")
+                    sDate = Trim(stbl(0))
+                    sTime = Trim(stbl(1))
                 End If
-                nbl = nbl + 1
-            Loop While nbl <= 4
-            sCamera = Trim(tbl(0) & " " & tbl(1))
-            If tbl(2) <> "" Then
-                Dim stbl() As String = Split(tbl(2), " ")
-                sDate = Trim(stbl(0))
-                sTime = Trim(stbl(1))
-            End If
-            If tbl(3) <> "" Then
-                Dim p() As String = Split(tbl(3), ",")
-                sLat = Trim(p(0))
-                sLon = Trim(p(1))
-            End If
-            If tbl(4) <> "" Then
-                Dim ar() As String = Split(tbl(4), "m")
-                sAlt = Trim(ar(0))
-            End If
+                If tbl(3) <> "" Then
+                    Dim p() As String = Split(tbl(3), ",")
+                    sLat = Trim(p(0))
+                    sLon = Trim(p(1))
+                End If
+                If tbl(4) <> "" Then
+                    Dim ar() As String = Split(tbl(4), "m")
+                    sAlt = Trim(ar(0))
+                End If
             End Using
         Catch ex As Exception
             Try

@@ -28,50 +28,50 @@ Partial Module ModLib
       ' that file's line count.
       Using writer As New System.IO.StreamWriter(sfile, False, Encoding.UTF8)
 
-      Dim ChaineDefaut As String
-      Dim p As Integer
+         Dim ChaineDefaut As String
+         Dim p As Integer
 
-      ChaineDefaut = Application.ExecutablePath
-      ' The base folder is the executable path cut just after the backslash before bin:
-      ' D:\App\bin\Debug\x.exe gives p = 7 and D:\App\.
-      p = InStr(ChaineDefaut, "\bin")
-      If p <> 0 Then ChaineDefaut = Mid(ChaineDefaut, 1, p)
+         ChaineDefaut = Application.ExecutablePath
+         ' The base folder is the executable path cut just after the backslash before bin:
+         ' D:\App\bin\Debug\x.exe gives p = 7 and D:\App\.
+         p = InStr(ChaineDefaut, "\bin")
+         If p <> 0 Then ChaineDefaut = Mid(ChaineDefaut, 1, p)
 
-      Dim ListFichier As New ArrayList(900)
-      Dim NbrLigne As Integer = 0
-      ' sTyp is a file search pattern, and GetFiles matches it only in the base folder itself, not
-      ' in its subfolders.
-      Dim tabExt() As String = New String() {sTyp}
-      Dim XX As String
-      Dim tabPath() As String = New String() {ChaineDefaut}
+         Dim ListFichier As New ArrayList(900)
+         Dim NbrLigne As Integer = 0
+         ' sTyp is a file search pattern, and GetFiles matches it only in the base folder itself, not
+         ' in its subfolders.
+         Dim tabExt() As String = New String() {sTyp}
+         Dim XX As String
+         Dim tabPath() As String = New String() {ChaineDefaut}
 
-      For Each XX In tabPath
-         Dim TheDi As New DirectoryInfo(XX)
-         Dim FuU As FileInfo
-         Dim B As String
-         For Each B In tabExt
-            For Each FuU In TheDi.GetFiles(B)
-               ListFichier.Add(FuU.FullName)
-               Using reader As New StreamReader(FuU.FullName, Encoding.UTF8)
+         For Each XX In tabPath
+            Dim TheDi As New DirectoryInfo(XX)
+            Dim FuU As FileInfo
+            Dim B As String
+            For Each B In tabExt
+               For Each FuU In TheDi.GetFiles(B)
+                  ListFichier.Add(FuU.FullName)
+                  Using reader As New StreamReader(FuU.FullName, Encoding.UTF8)
 
-               ' p is reused as the per-file line counter; the running total for all files goes to
-               ' NbrLigne, which is returned.
-               p = 0
-               While (reader.ReadLine() IsNot Nothing)
-                  p += 1
-                  NbrLigne += 1
-               End While
-               writer.WriteLine(FuU.FullName + vbTab + Format(p, ""))
+                     ' p is reused as the per-file line counter; the running total for all files goes to
+                     ' NbrLigne, which is returned.
+                     p = 0
+                     While (reader.ReadLine() IsNot Nothing)
+                        p += 1
+                        NbrLigne += 1
+                     End While
+                     writer.WriteLine(FuU.FullName + vbTab + Format(p, ""))
 
-               reader.Close()
-               End Using
-            Next FuU
-         Next
-      Next XX
+                     reader.Close()
+                  End Using
+               Next FuU
+            Next
+         Next XX
 
-      writer.Close()
+         writer.Close()
 
-      Return NbrLigne
+         Return NbrLigne
       End Using
 
 
@@ -209,33 +209,33 @@ Partial Module ModLib
          taXNor = "C:\DATA___MANAGEMENT\_INPN\TAXREF18\"
          V = "Provider = Microsoft.Jet.OLEDB.4.0; Data Source = " & taXNor & "TAXREF18a.mdb;Persist Security Info=False"
          Using OleConX As New OleDbConnection(V)
-         OleConX.Open()
+            OleConX.Open()
 
-         MouseWait()
-         MDIMsg("Recalcul des noms latins canoniques ... (attendre)", "")
+            MouseWait()
+            MDIMsg("Recalcul des noms latins canoniques ... (attendre)", "")
 
-         ' All ids and names are read first and written after the reader closes, since the same
-         ' connection runs the updates.
-         Using cmd2 = New OleDbCommand("SELECT ID, TAXO_LATIN_C FROM TAXOX", OleConX)
-            Using rdr = cmd2.ExecuteReader()
-               While rdr.Read()
-                  Kk = LnN(rdr.Item("ID"))
-                  taXNor = TaxNorm(Trim(SnN(rdr.Item("TAXO_LATIN_C"))), True, True)
-                  BAKids.Add(Kk.ToString)
-                  BAKlatNom.Add(taXNor)
-               End While
+            ' All ids and names are read first and written after the reader closes, since the same
+            ' connection runs the updates.
+            Using cmd2 = New OleDbCommand("SELECT ID, TAXO_LATIN_C FROM TAXOX", OleConX)
+               Using rdr = cmd2.ExecuteReader()
+                  While rdr.Read()
+                     Kk = LnN(rdr.Item("ID"))
+                     taXNor = TaxNorm(Trim(SnN(rdr.Item("TAXO_LATIN_C"))), True, True)
+                     BAKids.Add(Kk.ToString)
+                     BAKlatNom.Add(taXNor)
+                  End While
+               End Using
             End Using
-         End Using
 
-         For LiNum = 0 To BAKlatNom.Count - 1
-            sqlWhere = BAKids(LiNum)
-            taXNor = BAKlatNom(LiNum)
-            sSQL = "UPDATE TAXOX SET TAXO_TEMP3 = " & SON(taXNor, False) & " WHERE ID = " & sqlWhere
-            Using cmd_insert = New OleDbCommand(sSQL, OleConX)
-               cmd_insert.ExecuteNonQuery()
-            End Using
-         Next LiNum
-         OleConX.Close()
+            For LiNum = 0 To BAKlatNom.Count - 1
+               sqlWhere = BAKids(LiNum)
+               taXNor = BAKlatNom(LiNum)
+               sSQL = "UPDATE TAXOX SET TAXO_TEMP3 = " & SON(taXNor, False) & " WHERE ID = " & sqlWhere
+               Using cmd_insert = New OleDbCommand(sSQL, OleConX)
+                  cmd_insert.ExecuteNonQuery()
+               End Using
+            Next LiNum
+            OleConX.Close()
          End Using
 
       Catch ex As Exception

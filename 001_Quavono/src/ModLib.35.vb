@@ -191,21 +191,21 @@ Partial Module ModLib
     Function FilenameIsOK(ByVal fileName As String) As Boolean
         '// Extract just the filename and extension from the path'
         Try
-        Dim fileNameOnly As String = Path.GetFileName(fileName)
-        Dim pathWithoutFilename As String = Path.GetDirectoryName(fileName)
-        Dim invalidChars As IEnumerable(Of Char) = Nothing
-        '// Check for the existence of any invalid characters'
-        invalidChars = fileNameOnly.Intersect(Path.GetInvalidFileNameChars())
-        If invalidChars.Any() Then
-            Return False
-        End If
-        invalidChars = pathWithoutFilename.Intersect(Path.GetInvalidPathChars())
-        '// If invalidChars contained any values, we have an illegal path'
-        If invalidChars.Any() Then
-            Return False
-        End If
-        '// No reserved, invalid characters were found'
-        Return True
+            Dim fileNameOnly As String = Path.GetFileName(fileName)
+            Dim pathWithoutFilename As String = Path.GetDirectoryName(fileName)
+            Dim invalidChars As IEnumerable(Of Char) = Nothing
+            '// Check for the existence of any invalid characters'
+            invalidChars = fileNameOnly.Intersect(Path.GetInvalidFileNameChars())
+            If invalidChars.Any() Then
+                Return False
+            End If
+            invalidChars = pathWithoutFilename.Intersect(Path.GetInvalidPathChars())
+            '// If invalidChars contained any values, we have an illegal path'
+            If invalidChars.Any() Then
+                Return False
+            End If
+            '// No reserved, invalid characters were found'
+            Return True
         Catch
             Return False
         End Try

@@ -343,14 +343,115 @@ Partial Module ModLib
 
             Using ostrm As New StreamWriter(appUserFolder & sFile, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
 
-            Select Case dbMain
+                Select Case dbMain
 
-                Case "JETMDB"
-                    ' The Jet 4.0 OLE DB provider is available only to 32-bit processes.
-                    sConnectionString = "Provider = Microsoft.Jet.OLEDB.4.0; Data Source = " & databasePath & ";Persist Security Info=False;Jet OLEDB:Database Password = "
+                    Case "JETMDB"
+                        ' The Jet 4.0 OLE DB provider is available only to 32-bit processes.
+                        sConnectionString = "Provider = Microsoft.Jet.OLEDB.4.0; Data Source = " & databasePath & ";Persist Security Info=False;Jet OLEDB:Database Password = "
 
-                    Using oConnix As OleDbConnection = New OleDbConnection(sConnectionString)
-                        oConnix.Open()
+                        Using oConnix As OleDbConnection = New OleDbConnection(sConnectionString)
+                            oConnix.Open()
+
+                            ' Prevision du nb de lignes et progress bar
+                            ' *****************************************
+
+                            ' Choix du nombre de lignes total
+                            nbLus = 1000000
+
+                            ' Counts rows from the text after "FROM OBVEVIO" or "FROM (" for the
+                            ' progress bar. Otherwise it keeps the estimate of 1,000,000.
+                            i = InStr(UCase(sSQL), "FROM OBVEVIO")
+                            If i = 0 Then i = InStr(UCase(sSQL), "FROM (")
+                            If i > 0 Then
+
+                                sListe = "select count(*) " & Mid(sSQL, i, Len(sSQL) - i + 1)
+
+                                n = InStr(UCase(sListe), "ORDER BY")
+                                If n > 0 Then sListe = Mid(sListe, 1, n - 1)
+
+                                Using oOleDbCommand As OleDbCommand = New OleDbCommand(sListe, oConnix)
+
+                                    nbLus = CInt(oOleDbCommand.ExecuteScalar)
+
+                                End Using
+
+                            End If
+
+                            Using oOleDbCommand As OleDbCommand = New OleDbCommand(sSQL, oConnix)
+
+                                Using oOleDbReader As OleDbDataReader = oOleDbCommand.ExecuteReader()
+
+                                    If oOleDbReader.HasRows Then
+
+                                        OKHasRows = True
+                                        Dim sBuilder(oOleDbReader.FieldCount) As String
+
+                                        ' Initialisation progress bar
+                                        ' ***************************
+                                        fMDI.ProPCent.Value = 0
+                                        fMDI.ProPCent.Visible = True
+                                        ' The bar is refreshed every 1/500 of the expected rows, e.g.
+                                        ' every 2000 rows for 1,000,000, and at least every row.
+                                        nb10Pcent = CInt(Math.Max(1, nbLus / 500))
+                                        nb1Pcent = 0
+
+                                        ' A presumer connu 'il faudra trier sur VALEUR en 2iem clef pour trier dans le fichier texte
+                                        While oOleDbReader.Read()
+                                            sLine = ""
+                                            vSep = ""
+                                            For i = 0 To oOleDbReader.FieldCount - 1
+                                                sVar = UCase(oOleDbReader.GetName(i))
+                                                ' Sauf si RNCA
+                                                If sVar <> "OBSE_ID" And sVar <> "ODAT_OBSE_ID" And sVar <> "OOID" Then
+                                                    sLine &= vSep & oOleDbReader.GetValue(i).ToString
+                                                    vSep = sSep
+                                                End If
+                                            Next i
+
+                                            ' Line breaks inside values are replaced so each record stays
+                                            ' on one line for SORT and the line readers.
+                                            sLine = Replace(sLine, Chr(10), "<br>")
+                                            sLine = Replace(sLine, Chr(13), "")
+                                            sVar = oOleDbReader.GetValue(0).ToString
+                                            ' Sauf si RNCA
+                                            If sLabel = "" Then sVar = sVar.PadLeft(8, "0"c)
+                                            sLine &= "ª" & sLabel & sVar
+                                            ' With "ONEFIELD", the line is only the first column, with no
+                                            ' key and no separator.
+                                            If sLabel = "ONEFIELD" Then sLine = oOleDbReader.GetValue(0).ToString
+
+                                            ostrm.WriteLine(sLine)
+                                            nb1Pcent += 1
+                                            If nb1Pcent Mod nb10Pcent = 0 Then
+
+                                                ' Capped at 100 because the real row count can exceed the
+                                                ' estimate.
+                                                fMDI.ProPCent.Value = CInt(Math.Min(nb1Pcent * 100 / nbLus, 100))
+                                                fMDI.ProPCent.Refresh()
+
+                                            End If
+
+                                        End While
+
+                                        fMDI.ProPCent.Value = 0
+                                        fMDI.ProPCent.Visible = False
+                                        fMDI.ProPCent.Refresh()
+
+                                    Else
+
+                                        OKHasRows = False
+
+                                    End If
+                                    oOleDbReader.Close()
+                                End Using
+
+                            End Using
+
+                        End Using
+
+                    Case "PGSQLLOC", "PGSQLWEB"
+
+                        ReOpenNpgsql(gPgSchema)
 
                         ' Prevision du nb de lignes et progress bar
                         ' *****************************************
@@ -358,18 +459,13 @@ Partial Module ModLib
                         ' Choix du nombre de lignes total
                         nbLus = 1000000
 
-                        ' Counts rows from the text after "FROM OBVEVIO" or "FROM (" for the
-                        ' progress bar. Otherwise it keeps the estimate of 1,000,000.
                         i = InStr(UCase(sSQL), "FROM OBVEVIO")
                         If i = 0 Then i = InStr(UCase(sSQL), "FROM (")
                         If i > 0 Then
 
                             sListe = "select count(*) " & Mid(sSQL, i, Len(sSQL) - i + 1)
 
-                            n = InStr(UCase(sListe), "ORDER BY")
-                            If n > 0 Then sListe = Mid(sListe, 1, n - 1)
-
-                            Using oOleDbCommand As OleDbCommand = New OleDbCommand(sListe, oConnix)
+                            Using oOleDbCommand As Npgsql.NpgsqlCommand = New Npgsql.NpgsqlCommand(sListe, odbpg)
 
                                 nbLus = CInt(oOleDbCommand.ExecuteScalar)
 
@@ -377,170 +473,74 @@ Partial Module ModLib
 
                         End If
 
-                        Using oOleDbCommand As OleDbCommand = New OleDbCommand(sSQL, oConnix)
+                        Using oOleDbCommand As Npgsql.NpgsqlCommand = New Npgsql.NpgsqlCommand(sSQL, odbpg)
 
-                            Using oOleDbReader As OleDbDataReader = oOleDbCommand.ExecuteReader()
+                            Using oOleDbReader As Npgsql.NpgsqlDataReader = oOleDbCommand.ExecuteReader(CommandBehavior.Default)
 
-                            If oOleDbReader.HasRows Then
+                                If oOleDbReader.HasRows Then
 
-                                OKHasRows = True
-                                Dim sBuilder(oOleDbReader.FieldCount) As String
+                                    OKHasRows = True
+                                    Dim sBuilder(oOleDbReader.FieldCount) As String
 
-                                ' Initialisation progress bar
-                                ' ***************************
-                                fMDI.ProPCent.Value = 0
-                                fMDI.ProPCent.Visible = True
-                                ' The bar is refreshed every 1/500 of the expected rows, e.g.
-                                ' every 2000 rows for 1,000,000, and at least every row.
-                                nb10Pcent = CInt(Math.Max(1, nbLus / 500))
-                                nb1Pcent = 0
+                                    ' Initialisation progress bar
+                                    ' ***************************
+                                    fMDI.ProPCent.Value = 0
+                                    fMDI.ProPCent.Visible = True
+                                    nb10Pcent = CInt(Math.Max(1, nbLus / 500))
+                                    nb1Pcent = 0
 
-                                ' A presumer connu 'il faudra trier sur VALEUR en 2iem clef pour trier dans le fichier texte
-                                While oOleDbReader.Read()
-                                    sLine = ""
-                                    vSep = ""
-                                    For i = 0 To oOleDbReader.FieldCount - 1
-                                        sVar = UCase(oOleDbReader.GetName(i))
+                                    ' A presumer connu 'il faudra trier sur VALEUR en 2iem clef pour trier dans le fichier texte
+                                    While oOleDbReader.Read()
+
+                                        sVar = oOleDbReader.GetValue(0).ToString
+
+                                        sLine = ""
+                                        vSep = ""
+
+                                        For i = 0 To oOleDbReader.FieldCount - 1
+                                            sVar = UCase(oOleDbReader.GetName(i))
+                                            ' Sauf si RNCA
+                                            If sVar <> "OBSE_ID" And sVar <> "ODAT_OBSE_ID" And sVar <> "OOID" Then
+                                                sLine &= vSep & oOleDbReader.GetValue(i).ToString
+                                                vSep = sSep
+                                            End If
+                                        Next i
+
+                                        sLine = Replace(sLine, Chr(10), "<br>")
+                                        sLine = Replace(sLine, Chr(13), "")
+                                        sVar = oOleDbReader.GetValue(0).ToString
                                         ' Sauf si RNCA
-                                        If sVar <> "OBSE_ID" And sVar <> "ODAT_OBSE_ID" And sVar <> "OOID" Then
-                                            sLine &= vSep & oOleDbReader.GetValue(i).ToString
-                                            vSep = sSep
+                                        If sLabel = "" Then sVar = sVar.PadLeft(8, "0"c)
+                                        sLine &= "ª" & sLabel & sVar
+                                        If sLabel = "ONEFIELD" Then sLine = oOleDbReader.GetValue(0).ToString
+
+                                        ostrm.WriteLine(sLine)
+                                        nb1Pcent += 1
+                                        If nb1Pcent Mod nb10Pcent = 0 Then
+                                            fMDI.ProPCent.Value = CInt(Math.Min(nb1Pcent * 100 / nbLus, 100))
+                                            fMDI.ProPCent.Refresh()
                                         End If
-                                    Next i
 
-                                    ' Line breaks inside values are replaced so each record stays
-                                    ' on one line for SORT and the line readers.
-                                    sLine = Replace(sLine, Chr(10), "<br>")
-                                    sLine = Replace(sLine, Chr(13), "")
-                                    sVar = oOleDbReader.GetValue(0).ToString
-                                    ' Sauf si RNCA
-                                    If sLabel = "" Then sVar = sVar.PadLeft(8, "0"c)
-                                    sLine &= "ª" & sLabel & sVar
-                                    ' With "ONEFIELD", the line is only the first column, with no
-                                    ' key and no separator.
-                                    If sLabel = "ONEFIELD" Then sLine = oOleDbReader.GetValue(0).ToString
+                                    End While
 
-                                    ostrm.WriteLine(sLine)
-                                    nb1Pcent += 1
-                                    If nb1Pcent Mod nb10Pcent = 0 Then
+                                    ' Fermeture barre de progression
+                                    fMDI.ProPCent.Value = 0
+                                    fMDI.ProPCent.Visible = False
+                                    fMDI.ProPCent.Refresh()
 
-                                        ' Capped at 100 because the real row count can exceed the
-                                        ' estimate.
-                                        fMDI.ProPCent.Value = CInt(Math.Min(nb1Pcent * 100 / nbLus, 100))
-                                        fMDI.ProPCent.Refresh()
+                                Else
 
-                                    End If
+                                    OKHasRows = False
 
-                                End While
-
-                                fMDI.ProPCent.Value = 0
-                                fMDI.ProPCent.Visible = False
-                                fMDI.ProPCent.Refresh()
-
-                            Else
-
-                                OKHasRows = False
-
-                            End If
-                            oOleDbReader.Close()
+                                End If
+                                oOleDbReader.Close()
                             End Using
 
                         End Using
 
-                    End Using
+                End Select
 
-                Case "PGSQLLOC", "PGSQLWEB"
-
-                    ReOpenNpgsql(gPgSchema)
-
-                    ' Prevision du nb de lignes et progress bar
-                    ' *****************************************
-
-                    ' Choix du nombre de lignes total
-                    nbLus = 1000000
-
-                    i = InStr(UCase(sSQL), "FROM OBVEVIO")
-                    If i = 0 Then i = InStr(UCase(sSQL), "FROM (")
-                    If i > 0 Then
-
-                        sListe = "select count(*) " & Mid(sSQL, i, Len(sSQL) - i + 1)
-
-                        Using oOleDbCommand As Npgsql.NpgsqlCommand = New Npgsql.NpgsqlCommand(sListe, odbpg)
-
-                            nbLus = CInt(oOleDbCommand.ExecuteScalar)
-
-                        End Using
-
-                    End If
-
-                    Using oOleDbCommand As Npgsql.NpgsqlCommand = New Npgsql.NpgsqlCommand(sSQL, odbpg)
-
-                        Using oOleDbReader As Npgsql.NpgsqlDataReader = oOleDbCommand.ExecuteReader(CommandBehavior.Default)
-
-                        If oOleDbReader.HasRows Then
-
-                            OKHasRows = True
-                            Dim sBuilder(oOleDbReader.FieldCount) As String
-
-                            ' Initialisation progress bar
-                            ' ***************************
-                            fMDI.ProPCent.Value = 0
-                            fMDI.ProPCent.Visible = True
-                            nb10Pcent = CInt(Math.Max(1, nbLus / 500))
-                            nb1Pcent = 0
-
-                            ' A presumer connu 'il faudra trier sur VALEUR en 2iem clef pour trier dans le fichier texte
-                            While oOleDbReader.Read()
-
-                                sVar = oOleDbReader.GetValue(0).ToString
-
-                                sLine = ""
-                                vSep = ""
-
-                                For i = 0 To oOleDbReader.FieldCount - 1
-                                    sVar = UCase(oOleDbReader.GetName(i))
-                                    ' Sauf si RNCA
-                                    If sVar <> "OBSE_ID" And sVar <> "ODAT_OBSE_ID" And sVar <> "OOID" Then
-                                        sLine &= vSep & oOleDbReader.GetValue(i).ToString
-                                        vSep = sSep
-                                    End If
-                                Next i
-
-                                sLine = Replace(sLine, Chr(10), "<br>")
-                                sLine = Replace(sLine, Chr(13), "")
-                                sVar = oOleDbReader.GetValue(0).ToString
-                                ' Sauf si RNCA
-                                If sLabel = "" Then sVar = sVar.PadLeft(8, "0"c)
-                                sLine &= "ª" & sLabel & sVar
-                                If sLabel = "ONEFIELD" Then sLine = oOleDbReader.GetValue(0).ToString
-
-                                ostrm.WriteLine(sLine)
-                                nb1Pcent += 1
-                                If nb1Pcent Mod nb10Pcent = 0 Then
-                                    fMDI.ProPCent.Value = CInt(Math.Min(nb1Pcent * 100 / nbLus, 100))
-                                    fMDI.ProPCent.Refresh()
-                                End If
-
-                            End While
-
-                            ' Fermeture barre de progression
-                            fMDI.ProPCent.Value = 0
-                            fMDI.ProPCent.Visible = False
-                            fMDI.ProPCent.Refresh()
-
-                        Else
-
-                            OKHasRows = False
-
-                        End If
-                        oOleDbReader.Close()
-                        End Using
-
-                    End Using
-
-            End Select
-
-            ostrm.Close()
+                ostrm.Close()
             End Using
 
         Catch ex As Exception

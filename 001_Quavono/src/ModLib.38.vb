@@ -217,22 +217,22 @@ Partial Module ModLib
 
                         oLat = BackSlashed(appUserFolder) & "temp$pairs_in.txt"
                         Using sw2 As StreamWriter = New StreamWriter(oLat, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
-                        oLon = BackSlashed(appUserFolder) & "temp$pairs_out.txt"
+                            oLon = BackSlashed(appUserFolder) & "temp$pairs_out.txt"
 
-                        '--- Traitement du site
-                        '----------------------
-                        IndLIIEF = 0
-                        For R = 0 To NbLignes - 1
-                            Zone = SnN(myView1(R)("SCAR"))
-                            If Zone = "LIIEF" Then
-                                SQL = SnN(myView1(R)("SLAT")) & " " & SnN(myView1(R)("SLON"))
-                                IndLIIEF = IndLIIEF + 1
-                                sw2.WriteLine(SQL)
-                            End If
-                            L = L + 1
-                            fMDI.ProPCent.Value = L / (7 * (NbLignes + 1)) * 100
-                            fMDI.ProPCent.Refresh()
-                        Next
+                            '--- Traitement du site
+                            '----------------------
+                            IndLIIEF = 0
+                            For R = 0 To NbLignes - 1
+                                Zone = SnN(myView1(R)("SCAR"))
+                                If Zone = "LIIEF" Then
+                                    SQL = SnN(myView1(R)("SLAT")) & " " & SnN(myView1(R)("SLON"))
+                                    IndLIIEF = IndLIIEF + 1
+                                    sw2.WriteLine(SQL)
+                                End If
+                                L = L + 1
+                                fMDI.ProPCent.Value = L / (7 * (NbLignes + 1)) * 100
+                                fMDI.ProPCent.Refresh()
+                            Next
                         End Using
 
                         ' A non-zero length converts to True. With no LIIEF row the file is empty
@@ -247,27 +247,27 @@ Partial Module ModLib
                             ' therefore hold one line per input line, in the same order, and the
                             ' view must not be re-sorted between passes.
                             Using sr2 As StreamReader = New StreamReader(oLon, System.Text.Encoding.GetEncoding("iso-8859-1"))
-                            '--- On applique les résultats de YYYrecCAL90 (GDALTransfo)
-                            '---------------------------------------------------------
-                            For R = 0 To NbLignes - 1
-                                Zone = SnN(myView1(R)("SCAR"))
-                                If Zone = "LIIEF" Then
-                                    SQL = sr2.ReadLine
-                                    If SQL Is Nothing Then Throw New Exception("Conversion GDAL incomplète : lignes manquantes dans " & oLon)
-                                    ' First2of3 splits the transformed line so the first field
-                                    ' goes to OLON and the second to OLAT. The two-character "XD"
-                                    ' prefix is what the final pass strips with Mid(…, 3).
-                                    First2of3(SQL, oLat, oLon)
-                                    myView1(R)("OLON") = "XD" & oLat
-                                    myView1(R)("OLAT") = "XD" & oLon
-                                    ' An empty SCAR marks the row as converted, so the generic
-                                    ' pass below skips it.
-                                    myView1(R)("SCAR") = ""
-                                End If
-                                L = L + 1
-                                fMDI.ProPCent.Value = L / (7 * (NbLignes + 1)) * 100
-                                fMDI.ProPCent.Refresh()
-                            Next
+                                '--- On applique les résultats de YYYrecCAL90 (GDALTransfo)
+                                '---------------------------------------------------------
+                                For R = 0 To NbLignes - 1
+                                    Zone = SnN(myView1(R)("SCAR"))
+                                    If Zone = "LIIEF" Then
+                                        SQL = sr2.ReadLine
+                                        If SQL Is Nothing Then Throw New Exception("Conversion GDAL incomplète : lignes manquantes dans " & oLon)
+                                        ' First2of3 splits the transformed line so the first field
+                                        ' goes to OLON and the second to OLAT. The two-character "XD"
+                                        ' prefix is what the final pass strips with Mid(…, 3).
+                                        First2of3(SQL, oLat, oLon)
+                                        myView1(R)("OLON") = "XD" & oLat
+                                        myView1(R)("OLAT") = "XD" & oLon
+                                        ' An empty SCAR marks the row as converted, so the generic
+                                        ' pass below skips it.
+                                        myView1(R)("SCAR") = ""
+                                    End If
+                                    L = L + 1
+                                    fMDI.ProPCent.Value = L / (7 * (NbLignes + 1)) * 100
+                                    fMDI.ProPCent.Refresh()
+                                Next
                             End Using
                         Else
                             ' Keeps L in step with the seven-pass total when no GDAL pass runs for
@@ -277,20 +277,20 @@ Partial Module ModLib
 
                         oLat = BackSlashed(appUserFolder) & "temp$pairs_in.txt"
                         Using sw2 As StreamWriter = New StreamWriter(oLat, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
-                        oLon = BackSlashed(appUserFolder) & "temp$pairs_out.txt"
+                            oLon = BackSlashed(appUserFolder) & "temp$pairs_out.txt"
 
-                        IndLIIEF = 0
-                        For R = 0 To NbLignes - 1
-                            Zone = SnN(myView1(R)("SCAR"))
-                            If Zone = "L93F" Then
-                                SQL = SnN(myView1(R)("SLAT")) & " " & SnN(myView1(R)("SLON"))
-                                IndLIIEF = IndLIIEF + 1
-                                sw2.WriteLine(SQL)
-                            End If
-                            L = L + 1
-                            fMDI.ProPCent.Value = L / (7 * (NbLignes + 1)) * 100
-                            fMDI.ProPCent.Refresh()
-                        Next
+                            IndLIIEF = 0
+                            For R = 0 To NbLignes - 1
+                                Zone = SnN(myView1(R)("SCAR"))
+                                If Zone = "L93F" Then
+                                    SQL = SnN(myView1(R)("SLAT")) & " " & SnN(myView1(R)("SLON"))
+                                    IndLIIEF = IndLIIEF + 1
+                                    sw2.WriteLine(SQL)
+                                End If
+                                L = L + 1
+                                fMDI.ProPCent.Value = L / (7 * (NbLignes + 1)) * 100
+                                fMDI.ProPCent.Refresh()
+                            Next
                         End Using
                         '--- Recalcul cumulé (GDAL en mode CLI via STA)
 
@@ -298,22 +298,22 @@ Partial Module ModLib
                             sr = GDALConvertCoorPairs(gGridEPSG(6), gGridEPSG(0))
                             If sr <> "" Then Throw New Exception(sr)
                             Using sr3 As StreamReader = New StreamReader(oLon, System.Text.Encoding.GetEncoding("iso-8859-1"))
-                            '--- On applique les résultats de YYYrecCAL90 (GDALTransfo)
-                            '---------------------------------------------------------
-                            For R = 0 To NbLignes - 1
-                                Zone = SnN(myView1(R)("SCAR"))
-                                If Zone = "L93F" Then
-                                    SQL = sr3.ReadLine
-                                    If SQL Is Nothing Then Throw New Exception("Conversion GDAL incomplète : lignes manquantes dans " & oLon)
-                                    First2of3(SQL, oLat, oLon)
-                                    myView1(R)("OLON") = "XD" & oLat
-                                    myView1(R)("OLAT") = "XD" & oLon
-                                    myView1(R)("SCAR") = ""
-                                End If
-                                L = L + 1
-                                fMDI.ProPCent.Value = L / (7 * (NbLignes + 1)) * 100
-                                fMDI.ProPCent.Refresh()
-                            Next
+                                '--- On applique les résultats de YYYrecCAL90 (GDALTransfo)
+                                '---------------------------------------------------------
+                                For R = 0 To NbLignes - 1
+                                    Zone = SnN(myView1(R)("SCAR"))
+                                    If Zone = "L93F" Then
+                                        SQL = sr3.ReadLine
+                                        If SQL Is Nothing Then Throw New Exception("Conversion GDAL incomplète : lignes manquantes dans " & oLon)
+                                        First2of3(SQL, oLat, oLon)
+                                        myView1(R)("OLON") = "XD" & oLat
+                                        myView1(R)("OLAT") = "XD" & oLon
+                                        myView1(R)("SCAR") = ""
+                                    End If
+                                    L = L + 1
+                                    fMDI.ProPCent.Value = L / (7 * (NbLignes + 1)) * 100
+                                    fMDI.ProPCent.Refresh()
+                                Next
                             End Using
                         Else
                             L = L + NbLignes

@@ -259,28 +259,28 @@ Partial Module ModLib
                         If strResu <> "" Then Throw New Exception("GDALConvertCoorPairs - " & strResu)
                         Using sCpsGisement As StreamReader = New StreamReader(strResFile, System.Text.Encoding.GetEncoding("iso-8859-1"))
 
-                        For i = 0 To iTot - 1
-                            strOrigin = SnN(dvViewSITE.Item(i)("SCAR"))
-                            If strOrigin = "LIIEF" Then
-                                strI = sCpsGisement.ReadLine()
-                                If strI Is Nothing Then Throw New Exception("Sortie GDAL incomplète : " & strResFile)
-                                ' The first field goes to OLON and the second to OLAT. The "XD"
-                                ' prefix is stripped again when the rows are written.
-                                First2of3(strI, strX, strY)
-                                dvViewSITE.Item(i)("OLON") = "XD" & strX
-                                dvViewSITE.Item(i)("OLAT") = "XD" & strY
-                                ' Clearing SCAR keeps these rows out of the L93F pass and out of
-                                ' the final MapDirectConvert pass.
-                                dvViewSITE.Item(i)("SCAR") = ""
-                            End If
+                            For i = 0 To iTot - 1
+                                strOrigin = SnN(dvViewSITE.Item(i)("SCAR"))
+                                If strOrigin = "LIIEF" Then
+                                    strI = sCpsGisement.ReadLine()
+                                    If strI Is Nothing Then Throw New Exception("Sortie GDAL incomplète : " & strResFile)
+                                    ' The first field goes to OLON and the second to OLAT. The "XD"
+                                    ' prefix is stripped again when the rows are written.
+                                    First2of3(strI, strX, strY)
+                                    dvViewSITE.Item(i)("OLON") = "XD" & strX
+                                    dvViewSITE.Item(i)("OLAT") = "XD" & strY
+                                    ' Clearing SCAR keeps these rows out of the L93F pass and out of
+                                    ' the final MapDirectConvert pass.
+                                    dvViewSITE.Item(i)("SCAR") = ""
+                                End If
 
-                            iTotSITE += 1
-                            With fMDI.ProPCent
-                                .Value = CInt(iTotSITE / (7 * (iTot + 1)) * 100)
-                                .Refresh()
-                            End With
+                                iTotSITE += 1
+                                With fMDI.ProPCent
+                                    .Value = CInt(iTotSITE / (7 * (iTot + 1)) * 100)
+                                    .Refresh()
+                                End With
 
-                        Next
+                            Next
                         End Using
                     Else
                         ' When a GDAL pass is skipped, the counter still advances by iTot so the
@@ -318,24 +318,24 @@ Partial Module ModLib
                         If strResu <> "" Then Throw New Exception("GDALConvertCoorPairs - " & strResu)
                         Using sCpsGeneral As StreamReader = New StreamReader(strResFile, System.Text.Encoding.GetEncoding("iso-8859-1"))
 
-                        For i = 0 To iTot - 1
-                            strOrigin = SnN(dvViewSITE.Item(i)("SCAR"))
-                            If strOrigin = "L93F" Then
-                                strI = sCpsGeneral.ReadLine()   '  compléter site originals lat/lon
-                                If strI Is Nothing Then Throw New Exception("Sortie GDAL incomplète : " & strResFile)
-                                First2of3(strI, strX, strY)
-                                dvViewSITE.Item(i)("OLON") = "XD" & strX
-                                dvViewSITE.Item(i)("OLAT") = "XD" & strY
-                                dvViewSITE.Item(i)("SCAR") = ""
-                            End If
+                            For i = 0 To iTot - 1
+                                strOrigin = SnN(dvViewSITE.Item(i)("SCAR"))
+                                If strOrigin = "L93F" Then
+                                    strI = sCpsGeneral.ReadLine()   '  compléter site originals lat/lon
+                                    If strI Is Nothing Then Throw New Exception("Sortie GDAL incomplète : " & strResFile)
+                                    First2of3(strI, strX, strY)
+                                    dvViewSITE.Item(i)("OLON") = "XD" & strX
+                                    dvViewSITE.Item(i)("OLAT") = "XD" & strY
+                                    dvViewSITE.Item(i)("SCAR") = ""
+                                End If
 
-                            iTotSITE += 1
-                            With fMDI.ProPCent
-                                .Value = CInt(iTotSITE / (7 * (iTot + 1)) * 100)
-                                .Refresh()
-                            End With
+                                iTotSITE += 1
+                                With fMDI.ProPCent
+                                    .Value = CInt(iTotSITE / (7 * (iTot + 1)) * 100)
+                                    .Refresh()
+                                End With
 
-                        Next
+                            Next
                         End Using
                     Else
                         iTotSITE += iTot

@@ -115,15 +115,15 @@ GT_NextRecord:
             ' relire le _dataconfig0.txt modifié (et gonflé)
             Dim read2 = New IO.StreamReader(appUserFolder & "temp$_dataconfig0.txt", System.Text.Encoding.UTF8) : ir = 0 : eo = ""
             Try
-            While read2.Peek() > -1
-                db = read2.ReadLine()
-                If ir = 0 Then tr = db : by2 = Split(db, Chr(9))
-                sr = Split(db, Chr(9))
-                ' Dictionary.Add throws on a repeated column-2 key or a row with fewer than 6
-                ' columns. The outer Catch then turns that into the returned error.
-                If ir > 0 Then v = sr(2) : eo = eo & v & "," : tbnomChamp.Add(v, sr(1)) : tbactionID.Add(v, sr(3) & Chr(9) & sr(4) & Chr(9) & sr(5))
-                ir = ir + 1
-            End While
+                While read2.Peek() > -1
+                    db = read2.ReadLine()
+                    If ir = 0 Then tr = db : by2 = Split(db, Chr(9))
+                    sr = Split(db, Chr(9))
+                    ' Dictionary.Add throws on a repeated column-2 key or a row with fewer than 6
+                    ' columns. The outer Catch then turns that into the returned error.
+                    If ir > 0 Then v = sr(2) : eo = eo & v & "," : tbnomChamp.Add(v, sr(1)) : tbactionID.Add(v, sr(3) & Chr(9) & sr(4) & Chr(9) & sr(5))
+                    ir = ir + 1
+                End While
             Finally
                 read2.Close()
             End Try

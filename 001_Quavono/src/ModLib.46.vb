@@ -329,14 +329,14 @@ Partial Module ModLib
         Dim dbFilePath As String = "Driver={Microsoft Text Driver (*.txt; *.csv)};Dbq=c:\temp\;Extensions=asc,csv,tab,txt;Persist Security Info=False"
 
         Using cnn As New System.Data.Odbc.OdbcConnection(dbFilePath)
-        Dim community As New DataTable
+            Dim community As New DataTable
 
-        cnn.Open()
+            cnn.Open()
 
-        Dim sql3 As String = "select OBSE_LMOD_DATH from amphibiens.txt"
-        Using oda As New System.Data.Odbc.OdbcDataAdapter(sql3, cnn)
-            oda.Fill(community)
-        End Using
+            Dim sql3 As String = "select OBSE_LMOD_DATH from amphibiens.txt"
+            Using oda As New System.Data.Odbc.OdbcDataAdapter(sql3, cnn)
+                oda.Fill(community)
+            End Using
         End Using
 
     End Sub

@@ -157,32 +157,32 @@ Partial Module ModLib
                     sOu = GetWebData(serverHttp & "/util2/NHPcorrect20240107.txt", "")
                     My.Computer.FileSystem.WriteAllText(appUserFolder & "NHPcorrect.txt", sOu, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
                     Using oSR As New StreamReader(appUserFolder & "NHPcorrect.txt", System.Text.Encoding.GetEncoding("iso-8859-1"))
-                    Do While (oSR.Peek() > -1)
-                        sOu = oSR.ReadLine
-                        If Trim(sOu) <> "" Then
-                            ' Each non-blank line needs at least three tab fields: name prefix to
-                            ' match, text to prepend, taxon id.
-                            sA = Split(sOu, vbTab)
-                            smsg1 = sA(0)
-                            smsg2 = sA(1)
-                            sval = sA(2)
-                            ' Prepends text to the matching names and stamps the user id that the
-                            ' count above checks. Each line is its own statement, so lines before
-                            ' a failing one stay applied.
-                            sT = "UPDATE OBVEVIO_TDAT SET TDAT_NOM = ? & TDAT_NOM, " & _
-                                "TDAT_LMOD_USER_ID = 'OBVEVIO2610' WHERE TDAT_TAXO_ID = ? " & _
-                                "AND TDAT_CHOI_ID = 2009 AND TDAT_NOM LIKE ?;"
-                            Using oCmdT As New System.Data.OleDb.OleDbCommand(sT, odbjTaxo)
-                                ' OleDb binds ? placeholders by position, so these must stay in
-                                ' the order they appear in the SQL; the names are ignored.
-                                oCmdT.Parameters.AddWithValue("@nom", smsg2)
-                                oCmdT.Parameters.AddWithValue("@taxo", CInt(sval))
-                                oCmdT.Parameters.AddWithValue("@like", smsg1 & "%")
-                                oCmdT.ExecuteNonQuery()
-                            End Using
-                        End If
-                    Loop
-                    oSR.Close()
+                        Do While (oSR.Peek() > -1)
+                            sOu = oSR.ReadLine
+                            If Trim(sOu) <> "" Then
+                                ' Each non-blank line needs at least three tab fields: name prefix to
+                                ' match, text to prepend, taxon id.
+                                sA = Split(sOu, vbTab)
+                                smsg1 = sA(0)
+                                smsg2 = sA(1)
+                                sval = sA(2)
+                                ' Prepends text to the matching names and stamps the user id that the
+                                ' count above checks. Each line is its own statement, so lines before
+                                ' a failing one stay applied.
+                                sT = "UPDATE OBVEVIO_TDAT SET TDAT_NOM = ? & TDAT_NOM, " & _
+                                    "TDAT_LMOD_USER_ID = 'OBVEVIO2610' WHERE TDAT_TAXO_ID = ? " & _
+                                    "AND TDAT_CHOI_ID = 2009 AND TDAT_NOM LIKE ?;"
+                                Using oCmdT As New System.Data.OleDb.OleDbCommand(sT, odbjTaxo)
+                                    ' OleDb binds ? placeholders by position, so these must stay in
+                                    ' the order they appear in the SQL; the names are ignored.
+                                    oCmdT.Parameters.AddWithValue("@nom", smsg2)
+                                    oCmdT.Parameters.AddWithValue("@taxo", CInt(sval))
+                                    oCmdT.Parameters.AddWithValue("@like", smsg1 & "%")
+                                    oCmdT.ExecuteNonQuery()
+                                End Using
+                            End If
+                        Loop
+                        oSR.Close()
                     End Using
 
                     ' This runs after all updates so it sees the changed names.
@@ -230,68 +230,68 @@ Partial Module ModLib
                     ' after the reader is closed, so no UPDATE runs on the connection while the
                     ' reader is open.
                     Using oSW As New StreamWriter(appUserFolder & "temp$uuid.txt", False, System.Text.Encoding.GetEncoding("iso-8859-1"))
-                    sA = "Select * FROM OBVEVIO_OBSE WHERE OBSE_UUID Is NULL Or OBSE_UUID = '' ORDER BY OBSE_ID"
+                        sA = "Select * FROM OBVEVIO_OBSE WHERE OBSE_UUID Is NULL Or OBSE_UUID = '' ORDER BY OBSE_ID"
 
-                    Using oCmdC As New System.Data.OleDb.OleDbCommand("SELECT COUNT(*) FROM OBVEVIO_OBSE WHERE OBSE_UUID IS NULL OR OBSE_UUID = ''", odbj)
-                        nTotal = oCmdC.ExecuteScalar
-                    End Using
-                    Dim oCmd As New System.Data.OleDb.OleDbCommand(sA, odbj)
-                    Try
-                        Dim oDR As System.Data.OleDb.OleDbDataReader
-                        oDR = oCmd.ExecuteReader()
-                        If oDR.HasRows Then
-                            fMDI.ProPCent.Value = 0
-                            fMDI.ProPCent.Visible = True
-                            ' This refreshes the progress bar about 500 times per pass. For
-                            ' example, 120000 rows give a refresh every 240 rows.
-                            iMod = Max(1, nTotal / 500)
-                            iCnt = 0
-                            Do While oDR.Read()
-                                sF = oDR.GetValue(0).ToString
-                                sD = "Zentadex-" & baseID & "-" & sF
-                                sE = NewNamespaceUuid(gGuidSeed, sD, 5).ToString()
-                                oSW.WriteLine(sF & "," & sE)
-                                iCnt += 1
-                                If iCnt Mod iMod = 0 Then
-                                    ' The first pass fills 0–10 %. For example, 500 of 1000 rows
-                                    ' shows 5.
-                                    fMDI.ProPCent.Value = Min(iCnt * 100 / nTotal * 0.1, 100)
-                                    fMDI.ProPCent.Refresh()
-                                End If
-                            Loop
-                        End If
-                        oDR.Close()
-                        oSW.Close()
-                    Finally
-                        If oCmd IsNot Nothing Then
-                            DirectCast(oCmd, IDisposable).Dispose()
-                        End If
-                    End Try
+                        Using oCmdC As New System.Data.OleDb.OleDbCommand("SELECT COUNT(*) FROM OBVEVIO_OBSE WHERE OBSE_UUID IS NULL OR OBSE_UUID = ''", odbj)
+                            nTotal = oCmdC.ExecuteScalar
+                        End Using
+                        Dim oCmd As New System.Data.OleDb.OleDbCommand(sA, odbj)
+                        Try
+                            Dim oDR As System.Data.OleDb.OleDbDataReader
+                            oDR = oCmd.ExecuteReader()
+                            If oDR.HasRows Then
+                                fMDI.ProPCent.Value = 0
+                                fMDI.ProPCent.Visible = True
+                                ' This refreshes the progress bar about 500 times per pass. For
+                                ' example, 120000 rows give a refresh every 240 rows.
+                                iMod = Max(1, nTotal / 500)
+                                iCnt = 0
+                                Do While oDR.Read()
+                                    sF = oDR.GetValue(0).ToString
+                                    sD = "Zentadex-" & baseID & "-" & sF
+                                    sE = NewNamespaceUuid(gGuidSeed, sD, 5).ToString()
+                                    oSW.WriteLine(sF & "," & sE)
+                                    iCnt += 1
+                                    If iCnt Mod iMod = 0 Then
+                                        ' The first pass fills 0–10 %. For example, 500 of 1000 rows
+                                        ' shows 5.
+                                        fMDI.ProPCent.Value = Min(iCnt * 100 / nTotal * 0.1, 100)
+                                        fMDI.ProPCent.Refresh()
+                                    End If
+                                Loop
+                            End If
+                            oDR.Close()
+                            oSW.Close()
+                        Finally
+                            If oCmd IsNot Nothing Then
+                                DirectCast(oCmd, IDisposable).Dispose()
+                            End If
+                        End Try
                     End Using
                     Using oSR As New StreamReader(appUserFolder & "temp$uuid.txt", System.Text.Encoding.GetEncoding("iso-8859-1"))
-                    Do While (oSR.Peek() > -1)
-                        sB = Trim(oSR.ReadLine)
-                        x = InStr(sB, ",")
-                        sF = Mid(sB, 1, x - 1)
-                        sE = Mid(sB, x + 1, Len(sB) - x)
-                        sB = "UPDATE OBVEVIO_OBSE SET OBSE_UUID = ? WHERE OBSE_ID = ?"
-                        Using oCmdW As New System.Data.OleDb.OleDbCommand(sB, odbj)
-                            oCmdW.Parameters.AddWithValue("@uuid", sE)
-                            oCmdW.Parameters.AddWithValue("@id", CInt(sF))
-                            oCmdW.ExecuteNonQuery()
-                        End Using
-                        iCnt += 1
-                        If iCnt Mod iMod = 0 Then
-                            ' iCnt is not reset, so this pass counts on from nTotal and fills
-                            ' 10–100 %. For example, 500 of 1000 updates shows 10 + 45 = 55.
-                            fMDI.ProPCent.Value = 10 + Min((iCnt - nTotal) * 100 / nTotal * 0.9, 100)
-                            fMDI.ProPCent.Refresh()
-                        End If
-                    Loop
-                    fMDI.ProPCent.Value = 0
-                    fMDI.ProPCent.Visible = False
-                    fMDI.ProPCent.Refresh()
-                    oSR.Close()
+                        Do While (oSR.Peek() > -1)
+                            sB = Trim(oSR.ReadLine)
+                            x = InStr(sB, ",")
+                            sF = Mid(sB, 1, x - 1)
+                            sE = Mid(sB, x + 1, Len(sB) - x)
+                            sB = "UPDATE OBVEVIO_OBSE SET OBSE_UUID = ? WHERE OBSE_ID = ?"
+                            Using oCmdW As New System.Data.OleDb.OleDbCommand(sB, odbj)
+                                oCmdW.Parameters.AddWithValue("@uuid", sE)
+                                oCmdW.Parameters.AddWithValue("@id", CInt(sF))
+                                oCmdW.ExecuteNonQuery()
+                            End Using
+                            iCnt += 1
+                            If iCnt Mod iMod = 0 Then
+                                ' iCnt is not reset, so this pass counts on from nTotal and fills
+                                ' 10–100 %. For example, 500 of 1000 updates shows 10 + 45 = 55.
+                                fMDI.ProPCent.Value = 10 + Min((iCnt - nTotal) * 100 / nTotal * 0.9, 100)
+                                fMDI.ProPCent.Refresh()
+                            End If
+                        Loop
+                        fMDI.ProPCent.Value = 0
+                        fMDI.ProPCent.Visible = False
+                        fMDI.ProPCent.Refresh()
+                        oSR.Close()
                     End Using
                     Application.DoEvents()
                     MDIMsg("Mise à jour des UUID terminée", "")
@@ -344,246 +344,246 @@ Partial Module ModLib
 
             Using oSW As New StreamWriter(appUserFolder & "temp$uuid.txt", False, System.Text.Encoding.GetEncoding("iso-8859-1"))
 
-            Select Case dbMain
-                Case "JETMDB"
-                    sC = "Select * FROM OBVEVIO_OBSE WHERE OBSE_UUID Is NULL Or OBSE_UUID = '' ORDER BY OBSE_ID"
+                Select Case dbMain
+                    Case "JETMDB"
+                        sC = "Select * FROM OBVEVIO_OBSE WHERE OBSE_UUID Is NULL Or OBSE_UUID = '' ORDER BY OBSE_ID"
 
-                    Using oCmdC As New System.Data.OleDb.OleDbCommand("SELECT COUNT(*) FROM OBVEVIO_OBSE WHERE OBSE_UUID IS NULL OR OBSE_UUID = ''", odbj)
-                        nTotal = oCmdC.ExecuteScalar
-                    End Using
-                    Using oCmd As New System.Data.OleDb.OleDbCommand(sC, odbj)
-                        Dim oDR As System.Data.OleDb.OleDbDataReader
-                        oDR = oCmd.ExecuteReader()
-                        If oDR.HasRows Then
-                            fMDI.ProPCent.Value = 0
-                            fMDI.ProPCent.Visible = True
-                            iMod = Max(1, nTotal / 500)
-                            iCnt = 0
-                            Do While oDR.Read()
-                                sE = oDR.GetValue(0).ToString
-                                sC = "Zentadex-" & baseID & "-" & sE
-                                sF = NewNamespaceUuid(gGuidSeed, sC, 5).ToString()
-                                oSW.WriteLine(sE & "," & sF)
-                                iCnt += 1
-                                If iCnt Mod iMod = 0 Then
-                                    fMDI.ProPCent.Value = Min(iCnt * 100 / nTotal * 0.1, 100)
-                                    fMDI.ProPCent.Refresh()
-                                End If
-                            Loop
-                        End If
-                        oDR.Close()
-                        oSW.Close()
-                    End Using
-                    Dim oSR As New StreamReader(appUserFolder & "temp$uuid.txt", System.Text.Encoding.GetEncoding("iso-8859-1"))
-                    Do While (oSR.Peek() > -1)
-                        sD = Trim(oSR.ReadLine)
-                        x = InStr(sD, ",")
-                        sF = Mid(sD, 1, x - 1)
-                        sE = Mid(sD, x + 1, Len(sD) - x)
-                        sD = "UPDATE OBVEVIO_OBSE SET OBSE_UUID = ? WHERE OBSE_ID = ?"
-                        Using oCmdW As New System.Data.OleDb.OleDbCommand(sD, odbj)
-                            oCmdW.Parameters.AddWithValue("@uuid", sE)
-                            oCmdW.Parameters.AddWithValue("@id", CInt(sF))
-                            oCmdW.ExecuteNonQuery()
+                        Using oCmdC As New System.Data.OleDb.OleDbCommand("SELECT COUNT(*) FROM OBVEVIO_OBSE WHERE OBSE_UUID IS NULL OR OBSE_UUID = ''", odbj)
+                            nTotal = oCmdC.ExecuteScalar
                         End Using
-                        iCnt += 1
-                        If iCnt Mod iMod = 0 Then
-                            fMDI.ProPCent.Value = 10 + Min((iCnt - nTotal) * 100 / nTotal * 0.9, 100)
-                            fMDI.ProPCent.Refresh()
-                        End If
-                    Loop
-                    fMDI.ProPCent.Value = 0
-                    fMDI.ProPCent.Visible = False
-                    fMDI.ProPCent.Refresh()
-                    oSR.Close()
-                    ' At 100000 rows or more the application ends right after the updates, and
-                    ' this function does not return.
-                    If nTotal < 100000 Then
-                        Application.DoEvents()
-                        MDIMsg("Mise à jour des UUID terminée", "")
-                    Else
-                        MsgBox("Opération UUID terminée. Zentadex va se fermer.", MsgBoxStyle.Information, "INFO")
-                        odbj.Close()
-                        toBeClosed = True : quitIsAllowed = True : quitIsForced = True
-                        fMDI.Close() : fMDI = Nothing
-                        Application.Exit() : End
-                    End If
-                Case "PGSQLLOC", "PGSQLWEB"
-                    Dim sDBD As String = ""
-                    Dim sIP As String = ""
-                    Dim sU As String = ""
-                    Dim iPort As Integer
-                    Dim sVPSFolder As String
-                    Dim sBaseVPS As String = ""
-                    Dim sCount As String
-                    Dim sErrOut As String = ""
-
-                    '//Récupération des paramètres de la base
-                    DecodeSSHConnection(gPGDbConnect, sDBD, sBaseVPS, sIP, sU, iPort, sVPSFolder)
-                    Dim sshVps As New PasswordConnectionInfo(sDBD, iPort, sIP, sU) '//sDBD=host, iPort=port, sIP=user, sU=password
-
-                    ReOpenNpgsql(gPgSchema)
-                    ' Every row without a UUID is tagged with the placeholder, so each later step
-                    ' (count, dump, delete) selects exactly the same rows by that value. Rows left
-                    ' tagged by an interrupted run are not null or empty, but they are still
-                    ' counted and processed here.
-                    sB = ActionNonQuery(dbMain, "UPDATE OBVEVIO_OBSE SET OBSE_UUID = 'zzzUUIDzzz'", "OBSE_UUID IS NULL OR OBSE_UUID = ''", True)
-                    If sB <> "" Then
-                        sA = "Remplissage temporaire UUID incorrect" & vbCrLf & sB
-                        MsgBox(sA, MsgBoxStyle.Exclamation, "ERREUR")
-                        sOU = "ERREUR!!! " & sA
-                        GoTo FilledUUIDError
-                    End If
-
-                    ' A count of "0" skips all SSH work. The count is also reused for the final
-                    ' message.
-                    sCount = ActionScalar(dbMain, "SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_UUID = 'zzzUUIDzzz'", True)
-                    If sCount <> "0" Then
-
-                        Using ssh0 = New SshClient(sshVps)
-                            ssh0.Connect()
-
-                            '//Création d'un fichier temporaire obse_uuid dans le serveur avec seulement les UUIDzzz
-                            '//Le fichier est automatiquement modifié en local (Zentadex version locale) ajout du vrai UUID puis envoyé au serveur et décompressé
-                            '//Le fichier est importé dans la table des observations en temporaire (allez savoir... il pourrait y avoir des soucis, auquel cas le fichier resterait dans le dossier /util/tempobse_uuid.txt
-                            '//La table temporaire est supprimée si tout c'est bien passé
-                            Dim qOBSE As String = "select * from serenabase.obvevio_obse where obse_uuid = 'zzzUUIDzzz' order by obse_id"
-                            ' temptz is built with SELECT *, so its dump has the same column order
-                            ' as obvevio_obse, and the edited rows can be copied straight back
-                            ' into it.
-                            sSql = "drop table if exists serenabase.temptz; create table serenabase.temptz as " & qOBSE
-                            Dim sqldrop As String = "drop table serenabase.temptz"
-
-                            fname = sVPSFolder & "/util/tempobse_uuid.txt" 'table permanente temporaire servant à générer le dump du group obse+zzzUUIDzzz
-                            sC = "cd /tmp; sudo -u postgres psql -d " & QuoteShellArg(sBaseVPS) & " -c """ & sSql & """ "
-                            sC = sC & "; sudo -u postgres pg_dump -d " & QuoteShellArg(sBaseVPS) & " -t serenabase.temptz > " & QuoteShellArg(fname) & ";"
-                            listT = ""
-                            ' Only stderr is read. Text there is shown but does not stop the run;
-                            ' a dump file that was never written is caught by the download check.
-                            Using cmd = ssh0.CreateCommand(sC)
-                                cmd.Execute()
-                                Dim reader As StreamReader = New StreamReader(cmd.ExtendedOutputStream)
-                                listT = reader.ReadToEnd()
-                                If Trim(listT) <> "" Then
-                                    listT = "Erreur : " & listT
-                                    MDIMsg(listT, "")
-                                End If
+                        Using oCmd As New System.Data.OleDb.OleDbCommand(sC, odbj)
+                            Dim oDR As System.Data.OleDb.OleDbDataReader
+                            oDR = oCmd.ExecuteReader()
+                            If oDR.HasRows Then
+                                fMDI.ProPCent.Value = 0
+                                fMDI.ProPCent.Visible = True
+                                iMod = Max(1, nTotal / 500)
+                                iCnt = 0
+                                Do While oDR.Read()
+                                    sE = oDR.GetValue(0).ToString
+                                    sC = "Zentadex-" & baseID & "-" & sE
+                                    sF = NewNamespaceUuid(gGuidSeed, sC, 5).ToString()
+                                    oSW.WriteLine(sE & "," & sF)
+                                    iCnt += 1
+                                    If iCnt Mod iMod = 0 Then
+                                        fMDI.ProPCent.Value = Min(iCnt * 100 / nTotal * 0.1, 100)
+                                        fMDI.ProPCent.Refresh()
+                                    End If
+                                Loop
+                            End If
+                            oDR.Close()
+                            oSW.Close()
+                        End Using
+                        Dim oSR As New StreamReader(appUserFolder & "temp$uuid.txt", System.Text.Encoding.GetEncoding("iso-8859-1"))
+                        Do While (oSR.Peek() > -1)
+                            sD = Trim(oSR.ReadLine)
+                            x = InStr(sD, ",")
+                            sF = Mid(sD, 1, x - 1)
+                            sE = Mid(sD, x + 1, Len(sD) - x)
+                            sD = "UPDATE OBVEVIO_OBSE SET OBSE_UUID = ? WHERE OBSE_ID = ?"
+                            Using oCmdW As New System.Data.OleDb.OleDbCommand(sD, odbj)
+                                oCmdW.Parameters.AddWithValue("@uuid", sE)
+                                oCmdW.Parameters.AddWithValue("@id", CInt(sF))
+                                oCmdW.ExecuteNonQuery()
                             End Using
-
-                            '//ICI téléchargement + modif des UUID + tèl vers le serveur + et on importe dans la table les lignes modifiées
-                            fname = appUserFolder & "tempobse_uuid.txt"
-                            sB = SSHDownloadFile(myVPSConn, fname, sVPSFolder & "/util")
-                            If sB <> "" Then
-                                sA = "Le fichier à importer n'a pas été trouvé !" & vbCrLf & sB
-                                MsgBox(sA, MsgBoxStyle.Exclamation, "ERREUR")
-                                sOU = "ERREUR!!! " & sA
-                                GoTo FilledUUIDError
+                            iCnt += 1
+                            If iCnt Mod iMod = 0 Then
+                                fMDI.ProPCent.Value = 10 + Min((iCnt - nTotal) * 100 / nTotal * 0.9, 100)
+                                fMDI.ProPCent.Refresh()
                             End If
-                            ' The rewritten file has no BOM, so the first copied row starts
-                            ' directly with its id.
-                            Dim oSR As New StreamReader(appUserFolder & "tempobse_uuid.txt", System.Text.Encoding.UTF8)
-                            Dim oSW2 As New StreamWriter(appUserFolder & "tempobse_uuid2.txt", False, utf8WithoutBom)
-                            Do While (oSR.Peek() > -1)
-                                sA = Trim(oSR.ReadLine)
-                                ' Only data rows carry the placeholder, so this keeps the dumped
-                                ' rows and drops the dump's SQL statements and COPY header lines.
-                                ' The text before the first tab is taken as OBSE_ID, which assumes
-                                ' obse_id is the first column of obvevio_obse. The name built from
-                                ' it matches the Access branch, so both branches give the same
-                                ' UUID.
-                                If sA.Contains("zzzUUIDzzz") Then
-                                    x = InStr(sA, vbTab)
-                                    sF = Mid(sA, 1, x - 1)
-                                    sD = "Zentadex-" & baseID & "-" & sF
-                                    sE = NewNamespaceUuid(gGuidSeed, sD, 5).ToString()
-                                    sA = Replace(sA, "zzzUUIDzzz", sE)
-                                    oSW2.WriteLine(sA)
+                        Loop
+                        fMDI.ProPCent.Value = 0
+                        fMDI.ProPCent.Visible = False
+                        fMDI.ProPCent.Refresh()
+                        oSR.Close()
+                        ' At 100000 rows or more the application ends right after the updates, and
+                        ' this function does not return.
+                        If nTotal < 100000 Then
+                            Application.DoEvents()
+                            MDIMsg("Mise à jour des UUID terminée", "")
+                        Else
+                            MsgBox("Opération UUID terminée. Zentadex va se fermer.", MsgBoxStyle.Information, "INFO")
+                            odbj.Close()
+                            toBeClosed = True : quitIsAllowed = True : quitIsForced = True
+                            fMDI.Close() : fMDI = Nothing
+                            Application.Exit() : End
+                        End If
+                    Case "PGSQLLOC", "PGSQLWEB"
+                        Dim sDBD As String = ""
+                        Dim sIP As String = ""
+                        Dim sU As String = ""
+                        Dim iPort As Integer
+                        Dim sVPSFolder As String
+                        Dim sBaseVPS As String = ""
+                        Dim sCount As String
+                        Dim sErrOut As String = ""
+
+                        '//Récupération des paramètres de la base
+                        DecodeSSHConnection(gPGDbConnect, sDBD, sBaseVPS, sIP, sU, iPort, sVPSFolder)
+                        Dim sshVps As New PasswordConnectionInfo(sDBD, iPort, sIP, sU) '//sDBD=host, iPort=port, sIP=user, sU=password
+
+                        ReOpenNpgsql(gPgSchema)
+                        ' Every row without a UUID is tagged with the placeholder, so each later step
+                        ' (count, dump, delete) selects exactly the same rows by that value. Rows left
+                        ' tagged by an interrupted run are not null or empty, but they are still
+                        ' counted and processed here.
+                        sB = ActionNonQuery(dbMain, "UPDATE OBVEVIO_OBSE SET OBSE_UUID = 'zzzUUIDzzz'", "OBSE_UUID IS NULL OR OBSE_UUID = ''", True)
+                        If sB <> "" Then
+                            sA = "Remplissage temporaire UUID incorrect" & vbCrLf & sB
+                            MsgBox(sA, MsgBoxStyle.Exclamation, "ERREUR")
+                            sOU = "ERREUR!!! " & sA
+                            GoTo FilledUUIDError
+                        End If
+
+                        ' A count of "0" skips all SSH work. The count is also reused for the final
+                        ' message.
+                        sCount = ActionScalar(dbMain, "SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_UUID = 'zzzUUIDzzz'", True)
+                        If sCount <> "0" Then
+
+                            Using ssh0 = New SshClient(sshVps)
+                                ssh0.Connect()
+
+                                '//Création d'un fichier temporaire obse_uuid dans le serveur avec seulement les UUIDzzz
+                                '//Le fichier est automatiquement modifié en local (Zentadex version locale) ajout du vrai UUID puis envoyé au serveur et décompressé
+                                '//Le fichier est importé dans la table des observations en temporaire (allez savoir... il pourrait y avoir des soucis, auquel cas le fichier resterait dans le dossier /util/tempobse_uuid.txt
+                                '//La table temporaire est supprimée si tout c'est bien passé
+                                Dim qOBSE As String = "select * from serenabase.obvevio_obse where obse_uuid = 'zzzUUIDzzz' order by obse_id"
+                                ' temptz is built with SELECT *, so its dump has the same column order
+                                ' as obvevio_obse, and the edited rows can be copied straight back
+                                ' into it.
+                                sSql = "drop table if exists serenabase.temptz; create table serenabase.temptz as " & qOBSE
+                                Dim sqldrop As String = "drop table serenabase.temptz"
+
+                                fname = sVPSFolder & "/util/tempobse_uuid.txt" 'table permanente temporaire servant à générer le dump du group obse+zzzUUIDzzz
+                                sC = "cd /tmp; sudo -u postgres psql -d " & QuoteShellArg(sBaseVPS) & " -c """ & sSql & """ "
+                                sC = sC & "; sudo -u postgres pg_dump -d " & QuoteShellArg(sBaseVPS) & " -t serenabase.temptz > " & QuoteShellArg(fname) & ";"
+                                listT = ""
+                                ' Only stderr is read. Text there is shown but does not stop the run;
+                                ' a dump file that was never written is caught by the download check.
+                                Using cmd = ssh0.CreateCommand(sC)
+                                    cmd.Execute()
+                                    Dim reader As StreamReader = New StreamReader(cmd.ExtendedOutputStream)
+                                    listT = reader.ReadToEnd()
+                                    If Trim(listT) <> "" Then
+                                        listT = "Erreur : " & listT
+                                        MDIMsg(listT, "")
+                                    End If
+                                End Using
+
+                                '//ICI téléchargement + modif des UUID + tèl vers le serveur + et on importe dans la table les lignes modifiées
+                                fname = appUserFolder & "tempobse_uuid.txt"
+                                sB = SSHDownloadFile(myVPSConn, fname, sVPSFolder & "/util")
+                                If sB <> "" Then
+                                    sA = "Le fichier à importer n'a pas été trouvé !" & vbCrLf & sB
+                                    MsgBox(sA, MsgBoxStyle.Exclamation, "ERREUR")
+                                    sOU = "ERREUR!!! " & sA
+                                    GoTo FilledUUIDError
                                 End If
-                            Loop
-                            oSW2.Close() : oSR.Close()
-                            ' The upload expects the compressed copy at the same path with .gz
-                            ' added.
-                            fname = appUserFolder & "tempobse_uuid2.txt" : CompressGZip(fname)
-                            sB = SSHUploadFile(myVPSConn, fname & ".gz", sVPSFolder & "/util")
-                            If sB <> "" Then
-                                sA = "Le fichier à télécharger n'a pas été trouvé !" & vbCrLf & sB
-                                MsgBox(sA, MsgBoxStyle.Exclamation, "ERREUR")
-                                sOU = "ERREUR!!! " & sA
-                                GoTo FilledUUIDError
-                            End If
+                                ' The rewritten file has no BOM, so the first copied row starts
+                                ' directly with its id.
+                                Dim oSR As New StreamReader(appUserFolder & "tempobse_uuid.txt", System.Text.Encoding.UTF8)
+                                Dim oSW2 As New StreamWriter(appUserFolder & "tempobse_uuid2.txt", False, utf8WithoutBom)
+                                Do While (oSR.Peek() > -1)
+                                    sA = Trim(oSR.ReadLine)
+                                    ' Only data rows carry the placeholder, so this keeps the dumped
+                                    ' rows and drops the dump's SQL statements and COPY header lines.
+                                    ' The text before the first tab is taken as OBSE_ID, which assumes
+                                    ' obse_id is the first column of obvevio_obse. The name built from
+                                    ' it matches the Access branch, so both branches give the same
+                                    ' UUID.
+                                    If sA.Contains("zzzUUIDzzz") Then
+                                        x = InStr(sA, vbTab)
+                                        sF = Mid(sA, 1, x - 1)
+                                        sD = "Zentadex-" & baseID & "-" & sF
+                                        sE = NewNamespaceUuid(gGuidSeed, sD, 5).ToString()
+                                        sA = Replace(sA, "zzzUUIDzzz", sE)
+                                        oSW2.WriteLine(sA)
+                                    End If
+                                Loop
+                                oSW2.Close() : oSR.Close()
+                                ' The upload expects the compressed copy at the same path with .gz
+                                ' added.
+                                fname = appUserFolder & "tempobse_uuid2.txt" : CompressGZip(fname)
+                                sB = SSHUploadFile(myVPSConn, fname & ".gz", sVPSFolder & "/util")
+                                If sB <> "" Then
+                                    sA = "Le fichier à télécharger n'a pas été trouvé !" & vbCrLf & sB
+                                    MsgBox(sA, MsgBoxStyle.Exclamation, "ERREUR")
+                                    sOU = "ERREUR!!! " & sA
+                                    GoTo FilledUUIDError
+                                End If
 
-                            '//On importe les lignes modifiées dans la base
-                            fname = sVPSFolder & "/util/tempobse_uuid2.txt.gz"
-                            sC = "cat " & QuoteShellArg(fname) & " | gunzip -c - > " & QuoteShellArg(sVPSFolder & "/util/tempobse_uuid2.txt")
-                            sC = sC & "; cd /tmp; sudo -u postgres psql -d " & QuoteShellArg(sBaseVPS) & " -c """ & sqldrop & """ "
-                            listT = ""
-                            Using cmd = ssh0.CreateCommand(sC)
-                                cmd.Execute()
-                                Dim reader As StreamReader = New StreamReader(cmd.ExtendedOutputStream)
-                                listT = Trim(reader.ReadToEnd())
+                                '//On importe les lignes modifiées dans la base
+                                fname = sVPSFolder & "/util/tempobse_uuid2.txt.gz"
+                                sC = "cat " & QuoteShellArg(fname) & " | gunzip -c - > " & QuoteShellArg(sVPSFolder & "/util/tempobse_uuid2.txt")
+                                sC = sC & "; cd /tmp; sudo -u postgres psql -d " & QuoteShellArg(sBaseVPS) & " -c """ & sqldrop & """ "
+                                listT = ""
+                                Using cmd = ssh0.CreateCommand(sC)
+                                    cmd.Execute()
+                                    Dim reader As StreamReader = New StreamReader(cmd.ExtendedOutputStream)
+                                    listT = Trim(reader.ReadToEnd())
+                                    If listT <> "" Then
+                                        sErrOut &= listT & vbCrLf
+                                        MDIMsg(listT, "")
+                                    End If
+                                End Using
+                                ' Stopping here happens before the DELETE, so the rows keep the
+                                ' placeholder and a later run picks them up again.
                                 If listT <> "" Then
-                                    sErrOut &= listT & vbCrLf
-                                    MDIMsg(listT, "")
+                                    sA = "Le dézippage du dump a échoué !"
+                                    MsgBox(sA, MsgBoxStyle.Exclamation, "ERREUR")
+                                    sOU = "ERREUR!!! " & sA
+                                    GoTo FilledUUIDError
                                 End If
-                            End Using
-                            ' Stopping here happens before the DELETE, so the rows keep the
-                            ' placeholder and a later run picks them up again.
-                            If listT <> "" Then
-                                sA = "Le dézippage du dump a échoué !"
-                                MsgBox(sA, MsgBoxStyle.Exclamation, "ERREUR")
-                                sOU = "ERREUR!!! " & sA
-                                GoTo FilledUUIDError
-                            End If
 
-                            ReOpenNpgsql(gPgSchema)
-                            ' Order matters. The placeholder rows are deleted before COPY puts
-                            ' them back with real UUIDs, so if the COPY below reports an error
-                            ' those rows exist only in tempobse_uuid2.txt on the server.
-                            sB = ActionNonQuery(dbMain, "DELETE FROM OBVEVIO_OBSE", "OBSE_UUID = 'zzzUUIDzzz'", True)
-                            If sB <> "" Then
-                                sA = "Suppression temporaire UUID incorrecte" & vbCrLf & sB
-                                MsgBox(sA, MsgBoxStyle.Exclamation, "ERREUR")
-                                sOU = "ERREUR!!! " & sA
-                                GoTo FilledUUIDError
-                            End If
-                            fname = sVPSFolder & "/util/tempobse_uuid2.txt"
-                            ' This COPY reads a file on the server, so the path must be readable
-                            ' by the postgres account the command runs as. Single quotes are
-                            ' doubled for the SQL literal, and the whole statement is then
-                            ' shell-quoted.
-                            fname = "copy serenabase.obvevio_obse from '" & Replace(fname, "'", "''") & "' ;"
-                            sC = "cd /tmp; sudo -u postgres psql -d " & QuoteShellArg(sBaseVPS) & " -c " & QuoteShellArg(fname) & " "
-                            listT = ""
-                            Using cmd = ssh0.CreateCommand(sC) '//Restauration du dump
-                                cmd.Execute()
-                                Dim reader As StreamReader = New StreamReader(cmd.ExtendedOutputStream)
-                                listT = reader.ReadToEnd()
-                                If Trim(listT) <> "" Then
-                                    listT = "Erreur : " & listT
-                                    MDIMsg(listT, "")
-                                    sErrOut &= listT & vbCrLf
+                                ReOpenNpgsql(gPgSchema)
+                                ' Order matters. The placeholder rows are deleted before COPY puts
+                                ' them back with real UUIDs, so if the COPY below reports an error
+                                ' those rows exist only in tempobse_uuid2.txt on the server.
+                                sB = ActionNonQuery(dbMain, "DELETE FROM OBVEVIO_OBSE", "OBSE_UUID = 'zzzUUIDzzz'", True)
+                                If sB <> "" Then
+                                    sA = "Suppression temporaire UUID incorrecte" & vbCrLf & sB
+                                    MsgBox(sA, MsgBoxStyle.Exclamation, "ERREUR")
+                                    sOU = "ERREUR!!! " & sA
+                                    GoTo FilledUUIDError
                                 End If
+                                fname = sVPSFolder & "/util/tempobse_uuid2.txt"
+                                ' This COPY reads a file on the server, so the path must be readable
+                                ' by the postgres account the command runs as. Single quotes are
+                                ' doubled for the SQL literal, and the whole statement is then
+                                ' shell-quoted.
+                                fname = "copy serenabase.obvevio_obse from '" & Replace(fname, "'", "''") & "' ;"
+                                sC = "cd /tmp; sudo -u postgres psql -d " & QuoteShellArg(sBaseVPS) & " -c " & QuoteShellArg(fname) & " "
+                                listT = ""
+                                Using cmd = ssh0.CreateCommand(sC) '//Restauration du dump
+                                    cmd.Execute()
+                                    Dim reader As StreamReader = New StreamReader(cmd.ExtendedOutputStream)
+                                    listT = reader.ReadToEnd()
+                                    If Trim(listT) <> "" Then
+                                        listT = "Erreur : " & listT
+                                        MDIMsg(listT, "")
+                                        sErrOut &= listT & vbCrLf
+                                    End If
+                                End Using
+
+                                ssh0.Disconnect()
                             End Using
+                        End If
 
-                            ssh0.Disconnect()
-                        End Using
-                    End If
+                        ' sErrOut collects stderr from the unzip/drop command and from the COPY.
+                        If sErrOut <> "" Then
+                            sA = "La restauration du dump a échoué !"
+                            MsgBox(sA, MsgBoxStyle.Exclamation, "ERREUR")
+                            sOU = "ERREUR!!! " & sA
+                            GoTo FilledUUIDError
+                        End If
 
-                    ' sErrOut collects stderr from the unzip/drop command and from the COPY.
-                    If sErrOut <> "" Then
-                        sA = "La restauration du dump a échoué !"
-                        MsgBox(sA, MsgBoxStyle.Exclamation, "ERREUR")
-                        sOU = "ERREUR!!! " & sA
-                        GoTo FilledUUIDError
-                    End If
+                        If CDbl(sCount) < 2 Then
+                            MDIMsg(sCount & " UUID généré - stocké", "")
+                        Else
+                            MDIMsg(sCount & " UUIDs générés et stockés", "")
+                        End If
 
-                    If CDbl(sCount) < 2 Then
-                        MDIMsg(sCount & " UUID généré - stocké", "")
-                    Else
-                        MDIMsg(sCount & " UUIDs générés et stockés", "")
-                    End If
-
-            End Select
+                End Select
             End Using
             sw.Stop()
             MessageBox.Show(sw.Elapsed.TotalMilliseconds.ToString())

@@ -35,74 +35,74 @@ Partial Module ModLib
 		Dim dbinput = New System.IO.StreamReader("C:\temp\crondump.txt", System.Text.Encoding.UTF8)
 		Dim dboutput = New System.IO.StreamWriter("C:\temp\pgobscounter.txt", False, System.Text.Encoding.UTF8)
 		Try
-		totcount = 0
-		Do While dbinput.Peek > - 1
-			ssbonnecommande = True
-			ligne = Trim(dbinput.ReadLine)
-			If ligne Like "$db = *" Then
-				pos0 = InStr(ligne, "';")
-				' "$db = '" is 7 characters, so the name runs from character 8 up to the closing
-				' "';".
-				dbase = Mid(ligne, 8, pos0 - 8)
-				i1 = InStr(ligne, "-Fp")
-				i2 = InStr(i1, ligne, " -n ")
-				i3 = InStr(i2, ligne, " | gzip")
-				' +4 skips "-Fp " and " -n ". txt is the text between -Fp and -n, and stxt is the
-				' text between -n and "| gzip".
-				txt = Mid(ligne, i1 + 4, i2 - i1 - 4)
-				stxt = Mid(ligne, i2 + 4, i3 - i2 - 4)
-				' When the dump target is $db, the database is the $db value and the schema is the
-				' -n value, and the line is kept only for schema serenabase. Otherwise the -Fp
-				' text is the database and the $db value is the schema.
-				If txt Like "*$db*" Then
-					sshd = dbase
-					maintable = stxt
-					If stxt <> "serenabase" Then
+			totcount = 0
+			Do While dbinput.Peek > - 1
+				ssbonnecommande = True
+				ligne = Trim(dbinput.ReadLine)
+				If ligne Like "$db = *" Then
+					pos0 = InStr(ligne, "';")
+					' "$db = '" is 7 characters, so the name runs from character 8 up to the closing
+					' "';".
+					dbase = Mid(ligne, 8, pos0 - 8)
+					i1 = InStr(ligne, "-Fp")
+					i2 = InStr(i1, ligne, " -n ")
+					i3 = InStr(i2, ligne, " | gzip")
+					' +4 skips "-Fp " and " -n ". txt is the text between -Fp and -n, and stxt is the
+					' text between -n and "| gzip".
+					txt = Mid(ligne, i1 + 4, i2 - i1 - 4)
+					stxt = Mid(ligne, i2 + 4, i3 - i2 - 4)
+					' When the dump target is $db, the database is the $db value and the schema is the
+					' -n value, and the line is kept only for schema serenabase. Otherwise the -Fp
+					' text is the database and the $db value is the schema.
+					If txt Like "*$db*" Then
+						sshd = dbase
+						maintable = stxt
+						If stxt <> "serenabase" Then
+							ssbonnecommande = False
+						End If
+					Else
+						sshd = txt
+						maintable = dbase
+					End If
+					' Both names are pasted into the shell line and the SQL text. Only letters, digits
+					' and underscore pass, with hyphen also allowed in the database name.
+					If ssbonnecommande And Not (Regex.IsMatch(sshd, "^[A-Za-z0-9_\-]+$") And Regex.IsMatch(maintable, "^[A-Za-z0-9_]+$")) Then
 						ssbonnecommande = False
 					End If
-				Else
-					sshd = txt
-					maintable = dbase
-				End If
-				' Both names are pasted into the shell line and the SQL text. Only letters, digits
-				' and underscore pass, with hyphen also allowed in the database name.
-				If ssbonnecommande And Not (Regex.IsMatch(sshd, "^[A-Za-z0-9_\-]+$") And Regex.IsMatch(maintable, "^[A-Za-z0-9_]+$")) Then
-					ssbonnecommande = False
-				End If
-				If ssbonnecommande Then
-					Using oConnectionInfo = New PasswordConnectionInfo(sshw, sshport, sshu, sshp)
-						Using sshclient = New SshClient(oConnectionInfo)
-							sshclient.Connect()
-							' The count is wrapped in '$' so it can be pulled out of psql's table
-							' output. An empty result adds 0 to the total through Val.
-							ligne = "SELECT '$' || COUNT(*) || '$' FROM " + maintable + ".OBVEVIO_OBSE;"
-							ssh = "cd /tmp; sudo -u postgres psql -d " + sshd + " -c " + Chr(34) + ligne + Chr(34) + " "
-							Using cmd = sshclient.CreateCommand(ssh)
-								cmd.Execute()
-								ssh = cmd.Result
-								Dim irow = 0
-								ssh = TagParsing(ssh, "$", "$", 1, pos, False, irow)
-								dboutput.WriteLine(sshd + vbTab + maintable + vbTab + ssh)
-								totcount += Val(ssh)
-								' Anything psql writes to stderr is collected and shown, but it
-								' does not stop the loop.
-								Dim eread = New System.IO.StreamReader(cmd.ExtendedOutputStream)
-								ssh = Trim(eread.ReadToEnd())
-								If ssh <> "" Then
-									vmsg &= ssh + vbNewLine
-									MDIMsg(ssh, "")
-								End If
+					If ssbonnecommande Then
+						Using oConnectionInfo = New PasswordConnectionInfo(sshw, sshport, sshu, sshp)
+							Using sshclient = New SshClient(oConnectionInfo)
+								sshclient.Connect()
+								' The count is wrapped in '$' so it can be pulled out of psql's table
+								' output. An empty result adds 0 to the total through Val.
+								ligne = "SELECT '$' || COUNT(*) || '$' FROM " + maintable + ".OBVEVIO_OBSE;"
+								ssh = "cd /tmp; sudo -u postgres psql -d " + sshd + " -c " + Chr(34) + ligne + Chr(34) + " "
+								Using cmd = sshclient.CreateCommand(ssh)
+									cmd.Execute()
+									ssh = cmd.Result
+									Dim irow = 0
+									ssh = TagParsing(ssh, "$", "$", 1, pos, False, irow)
+									dboutput.WriteLine(sshd + vbTab + maintable + vbTab + ssh)
+									totcount += Val(ssh)
+									' Anything psql writes to stderr is collected and shown, but it
+									' does not stop the loop.
+									Dim eread = New System.IO.StreamReader(cmd.ExtendedOutputStream)
+									ssh = Trim(eread.ReadToEnd())
+									If ssh <> "" Then
+										vmsg &= ssh + vbNewLine
+										MDIMsg(ssh, "")
+									End If
+								End Using
+								sshclient.Disconnect()
 							End Using
-							sshclient.Disconnect()
 						End Using
-					End Using
+					End If
 				End If
-			End If
-		Loop
-		dboutput.WriteLine("TOTAL" + vbTab + vbTab + totcount.ToString)
+			Loop
+			dboutput.WriteLine("TOTAL" + vbTab + vbTab + totcount.ToString)
 		Finally
-		dbinput.Close()
-		dboutput.close()
+			dbinput.Close()
+			dboutput.close()
 		End Try
 
 		MsgBox(totcount, MsgBoxStyle.Information, "TOTAL")

@@ -20,35 +20,35 @@ Partial Module ModLib
         Dim myORIXY As Integer
 
         Try
-        While exSR.Peek() > -1
+            While exSR.Peek() > -1
 
-            myL = exSR.ReadLine
-            ' Field 1 is ATLS_ID, field 7 is the latitude and field 8 the longitude. Val gives 0
-            ' for text that isn't numeric.
-            myV = Split(myL, ";")
+                myL = exSR.ReadLine
+                ' Field 1 is ATLS_ID, field 7 is the latitude and field 8 the longitude. Val gives 0
+                ' for text that isn't numeric.
+                myV = Split(myL, ";")
 
-            myLAT = Val(myV(7))
-            myLON = Val(myV(8))
+                myLAT = Val(myV(7))
+                myLON = Val(myV(8))
 
-            ' myORIXY is an Integer, so "01", "05" and "10" are stored as 1, 5 and 10.
-            myORIXY = "01"
-            myAreaName = LatlonToAreaname(myLON, myLAT, myName01, myORIXY)
-            myORIXY = "05"
-            myAreaName = LatlonToAreaname(myLON, myLAT, myName05, myORIXY)
-            myORIXY = "10"
-            myAreaName = LatlonToAreaname(myLON, myLAT, myName10, myORIXY)
+                ' myORIXY is an Integer, so "01", "05" and "10" are stored as 1, 5 and 10.
+                myORIXY = "01"
+                myAreaName = LatlonToAreaname(myLON, myLAT, myName01, myORIXY)
+                myORIXY = "05"
+                myAreaName = LatlonToAreaname(myLON, myLAT, myName05, myORIXY)
+                myORIXY = "10"
+                myAreaName = LatlonToAreaname(myLON, myLAT, myName10, myORIXY)
 
-            ' The UPDATE statements are only written to a file here; nothing is run against the
-            ' database.
-            myQuery = "UPDATE WWW_ATLS SET ATLS_01KM = '" + myName01 + "', ATLS_05KM = '" + myName05 + "', ATLS_10KM = '" + myName10 + "' WHERE ATLS_BASEID = 'TALBEREN' AND ATLS_ID = " + myV(1) + ";"
+                ' The UPDATE statements are only written to a file here; nothing is run against the
+                ' database.
+                myQuery = "UPDATE WWW_ATLS SET ATLS_01KM = '" + myName01 + "', ATLS_05KM = '" + myName05 + "', ATLS_10KM = '" + myName10 + "' WHERE ATLS_BASEID = 'TALBEREN' AND ATLS_ID = " + myV(1) + ";"
 
-            exSW.WriteLine(myQuery)
+                exSW.WriteLine(myQuery)
 
-        End While
+            End While
 
         Finally
-        exSR.Close()
-        exSW.Close()
+            exSR.Close()
+            exSW.Close()
         End Try
 
     End Sub

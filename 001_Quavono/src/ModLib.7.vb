@@ -346,151 +346,151 @@ Partial Module ModLib
                     End If
 
                     Using reader As New StreamReader(appUserFolder & "temp$pairs_out.txt", System.Text.Encoding.GetEncoding("iso-8859-1"))
-                    For p = 0 To dv.Count - 1
+                        For p = 0 To dv.Count - 1
 
-                        valSiteID = LnN(dv(p)("OBSE_ZP_ID"))
-                        valY = SnN(dv(p)("OGLL_LAT"))
-                        valX = SnN(dv(p)("OGLL_LON"))
+                            valSiteID = LnN(dv(p)("OBSE_ZP_ID"))
+                            valY = SnN(dv(p)("OGLL_LAT"))
+                            valX = SnN(dv(p)("OGLL_LON"))
 
-                        If gDEEGeoProj = "L93F" Then
-                            If Math.Abs(Val(valY)) < 900 And Math.Abs(Val(valX)) < 900 Then
-                                'on ne lit que les coordonnées.
-                                strList = reader.ReadLine()
-                                Dim sArray() As String = Split(strList, " ")
-                                ' Converted coordinates are rounded to whole units, with halves
-                                ' going away from zero. For example, 652341.5 gives 652342 and
-                                ' -12.5 gives -13.
-                                valX = Format(Math.Round(Val(sArray(0)), 0, MidpointRounding.AwayFromZero), "")
-                                valY = Format(Math.Round(Val(sArray(1)), 0, MidpointRounding.AwayFromZero), "")
-                            Else
-                                ' The value 999 marks a row with no usable coordinate. At 369 it
-                                ' stops a POINT from being written, leaving the geometry column as
-                                ' it was.
-                                valX = "999"
-                                valY = "999"
-                            End If
-                        End If
-
-                        strVal = CStr(htDEEUsedName("natureObjetGeo"))
-                        strNat = CStr(htDEEUsedName("geometrie"))
-
-                        valExtWKT = ""
-                        ' With extended WKT on, points carry SRID 4326, or SRID 2154 when the
-                        ' projection is "L93".
-                        If UCase(gOKExtWKT) = "TRUE" Then
-                            valExtWKT = "SRID=4326;"
-                            If gDEEGeoProj = "L93" Then valExtWKT = "SRID=2154;"
-                        End If
-
-                        ' A linked site makes the geometry the site's polygon ("St"). Without one,
-                        ' the geometry is the observation's point ("In").
-                        If valSiteID > 0 Then
-                            'Un lieu associé === St
-                            CallSql = "SELECT SITE_POLY FROM OBVEVIO_SITE "
-                            sfSQL = "SITE_ID = " & valSiteID
-                            sfSQL = ActionScalar(dbMain, CallSql, sfSQL, True)
-
-                            If IsAmong(strVal, allSeq) Then
-                                dv(p)(strVal) = "St"
-                            End If
-
-                            If IsAmong(strNat, allSeq) Then
-                                ' Only polygons stored with the "LATLON§" prefix are written,
-                                ' always tagged SRID 4326 when extended WKT is on. Other values
-                                ' leave the column unchanged.
-                                If sfSQL Like "LATLON§*" Then
-                                    If valExtWKT = "" Then
-                                        dv(p)(strNat) = WKTFromPoly(sfSQL)
-                                    Else
-                                        dv(p)(strNat) = "SRID=4326;" & WKTFromPoly(sfSQL)
-                                    End If
-
+                            If gDEEGeoProj = "L93F" Then
+                                If Math.Abs(Val(valY)) < 900 And Math.Abs(Val(valX)) < 900 Then
+                                    'on ne lit que les coordonnées.
+                                    strList = reader.ReadLine()
+                                    Dim sArray() As String = Split(strList, " ")
+                                    ' Converted coordinates are rounded to whole units, with halves
+                                    ' going away from zero. For example, 652341.5 gives 652342 and
+                                    ' -12.5 gives -13.
+                                    valX = Format(Math.Round(Val(sArray(0)), 0, MidpointRounding.AwayFromZero), "")
+                                    valY = Format(Math.Round(Val(sArray(1)), 0, MidpointRounding.AwayFromZero), "")
+                                Else
+                                    ' The value 999 marks a row with no usable coordinate. At 369 it
+                                    ' stops a POINT from being written, leaving the geometry column as
+                                    ' it was.
+                                    valX = "999"
+                                    valY = "999"
                                 End If
                             End If
-                        Else
-                            'Pas de lieu associé == In
-                            If IsAmong(strVal, allSeq) Then
-                                dv(p)(strVal) = "In"
+
+                            strVal = CStr(htDEEUsedName("natureObjetGeo"))
+                            strNat = CStr(htDEEUsedName("geometrie"))
+
+                            valExtWKT = ""
+                            ' With extended WKT on, points carry SRID 4326, or SRID 2154 when the
+                            ' projection is "L93".
+                            If UCase(gOKExtWKT) = "TRUE" Then
+                                valExtWKT = "SRID=4326;"
+                                If gDEEGeoProj = "L93" Then valExtWKT = "SRID=2154;"
                             End If
 
-                            If IsAmong(strNat, allSeq) Then
-                                tSortie = "POINT(" & valX & " " & valY & ")"
-                                If valX = "999" Or valY = "999" Then tSortie = ""
-                                If tSortie <> "" Then dv(p)(strNat) = valExtWKT & tSortie
-                            End If
-                        End If
-
-                        strVal = CStr(htDEEUsedName("nomLieu"))
-
-                        If IsAmong(strVal, allSeq) Then
-                            strNat = SnN(dv(p)("OBSE_PLACE"))
-                            strNat2 = ""
-                            If Trim(strNat) <> "" Then
-                                ' The place name is "site, detail", with the comma only when a
-                                ' detail exists.
-                                strNat2 = ", " & strNat
-                            End If
-                            dv(p)(strVal) = SnN(dv(p)("SITE_NOM")) & strNat2
-                        End If
-
-                        strVal = CStr(htDEEUsedName("altitudeMoyenne"))
-
-                        If IsAmong(strVal, allSeq) Then
-                            dv(p)(strVal) = Val(SnN(dv(p)("OBSE_ALT")))
-                        End If
-
-                        strVal = CStr(htDEEUsedName("codeEN"))
-                        If IsAmong(strVal, allSeq) Then
-                            dv(p)(strVal) = "[futur]"
-                        End If
-
-                        strVal = CStr(htDEEUsedName("typeEN"))
-                        If IsAmong(strVal, allSeq) Then
-                            dv(p)(strVal) = "[futur]"
-                        End If
-
-                        strVal = CStr(htDEEUsedName("typeInfoGeoEN"))
-                        If IsAmong(strVal, allSeq) Then
-                            dv(p)(strVal) = "[futur]"
-                        End If
-
-                        strNat = CStr(htDEEUsedName("nomCommune"))
-                        strPrince = CStr(htDEEUsedName("codeCommune"))
-                        strList = CStr(htDEEUsedName("typeInfoGeoCommune"))
-                        strCivil = CStr(htDEEUsedName("codeDepartement"))
-
-                        ' The flag is set outside the row loop, but the same four names are tested
-                        ' on every row, so it never differs between rows.
-                        If IsAmong(strNat, allSeq) Then zCommuneChamp = True
-                        If IsAmong(strPrince, allSeq) Then zCommuneChamp = True
-                        If IsAmong(strList, allSeq) Then zCommuneChamp = True
-                        If IsAmong(strCivil, allSeq) Then zCommuneChamp = True
-
-                        If zCommuneChamp Then
-                            'calcul à refaire s'il y a des lieux qui se chevauchent
-                            valSiteID = LnN(dv(p)("SITE_COMMUNE_CHOI_ID"))
-
+                            ' A linked site makes the geometry the site's polygon ("St"). Without one,
+                            ' the geometry is the observation's point ("In").
                             If valSiteID > 0 Then
-                                If IsAmong(strNat, allSeq) Then dv(p)(strNat) = ChoiName(LnN(dv(p)("SITE_COMMUNE_CHOI_ID")))
-                                If IsAmong(strPrince, allSeq) Then dv(p)(strPrince) = ChoiAbbr(LnN(dv(p)("SITE_COMMUNE_CHOI_ID")))
-                                If IsAmong(strList, allSeq) Then dv(p)(strList) = "[futur]"
+                                'Un lieu associé === St
+                                CallSql = "SELECT SITE_POLY FROM OBVEVIO_SITE "
+                                sfSQL = "SITE_ID = " & valSiteID
+                                sfSQL = ActionScalar(dbMain, CallSql, sfSQL, True)
 
-                                If IsAmong(strCivil, allSeq) Then
-                                    strVal = ChoiAbbr(LnN(dv(p)("SITE_COMMUNE_CHOI_ID")))
-                                    ' The department is the first two characters of the commune
-                                    ' code, for example "21231" gives "21".
-                                    dv(p)(strCivil) = Mid(strVal, 1, 2)
+                                If IsAmong(strVal, allSeq) Then
+                                    dv(p)(strVal) = "St"
+                                End If
+
+                                If IsAmong(strNat, allSeq) Then
+                                    ' Only polygons stored with the "LATLON§" prefix are written,
+                                    ' always tagged SRID 4326 when extended WKT is on. Other values
+                                    ' leave the column unchanged.
+                                    If sfSQL Like "LATLON§*" Then
+                                        If valExtWKT = "" Then
+                                            dv(p)(strNat) = WKTFromPoly(sfSQL)
+                                        Else
+                                            dv(p)(strNat) = "SRID=4326;" & WKTFromPoly(sfSQL)
+                                        End If
+
+                                    End If
                                 End If
                             Else
-                                If IsAmong(strNat, allSeq) Then dv(p)(strNat) = ""
-                                If IsAmong(strPrince, allSeq) Then dv(p)(strPrince) = ""
-                                If IsAmong(strList, allSeq) Then dv(p)(strList) = "[futur]"
-                                If IsAmong(strCivil, allSeq) Then dv(p)(strCivil) = ""
+                                'Pas de lieu associé == In
+                                If IsAmong(strVal, allSeq) Then
+                                    dv(p)(strVal) = "In"
+                                End If
 
+                                If IsAmong(strNat, allSeq) Then
+                                    tSortie = "POINT(" & valX & " " & valY & ")"
+                                    If valX = "999" Or valY = "999" Then tSortie = ""
+                                    If tSortie <> "" Then dv(p)(strNat) = valExtWKT & tSortie
+                                End If
                             End If
-                        End If
 
-                    Next
+                            strVal = CStr(htDEEUsedName("nomLieu"))
+
+                            If IsAmong(strVal, allSeq) Then
+                                strNat = SnN(dv(p)("OBSE_PLACE"))
+                                strNat2 = ""
+                                If Trim(strNat) <> "" Then
+                                    ' The place name is "site, detail", with the comma only when a
+                                    ' detail exists.
+                                    strNat2 = ", " & strNat
+                                End If
+                                dv(p)(strVal) = SnN(dv(p)("SITE_NOM")) & strNat2
+                            End If
+
+                            strVal = CStr(htDEEUsedName("altitudeMoyenne"))
+
+                            If IsAmong(strVal, allSeq) Then
+                                dv(p)(strVal) = Val(SnN(dv(p)("OBSE_ALT")))
+                            End If
+
+                            strVal = CStr(htDEEUsedName("codeEN"))
+                            If IsAmong(strVal, allSeq) Then
+                                dv(p)(strVal) = "[futur]"
+                            End If
+
+                            strVal = CStr(htDEEUsedName("typeEN"))
+                            If IsAmong(strVal, allSeq) Then
+                                dv(p)(strVal) = "[futur]"
+                            End If
+
+                            strVal = CStr(htDEEUsedName("typeInfoGeoEN"))
+                            If IsAmong(strVal, allSeq) Then
+                                dv(p)(strVal) = "[futur]"
+                            End If
+
+                            strNat = CStr(htDEEUsedName("nomCommune"))
+                            strPrince = CStr(htDEEUsedName("codeCommune"))
+                            strList = CStr(htDEEUsedName("typeInfoGeoCommune"))
+                            strCivil = CStr(htDEEUsedName("codeDepartement"))
+
+                            ' The flag is set outside the row loop, but the same four names are tested
+                            ' on every row, so it never differs between rows.
+                            If IsAmong(strNat, allSeq) Then zCommuneChamp = True
+                            If IsAmong(strPrince, allSeq) Then zCommuneChamp = True
+                            If IsAmong(strList, allSeq) Then zCommuneChamp = True
+                            If IsAmong(strCivil, allSeq) Then zCommuneChamp = True
+
+                            If zCommuneChamp Then
+                                'calcul à refaire s'il y a des lieux qui se chevauchent
+                                valSiteID = LnN(dv(p)("SITE_COMMUNE_CHOI_ID"))
+
+                                If valSiteID > 0 Then
+                                    If IsAmong(strNat, allSeq) Then dv(p)(strNat) = ChoiName(LnN(dv(p)("SITE_COMMUNE_CHOI_ID")))
+                                    If IsAmong(strPrince, allSeq) Then dv(p)(strPrince) = ChoiAbbr(LnN(dv(p)("SITE_COMMUNE_CHOI_ID")))
+                                    If IsAmong(strList, allSeq) Then dv(p)(strList) = "[futur]"
+
+                                    If IsAmong(strCivil, allSeq) Then
+                                        strVal = ChoiAbbr(LnN(dv(p)("SITE_COMMUNE_CHOI_ID")))
+                                        ' The department is the first two characters of the commune
+                                        ' code, for example "21231" gives "21".
+                                        dv(p)(strCivil) = Mid(strVal, 1, 2)
+                                    End If
+                                Else
+                                    If IsAmong(strNat, allSeq) Then dv(p)(strNat) = ""
+                                    If IsAmong(strPrince, allSeq) Then dv(p)(strPrince) = ""
+                                    If IsAmong(strList, allSeq) Then dv(p)(strList) = "[futur]"
+                                    If IsAmong(strCivil, allSeq) Then dv(p)(strCivil) = ""
+
+                                End If
+                            End If
+
+                        Next
                     End Using
                     filledcols = filledcols & "natureObjetGeo,geometrie,nomLieu,altitudeMoyenne,codeEN,typeEN,typeInfoGeoEN,codeCommune,nomCommune,typeInfoGeoCommune,codeDepartement,"
 

@@ -485,46 +485,46 @@ Partial Module ModLib
         Dim sb As StringBuilder = New StringBuilder()
         sVar = "Provider = Microsoft.Jet.OLEDB.4.0; Data Source =C:\Zentadex2Data\PPZentadex.mdb;Persist Security Info=False;Jet OLEDB:Database Password =YOUR_DATABASE_PASSWORD"
         Using dbCon As OleDbConnection = New OleDbConnection(sVar)
-        dbCon.Open()
-        Dim cmd As OleDbCommand = New OleDbCommand("SELECT TAXO_ID FROM OBVEVIO_TAXO ORDER BY TAXO_ID",
-                                               dbCon)
-        Using cmd
-            Dim reader As OleDbDataReader = cmd.ExecuteReader()
-            Using reader
-                Dim e As Integer = 0
-                Do While reader.Read
-                    e = e + 1
-                Loop
-            End Using
-            i1 = 0
-            Dim reader2 As OleDbDataReader = cmd.ExecuteReader()
-            Using reader2
-                While reader2.Read
-                    test2 = reader2("TAXO_ID")
-                    test1 = result(i1)
-                    If test2 >= test1 And i1 < result.Length - 1 Then
-                        For i2 = i1 To result.Length - 1
-                            greater = greater + 1
-                            test1 = result(i2)
-                            If test1 < test2 Then
-                                Continue For
-                            Else
-                                If test1 = test2 Then
-                                    sb.Append(test2.ToString & vbCrLf)
-                                    i1 = i2 + 1
+            dbCon.Open()
+            Dim cmd As OleDbCommand = New OleDbCommand("SELECT TAXO_ID FROM OBVEVIO_TAXO ORDER BY TAXO_ID",
+                                                   dbCon)
+            Using cmd
+                Dim reader As OleDbDataReader = cmd.ExecuteReader()
+                Using reader
+                    Dim e As Integer = 0
+                    Do While reader.Read
+                        e = e + 1
+                    Loop
+                End Using
+                i1 = 0
+                Dim reader2 As OleDbDataReader = cmd.ExecuteReader()
+                Using reader2
+                    While reader2.Read
+                        test2 = reader2("TAXO_ID")
+                        test1 = result(i1)
+                        If test2 >= test1 And i1 < result.Length - 1 Then
+                            For i2 = i1 To result.Length - 1
+                                greater = greater + 1
+                                test1 = result(i2)
+                                If test1 < test2 Then
+                                    Continue For
                                 Else
-                                    i1 = i2
+                                    If test1 = test2 Then
+                                        sb.Append(test2.ToString & vbCrLf)
+                                        i1 = i2 + 1
+                                    Else
+                                        i1 = i2
+                                    End If
+                                    If i1 > result.Length - 1 Then
+                                        i1 = result.Length - 1
+                                    End If
+                                    Exit For
                                 End If
-                                If i1 > result.Length - 1 Then
-                                    i1 = result.Length - 1
-                                End If
-                                Exit For
-                            End If
-                        Next
-                    End If
-                End While
+                            Next
+                        End If
+                    End While
+                End Using
             End Using
-        End Using
         End Using
         MsgBox(greater)
         File.WriteAllText("C:\temp\troutrou.txt", sb.ToString())
