@@ -1,7 +1,7 @@
 -- Remplaçant local des bases PostgreSQL de l'éditeur derrière le service PgsqlServices :
 -- z_orbital (registre BASEIDS et zone de transit TRANSIT), z_tmaster (référentiel maître
 -- OBVEVIO_TAXO) et pgserena (schéma serenabase, table des listes de choix et sa vue rnf_choi).
--- Colonnes telles que le SQL du programme les nomme (ModLib.45/46). Rejouable (server-start.sh,
+-- Colonnes telles que le SQL du programme les nomme (ModLib.PgServicesTest.vb, ModLib.PgServices.vb). Rejouable (server-start.sh,
 -- psql en superutilisateur).
 SELECT 'CREATE ROLE quavono LOGIN PASSWORD ''quavono''' WHERE NOT EXISTS (SELECT FROM pg_roles WHERE rolname = 'quavono')\gexec
 SELECT 'CREATE DATABASE ' || d || ' OWNER quavono' FROM unnest(ARRAY['z_orbital', 'z_tmaster', 'pgserena']) AS d
