@@ -6,8 +6,6 @@ Imports System.Drawing
 Partial Public Class FrmSRCE
     Inherits System.Windows.Forms.Form
 
-    Private Declare Function DestroyIconHandle Lib "user32" Alias "DestroyIcon" (hIcon As IntPtr) As Boolean
-
     ''' <summary>
     ''' Toggles this user's mark for one ID in SYS_MARQ: inserts it when absent, otherwise deletes
     ''' it unless unmarking is False.
@@ -272,10 +270,7 @@ Partial Public Class FrmSRCE
                 bitmapCursor = New Cursor(hIco)
 
                 LstSrces.DoDragDrop(LstSrces.Rows(fromIndex), DragDropEffects.Move)
-                Try
-                    DestroyIconHandle(hIco)
-                Catch ' user32 absent (Mono)
-                End Try
+                DestroyDragIcon(hIco)
                 dragRect = Rectangle.Empty
 
             End If
@@ -322,10 +317,7 @@ Partial Public Class FrmSRCE
                 bitmapCursor = New Cursor(hIco)
 
                 LstTeam.DoDragDrop(LstTeam.Rows(fromIndex), DragDropEffects.Move)
-                Try
-                    DestroyIconHandle(hIco)
-                Catch ' user32 absent (Mono)
-                End Try
+                DestroyDragIcon(hIco)
                 dragRect = Rectangle.Empty
 
             End If

@@ -14,8 +14,6 @@ Partial Public Class FrmTTMP
 
     ' MY variables
 
-    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
-
 
     ''' <summary>
     ''' Saves the current query context, column layout and the user's bookmarked IDs to a text file
@@ -603,10 +601,7 @@ Partial Public Class FrmTTMP
                 ' is the row object itself, offered as Move only.
                 LstAllF.DoDragDrop(LstAllF.Rows(fromIndex), DragDropEffects.Move)
                 bitmapCursor.Dispose()
-                Try
-                    DestroyIcon(hIcon)
-                Catch ' user32 absent (Mono)
-                End Try
+                DestroyDragIcon(hIcon)
                 dragRect = Rectangle.Empty
             End If
         End If
@@ -665,10 +660,7 @@ Partial Public Class FrmTTMP
 
                 LstMyF.DoDragDrop(LstMyF.Rows(fromIndex), DragDropEffects.Move)
                 bitmapCursor.Dispose()
-                Try
-                    DestroyIcon(hIcon)
-                Catch ' user32 absent (Mono)
-                End Try
+                DestroyDragIcon(hIcon)
                 dragRect = Rectangle.Empty
             End If
         End If

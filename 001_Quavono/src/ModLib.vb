@@ -17,6 +17,17 @@ Partial Module ModLib
     Public Declare Function GetDeviceCaps Lib "gdi32.dll" (
             ByVal hDc As IntPtr,
             ByVal funct As Integer) As Integer
+    Private Declare Function DestroyIcon Lib "user32" (ByVal hIcon As IntPtr) As Boolean
+    ''' <summary>
+    ''' Frees the icon handle that GetHicon gave for a drag cursor. Under Mono user32 is absent: the
+    ''' call throws and the handle is left to the runtime.
+    ''' </summary>
+    Public Sub DestroyDragIcon(ByVal hIcon As IntPtr)
+        Try
+            DestroyIcon(hIcon)
+        Catch
+        End Try
+    End Sub
     ''' <summary>
     ''' This is the ANSI entry point; the volume serial number is returned through the ByRef
     ''' argument.
