@@ -747,7 +747,7 @@ Public Class FrmPass
                         OK_Conf = SnN(rsP.DefaultView.Item(idx)("USER_AUTH_CONF"))
                         If OK_Conf Like "*R*" Or OK_Conf Like "*C*" Then
                             zStr = Replace(OK_Conf, "E", "")
-                            zStr = Replace(OK_Conf, "A", "")
+                            OK_Conf = Replace(zStr, "A", "")
                         End If
                         If baseMasterID <> "" Then ' Base décentralisée
                             OK_Choi = ""

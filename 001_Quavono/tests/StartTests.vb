@@ -35,6 +35,16 @@ Module StartTests
         CloseAll()
     End Sub
 
+    ' Configuration rights holding R (or C) lose E and A at the login.
+    Public Sub TestRestrictedConfigurationRightsLoseEditAtLogin()
+        StartToLogin(CopyOfExampleBase("Test_Start.mdb"))
+        ModLib.ActionNonQueryP("JETMDB", "INSERT INTO OBVEVIO_USER (USER_ID, USER_SRCE_ID, USER_PASS, USER_AUTH_CONF) VALUES ('paul', 1001, ?, 'REA')", ModLib.CypherPC1("CRYPT", "secret"))
+        LogIn("paul", "secret")
+        Check(PumpUntil(Function() ModStart.fMDI IsNot Nothing AndAlso ModStart.fPASS Is Nothing, 120), "logged in as paul")
+        Check(ModStart.OK_Conf = "R", "configuration rights kept: " & ModStart.OK_Conf)
+        CloseAll()
+    End Sub
+
     Public Sub TestWrongPasswordIsRefused()
         StartToLogin(CopyOfExampleBase("Test_Start.mdb"))
         LogIn("admin", "pas le bon")
