@@ -235,6 +235,9 @@ Public Class FrmCrea
             ' other outcome is reported as a server error and stops.
             If rep = True And cmaster = "" Then
                 nomNew = ModLib.LastCharOff(nomMeta)
+                ' The partners' list gives the parent base's type: a "REP" partner must be a master base.
+                Dim k As Integer = Array.IndexOf(ModStart.gContribMaster, ModStart.contribMaster)
+                If k >= 0 Then vtitle = ModStart.gContribType(k)
                 If vtitle = "REP" Then
                     If nomNew <> "M" Then
                         CreaMsg("L'identifiant " & ModStart.contribMaster & " ne correspond à aucune base maîtresse !")

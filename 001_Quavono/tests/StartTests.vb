@@ -152,6 +152,23 @@ Module StartTests
         CloseAll()
     End Sub
 
+    ' A request whose parent base is a replicated partner is refused when that base is no master base.
+    Public Sub TestRemoteBaseRequestNeedsMasterParent()
+        Try
+            ServerTests.StartOnline("Test_Start.mdb")
+            Dim confirm As String = "", err As String = ""
+            ModStart.WSvc.BaseIDRegister("LOPARVI_MAITªCª", "test", "KLOPARVI", "", confirm, err)
+            ModStart.contribMaster = "LOPARVI_MAIT"
+            ModStart.fCrea = New FrmCrea : ModStart.fCrea.Show()
+            UserClick(ModStart.fCrea.CmdSubmit)
+            Check(ModStart.fCrea.TxtMsg.Text = "L'identifiant LOPARVI_MAIT ne correspond à aucune base maîtresse !", "refused: " & ModStart.fCrea.TxtMsg.Text)
+            UserClick(ModStart.fCrea.CmdCancel)
+        Finally
+            ModStart.contribMaster = ""
+            ServerTests.ServerDone()
+        End Try
+    End Sub
+
     Public Sub TestContributorRegistrationForm()
         StartToLogin(CopyOfExampleBase("Test_Start.mdb"))
         UserClick(ModStart.fPASS.MnuContribCreate)
