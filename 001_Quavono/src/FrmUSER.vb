@@ -564,8 +564,9 @@ Public Class FrmUSER
                 TxiID.Text = SnN(dr.Item("USER_ID"))
                 TxtUtil.Text = SnN(dr.Item("SRCE_COMPNOM_C"))
                 DbuUtil.Text = TxtUtil.Text
-                TxiNew.Text = CypherPC1("DECRYPT", SnN(dr.Item("USER_PASS")))
-                TxiRetype.Text = CypherPC1("DECRYPT", SnN(dr.Item("USER_PASS")))
+                ' The stored password is put in the form only where this user may edit the record.
+                TxiNew.Text = If(SnN(dr.Item("USER_ID")) = myUserID Or myUserID = "admin" And myUserPass <> "", CypherPC1("DECRYPT", SnN(dr.Item("USER_PASS"))), "")
+                TxiRetype.Text = TxiNew.Text
                 TxiOK_Taxo.Text = SnN(dr.Item("USER_AUTH_TAXO"))
                 TxiOK_Srce.Text = SnN(dr.Item("USER_AUTH_SRCE"))
                 TxiOK_Site.Text = SnN(dr.Item("USER_AUTH_SITE"))

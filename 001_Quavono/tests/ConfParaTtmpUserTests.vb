@@ -356,4 +356,16 @@ Module ConfParaTtmpUserTests
         Check(PumpUntil(Function() ModStart.fUSER Is Nothing, 10), "closed")
     End Sub
 
+    ' Browsing to another user's record, which the logged-in user may not edit, loads no password.
+    Public Sub TestUsersModuleShowsNoOtherUsersPassword()
+        EnsureMain()
+        ModLib.ActionNonQueryP(ModStart.dbMain, "INSERT INTO OBVEVIO_USER (USER_ID, USER_SRCE_ID, USER_PASS) VALUES ('zoe', 1001, ?)", ModLib.CypherPC1("CRYPT", "secret"))
+        UserClick(ModStart.fMDI.MnuUser)
+        Check(PumpUntil(Function() ModStart.fUSER IsNot Nothing AndAlso ModStart.fUSER.Visible, 20), "users window open")
+        UserClick(ModStart.fUSER.CmdMovNext)
+        Check(ModStart.fUSER.TxiID.Text = "zoe" And ModStart.fUSER.TxiNew.Text = "" And ModStart.fUSER.TxiRetype.Text = "", "no password of zoe in the form")
+        ModStart.fUSER.Close()
+        Check(PumpUntil(Function() ModStart.fUSER Is Nothing, 10), "closed")
+    End Sub
+
 End Module
