@@ -117,8 +117,10 @@ Partial Module ModLib
                         '-Pas besoin d'autre chose
                     Case 1
                         '-Reblon sur champ cible non vide2
+                        ForCible = LnN(dview(idx)("SITE_COMMUNE_CHOI_ID"))
                     Case 2
                         '-Rebond sur champ cible non vide2 et rnfcode non vide
+                        ForCible = LnN(dview(idx)("SITE_RNFCODE_CHOI_ID"))
                 ' Modif pour bricolage temporaire sur bords de régions : 
                 '   si le parent SITE_RNFCODE_CHOI_ID = 100572=Latéralisé, on rend 0 puis on prend le premier rnfcode parent non vide
                         If ForCible = 100572 Then ForCible = 0

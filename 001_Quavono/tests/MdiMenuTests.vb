@@ -206,6 +206,7 @@ Module MdiMenuTests
         ModLib.ActionNonQuery("JETMDB", "UPDATE OBVEVIO_SITE SET SITE_ASCEND_C = ''", "SITE_ID = 1001", True)
         UserClick(ModStart.fMDI.MnuRefreshSite)
         Check(Scalar("SELECT SITE_ASCEND_C FROM OBVEVIO_SITE", "SITE_ID = 1001") = "_1001_1000_", "site chain rebuilt")
+        Check(ModLib.TreeAscend(1001, 1, "") = "100240", "the first commune up the tree")
         ModLib.ActionNonQuery("JETMDB", "UPDATE OBVEVIO_RELV SET RELV_1DATE_C = NULL, RELV_2DATE_C = NULL", "", True)
         UserClick(ModStart.fMDI.MnuRefreshRelv)
         Check(Scalar("SELECT RELV_1DATE_C FROM OBVEVIO_RELV", "RELV_ID = 1000") = Scalar("SELECT MIN(OBSE_DATE) FROM OBVEVIO_OBSE", "OBSE_RELV_ID = 1000"), "first date of relevé 1000")
