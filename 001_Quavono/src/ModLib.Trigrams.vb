@@ -521,7 +521,8 @@ Partial Module ModLib
             tLen -= 1
         Loop
         Dim start As Integer = 0
-        ' When s was all suffix, sLen is 0 and the result is the leftover length of t.
+        ' When s was all suffix, sLen is 0 and the result is the leftover length of t, or -1 when
+        ' that exceeds a non-negative maxDistance.
         If (s(0) = t(0)) OrElse (sLen = 0) Then
             Do While (start < sLen) AndAlso (s(start) = t(start))
                 start += 1
@@ -529,7 +530,7 @@ Partial Module ModLib
             sLen -= start
             tLen -= start
             If sLen = 0 Then
-                Return tLen
+                Return If(maxDistance < 0 OrElse tLen <= maxDistance, tLen, -1)
             End If
             t = t.Substring(start, tLen)
         End If

@@ -62,6 +62,7 @@ Module TaxoHabiTests
             Console.WriteLine(String.Join(vbLf, result))
             Check(Messages.Any(Function(m) m = "TAXONS NON TROUVES: Yes"), "the exhaustive pass was offered")
             Check(result(1).Split(vbTab)(2) = "212", "the exhaustive pass finds Bufo bufo")
+            Check(ModLib.DamLev("bufo bufo", "bufo bufo spinosus", 5) = -1, "a name that only adds words past the limit is too far")
         Finally
             File.Delete(clip)
         End Try
