@@ -334,10 +334,11 @@ Partial Module ModLib
                 ' download. In that case nothing is resolved and every sResult entry keeps its
                 ' value.
                 If CheckAndLoadMissingCommunes() Then GoTo EndRoutine
+                fileNamePoly = dataUserFolder & "serdat_communes_osm20170111.sht"
             Case "ENP"
                 fileNamePoly = dataUserFolder & "serdat_enp2017"
         End Select
-        reader = New StreamReader(dataUserFolder & "serdat_communes_osm20170111.sht", UTF8)
+        reader = New StreamReader(fileNamePoly, UTF8)
 
         nLignes = 0
         E = 0

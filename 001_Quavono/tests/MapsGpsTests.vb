@@ -439,4 +439,18 @@ Module MapsGpsTests
         CloseMap()
     End Sub
 
+    ' A point is looked up in the outlines of the protected areas' own file.
+    Public Sub TestPointFoundInProtectedArea()
+        EnsureMain()
+        Dim enp = ModStart.dataUserFolder & "serdat_enp2017"
+        File.WriteAllText(enp, "RNN1§1§1§34§Réserve§ENP§5§O§43§44§3§4§43,3;43,4;44,4;44,3;43,3;§" & vbLf)
+        Dim found(0) As String
+        Try
+            ModLib.GetPolyFast("ENP", 1, {"43.5"}, {"3.5"}, found, "CODE")
+            Check(found(0) = "RNN1", "the point is in the protected area")
+        Finally
+            File.Delete(enp)
+        End Try
+    End Sub
+
 End Module
