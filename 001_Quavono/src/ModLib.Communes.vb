@@ -626,7 +626,6 @@ EndRoutine:
         NbrFoi = 0
         newContent = ""
         Record = reader0.ReadLine
-        Record = reader0.ReadLine
         n = 1
         Do While reader0.Peek() > -1
             Record = reader0.ReadLine

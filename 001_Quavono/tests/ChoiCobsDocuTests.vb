@@ -197,4 +197,20 @@ Module ChoiCobsDocuTests
         Check(ModStart.fDOCU Is Nothing, "documents window closed")
     End Sub
 
+    ' The line-break cleanup of a COBS file keeps every record after the header, the first one too.
+    Public Sub TestCobsLineBreakCleanupKeepsEveryRecord()
+        EnsureMain()
+        Dim f = ModStart.foi
+        Directory.CreateDirectory("C:/temp")
+        File.WriteAllLines("C:/temp/cobs.txt", {"ID" & f & "NOM", "1" & f & "Pic", "2" & f & "Merle"})
+        Try
+            ModLib.GetRidOfLineBreaks()
+            Check(String.Join("|", File.ReadAllLines("C:/temp/cobs3.txt")) = "1" & vbTab & "Pic|2" & vbTab & "Merle", "both records written")
+        Finally
+            For Each n In {"cobs", "cobs2", "cobs3"}
+                File.Delete("C:/temp/" & n & ".txt")
+            Next
+        End Try
+    End Sub
+
 End Module
