@@ -1515,12 +1515,11 @@ Partial Public Class FrmMDI
                                                     Next q
 
                                                     act = System.DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
-                                                    pubGuid = System.Guid.NewGuid.ToString()
 
                                                     ppoint = ppoint & AFF(VON(act, "D", False, False)) _
                                                       & AFF(SON(myUserID, False)) _
                                                       & AFF(VON(act, "D", False, False)) _
-                                                      & AFF(SON(pubGuid, False))
+                                                      & AFF(SON(myUserID, False))
 
                                                     ' ajout d'un enregistrement et récupération de l'identifiant unique créé dans OBVEVIO_OBSE et création des enregistrements associés 
                                                     s = ""

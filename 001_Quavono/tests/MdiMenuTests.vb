@@ -140,6 +140,7 @@ Module MdiMenuTests
         Check(Not ModStart.fMDI.RtfLog.Text.Contains("Sites du type 'Commune' absents"), "the commune sites are found")
         Check(CInt(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE")) = before + 2, "the two birds landed")
         Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_NOM IN ('BiVi_880001', 'BiVi_880002') AND OBSE_SITE_ID = 1000 AND OBSE_OBSV_ID = 1001 AND OBSE_RELV_ID = 1001") = "2", "on the commune site Montpellier, by Martin Claire")
+        Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_NOM IN ('BiVi_880001', 'BiVi_880002') AND OBSE_LMOD_USER_ID = '" & ModStart.myUserID & "'") = "2", "last modified by the user who imported")
         ModStart.fMDI.FraImport.Visible = False
     End Sub
 
