@@ -1541,24 +1541,26 @@ Partial Public Class FrmMDI
                                                     End If
 
                                                     ' création des enregistrements des pseudo-champs STOC associés à l'observation
-                                                    sOdat = sObseId & AFF("'O¤EFFC_!STOC'") & AFF("99071") & AFF(SON(SnN(dvImpRaw(i)("EFFC_!STOC_Nb_25")), False)) & cen
-                                                    sOdat = sOdat & sObseId & AFF("'O¤EFFC_!STOC'") & AFF("99072") & AFF(SON(SnN(dvImpRaw(i)("EFFC_!STOC_Nb_25_100")), False)) & cen
-                                                    sOdat = sOdat & sObseId & AFF("'O¤EFFC_!STOC'") & AFF("99073") & AFF(SON(SnN(dvImpRaw(i)("EFFC_!STOC_Nb_100_200")), False)) & cen
-                                                    sOdat = sOdat & sObseId & AFF("'O¤EFFC_!STOC'") & AFF("99075") & AFF(SON(SnN(dvImpRaw(i)("EFFC_!STOC_Nb_200")), False)) & cen
-                                                    sOdat = sOdat & sObseId & AFF("'O¤EFFC_!STOC'") & AFF("99070") & AFF(SON(SnN(dvImpRaw(i)("EFFC_!STOC_Nb_Vol")), False)) & cen
-                                                    sOdat = sOdat & sObseId & AFF("'O¤DBIO_!STOC'") & AFF("99074") & AFF(SON(SnN(dvImpRaw(i)("DBIO_!STOC_Passage")), False))
+                                                    If sProto = "ZZZ!STOC" Then
+                                                        sOdat = sObseId & AFF("'O¤EFFC_!STOC'") & AFF("99071") & AFF(SON(SnN(dvImpRaw(i)("EFFC_!STOC_Nb_25")), False)) & cen
+                                                        sOdat = sOdat & sObseId & AFF("'O¤EFFC_!STOC'") & AFF("99072") & AFF(SON(SnN(dvImpRaw(i)("EFFC_!STOC_Nb_25_100")), False)) & cen
+                                                        sOdat = sOdat & sObseId & AFF("'O¤EFFC_!STOC'") & AFF("99073") & AFF(SON(SnN(dvImpRaw(i)("EFFC_!STOC_Nb_100_200")), False)) & cen
+                                                        sOdat = sOdat & sObseId & AFF("'O¤EFFC_!STOC'") & AFF("99075") & AFF(SON(SnN(dvImpRaw(i)("EFFC_!STOC_Nb_200")), False)) & cen
+                                                        sOdat = sOdat & sObseId & AFF("'O¤EFFC_!STOC'") & AFF("99070") & AFF(SON(SnN(dvImpRaw(i)("EFFC_!STOC_Nb_Vol")), False)) & cen
+                                                        sOdat = sOdat & sObseId & AFF("'O¤DBIO_!STOC'") & AFF("99074") & AFF(SON(SnN(dvImpRaw(i)("DBIO_!STOC_Passage")), False))
 
-                                                    lOdat = Split(sOdat, cen)
-                                                    For j = 0 To lOdat.Length - 1
-                                                        sRet = ActionInsert(dbMain, "OBVEVIO_ODAT", "", "", a2str, lOdat(j), se, True)
-                                                        If sRet <> "" Then
-                                                            SetLog(vbNewLine & vbNewLine & "> ERREUR BLOQUANTE - ", Color.Red, False)
-                                                            SetLog("Erreur enregistrement pseudo-champ " & tplField & " ligne n° " & dvImpRaw(i)("LIGNE").ToString() & vbNewLine, Nothing, False)
-                                                            SetLog(sRet, Color.Blue, False)
-                                                            MsgBox("Cette erreur entraîne l'arrêt du processus de création. Demander éventuellement l'avis du support. ", MsgBoxStyle.Critical, "ERREUR BLOQUANTE")
-                                                            GoTo bye
-                                                        End If
-                                                    Next j
+                                                        lOdat = Split(sOdat, cen)
+                                                        For j = 0 To lOdat.Length - 1
+                                                            sRet = ActionInsert(dbMain, "OBVEVIO_ODAT", "", "", a2str, lOdat(j), se, True)
+                                                            If sRet <> "" Then
+                                                                SetLog(vbNewLine & vbNewLine & "> ERREUR BLOQUANTE - ", Color.Red, False)
+                                                                SetLog("Erreur enregistrement pseudo-champ " & tplField & " ligne n° " & dvImpRaw(i)("LIGNE").ToString() & vbNewLine, Nothing, False)
+                                                                SetLog(sRet, Color.Blue, False)
+                                                                MsgBox("Cette erreur entraîne l'arrêt du processus de création. Demander éventuellement l'avis du support. ", MsgBoxStyle.Critical, "ERREUR BLOQUANTE")
+                                                                GoTo bye
+                                                            End If
+                                                        Next j
+                                                    End If
 
                                                     n += 1
                                                     ' n reaches dvImpRaw.Count on the last row, so the

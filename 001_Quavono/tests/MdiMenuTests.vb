@@ -141,6 +141,7 @@ Module MdiMenuTests
         Check(CInt(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE")) = before + 2, "the two birds landed")
         Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_NOM IN ('BiVi_880001', 'BiVi_880002') AND OBSE_SITE_ID = 1000 AND OBSE_OBSV_ID = 1001 AND OBSE_RELV_ID = 1001") = "2", "on the commune site Montpellier, by Martin Claire")
         Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_NOM IN ('BiVi_880001', 'BiVi_880002') AND OBSE_LMOD_USER_ID = '" & ModStart.myUserID & "'") = "2", "last modified by the user who imported")
+        Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_ODAT", "ODAT_OBSE_ID IN (SELECT OBSE_ID FROM OBVEVIO_OBSE WHERE OBSE_NOM IN ('BiVi_880001', 'BiVi_880002'))") = "0", "no STOC pseudo-fields outside a STOC file")
         ModStart.fMDI.FraImport.Visible = False
     End Sub
 
