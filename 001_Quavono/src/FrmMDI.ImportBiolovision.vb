@@ -532,46 +532,48 @@ Partial Public Class FrmMDI
                     ' CALCUL DES HABITATS
                     sHabCols = "HP1,HP2,HP3A,HP3B,HP4A,HP4B,HS1,HS2,HS3A,HS3B,HS4A,HS4B"
                     lHabCols = sHabCols.Split(","c)
-                    ' The first row with both HP1 and HP2 blank stops the loop and turns off the
-                    ' habitat listing; rows before it keep their STOCHABI value. For deeper
-                    ' levels, the first-level code of each series (HP1 or HS1) is prefixed to the
-                    ' level name.
-                    For i = 0 To dvImpRaw.Count - 1
-                        ' on est forcément en STOC !!
-                        s = ""
-                        hp1 = Trim(SnN(dvImpRaw(i)("HP1")))
-                        hp2 = Trim(SnN(dvImpRaw(i)("HP2")))
-                        If Trim(hp1 & hp2) = "" Then
-                            okHabitatCalc = False
-                            Exit For
-                        End If
-                        hp3a = Trim(SnN(dvImpRaw(i)("HP3A")))
-                        hp3b = Trim(SnN(dvImpRaw(i)("HP3B")))
-                        hp4a = Trim(SnN(dvImpRaw(i)("HP4A")))
-                        hp4b = Trim(SnN(dvImpRaw(i)("HP4B")))
-                        hs1 = Trim(SnN(dvImpRaw(i)("HS1")))
-                        hs2 = Trim(SnN(dvImpRaw(i)("HS2")))
-                        hs3a = Trim(SnN(dvImpRaw(i)("HS3A")))
-                        hs3b = Trim(SnN(dvImpRaw(i)("HS3B")))
-                        hs4a = Trim(SnN(dvImpRaw(i)("HS4A")))
-                        hs4b = Trim(SnN(dvImpRaw(i)("HS4B")))
-                        habdeb = StocHabi("H1", hp1)
-                        habp2 = StocHabi("H2" & habdeb, hp2)
-                        habp3a = StocHabi("H3" & habdeb, hp3a)
-                        habp3b = StocHabi("H3" & habdeb, hp3b)
-                        habp4a = StocHabi("H4" & habdeb, hp4a)
-                        habp4b = StocHabi("H4" & habdeb, hp4b)
-                        habs1 = StocHabi("H1", hs1)
-                        habs2 = StocHabi("H2" & habs1, hs2)
-                        habs3a = StocHabi("H3" & habs1, hs3a)
-                        habs3b = StocHabi("H3" & habs1, hs3b)
-                        habs4a = StocHabi("H4" & habs1, hs4a)
-                        habs4b = StocHabi("H4" & habs1, hs4b)
-                        ' Twelve codes in a fixed order, comma separated: the six primary levels,
-                        ' then the six secondary ones.
-                        a1str = habdeb & "," & habp2 & "," & habp3a & "," & habp3b & "," & habp4a & "," & habp4b & "," & habs1 & "," & habs2 & "," & habs3a & "," & habs3b & "," & habs4a & "," & habs4b
-                        dvImpRaw(i)("STOCHABI") = a1str
-                    Next i
+                    If sProto = "ZZZ!STOC" Then
+                        ' The first row with both HP1 and HP2 blank stops the loop and turns off the
+                        ' habitat listing; rows before it keep their STOCHABI value. For deeper
+                        ' levels, the first-level code of each series (HP1 or HS1) is prefixed to the
+                        ' level name.
+                        For i = 0 To dvImpRaw.Count - 1
+                            ' on est forcément en STOC !!
+                            s = ""
+                            hp1 = Trim(SnN(dvImpRaw(i)("HP1")))
+                            hp2 = Trim(SnN(dvImpRaw(i)("HP2")))
+                            If Trim(hp1 & hp2) = "" Then
+                                okHabitatCalc = False
+                                Exit For
+                            End If
+                            hp3a = Trim(SnN(dvImpRaw(i)("HP3A")))
+                            hp3b = Trim(SnN(dvImpRaw(i)("HP3B")))
+                            hp4a = Trim(SnN(dvImpRaw(i)("HP4A")))
+                            hp4b = Trim(SnN(dvImpRaw(i)("HP4B")))
+                            hs1 = Trim(SnN(dvImpRaw(i)("HS1")))
+                            hs2 = Trim(SnN(dvImpRaw(i)("HS2")))
+                            hs3a = Trim(SnN(dvImpRaw(i)("HS3A")))
+                            hs3b = Trim(SnN(dvImpRaw(i)("HS3B")))
+                            hs4a = Trim(SnN(dvImpRaw(i)("HS4A")))
+                            hs4b = Trim(SnN(dvImpRaw(i)("HS4B")))
+                            habdeb = StocHabi("H1", hp1)
+                            habp2 = StocHabi("H2" & habdeb, hp2)
+                            habp3a = StocHabi("H3" & habdeb, hp3a)
+                            habp3b = StocHabi("H3" & habdeb, hp3b)
+                            habp4a = StocHabi("H4" & habdeb, hp4a)
+                            habp4b = StocHabi("H4" & habdeb, hp4b)
+                            habs1 = StocHabi("H1", hs1)
+                            habs2 = StocHabi("H2" & habs1, hs2)
+                            habs3a = StocHabi("H3" & habs1, hs3a)
+                            habs3b = StocHabi("H3" & habs1, hs3b)
+                            habs4a = StocHabi("H4" & habs1, hs4a)
+                            habs4b = StocHabi("H4" & habs1, hs4b)
+                            ' Twelve codes in a fixed order, comma separated: the six primary levels,
+                            ' then the six secondary ones.
+                            a1str = habdeb & "," & habp2 & "," & habp3a & "," & habp3b & "," & habp4a & "," & habp4b & "," & habs1 & "," & habs2 & "," & habs3a & "," & habs3b & "," & habs4a & "," & habs4b
+                            dvImpRaw(i)("STOCHABI") = a1str
+                        Next i
+                    End If
                 End If
 
                 ' liste distincte des habitats par point d'écoute

@@ -142,6 +142,14 @@ Module MdiMenuTests
         Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_NOM IN ('BiVi_880001', 'BiVi_880002') AND OBSE_SITE_ID = 1000 AND OBSE_OBSV_ID = 1001 AND OBSE_RELV_ID = 1001") = "2", "on the commune site Montpellier, by Martin Claire")
         Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_NOM IN ('BiVi_880001', 'BiVi_880002') AND OBSE_LMOD_USER_ID = '" & ModStart.myUserID & "'") = "2", "last modified by the user who imported")
         Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_ODAT", "ODAT_OBSE_ID IN (SELECT OBSE_ID FROM OBVEVIO_OBSE WHERE OBSE_NOM IN ('BiVi_880001', 'BiVi_880002'))") = "0", "no STOC pseudo-fields outside a STOC file")
+        ' A PROTOCOL column in a file that is not STOC and has no habitat columns.
+        File.WriteAllLines(txt, lines.Take(3).Concat({(cols & ",PROTOCOL").Replace(",", vbTab), "définitions",
+            String.Join(vbTab, {"880003", "Turdus merula", "13/05/2024", "08:10", "1", "43.6112", "3.8771", "Jardin des plantes", "Montpellier", "34172", "30", "", "", "non", "Claire", "Martin", "", "GENERIC_BIRD"})}), Encoding.UTF8)
+        AnswerYes("CONFIRMATION")
+        AnswerFileDialog(ModStart.fMDI.DiaOpen, txt)
+        UserClick(ModStart.fMDI.MnuImportData)
+        AnswerYes()
+        Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_NOM = 'BiVi_880003'") = "1", "the file with a PROTOCOL column landed")
         ModStart.fMDI.FraImport.Visible = False
     End Sub
 
