@@ -201,6 +201,8 @@ Partial Public Class FrmMDI
 
         'Liste des tables convenant a ce traitement
         sTag = "OBVEVIO_CHOI,OBVEVIO_COBS,OBVEVIO_DDAT,OBVEVIO_GDAT,OBVEVIO_HABI,OBVEVIO_LIST,OBVEVIO_OBSE,OBVEVIO_ODAT,OBVEVIO_PCOL,OBVEVIO_RDAT,OBVEVIO_RELV,OBVEVIO_SDAT,OBVEVIO_SITE,OBVEVIO_SRCE,OBVEVIO_UDAT,OBVEVIO_USER,SYS_BASE,SYS_DESC,SYS_MARQ,SYS_PARA,SYS_TRIG,SYS_VERS,TMP_OGLL,TMP_SGLL"
+        ' The main database's connection, which the Catch gives back to odbj.
+        sDbMain = odbj.ConnectionString
 
         Try
 
@@ -450,6 +452,11 @@ Partial Public Class FrmMDI
             End With
 
         Catch ex As Exception
+            If odbj.ConnectionString <> sDbMain Then
+                odbj.Close()
+                odbj.ConnectionString = sDbMain
+                If sDbMain <> "" Then odbj.Open()
+            End If
             exMsg = ErrExplain("FrmMDI MnuPostgreToMDB_Click", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans MnuPostgreToMDB" & exMsg, vbExclamation, "ERREUR")

@@ -370,6 +370,19 @@ Module MdiMenuTests
         CloseProgram()
     End Sub
 
+    ' A dump cut short: the conversion to .mdb fails and the program goes on with its own base.
+    Public Sub TestPostgreSQLConversionFailureKeepsTheBase()
+        EnsureMain()
+        Dim before = Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE")
+        Dim dump = Path.Combine(DataFolder(), "BackupA_j8.txt")
+        File.WriteAllLines(dump, {"COPY serenabase.obvevio_obse (obse_id) FROM stdin;", "1"})
+        Messages.Clear()
+        AnswerFileDialog(ModStart.fMDI.DiaOpen, dump)
+        UserClick(ModStart.fMDI.MnuPostgreToMDB)
+        Check(Messages.Exists(Function(m) m.Contains("Erreur dans MnuPostgreToMDB")), "the failure is told")
+        Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE") = before, "the base in use is still the program's own")
+    End Sub
+
     ' Site outline colours; the reference COPY file is for PostgreSQL bases only.
     Public Sub TestSiteColoursAndReferenceFile()
         EnsureMain()
