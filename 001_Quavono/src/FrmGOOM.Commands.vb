@@ -174,10 +174,11 @@ Partial Public Class FrmGOOM
             chain2 = Replace(chain2, vbCrLf, "<br>") & "<br>"
         End If
         pageSource = GetWebData(serverHttp & gWebGoomIgnHtm, "")
-        ' The map page must contain the "<!--ENDP1-->" marker. Everything before it is kept, and
-        ' everything from the marker on is replaced by the legend div, the hidden data input and
-        ' new closing tags.
+        ' The map page must contain the "<!--ENDP1-->" marker, else (page not fetched) nothing is
+        ' published. Everything before it is kept, and everything from the marker on is replaced
+        ' by the legend div, the hidden data input and new closing tags.
         ichar1 = InStr(pageSource, "<!--ENDP1-->")
+        If ichar1 = 0 Then MsgBox("La page Web n'a pas pu être postée sur le serveur ...", vbExclamation, "ERREUR") : Exit Sub
         chain1 = Mid(pageSource, 1, ichar1 - 1)
         chain2 = "<table>" & "<tr>" & "<td colspan=" & Chr(34) & "2" & Chr(34) & ">" & "<b>" & chain2 & "</b>" & "</td>" & "</tr>" & lastobseLegend & "</table>"
         chain1 = chain1 & vbCrLf & _

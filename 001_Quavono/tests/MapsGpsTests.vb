@@ -138,6 +138,22 @@ Module MapsGpsTests
         CloseMap()
     End Sub
 
+    ' Publishing when the map page can't be fetched (no server answers) says the page was not posted.
+    Public Sub TestPublishWithoutMapPage()
+        OpenMapAt("XD43.6301", "XD3.8912")
+        Dim id = ModStart.baseID, http = ModStart.serverHttp
+        ModStart.baseID = "CARTEST" : ModStart.serverHttp = "http://127.0.0.1:9"
+        Messages.Clear()
+        ModStart.fGOOM.TxtNom.Text = "essai"
+        Try
+            UserClick(ModStart.fGOOM.CmdPublish)
+        Finally
+            ModStart.baseID = id : ModStart.serverHttp = http
+        End Try
+        Check(PumpUntil(Function() Messages.Any(Function(m) m.Contains("n'a pas pu être postée")), 10), "publishing refused without the map page")
+        CloseMap()
+    End Sub
+
     ' A page of the server stand-in's site (stubs/server) over HTTP, Nothing when it has none.
     Private Function SitePage(page As String) As String
         Try
