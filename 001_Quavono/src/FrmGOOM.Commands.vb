@@ -180,7 +180,7 @@ Partial Public Class FrmGOOM
         ichar1 = InStr(pageSource, "<!--ENDP1-->")
         If ichar1 = 0 Then MsgBox("La page Web n'a pas pu être postée sur le serveur ...", vbExclamation, "ERREUR") : Exit Sub
         chain1 = Mid(pageSource, 1, ichar1 - 1)
-        chain2 = "<table>" & "<tr>" & "<td colspan=" & Chr(34) & "2" & Chr(34) & ">" & "<b>" & chain2 & "</b>" & "</td>" & "</tr>" & lastobseLegend & "</table>"
+        chain2 = "<table>" & "<tr>" & "<td colspan=" & Chr(34) & "2" & Chr(34) & ">" & "<b>" & chain2 & "</b>" & "</td>" & "</tr>" & obseLegend & lastobseLegend & "</table>"
         chain1 = chain1 & vbCrLf & _
             "<div id=" & Chr(34) & "publegend" & Chr(34) & ">" & chain2 & "</div>"
         ' The observation data goes inside this double-quoted value attribute. The closing quote

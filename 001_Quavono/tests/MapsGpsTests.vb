@@ -198,6 +198,15 @@ Module MapsGpsTests
             Check(f.CboWebPublished.Items.Contains(page), "page listed")
             Dim html = SitePage("/carto/" & page)
             Check(html IsNot Nothing AndAlso html.Contains("<b>Mares du test<br></b>") AndAlso html.Contains("#3.8912000000 43.6301000000""/></body></html>"), "the map page with its title and point, over HTTP")
+            ' Published again with two sets of observations: the legend lists both.
+            GetType(FrmMDI).GetMethod("OpenObse", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ModStart.fMDI, Nothing)
+            Check(PumpUntil(Function() ModStart.fOBSE IsNot Nothing AndAlso ModStart.fOBSE.tName IsNot Nothing AndAlso ModStart.fOBSE.tName.Rows.Count > 0, 30), "extract of OBSERVATIONS")
+            f.CboMarker.SelectedIndex = 0
+            f.TxtLegend.Text = "Premier lot" : UserClick(f.CmdObse)
+            f.TxtLegend.Text = "Second lot" : UserClick(f.CmdObse)
+            Answering("EXISTE DEJA", "Oui", Sub() UserClick(f.HoverButton2))
+            html = SitePage("/carto/" & page)
+            Check(html.Contains("<td>Premier lot</td></tr>") AndAlso html.Contains("<td>Second lot</td></tr>"), "legend of both sets")
             f.CboWebPublished.Text = page
             Answering("SUPPRESSION PAGE", "Oui", Sub() UserClick(f.CmdDeletePage))
             Check(Not f.CboWebPublished.Items.Contains(page) AndAlso SitePage("/carto/" & page) Is Nothing, "page deleted from the site")
