@@ -639,6 +639,8 @@ Partial Public Class FrmSRCE
         For iq0 = 0 To wc.Rows.Count - 1
 
             idSrce = wc.Rows(iq0)("SRCE_ID")
+            ' The sources as listed now (each save reloads them), in the order DatNameReposition counts.
+            vc = dvName.ToTable
 
             uSrce = 0
             For iq1 = 0 To vc.Rows.Count - 1

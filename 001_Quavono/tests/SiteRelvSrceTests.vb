@@ -234,6 +234,14 @@ Module SiteRelvSrceTests
         Check(Scalar("SELECT SRCE_EMAIL FROM OBVEVIO_SRCE", "SRCE_ID = 1001") = "c.martin@example.org", "e-mail saved")
     End Sub
 
+    ' The pass over the loaded sources saves each of them again, its composed name rebuilt.
+    Public Sub TestSrceBlankModSavesEachSource()
+        Dim s = OpenSrce()
+        ModLib.ActionNonQuery(ModStart.dbMain, "UPDATE OBVEVIO_SRCE SET SRCE_COMPNOM_C = 'x'", "SRCE_ID IN (1001, 1002)", True)
+        GetType(FrmSRCE).GetMethod("BlankMod", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s, Nothing)
+        Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_SRCE", "SRCE_ID IN (1001, 1002) AND SRCE_COMPNOM_C = 'x'") = "0", "each source saved")
+    End Sub
+
     ' A team needs two names, then is kept as the list of their IDs.
     Public Sub TestSrceTeamNeedsTwoNames()
         Dim s = OpenSrce()
