@@ -93,11 +93,15 @@ Partial Module ModLib
 
                         ' OPTION efface tout 
 
+                        ' The local rows are deleted only once the server answers for this table.
+                        sOut = ActionSyncQ("NONQUERY", "set schema '" & ModStart.gPgSchema & "';SELECT 1 FROM " & sTab & " LIMIT 0", sTab, Nothing, "")
+                        If sOut <> "" Then ActionSyncTable = "Erreur : " & SecureStr(sOut) : Exit Function
+
                         sOut = ActionNonQuery(ModStart.dbMain, "DELETE FROM " & sTab, "", True)
 
 
-                        ' The local rows are already deleted at this point, so a failed server
-                        ' read returns with the local table empty.
+                        ' The local rows are already deleted at this point, so a server read
+                        ' that still fails returns with the local table empty.
                         sSql = "SELECT " & sColsLocDel & " FROM " & sTab
                         ' Every server statement gets this prefix, so backslashes in literals are
                         ' read as plain characters and unqualified names resolve in gPgSchema.

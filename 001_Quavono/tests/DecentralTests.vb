@@ -143,6 +143,11 @@ Module DecentralTests
             Check(Scalar("SELECT SRCE_COMMENT FROM OBVEVIO_SRCE", "SRCE_ID = 1000") = "changé encore au centre", "the web base's change recovered")
             Check(Scalar("SELECT SRCE_COMMENT FROM OBVEVIO_SRCE", "SRCE_ID = 999") = "changé en local", "the local change kept")
             Check(Scalar("SELECT RELV_NOM FROM OBVEVIO_RELV", "RELV_ID = " & relv) = "relevé local", "the relevé back under the web base's ID")
+            ' The web base out of reach: a recovery leaves the local users as they were.
+            Dim users = Scalar("SELECT COUNT(*) FROM OBVEVIO_USER", "")
+            ModStart.odbpgDec.ConnectionString = "Server=127.0.0.1;Port=1;User Id=quavono;Password=quavono;Database=pgserena;"
+            UserClick(ModStart.fMDI.MnuDDbRecup)
+            Check(users <> "0" AndAlso Scalar("SELECT COUNT(*) FROM OBVEVIO_USER", "") = users, "the local users kept")
         Finally
             ServerTests.ServerDone()
         End Try
