@@ -382,20 +382,23 @@ Partial Module ModLib
         Dim sx1 As String = "", sx2 As String = "", sx3 As String
         Dim i As Integer, j As Integer, k As Integer, m As Integer, iPos As Integer, iCount As Integer
         Dim x As String, y As String, Pointer As String, sRow As String, sCol As String
-        Dim list As New List(Of String)
+        Dim list As New List(Of String), listValues As New List(Of String)
 
         While sr.Peek > -1
 
             x = sr.ReadLine
             i = 1
             iCount = 0
-            sRow = TagParsing(x, "<c r=""", """ ", i, iPos, False, iCount)
+            sRow = TagParsing(x, "<c r=""", """", i, iPos, False, iCount)
             iCount = 0
             sCol = TagParsing(x, "<v>", "</v>", i, iPos, False, iCount)
 
-            If sRow <> "" And sCol <> "" Then
+            ' Only a cell of type t="s" holds a shared-string index; any other keeps its own value.
+            If sRow <> "" And sCol <> "" And InStr(x, " t=""s""") > 0 Then
                 sCol = Format(Val(sCol), "0000000")
                 list.Add(sCol & vbTab & RowColNumbers(sRow))
+            ElseIf sRow <> "" And sCol <> "" Then
+                listValues.Add(RowColNumbers(sRow) & vbTab & sCol)
             End If
 
         End While
@@ -438,6 +441,7 @@ Partial Module ModLib
 
         Dim listresult As New List(Of String)
         Dim sJoin As String = JoinXLSX(list, list1, listresult)
+        listresult.AddRange(listValues)
 
         x = ""
         listresult.Sort()
