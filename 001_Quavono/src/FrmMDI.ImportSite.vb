@@ -1093,9 +1093,8 @@ Partial Public Class FrmMDI
                                     sChain = foi
                                 Next
                                 sNow = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
-                                pubGuid = Guid.NewGuid().ToString()
                                 ' Same order as the names added to sInsFields above.
-                                sInsValues = sInsValues & AFF(VON(sNow, "D", False, False)) & AFF(SON(myUserID, False)) & AFF(VON(sNow, "D", False, False)) & AFF(SON(pubGuid, False)) & AFF("93")
+                                sInsValues = sInsValues & AFF(VON(sNow, "D", False, False)) & AFF(SON(myUserID, False)) & AFF(VON(sNow, "D", False, False)) & AFF(SON(myUserID, False)) & AFF("93")
                                 sInfo = ""
                                 sNewId = "-1"
                                 ' The outline and pseudo-field writes below key on sNewId, so they
@@ -1223,7 +1222,7 @@ Partial Public Class FrmMDI
                                     sChain = foi
                                 Next
                                 sNow = DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
-                                sInsValues = sInsValues & AFF(VON(sNow, "D", False, False)) & AFF(SON(myUserID, False)) & AFF(VON(sNow, "D", False, False)) & AFF(SON(pubGuid, False))
+                                sInsValues = sInsValues & AFF(VON(sNow, "D", False, False)) & AFF(SON(myUserID, False)) & AFF(VON(sNow, "D", False, False)) & AFF(SON(myUserID, False))
                                 sInfo = ""
                                 ' If an update fails, the process stops, but the rows written
                                 ' before it stay updated because this code rolls nothing back.

@@ -80,7 +80,7 @@ Partial Module ModLib
                       AFF(szThisDate) & _
                       AFF(SON(myUserID, False)) & _
                       AFF(szThisDate) & _
-                      AFF(SON(pubGuid, False))
+                      AFF(SON(myUserID, False))
 
             xRes = ActionInsert(dbMain, "OBVEVIO_SITE", "SITE_ID", sZPSiteID, sFields, sValues, iFormCurID, True)
             ' If sZPSiteID still holds "-1" after the insert, the site ID used from here on is -1.
