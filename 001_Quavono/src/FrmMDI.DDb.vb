@@ -156,7 +156,7 @@ Partial Public Class FrmMDI
 
         Dim res As String
         Dim startParse, nbre, tAffect As Integer
-        Dim unefields, sql, ligne, destFile, sourceFile, tableName, tabGrant, baseID, ServerName, newDbName As String
+        Dim unefields, sql, ligne, destFile, sourceFile, tableName, tabGrant, baseID, ServerName, newDbName, sDbMain As String
         Dim chline As String
         Dim sTemp As String()
         ReDim sTemp(50)
@@ -175,6 +175,8 @@ Partial Public Class FrmMDI
         End If
 
         tabGrant = "OBVEVIO_CHOI,OBVEVIO_COBS,OBVEVIO_DDAT,OBVEVIO_GDAT,OBVEVIO_HABI,OBVEVIO_LIST,OBVEVIO_OBSE,OBVEVIO_ODAT,OBVEVIO_PCOL,OBVEVIO_RDAT,OBVEVIO_RELV,OBVEVIO_SDAT,OBVEVIO_SITE,OBVEVIO_SRCE,OBVEVIO_UDAT,OBVEVIO_USER,SYS_BASE,SYS_DESC,SYS_MARQ,SYS_PARA,SYS_TRIG,SYS_VERS,TMP_OGLL,TMP_SGLL"
+        ' The main database's connection, which the Catch gives back to odbj.
+        sDbMain = odbj.ConnectionString
 
         Try
 
@@ -423,6 +425,11 @@ Partial Public Class FrmMDI
             MouseBack()
 
         Catch ex As Exception
+            If odbj.ConnectionString <> sDbMain Then
+                odbj.Close()
+                odbj.ConnectionString = sDbMain
+                If sDbMain <> "" Then odbj.Open()
+            End If
             exMsg = ErrExplain("FrmMDI MnuDDbCreate_Click", ex.Message, ex.StackTrace, "")
             MsgBox(ex.Message & "------" & ex.StackTrace)
         End Try
