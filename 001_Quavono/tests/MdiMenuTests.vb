@@ -199,6 +199,20 @@ Module MdiMenuTests
         ModStart.fMDI.FraImport.Visible = False
     End Sub
 
+    ' A site edited from a site table records the user who imports as its last modifier.
+    Public Sub TestImportSiteEditRecordsTheUser()
+        EnsureMain()
+        Dim txt = Path.Combine(DataFolder(), "Essai_import_sites.txt")
+        File.WriteAllLines(txt, {"ZENTADEX_SHEET_IMPORT", "SITE", "Essai sites de MdiMenuTests", "SITE_ID" & vbTab & "SITE_COMMENT", "définitions", "1001" & vbTab & "site modifié"}, Encoding.UTF8)
+        AnswerYes("CONFIRMATION D'IMPORTATION")
+        AnswerFileDialog(ModStart.fMDI.DiaOpen, txt)
+        UserClick(ModStart.fMDI.MnuImportData)
+        AnswerYes()
+        Check(Scalar("SELECT SITE_COMMENT FROM OBVEVIO_SITE", "SITE_ID = 1001") = "site modifié", "the site edited")
+        Check(Scalar("SELECT SITE_LMOD_USER_ID FROM OBVEVIO_SITE", "SITE_ID = 1001") = ModStart.myUserID, "last modified by the user who imported")
+        ModStart.fMDI.FraImport.Visible = False
+    End Sub
+
     ' The geographic tables are emptied and filled again.
     Public Sub TestGeoTablesRecomputed()
         EnsureMain()
