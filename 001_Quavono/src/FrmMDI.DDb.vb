@@ -425,11 +425,7 @@ Partial Public Class FrmMDI
             MouseBack()
 
         Catch ex As Exception
-            If odbj.ConnectionString <> sDbMain Then
-                odbj.Close()
-                odbj.ConnectionString = sDbMain
-                If sDbMain <> "" Then odbj.Open()
-            End If
+            JetConnectionBack(sDbMain)
             exMsg = ErrExplain("FrmMDI MnuDDbCreate_Click", ex.Message, ex.StackTrace, "")
             MsgBox(ex.Message & "------" & ex.StackTrace)
         End Try

@@ -452,16 +452,21 @@ Partial Public Class FrmMDI
             End With
 
         Catch ex As Exception
-            If odbj.ConnectionString <> sDbMain Then
-                odbj.Close()
-                odbj.ConnectionString = sDbMain
-                If sDbMain <> "" Then odbj.Open()
-            End If
+            JetConnectionBack(sDbMain)
             exMsg = ErrExplain("FrmMDI MnuPostgreToMDB_Click", ex.Message, ex.StackTrace, "")
             If gDebugmode Then exMsg &= vbCrLf & "DETAILS - " & ex.StackTrace
             MsgBox("Erreur dans MnuPostgreToMDB" & exMsg, vbExclamation, "ERREUR")
 
         End Try
+    End Sub
+
+    ' Points the Jet connection back at the main database when a failed job left it on another base.
+    Private Sub JetConnectionBack(sDbMain As String)
+        If odbj.ConnectionString <> sDbMain Then
+            odbj.Close()
+            odbj.ConnectionString = sDbMain
+            If sDbMain <> "" Then odbj.Open()
+        End If
     End Sub
 
     Private Sub MnuPGAction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuPGAction.Click
