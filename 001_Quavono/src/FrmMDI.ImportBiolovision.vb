@@ -762,15 +762,21 @@ Partial Public Class FrmMDI
                         For i = 0 To dvImpRaw.Count - 1
                             s = SnN(dvImpRaw(i)("DATE"))
                             se = ConvertToDate(s, dDate)
-                            If se Like "*non valide*" Then
+                            If se <> "" Then
                                 denV = denV & s & " : " & se & vbNewLine
                             Else
-                                ' Stored as yyyyMMdd text. When ConvertToDate rejects a date,
-                                ' OBSE_DATE stays empty for that row.
+                                ' Stored as yyyyMMdd text. A date that ConvertToDate rejects or
+                                ' does not find is reported below, and pfat blocks the insert.
                                 dvImpRaw(i)("OBSE_DATE") = Format(dDate, "yyyyMMdd")
                             End If
                             dvImpRaw(i)("OBSE_TIME") = SnN(dvImpRaw(i)("TIMING"))
                         Next i
+                        If denV <> "" Then
+                            SetLog(vbNewLine & vbNewLine & "> ERREUR - ", Color.Red, False)
+                            SetLog("Date(s) non valide(s) : " & vbNewLine, Nothing, False)
+                            SetLog(denV, Color.Blue, False)
+                            pfat = True
+                        End If
                         denV = ""
 
                         ' on travaille pour cerner OBSE_OBSV

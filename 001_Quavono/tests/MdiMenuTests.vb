@@ -150,6 +150,14 @@ Module MdiMenuTests
         UserClick(ModStart.fMDI.MnuImportData)
         AnswerYes()
         Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_NOM = 'BiVi_880003'") = "1", "the file with a PROTOCOL column landed")
+        ' A date that cannot be read is reported, and the file does not land.
+        File.WriteAllLines(txt, lines.Take(5).Concat({String.Join(vbTab, {"880004", "Turdus merula", "31/02/2024", "08:10", "1", "43.6112", "3.8771", "Jardin des plantes", "Montpellier", "34172", "30", "", "", "non", "Claire", "Martin", ""})}), Encoding.UTF8)
+        AnswerYes("CONFIRMATION")
+        AnswerFileDialog(ModStart.fMDI.DiaOpen, txt)
+        UserClick(ModStart.fMDI.MnuImportData)
+        AnswerYes()
+        Check(ModStart.fMDI.RtfLog.Text.Contains("20240231 : Date ou heure non valide"), "the unreadable date is reported")
+        Check(Scalar("SELECT COUNT(*) FROM OBVEVIO_OBSE", "OBSE_NOM = 'BiVi_880004'") = "0", "the file with an unreadable date did not land")
         ModStart.fMDI.FraImport.Visible = False
     End Sub
 
